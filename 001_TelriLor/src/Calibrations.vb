@@ -1,0 +1,924 @@
+Imports SybeRio
+
+
+Public Class Calibrations
+    ''' <summary>
+    ''' PhotometerValue is ByRef, so a handler writes its reading back into the raiser's variable.
+    ''' With several handlers attached, each one sees the value the previous one left, and the
+    ''' raiser reads the last assignment.
+    ''' </summary>
+    Public Event CallPhotometer(ByVal sender As Object, ByVal e As System.EventArgs, ByRef PhotometerValue As Single)
+    ''' <summary>
+    ''' DisplayColor is passed by value, so a handler cannot change the colour the raiser goes on
+    ''' with.
+    ''' </summary>
+    Public Event ChangeDisplay(ByVal sender As Object, ByVal e As System.EventArgs, ByVal DisplayColor As Integer)
+
+    ''' <summary>
+    ''' This matches the ChangeDisplay signature, so it can be attached with AddHandler and
+    ''' AddressOf.
+    ''' </summary>
+    Friend Sub OnChangeDisplay(ByVal sender As Object, ByVal e As System.EventArgs, ByVal DisplayColor As Integer)
+
+    End Sub
+
+    ''' <summary>
+    ''' This matches the CallPhotometer signature, including the ByRef reading, so as a handler it
+    ''' can return a value through PhotometerValue.
+    ''' </summary>
+    Friend Sub GetPhotometerValue(ByVal sender As Object, ByVal e As System.EventArgs, ByRef PhotometerValue As Single)
+
+    End Sub
+
+#Region "Enums"
+
+    Private KeystoneCorrectionobj As Calibration.KeystoneCorrection
+
+    ''' <summary>
+    ''' The values are fixed explicitly so each member keeps its integer value even if the members
+    ''' are reordered.
+    ''' </summary>
+    Public Enum ColorCalibrationType As Integer
+        ColorMatrix = 0
+        MultiArea = 1
+        AdaptiveSelect = 2
+    End Enum
+
+    ''' <summary>
+    ''' Valid is 0, so an unassigned variable of this type reads as Valid. Any nonzero value names a
+    ''' kind of mismatch.
+    ''' </summary>
+    Public Enum ColorCalConsistencyEnum As Integer
+        Valid = 0
+        ColorFiltersDontMatch = 1
+        NDFiltersDontMatch = 2
+        ColorFiltersExceedCalFilters = 3
+    End Enum
+
+#End Region  'Enums
+
+    Friend ColorCalibrationObj As SybeRio.ColorCalBase
+    ''' <summary>
+    ''' These list arrays are declared without a size, so they stay Nothing until first assigned.
+    ''' Code that reads them must allow for Nothing as well as an empty array.
+    ''' </summary>
+    Private mColorCalibrationList() As SybeRio.ListItem
+    Private mFlatFieldCalibrationList() As SybeRio.ListItem
+    Private mStrayLightCalibrationList() As SybeRio.ListItem
+    Private mMultiPointCalibrationList() As SybeRio.ListItem
+    Private mLensDistortionCalibrations() As SybeRio.ListItem
+    Private mColorShiftCorrectionList() As SybeRio.ListItem
+    Private mImageScalingCalibrationList() As SybeRio.ListItem
+
+    Friend ImageScalingCalibrationObj As TelriLor.Calibration.ImageScalingCalibrationClass
+
+    ''' <summary>
+    ''' The constructor is private, so no outside code can create an instance. The one shared
+    ''' instance is reached through GetInstance and lives for the whole application domain.
+    ''' </summary>
+    Private Shared mSingleton As TelriLor.Calibrations
+    ''' <summary>
+    ''' This is an unnamed Mutex created without initial ownership, so other processes cannot see
+    ''' it. Being Shared, it is one lock for every caller in the process. Only the thread that
+    ''' acquired it may release it; ReleaseMutex from any other thread throws ApplicationException.
+    ''' </summary>
+    Private Shared mMu As New System.Threading.Mutex
+
+    Private mNumberCalImages As Integer
+
+    Private ColorShiftCorrectionobj As TelriLor.Calibration.ColorShiftCorrection
+
+    Public FlatFieldCalibrationobj As TelriLor.Calibration.FlatFieldCalibrationClass
+    Private FFCalibrationImageList As List(Of SybeRio.RiImageF)
+
+    ''' <summary>
+    ''' Parameterless constructor
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub New()
+
+    End Sub
+
+#Region "Color Calibrations (Matrix, multiarea, adaptive)"
+
+
+    Public Function ShowOneColorCalibration(ByVal MeasurementSetup As MeasurementSetup, Optional ByVal UsePixelSum As Boolean = False) As Integer
+        Dim retVal As Integer
+        Return retVal
+    End Function
+
+    ''' <summary>
+    ''' PhotometerDistance is ByRef, so the routine can hand a distance back. An expression passed
+    ''' here goes through a temporary, and anything written back is lost, so pass a variable.
+    ''' </summary>
+    Public Function ShowOneColorCalibrationScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
+
+        Dim dlgResult As Integer
+
+        Return dlgResult
+
+    End Function
+    ''' <summary>
+    ''' Runs a calibration routine using only one filter for a simple scaling calibration
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowSingleFilterBrightnessCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+
+    End Function
+
+    ''' <summary>
+    ''' As in the other ScaleLumWithIllum routines, the ByRef PhotometerDistance is how a distance
+    ''' reaches the caller.
+    ''' </summary>
+    Public Function ShowSingleFilterBrightnessCalibrationScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
+        Dim retVal As Integer
+        Return retVal
+    End Function
+
+
+    ''' <summary>
+    ''' This routine takes the measurementsetup from a measurement or recipe profile and creates and displays
+    ''' a single color calibration form (which reliant correctly on whether color only, or color and absolute luminance is specified).
+    ''' The routine then checks to see if these values are already present in the database and if not adds them to the database.
+    ''' The user is given a choice of using the current calibration, or making a new one.
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <param name="UsePixelSum">If Pixelsums are used, it means an ND filter will not be adjusted between images in a color set</param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowFourColorCalibration(ByVal MeasurementSetup As MeasurementSetup, Optional ByVal UsePixelSum As Boolean = False) As Integer
+
+        Dim retval As Integer
+
+        Return retval
+
+    End Function
+
+    ''' <summary>
+    ''' This routine calls the FourColorCalibration routine, by passing in values to allow color change event occurance.
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowFourColorCalibrationWithDisplayEvent(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Return 0
+
+    End Function
+    ''' <summary>
+    ''' This routine takes the measurementsetup from a measurement or recipe profile and creates and displays
+    ''' a single color calibration form (which reliant correctly on whether color only, or color and absolute luminance is specified).
+    ''' The routine then checks to see if these values are already present in the database and if not adds them to the database.
+    ''' The user is given a choice of using the current calibration, or making a new one.
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <param name="ShowChangeDisplay">
+    ''' This is a boolean value that is passed in to ensure the existance of colorchange events.  It allows the ColorResponse form
+    ''' to have a place holder between colors.
+    ''' </param>
+    ''' <param name="ShowAdjustND">If ShowAdjustND is true, then the alignment form will ask the user to adjust the ND filter between images in a color set</param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowFourColorCalibration(ByVal MeasurementSetup As MeasurementSetup, ByVal ShowChangeDisplay As Boolean, ByVal ShowAdjustND As Boolean) As Integer
+        Dim retVal As Integer
+        Return retVal
+    End Function
+
+    ''' <summary>
+    ''' ExposureTimes is jagged: each inner array is separate and may have its own length, so do not
+    ''' assume a rectangular shape.
+    ''' </summary>
+    Public Function ShowFourColorCalibrationSetExposure(ByVal MeasurementSetup As MeasurementSetup, ByVal ShowChangeDisplay As Boolean, ByVal ExposureTimes As Single()()) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+    End Function
+    ''' <summary>
+    ''' This routine takes the measurementsetup from a measurement or recipe profile and creates and displays
+    ''' a single color calibration form (which reliant correctly on whether color only, or color and absolute luminance is specified).
+    ''' The routine then checks to see if these values are already present in the database and if not adds them to the database.
+    ''' The user is given a choice of using the current calibration, or making a new one.
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <param name="PhotometerDistance">photometer distance</param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowFourColorCalibrationScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
+
+        Dim retval As Integer
+        Return retval
+    End Function
+    ''' <summary>
+    ''' This takes only the setup, with no UsePixelSum or display options, unlike the matrix
+    ''' routines above.
+    ''' </summary>
+    Public Function ShowAdaptiveSelectColorCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+
+    End Function
+
+    ''' <summary>
+    ''' Applies color shift corrections and flatfield calibrations, specifically makes it 3 (grayscale) profile
+    ''' </summary>
+    ''' <param name="ImageF"></param>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <remarks></remarks>
+    Friend Shadows Sub ApplyColorShiftCorrection(ByRef ImageF As SybeRio.RiImageF, ByVal MeasurementSetup As MeasurementSetup)
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Applies flatfield calibrations, specifically makes it 3 (grayscale) profile
+    ''' </summary>
+    ''' <param name="Image"></param>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <remarks></remarks>
+    Friend Shadows Function ApplyFlatFieldCalibration(ByRef Image As SybeRio.RiImage, ByVal MeasurementSetup As MeasurementSetup) As RiImageF
+
+        Return Nothing
+
+    End Function
+
+
+    ''' <summary>
+    ''' Takes a measurementsetup, and a specified calibration list, and checks to see 
+    ''' if a color calibration is consistent with the measurementsetup.  It returns
+    ''' false if not.  Note that for the "no colorcalibration" column, this function
+    ''' will always return true.
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function CheckMeasurementSetupForColorCalConsistency(ByVal MeasurementSetup As MeasurementSetup) As ColorCalConsistencyEnum
+
+        Return ColorCalConsistencyEnum.Valid
+
+    End Function
+
+#End Region 'Color Calibrations (Matrix, multiarea, adaptive)
+
+#Region "Lens Distortion and Image Scaling Calibrations"
+
+    Public Sub ShowImageScalingCalibrationList()
+
+    End Sub
+    Public Sub ShowLensDistortionCalibrationList()
+
+    End Sub
+
+    Public Function ShowLensDistortionCalibrationForm(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+
+    End Function
+#End Region
+
+#Region "ColorShift Corrections"
+
+    Public Sub ShowColorShiftCorrectionList()
+
+    End Sub
+
+#End Region
+
+#Region "ImageScalingCalibrations"
+
+    Public Function ShowImageScalingCalibrationForm(ByVal MeasurementSetup As MeasurementSetup, ByVal AllowFocalLength As Boolean) As Integer
+
+        Dim retVal As Integer
+
+        Return retVal
+
+    End Function
+
+
+#End Region
+
+#Region "FlatFieldCalibrations"
+
+    ''' <summary>
+    ''' Saves the current FlatFieldCalibrationObj to the database  
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub SaveFlatFieldCalibrationToDatabase(ByVal MeasurementSetup As MeasurementSetup)
+
+    End Sub
+
+
+    Public Sub ShowFlatFieldCalibrationList()
+
+    End Sub
+    Public Function ShowFlatFieldCalibrationWizard(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+
+    End Function
+
+#End Region
+
+#Region "MultiPointLightCalibration"
+
+    Public Sub ShowMultiPointCalibrationList(ByVal MeasurementSetup As MeasurementSetup)
+
+    End Sub
+
+    Public Function ShowMultiPointCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+
+    End Function
+
+#End Region
+
+#Region "StrayLight Calibration"
+
+    Public Function ShowStraylightCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+
+        Return retVal
+    End Function
+
+    Public Sub ShowStraylightCalibrationList(ByVal MeasurementSetup As MeasurementSetup)
+
+    End Sub
+
+#End Region
+
+#Region "Luminance Scaling"
+
+    Public Sub ShowLuminanceScalingCalibrationList()
+
+    End Sub
+
+    Public Function ShowLuminanceScalingDialog(ByVal MeasurementSetup As MeasurementSetup) As Integer
+
+        Dim retVal As Integer
+
+        Return retVal
+    End Function
+    Public Function ShowLuminanceScalingDialogScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
+        Dim retval As Integer
+        Return retval
+    End Function
+#End Region
+
+#Region "MultiColorCalibration"
+
+    Public Function ShowMultiColorCalibration(ByVal MeasurementSetup As MeasurementSetup, Optional ByVal UsePixelSum As Boolean = False) As Integer
+
+        Dim retVal As Integer
+        Return retVal
+
+    End Function
+
+#End Region ' MultiColorCalibration
+
+#Region "Color Calibration Routines"
+
+    ''' <summary>
+    ''' Given an OriginalMeasurementSetup, this routine takes images and outputs the corresponding green, red and
+    ''' blue images, with the underlying databased images resulting from adjustments of illumination and ND
+    ''' filter, but no other settings adjusted from the OriginalMeasurementSetup.
+    ''' </summary>
+    ''' <param name="OriginalMeasurementSetup"></param>
+    ''' <param name="NDFilterArray"></param>
+    ''' <param name="GreenImages"></param>
+    ''' <param name="RedImages"></param>
+    ''' <param name="BlueImages"></param>
+    ''' <param name="NDFirst"></param>
+    ''' <remarks></remarks>
+    Friend Sub GetColorCalibrationImages(ByVal OriginalMeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef GreenImages() As SybeRio.RiImageF, ByRef RedImages() As SybeRio.RiImageF, ByRef BlueImages() As SybeRio.RiImageF, ByVal NDFirst As Integer, ByVal GreenPosition As Integer, ByVal RedPosition As Integer, ByVal BluePosition As Integer)
+
+    End Sub
+
+    ''' <summary>
+    ''' ColorImages is jagged and ByRef, so the routine may replace the caller's outer array, and
+    ''' the caller then sees the new one. AdjustBetweenNDs is optional and False when omitted.
+    ''' </summary>
+    Friend Sub GetColorCalibrationImages(ByVal OriginalMeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef ColorImages()() As SybeRio.RiImageF, ByVal NDFirst As Integer, Optional ByVal AdjustBetweenNDs As Boolean = False)
+
+    End Sub
+
+    ''' <summary>
+    ''' This differs from the overload above only in its fourth argument. An Integer binds to the
+    ''' NDFirst form, and a Single()() binds to this exposure-time form.
+    ''' </summary>
+    Friend Sub GetColorCalibrationImages(ByVal OriginalMeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef ColorImages()() As SybeRio.RiImageF, ByVal ExposureTimes()() As Single)
+
+    End Sub
+
+    ''' <summary>
+    ''' NDFilterArray and the three image arrays are ByRef, so the routine may replace any of them
+    ''' as well as read them.
+    ''' </summary>
+    Friend Function GetMeasurementFromColorCalibrationImages(ByVal MeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef GreenImages() As SybeRio.RiImageF, ByRef RedImages() As SybeRio.RiImageF, ByRef BlueImages() As SybeRio.RiImageF, ByVal GreenPosition As Integer, ByVal RedPosition As Integer, ByVal BluePosition As Integer) As PMMeasurement
+
+        Return Nothing
+
+    End Function
+
+    ''' <summary>
+    ''' MeasurementSetup is ByRef here, so the caller's variable itself may be reassigned, not only
+    ''' the object it refers to.
+    ''' </summary>
+    Private Sub GetColorBrightnessArraysWithPixelSums(ByRef MeasurementSetup As MeasurementSetup, ByVal ReferencePoint As System.Drawing.Point, ByVal DetectorDiameter As Single, ByVal DetectorWidth As Single, ByVal DetectorHeight As Single, ByVal DetectorType As Integer, ByRef GreenImages() As SybeRio.RiImageF, ByRef RedImages() As SybeRio.RiImageF, ByRef BlueImages() As SybeRio.RiImageF, ByRef GreenBrightness() As Single, ByRef RedBrightness() As Single, ByRef BlueBrightness() As Single)
+
+    End Sub
+
+    ''' <summary>
+    ''' This routine takes the green, red, and blue images taken from a calibration set, and places them in the
+    ''' corresponding brightness arrarys, by using the centroid that is passed in as a parameter.  Sets, for the Measurement,
+    ''' InnerReading, InnerMidReading, OuterMidReading, and OuterReading as is appropriate, for each color.
+    ''' </summary>
+    ''' <param name="MeasurementSetup">Contains the information about the different NDFilters, IllumIntensities and Camera Binning Settings</param>
+    ''' <param name="ReferencePoint">Depends on the calibration type.
+    ''' For Matrix color calibrations, this is the point that the user selects as the "centroid" of the detector.
+    ''' For multiarea, the user selects the "centroid" area by clicking within one of the quadrants of the detector.
+    ''' Given that area, this code subdivides the area and return this point from this routine</param>
+    ''' <param name="DetectorDiameter"></param>
+    ''' <param name="DetectorWidth"></param>
+    ''' <param name="DetectorHeight"></param>
+    ''' <param name="DetectorType"></param>
+    ''' <param name="GreenImages">The array of green images, correlating with the NDFilterArray</param>
+    ''' <param name="RedImages">The array of red images, correlating with the NDFilterArray</param>
+    ''' <param name="BlueImages">The array of blue images, correlating with the NDFilterArray</param>
+    ''' <param name="GreenBrightness">The output green array of brightness values, where each value correlates with the NDFilterArray</param>
+    ''' <param name="RedBrightness">The output red array of brightness values, where each value correlates with the NDFilterArray</param>
+    ''' <param name="BlueBrightness">The output blue array of brightness values, where each value correlates with the NDFilterArray</param>
+    ''' <remarks></remarks>
+    Friend Sub GetColorBrightnessArrays(ByRef MeasurementSetup As MeasurementSetup, ByVal ReferencePoint As System.Drawing.Point, ByVal DetectorDiameter As Single, ByVal DetectorWidth As Single, ByVal DetectorHeight As Single, ByVal DetectorType As Integer, ByRef GreenImages() As SybeRio.RiImageF, ByRef RedImages() As SybeRio.RiImageF, ByRef BlueImages() As SybeRio.RiImageF, ByRef GreenBrightness() As Single, ByRef RedBrightness() As Single, ByRef BlueBrightness() As Single, Optional ByVal UsePixelSums As Boolean = False)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' This is the jagged form of the overload above. ColorImages and ColorBrightness are ByRef, so
+    ''' the routine may replace the caller's outer arrays. UsePixelSums is False when omitted.
+    ''' </summary>
+    Friend Sub GetColorBrightnessArrays(ByRef MeasurementSetup As MeasurementSetup, ByVal ReferencePoint As System.Drawing.Point, ByVal DetectorDiameter As Single, ByVal DetectorWidth As Single, ByVal DetectorHeight As Single, ByVal DetectorType As Integer, ByRef ColorImages()() As SybeRio.RiImageF, ByRef ColorBrightness()() As Single, Optional ByVal UsePixelSums As Boolean = False)
+
+    End Sub
+
+#End Region  'Color Calibration Routines
+
+
+#Region "MeasurementSetup List Methods"
+
+
+    ''' <summary>
+    ''' The one-argument form takes no calibration type and no IncludeNone flag. The three-argument
+    ''' overload below takes both.
+    ''' </summary>
+    Public Sub GetColorCalibrationList(ByRef ColorCalibrations() As SybeRio.ListItem)
+
+    End Sub
+
+    Friend Sub RefreshColorCalList()
+
+    End Sub
+
+
+    ''' <summary>
+    ''' The type filter and IncludeNone are both required here. Omitting them selects the
+    ''' one-argument overload.
+    ''' </summary>
+    Public Sub GetColorCalibrationList(ByRef ColorCalibrations() As SybeRio.ListItem, ByVal ColorCalType As ColorCalibrationType, ByVal IncludeNone As Boolean)
+
+    End Sub
+
+    Public Function GetColorCalibrationName(ByVal ColorCalibrationID As Integer) As String
+
+        Return Nothing
+
+    End Function
+
+    ''' <summary>
+    ''' The ComboBox is ByRef, so the routine could replace the caller's reference to the control,
+    ''' not only fill its items.
+    ''' </summary>
+    Public Sub LoadColorCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' The Boolean is the check result, and ColorCalibrationID is ByRef so an ID can come back
+    ''' alongside it.
+    ''' </summary>
+    Public Function CheckColorCalibrationsforExisting(ByVal ColorCalibrationDescription As String, ByRef ColorCalibrationID As Integer) As Boolean
+
+
+        Return True
+    End Function
+
+    Public Sub GetFlatFieldCalibrationList(ByRef FlatFieldCalibrations() As SybeRio.ListItem)
+
+    End Sub
+
+    Private Sub RefreshFFList()
+
+    End Sub
+
+    Private Sub ResetRiCalibrationDatabase()
+
+    End Sub
+
+    Public Function GetFlatFieldCalibrationName(ByVal FlatFieldCalibrationID As Integer) As String
+
+        Return Nothing
+
+    End Function
+
+    Public Sub LoadFlatFieldCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+
+    End Sub
+
+    ''' <summary>
+    ''' As with the colour check, the ID is ByRef and the Boolean is the result.
+    ''' </summary>
+    Public Function CheckFlatFieldCalibrationsforExisting(ByVal FlatFieldCalibrationDescription As String, ByRef FlatFieldCalibrationID As Integer) As Boolean
+
+        Return True
+
+    End Function
+
+    Public Sub GetStrayLightCalibrationList(ByRef StrayLightCalibrations() As SybeRio.ListItem)
+
+    End Sub
+
+    Private Sub RefreshStrayLightList()
+
+    End Sub
+
+
+    Public Function GetStrayLightCalibrationName(ByVal StrayLightCalibrationID As Integer) As String
+        Return Nothing
+    End Function
+
+    Public Sub LoadStrayLightCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+    End Sub
+
+    Public Function CheckStrayLightCalibrationsforExisting(ByVal StrayLightCalibrationDescription As String, ByRef StrayLightCalibrationID As Integer) As Boolean
+        Return True
+    End Function
+
+    Public Sub GetMultiPointCalibrationList(ByRef MultiPointCalibrations() As SybeRio.ListItem)
+
+    End Sub
+
+    Private Sub RefreshMultiPointList()
+
+    End Sub
+
+    Public Function GetMultiPointCalibrationName(ByVal MultiPointCalibrationID As Integer) As String
+
+        Return Nothing
+    End Function
+
+    Public Sub LoadMultiPointCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+
+    End Sub
+
+    Public Function CheckMultiPointCalibrationsforExisting(ByVal MultiPointCalibrationDescription As String, ByRef MultiPointCalibrationID As Integer) As Boolean
+
+        Return True
+
+    End Function
+
+    Public Sub GetLensDistortionCalibrationList(ByRef LensDistortionCalibrations() As SybeRio.ListItem)
+
+    End Sub
+
+    Private Sub RefreshLensDistortionList()
+
+    End Sub
+
+    Public Function GetLensDistortionCalibrationName(ByVal LensDistortionCalibrationID As Integer) As String
+
+        Return Nothing
+    End Function
+
+    Public Sub LoadLensDistortionCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+
+    End Sub
+
+    Public Sub GetColorShiftCorrectionList(ByRef ColorShiftCorrections() As SybeRio.ListItem)
+
+    End Sub
+
+    Private Sub RefreshColorShiftList()
+
+    End Sub
+
+    Public Function GetColorShiftCorrectionName(ByVal ColorShiftCorrectionID As Integer) As String
+
+        Return Nothing
+
+    End Function
+
+    Public Sub LoadColorShiftCorrectionComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+
+    End Sub
+
+    Public Function CheckLensDistortionCalibrationsforExisting(ByVal LensDistortionDescription As String, ByRef LensDistortionID As Integer) As Boolean
+
+        Return True
+    End Function
+
+    Public Sub GetImageScalingCalibrationList(ByRef ImageScalingCalibrations() As SybeRio.ListItem)
+
+    End Sub
+
+    Private Sub RefreshImageScalingList()
+
+
+    End Sub
+
+    Public Sub LoadImageScalingCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+
+    End Sub
+
+    Public Function GetImageScalingCalibrationName(ByVal ImageScalingCalibrationID As Integer) As String
+
+        Return Nothing
+
+    End Function
+
+#End Region   'MeasurementSetup List Methods
+
+#Region "DataBase Read/Write Methods"
+
+    Friend Sub WriteColorCalibrationToDatabase(ByRef ColorCalibration As SybeRio.ColorCalibration)
+
+    End Sub
+
+    Private Sub ReadColorCalibrationMatrices(ByRef colorcal As SybeRio.ColorCalibration)
+
+
+    End Sub
+
+    Private Sub ReadColorCalibrationAdaptive(ByRef colorcal As SybeRio.AdaptiveColorCalibration)
+
+    End Sub
+
+    Private Sub ReadColorCalibrationMultiArea(ByRef colorcal As SybeRio.MultiAreaColorCalibration)
+
+    End Sub
+
+    ''' <summary>
+    ''' This takes a Long ID, while the name, delete and list routines use Integer. An Integer ID
+    ''' widens to Long implicitly, but a Long from here passed back to those routines needs a
+    ''' narrowing conversion under Option Strict.
+    ''' </summary>
+    Friend Function ReadColorCalibrationFromDatabase(ByVal ColorCalibrationID As Long) As SybeRio.ColorCalBase
+
+        Return Nothing
+
+    End Function
+
+    Friend Function ReadImageScalingCalibrationfromDatabase(ByVal ImageScalingID As Integer) As TelriLor.Calibration.ImageScalingCalibrationClass
+        Return Nothing
+    End Function
+
+#End Region 'DataBase Read/Write Methods
+
+    ''' <summary>
+    ''' Because this is Friend, only code in this assembly can obtain the shared instance.
+    ''' </summary>
+    Friend Shared Function GetInstance() As TelriLor.Calibrations
+
+        Return Nothing
+
+    End Function
+
+    Public Sub DeleteColorCalibrationFromDatabase(ByVal ColorCalibrationID As Integer)
+
+    End Sub
+
+    Public Sub DeleteFlatFieldCalibrationFromDatabase(ByVal FlatFieldCalibrationID As Integer)
+
+    End Sub
+
+#Region "MultiAreaColorCalibrations"
+
+    ''' <summary>
+    ''' Takes a multiarea color calibration and puts it into the database
+    ''' </summary>
+    ''' <param name="ColorCalibration">The multiarea calibration with all information</param>
+    ''' <param name="TempMeas">Necessary measurement to get the diameters of the spots from</param>
+    ''' <remarks></remarks>
+    Friend Sub WriteMultiAreaColorCalibrationToDatabase(ByRef ColorCalibration As SybeRio.MultiAreaColorCalibration, ByVal TempMeas As SybeRio.Measurement)
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Displays a form that allows the user to create or select an existing true Color (multiarea) calibration.
+    ''' </summary>
+    ''' <param name="Measurement"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowMultiAreaColorCalibration(ByVal Measurement As SybeRio.Measurement) As Integer
+
+        Return Nothing
+
+    End Function
+
+#End Region  'MultiAreaColorCalibrations
+
+#Region "FlatFieldHelperRoutines"
+
+    ''' <summary>
+    ''' Takes two images datewise and performs a standard flatfield, where both have a black image removed
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Function CompareImageFListbyDate(ByVal x As RiImageF, ByVal y As RiImageF) As Integer
+        ' The signature fits Comparison(Of RiImageF), so List(Of RiImageF).Sort can take it
+        ' through AddressOf. A negative result puts x first, zero means equal order, and a
+        ' positive result puts y first.
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Gets the FFCalibrationImageF given a specific position and binning
+    ''' </summary>
+    ''' <param name="FilterPosition"></param>
+    ''' <param name="FilterPositionND"></param>
+    ''' <param name="BinningX"></param>
+    ''' <param name="BinningY"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Private Function GetFFCalibrationImageF(ByVal FilterPosition As Short, ByVal FilterPositionND As Short, ByVal BinningX As Integer, ByVal BinningY As Integer) As RiImageF
+
+        Return Nothing
+
+    End Function
+
+#End Region
+
+#Region "Color Calibration"
+
+    ''' <summary>
+    ''' This applies specific color calibrations given a measurement setup.  It also takes in a PMMeasurement
+    ''' and changes it.
+    ''' </summary>
+    ''' <param name="PMMeasurement"></param>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <param name="Imagesf"></param>
+    ''' <remarks>Takes the color calibration profile in the MeasurementSetup, and converts the PixelArrays in the Measurement to the calibrated values in
+    ''' PhotometricDataArrays in the Measurement.</remarks>
+    Friend Shadows Sub ApplyColorCalibration(ByRef PMMeasurement As PMMeasurement, ByVal MeasurementSetup As MeasurementSetup, ByVal Imagesf() As SybeRio.RiImageF)
+
+    End Sub
+
+#End Region ' Color Calibration
+
+
+    ''' <summary>
+    ''' Thresholds images and finds the crop's appropriately - 
+    ''' Old function - scheduled for deletion and replacement with current methods
+    ''' </summary>
+    ''' <param name="MeasurementSetup"></param>
+    ''' <param name="tempImage">The RiImage object</param>
+    ''' <remarks></remarks>
+    Friend Sub SetForCropThresholdingOld(ByVal MeasurementSetup As MeasurementSetup, ByVal tempImage As SybeRio.RiImage)
+    End Sub
+
+    ''' <summary>
+    ''' Rectangle is a structure, so only the ByRef parameter lets the routine hand back a changed
+    ''' crop. Passed ByVal, only a copy would change.
+    ''' </summary>
+    Friend Sub SetForCropThresholding(ByVal tempImage As SybeRio.RiImageF, ByVal MeasurementSetup As MeasurementSetup, ByRef FullCropRectangle As System.Drawing.Rectangle)
+
+    End Sub
+
+    ''' <summary>
+    ''' This will run a modified ApplyColorCalibration on images to isolate reflective areas and leave the rest blank (completely background)
+    ''' </summary>
+    ''' <param name="Imagesf">Images to be cropped</param>
+    ''' <param name="ms">Used to find the crop information if present</param>
+    ''' <remarks></remarks>
+    Friend Sub ApplyCropThresholding(ByRef Imagesf() As SybeRio.RiImageF, ByVal ms As MeasurementSetup)
+
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Makes an EXISTING photometric measurement into an intensity measurement so that all illumination intensities are "1" and
+    ''' the ND filters are changed accordingly.
+    ''' </summary>
+    ''' <param name="PMMeasurement">The photometric measurement</param>
+    ''' <param name="MeasurementSetup">The associated measurement setup</param>
+    ''' <remarks>Use 'MakeMeasurementPhotometric' to make it photometric again.</remarks>
+    Friend Sub MakeMeasurementintoIntensityMeasurement(ByRef PMMeasurement As PMMeasurement, ByVal MeasurementSetup As MeasurementSetup)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' As the Default property, this is what obj(setup) reads. Because it takes a parameter, Visual
+    ''' Basic allows it to be the default.
+    ''' </summary>
+    Default Public ReadOnly Property ScaleFactorCol(ByVal MeasurementSetup As MeasurementSetup) As Single
+        Get
+            Return Nothing
+        End Get
+
+    End Property
+
+    ''' <summary>
+    ''' Only one property can be Default, so this one must always be called by name.
+    ''' </summary>
+    Public ReadOnly Property ScaleFactorRow(ByVal MeasurementSetup As MeasurementSetup) As Single
+        Get
+
+            Return Nothing
+        End Get
+
+    End Property
+
+    ''' <summary>
+    ''' Applies the scale factors to the individual pixels in a picture that were gotten from the detectorsscaling calibration.
+    ''' Firmly assumes that the RiImage is gray
+    ''' </summary>
+    ''' <param name="Image"></param>
+    ''' <remarks></remarks>
+    Friend Sub ApplyScaleFactorstoImage(ByRef Image As SybeRio.RiImage, ByVal MeasurementSetup As MeasurementSetup)
+
+    End Sub
+
+    Friend Sub ModifyMeasSetupforColorCals(ByRef Measurementsetup As MeasurementSetup)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Shows the Color Shift Calibration seen in the configure software.  This only has to be done
+    ''' once for any hardware setup and does not need to be done again, as ColorShiftCorrections are
+    ''' saved in the calibration database and identified by the serial number of the camera and dates.
+    ''' The code will vet out the exact one that is to be used when the camera grabs an image.
+    ''' </summary>
+    ''' <param name="MeasurementSetupObj"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function ShowColorShiftCorrectionForm(ByVal MeasurementSetupObj As MeasurementSetup) As Integer
+
+
+        Dim retval As Integer
+
+
+        Return retval
+
+
+    End Function
+
+    ''' <summary>
+    ''' The result is a two-dimensional PointF array, so read its extents with GetUpperBound(0) and
+    ''' GetUpperBound(1). DefectListReturned is ByRef, so a new list may replace the caller's.
+    ''' WhiteDots is False when omitted.
+    ''' </summary>
+    Friend Function PutDotsintoOrderedArray(ByVal RiImageFObj As SybeRio.RiImageF, ByVal ClusterSize As Integer, ByVal MinSize As Integer, ByVal ThresholdValue As Single, ByRef DefectListReturned As List(Of SybeRioCS.Defect), Optional ByVal WhiteDots As Boolean = False) As System.Drawing.PointF(,)
+
+        Return Nothing
+
+    End Function
+
+
+    ''' <summary>
+    ''' Both corner results come back through the ByRef Integers. The caller's values are
+    ''' overwritten, not read.
+    ''' </summary>
+    Private Sub DetermineTopCorners(ByVal DefectList As List(Of SybeRioCS.Defect), ByRef TopLeft As Integer, ByRef TopRight As Integer, ByVal RiImageObj As RiImageBase)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' This returns an Integer rather than a Defect, so callers get a number back, not the dot
+    ''' itself.
+    ''' </summary>
+    Private Function DetermineClosest(ByVal DefectList As List(Of SybeRioCS.Defect), ByVal CurrentDot As SybeRioCS.Defect, ByVal TopRightDot As SybeRioCS.Defect) As Integer
+
+
+        Return Nothing
+
+    End Function
+
+    Public Sub UseReducedMemoryMode()
+
+    End Sub
+
+End Class

@@ -1,0 +1,84 @@
+Option Explicit On
+Option Strict Off
+
+Imports RIHWSty30.WinForm
+Imports SybeRio.Utilities
+
+''' <summary>
+''' Read-only info dialog for one flat-field calibration. The calibration passed to New is only read
+''' here, and it must not be Nothing by the time the form loads.
+''' </summary>
+Friend Class FFInfoForm
+    Inherits Form
+
+    'Accessor
+    Private FFCalObj As TelriLor.Calibration.FlatFieldCalibrationClass
+
+#Region " Windows Form Designer generated code "
+
+    '****************************************************************************************
+    '** Post: Initializes Me.
+    ' 
+    '****************************************************************************************
+    Public Sub New(ByVal FFObj As TelriLor.Calibration.FlatFieldCalibrationClass)
+
+        'Call the base class constructor.
+        MyBase.New()
+
+        'The Windows Form Designer requires this call.
+        InitializeComponent()
+
+        'Initialize accessors.
+        FFCalObj = FFObj
+
+    End Sub
+
+#End Region
+
+
+    'Form load event.
+    Private Sub FFInfoForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        With Me
+            .Text = FFCalObj.CoreName & " Flat Field Calibration Info"
+
+            ' With averaged camera data, the camera group and its "OR average camera parameters"
+            ' label are hidden, but CameraPanel itself stays visible.
+            If FFCalObj.AverageCameraInfoBool = True Then
+                .CameraSettingsGroupBox.Visible = False
+                .Label4.Visible = False
+            End If
+
+            'Do the distance labels.
+            SetDistanceLabels()
+        End With
+
+    End Sub
+
+    'Distance labels.
+    Private Sub SetDistanceLabels()
+
+        Dim distancinglabels As onetouchutils_ctl
+
+        'Set if some of the distance labels exist and are visisble.
+        distancinglabels = New onetouchutils_ctl
+
+        'Distances.
+        With distancinglabels
+            .SetDistanceLabel(DUTDistanceLabel, FFCalObj.DUTDistance)
+
+            .SetDistanceLabel(CalibrationDistanceUnitLabel, FFCalObj.CalDetailsInst.CalSourceDistance)
+            .SetDistanceLabel(CalibrationHorzOffsetUnitLabel, FFCalObj.CalDetailsInst.CalSourceHorzOffset)
+            .SetDistanceLabel(CalibrationVertOffsetUnitLabel, FFCalObj.CalDetailsInst.CalSourceVertOffset)
+
+            ' The camera unit labels are set even when their group is hidden.
+            .SetDistanceLabel(CameraDistanceUnitLabel, FFCalObj.CameraDistance)
+            .SetDistanceLabel(CameraHorzOffsetUnitLabel, FFCalObj.CameraHorzOffset)
+            .SetDistanceLabel(CameraVertOffsetUnitLabel, FFCalObj.CameraVertOffset)
+
+            .SetDistanceLabel(CylRadiusUnitLabel, FFCalObj.ScreenCylinderRadius)
+
+        End With
+
+    End Sub
+End Class

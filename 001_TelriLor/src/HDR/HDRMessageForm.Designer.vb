@@ -1,0 +1,26 @@
+Imports TelriLor.MeasurementDB
+
+Namespace HDR
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class HDRMessageForm
+    Inherits MelroLia.UserControls.MessageForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+
+    End Sub
+    Private WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Private WithEvents ProgressLabel As Label
+End Class
+End Namespace

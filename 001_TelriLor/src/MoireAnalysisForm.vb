@@ -1,0 +1,49 @@
+Imports SybeRio
+
+Public Class MoireAnalysisForm
+    Private mOriginalMeasurement As MeasurementF
+    Private mDBSettings As DBSettings
+
+    ''' <summary>
+    ''' Load reads mOriginalMeasurement.CameraSettings, so the measurement passed here must not be
+    ''' Nothing.
+    ''' </summary>
+    Public Sub New(ByVal MeasurementF As MeasurementF, ByVal DBSettings As DBSettings)
+        mOriginalMeasurement = MeasurementF
+        mDBSettings = DBSettings
+        InitializeComponent()
+    End Sub
+    Private Sub MoireAnalysisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        MoireTestCtl1.LoadImage(mOriginalMeasurement)
+        DebugPrint("Camera Sensor Type=" & mOriginalMeasurement.CameraSettings.SensorType.ToString)
+        ' Only CCD and CMOS set SpectrumMode. Any other sensor type leaves SpectrumMode as it was.
+        Select Case mOriginalMeasurement.CameraSettings.SensorType
+            Case enumSensorType.CCD
+                SpectrumMode = enumSpectrumMode.MoireCCD400
+            Case enumSensorType.CMOS
+                SpectrumMode = enumSpectrumMode.MoireCMOS400
+        End Select
+    End Sub
+    Private Sub MoireAnalysisForm_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.FormClosed
+        MoireTestCtl1.Close()
+    End Sub
+
+    Private Sub MoireTestCtl_SaveMoireParamsToDatabase(ByVal sender As Object, ByVal e As SaveMoireParamsToDBEventArg) Handles MoireTestCtl1.SaveMoireParamsToDatabase
+        SaveMoireParams(e.MoireParams, e.MoireArea, e.TVRotationAngle, mDBSettings)
+    End Sub
+    Private Sub MoireTestCtl_SaveRADAParamsToDatabase(ByVal sender As Object, ByVal e As SaveRADAParamsToDBEventArg) Handles MoireTestCtl1.SaveRADAParamsToDatabase
+        ' The serial numbers come from MeasurementData, not from the event, so they reflect
+        ' whatever MeasurementData holds when the save is raised.
+        SaveRADAParams(e.RADAParams, e.RADARect, MeasurementData.ULISSerialNumber, MeasurementData.CameraSerialNumber)
+    End Sub
+
+    Private Sub MoireTestCtl_SaveMeasurementToDB(ByVal sender As Object, ByVal e As MoireSaveMeasToDBEventArg) Handles MoireTestCtl1.SaveMeasurementToDB
+        Dim MeasToSave As MeasurementF
+        Dim MoireRegionRow As DeviceManagerDataSet.MoireRegionRow
+        MeasToSave = New MeasurementF(e.Measurement, 34, True)
+        ' This always takes the first row of MoireRegionTable. An empty table throws here, before
+        ' anything is saved.
+        MoireRegionRow = CType(MeasurementData.MoireRegionTable.Rows(0), DeviceManagerDataSet.MoireRegionRow)
+        SaveMoireMeasureMent(MeasToSave.Image, MeasToSave.FilterName, MoireRegionRow)
+    End Sub
+End Class

@@ -1,0 +1,7 @@
+''' <summary>
+''' Rotation Matrix for FPMS
+''' </summary>
+Public Class FPMSRotationMatrix
+    Inherits RotationMatrix
+
+End Class

@@ -1,0 +1,592 @@
+Imports System.ComponentModel
+Imports System.Math
+Imports System.Drawing.Printing
+
+Imports Xceed.Chart.Standard
+Imports Xceed.Chart.Core
+Imports Xceed.Chart.Export
+Imports Xceed.Chart.Print
+
+''' <summary>
+''' Control that shows a light measurement's image above its intensity histogram chart. Zoom and pan
+''' on the chart are swapped out while crosshairs are on, and the layout can be restored from stored
+''' display settings.
+''' </summary>
+Public Class Histogram
+
+    Public Event CopyControlToClipBoard(ByVal e As EventArgs)
+    ' Event declaration, to tell the main form 
+    ' when the VirtualDetectorRegions have changed
+    Public Event VDSizeChanged(ByVal VDRegion As RegionOfInterest)
+    'Event declaration to print the histogram object
+    Public Event PrintFormEvent(ByVal e As PrintPageEventArgs)
+
+#Region "Declarations"
+    ''' <summary>
+    ''' These are parallel per-bar arrays. Element 0 defines the rectangle reported as the virtual
+    ''' detector.
+    ''' </summary>
+    Private mNbrBins As Double
+    Private mRectBegX() As Double
+    Private mRectWidth() As Double
+    Private mRectHeight() As Double
+    Private mRectCenter() As PointF
+
+    Private mMeasurement As MeasurementBase
+
+    Private analysisBase As HistogramAnalysisBase
+    Protected mVirtualDetector As RegionOfInterest
+    Private mOldVDSize As Double
+    Private moldXMaxValue As Double
+    Private mInitialized As Boolean
+    Private mTopTitle As String
+    Private mLeftTitle, mRightTitle, mBottomTitle As String
+    Private mEditTitleClicked As Boolean
+    Private mXTitle As String
+    Private mRectPositionChanged As Boolean
+
+    Private mXScale As XScaleOption
+    Private mYScale As YScaleOption
+
+    ' added for measurement manager
+    Public Enum XScaleOption
+        ''' <summary>
+        ''' Members are looked up by name from radio button Tags, so renaming one breaks that
+        ''' lookup.
+        ''' </summary>
+        ZeroToMax = 0
+        MinToMax = 1
+        Fixed = 2
+    End Enum
+
+    Public Enum YScaleOption
+        ZeroToMax = 0
+        LogScale = 1
+        Fixed = 2
+    End Enum
+
+    'Tool zoom for the data
+    Private WithEvents mDataZoomTool As DataZoomTool
+    'Pan tool to move the data
+    Private WithEvents mDataPanTool As DataPanTool
+    Private m_DataCursorTool As DataCursorTool
+
+    Private mExportObj As DataExport.IDataExport
+    Private mInHere As Boolean
+    Private HelpButtonVisible As Boolean
+
+    Private mDBSettings As DBSettings
+
+    Private mInitialQuantity As Integer
+    Private mUserXAxisTitle As String
+
+#End Region
+
+    Public Property Measurement() As MeasurementBase
+        Get
+            Return mMeasurement
+        End Get
+        Set(ByVal value As MeasurementBase)
+            mMeasurement = value
+            ' A value that is not a SpectralBase throws InvalidCastException here. Nothing passes
+            ' through unchanged.
+            Me.HistogramRiBitmapCtl.Measurement = DirectCast(mMeasurement, SpectralBase)
+        End Set
+    End Property
+
+
+    Public ReadOnly Property RiBitmapCtl() As RiBitmapCtl
+        Get
+            Return HistogramRiBitmapCtl
+        End Get
+    End Property
+
+    Public Sub HideLowerPanel(ByVal Hide As Boolean)
+    End Sub
+
+    Private Sub SetupQuantityComboBox()
+    End Sub
+
+    Private Sub SetToInitialQuantity()
+    End Sub
+
+    Public Sub SetQuantity(ByVal Quantity As QuantityEnum)
+    End Sub
+
+#Region "Setup Graph"
+
+    ''' <summary>
+    ''' Labels are anchored at the top, near edge, in 6 point text. verticalMargin moves them down
+    ''' from the top.
+    ''' </summary>
+    Private Function CreateChartLabel(ByVal text As String, ByVal color As System.Drawing.Color, ByVal verticalMargin As Single) As Xceed.Chart.Standard.ChartLabel
+        Dim newLabel As New Xceed.Chart.Standard.ChartLabel()
+        newLabel.VerticalAlignment = ChartVerticalAlignment.Top
+        newLabel.HorizontalAlignment = ChartHorizontalAlignment.Near
+        newLabel.VerticalMargin = verticalMargin
+        newLabel.Foreground = color
+        newLabel.FontSize = 6
+        newLabel.Text = text
+        Return newLabel
+    End Function
+
+    Private Function CreateHeader(ByVal text As String) As Xceed.Chart.Standard.ChartLabel
+        Dim header As ChartLabel = CreateChartLabel(text, System.Drawing.Color.Black, 0)
+        Return header
+    End Function
+
+    Private Function CreateRightLabel(ByVal text As String) As Xceed.Chart.Standard.ChartLabel
+        Dim right As ChartLabel = CreateChartLabel(text, System.Drawing.Color.White, 5)
+        right.HorizontalAlignment = ChartHorizontalAlignment.Far
+        Return right
+    End Function
+
+    'Setup the Graphic control
+    Private Sub GenerateGraph()
+        ' Clearing first keeps repeated timer ticks from stacking duplicate labels.
+        HistogramChartControl.Primitives.Clear()
+
+        Dim topTitle As Xceed.Chart.Standard.ChartLabel = CreateHeader(mTopTitle)
+        Me.HistogramChartControl.Primitives.Add(topTitle)
+
+        Dim rightTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mBottomTitle)
+        Me.HistogramChartControl.Primitives.Add(rightTitle)
+
+        Dim leftTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mLeftTitle)
+        Me.HistogramChartControl.Primitives.Add(leftTitle)
+
+        Me.HistogramChartControl.Chart.Refresh()
+    End Sub
+
+#End Region
+
+#Region "Setup Data"
+
+    Private Sub HistogramRiBitmapCtl_RegionDrawn(ByVal sender As Object, ByVal e As RegionDrawnEventArg)
+
+    End Sub
+
+
+    Public Sub New()
+        Me.InitializeComponent()
+
+        ' The tools are created after InitializeComponent because the chart control exists only
+        ' from then on.
+        mDataZoomTool = New DataZoomTool
+        mDataPanTool = New DataPanTool
+        Me.HistogramChartControl.Chart.Tools.Add(mDataZoomTool)
+        Me.HistogramChartControl.Chart.Tools.Add(mDataPanTool)
+
+        SetUpDataCursorTool()
+
+        Me.HistogramChartControl.YAxis.FrameThickness = 1
+        Me.HistogramChartControl.YAxis.Stroke = Brushes.Transparent
+        Me.HistogramChartControl.XAxis.FrameThickness = 1
+        Me.HistogramChartControl.XAxis.Stroke = Brushes.Transparent
+
+        ' No scale radio button is checked at design time, so this is the scale until settings or
+        ' the user choose one.
+        Me.mXScale = XScaleOption.MinToMax
+    End Sub
+
+#End Region
+
+    Private Sub SetUpDataCursorTool()
+        '
+        ' HistogramChartControl
+        '
+        Me.m_DataCursorTool = New Xceed.Chart.Core.DataCursorTool
+
+        'just show left horizontal line...
+        Me.m_DataCursorTool.SnapLines = Xceed.Chart.Core.ChartSnapLine.YAxisLine
+
+        ' Change the color of the crosshairs in history
+        Dim myCursor As System.Windows.Forms.Cursor
+        Dim myBitmap As Bitmap
+        ' MakeTransparent works on this copy and turns white pixels clear before the cursor icon
+        ' is built.
+        myBitmap = New Bitmap(My.Resources.Crosshairs)
+        myBitmap.MakeTransparent(Color.White)
+        myCursor = New System.Windows.Forms.Cursor(myBitmap.GetHicon())
+        Me.HistogramChartControl.Cursor = myCursor
+
+        ' Add event handlers for the data cursor tool
+        AddHandler Me.m_DataCursorTool.BeginDrag, New System.EventHandler(AddressOf Me.OnDataCursorChange)
+        AddHandler Me.m_DataCursorTool.EndDrag, New System.EventHandler(AddressOf Me.OnDataCursorChange)
+
+        ' Make the crosshair tool not visible
+        Me.m_DataCursorTool.Visibility = Xceed.Chart.Core.ToolVisibility.Collapsed
+        Me.m_DataCursorTool.CanRectSnap = False
+        Me.m_DataCursorTool.CanRectDrag = Xceed.Chart.Core.ToolState.Disabled
+
+        ' Add the date cursor to the chart's tools
+        Me.HistogramChartControl.Chart.Tools.Add(Me.m_DataCursorTool)
+    End Sub
+
+    ' Method on the data cursor tool changed
+    Private Sub OnDataCursorChange(ByVal sender As Object, ByVal eventargs As System.EventArgs)
+        If Not Me.m_DataCursorTool Is Nothing Then
+
+            ' Cannot get More Then 2 data cursor points
+        End If
+    End Sub
+
+    Private Sub RectPositionChanged()
+        Dim virtDetReg As ROIRectangle
+        Dim myVirtualDetector As RegionOfInterest
+        Dim myRegion As RectangleF
+
+        ' The calculation below reads element 0 of all three arrays, so each one must hold at
+        ' least one element before this runs.
+        If Not (Me.mRectWidth Is Nothing) OrElse Not (Me.mRectHeight Is Nothing) OrElse Not (Me.mRectBegX Is Nothing) Then
+            ' determine the cartesian line endpoints from the data cursor tool
+            virtDetReg = CType(CalculateCartesianLineEndPoints(), ROIRectangle)
+
+            myVirtualDetector = New RegionOfInterest()
+            myVirtualDetector.ROI = virtDetReg
+
+            myRegion = myVirtualDetector.RectF
+
+            VirtualDetectorRegion = myVirtualDetector
+
+            RaiseEvent VDSizeChanged(myVirtualDetector)
+
+        End If
+
+    End Sub
+
+    ' Method To calculate cartesian line end points...
+    Private Function CalculateCartesianLineEndPoints() As ROIRectangle
+        ' Determine the points Of the line        
+        Dim x1, y1, x2, y2 As Int32
+        Dim roiRect As ROIRectangle
+
+        Dim widthAxis As XAxisBase
+        Dim heightAxis As YAxisBase
+
+
+        ' Let's detect the axes used by the dota cursor tool
+        widthAxis = DirectCast(mDataZoomTool.XAxis, XAxisBase)
+        heightAxis = DirectCast(mDataZoomTool.YAxis, YAxisBase)
+
+        ' Bar data values are turned into pixels on the zoom tool's axes. The base edge is value 0
+        ' and the top edge is the bar height. For a bar starting at 10 with width 5 and height
+        ' 200, the corners are (px(10), px(200)) and (px(15), px(0)). Convert.ToInt32 rounds
+        ' halves to even, so 2.5 becomes 2 and 3.5 becomes 4.
+        x1 = System.Convert.ToInt32(widthAxis.ValueToPixels(mRectBegX(0)))
+        x2 = System.Convert.ToInt32(widthAxis.ValueToPixels(mRectBegX(0) + mRectWidth(0)))
+        y2 = System.Convert.ToInt32(heightAxis.ValueToPixels(0))
+        y1 = System.Convert.ToInt32(heightAxis.ValueToPixels(mRectHeight(0)))
+
+        roiRect = New ROIRectangle(New System.Drawing.PointF(x1, y1), New System.Drawing.PointF(x2, y2))
+
+        Return roiRect
+    End Function
+
+#Region "ToolStrip, QuantityComboBox, Export, PrintImage, RefreshTimer, SizeToFit,ClipBoard"
+    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub HistogramRiBitmapCtl_CopyControlToClipBoard(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The unit label is left out of the copied image. Afterwards it goes back to its previous
+        ' visibility rather than to True.
+        Dim oldUnitLabel = UnitLabel.Visible
+
+        UnitLabel.Visible = False
+
+        CopyToClipboardBase(Me)
+
+        ' Reset the UnitLabel
+        UnitLabel.Visible = oldUnitLabel
+    End Sub
+
+    Public Function PrintImage(ByVal UseControlSize As Boolean, ByVal PrintSize As Size) As Image
+        Dim savedCursor = Me.Cursor
+
+        Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+
+        ' The control is resized only for the capture, then restored so the on-screen layout is
+        ' unchanged.
+        Dim cacheSize = Size
+
+        If UseControlSize = False Then
+            Size = PrintSize
+        End If
+
+        Dim rtnBitmap As Bitmap = CType(Utility.DrawToBitmap(Me, Me.BackColor, Me.Size), Bitmap)
+
+        If UseControlSize = False Then
+            Size = cacheSize
+        End If
+
+        Me.Cursor = savedCursor
+        Return rtnBitmap
+    End Function
+
+    Private Sub PrintFormRaiseEvent(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' mInHere is True only while PrintFormEvent is being raised, so a call that re-enters from
+        ' one of its handlers is ignored. It always ends as False.
+        If mInHere = False Then
+            Dim printItems As New PrintFormItems()
+            ' Size takes width first, so this renders the control Height wide and Width tall. At
+            ' the default 388x717 size that is 717x388.
+            printItems.FormImage = PrintImage(False, New Size(Me.Height, Me.Width))
+            'Show the print dialog
+            Dim printDialog As New PrintDialog()
+
+            printDialog.Document = printItems.PrintDoc
+
+            mInHere = (printDialog.ShowDialog = DialogResult.OK)
+
+            If mInHere Then
+                ' Every member of these event args is Nothing, so handlers cannot draw through its
+                ' Graphics.
+                RaiseEvent PrintFormEvent(New PrintPageEventArgs(Nothing, Nothing, Nothing, Nothing))
+            End If
+
+            mInHere = False
+
+        End If
+    End Sub
+
+    Private Sub OptionsToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsToolStripButton.Click
+        ' Panel visibility mirrors the button's Checked state.
+        DisplayOptionsPanel.Visible = CType(sender, ToolStripButton).Checked
+    End Sub
+
+    Private Sub RefreshGraphTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshGraphTimer.Tick
+        GenerateGraph()
+    End Sub
+
+    Private Sub HistogramRiBitmapCtl_SizetoFit(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        HistogramRiBitmapCtl.SizeToFit()
+    End Sub
+
+    Private Sub chkSetYAxis_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        '
+    End Sub
+
+    Private Sub Changed(ByVal sender As Object, ByVal e As System.EventArgs)
+        '
+    End Sub
+
+    Private Sub Changed1(ByVal sender As Object, ByVal e As System.EventArgs)
+        '
+    End Sub
+
+    Private Sub Changed2(ByVal sender As Object, ByVal e As System.EventArgs)
+        '
+    End Sub
+
+    Private Sub Changed3(ByVal sender As Object, ByVal e As System.EventArgs)
+        '
+    End Sub
+
+    Private Sub Changed5(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub Changed6(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub btnTitleEditor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTitleEditor.Click
+        mEditTitleClicked = True
+        ' Setting Checked from code does not raise Click, so the panel is shown directly as well.
+        DisplayOptionsPanel.Visible = True
+        OptionsToolStripButton.Checked = True
+    End Sub
+
+    Private Sub dataZoomTool_EndDrag(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub Histogram_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ' An export window still open when this control is disposed gets hidden.
+        If Not mExportObj Is Nothing Then
+            If mExportObj.Visible = True Then
+                mExportObj.Hide()
+            End If
+        End If
+    End Sub
+
+    Private Sub Histogram_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        ' The timer keeps its default 100 ms interval, so the chart labels are rebuilt about ten
+        ' times a second from then on.
+        RefreshGraphTimer.Enabled = True
+    End Sub
+
+    Private Sub SizeToFitToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SizeToFitToolStripButton.Click
+        Me.HistogramRiBitmapCtl_SizetoFit(sender, e)
+    End Sub
+
+
+    ' Function to display crosshairs on Histogram Bitmap control
+    Private Sub tsCrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsCrosshairs.CheckedChanged
+
+        ' Crosshairs and zoom/pan are never active together. The constructor adds zoom/pan once,
+        ' which matches the unchecked state. CheckedChanged fires only on a real change, so each
+        ' toggle removes or re-adds them exactly once.
+        If tsCrosshairs.Checked Then
+            Me.m_DataCursorTool.Visibility = Xceed.Chart.Core.ToolVisibility.Visible
+            Cursor = New Cursor(My.Resources.Crosshairs.GetHicon)
+
+            Me.m_DataCursorTool.CanRectDrag = Xceed.Chart.Core.ToolState.Disabled
+            Me.m_DataCursorTool.CanSetNewSnapLoc = Xceed.Chart.Core.ToolState.Disabled
+
+
+            ' remove the data pan and data zoom tool
+            Me.HistogramChartControl.Chart.Tools.Remove(mDataZoomTool)
+            Me.HistogramChartControl.Chart.Tools.Remove(mDataPanTool)
+        Else
+            Me.m_DataCursorTool.Visibility = Xceed.Chart.Core.ToolVisibility.Collapsed
+            Me.HistogramChartControl.Refresh()
+            Cursor = Cursors.Arrow
+
+            ' add the data pan and data zoom tools
+            Me.HistogramChartControl.Chart.Tools.Add(Me.mDataZoomTool)
+            Me.HistogramChartControl.Chart.Tools.Add(Me.mDataPanTool)
+        End If
+    End Sub
+
+    Private Sub XAxisRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+ Handles XAxisAuto0MaxRadioButton.CheckedChanged, XAxisFixedRadioButton.CheckedChanged, _
+    XAxisAutoMinMaxRadioButton.CheckedChanged
+
+        ' The button's Tag must hold an XScaleOption name or value (case is ignored). A Tag of
+        ' Nothing fails on ToString, and unknown text makes Enum.Parse throw.
+        mXScale = CType([Enum].Parse(GetType(XScaleOption), CType(sender, RadioButton).Tag.ToString, True), XScaleOption)
+    End Sub
+
+
+    Private Sub YAxisRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+      Handles YAxis0MaxRadioButton.CheckedChanged, YAxisFixedRadioButton.CheckedChanged, _
+       YAxisLogRadioButton.CheckedChanged
+
+        ' The same Tag rule applies here, with YScaleOption names.
+        mYScale = CType([Enum].Parse(GetType(YScaleOption), CType(sender, RadioButton).Tag.ToString, True), YScaleOption)
+    End Sub
+
+    Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
+
+        'Measurement name help
+        System.Windows.Forms.Help.ShowHelp(Me, "zennenex.chm", "Products/IndPages/Histogram.htm")
+    End Sub
+
+    Public Property HelpButtonDisplay() As Boolean
+        Get
+            Return True
+        End Get
+        Set(ByVal value As Boolean)
+            HelpButtonVisible = value
+        End Set
+    End Property
+
+    Public Property DBSettings() As DBSettings
+        Get
+            Return mDBSettings
+        End Get
+        Set(ByVal value As SybeRio.DBSettings)
+            mDBSettings = value
+        End Set
+    End Property
+
+    Private Sub SetSettingsfromDBSettings()
+        Me.XAxisTextBox.Text = Me.mDBSettings.Settings("XAxisTextBox")
+        Me.YAxisTextBox.Text = Me.mDBSettings.Settings("YAxisTextBox")
+        Me.BinSizeRiDouble.RadiantValue = Me.mDBSettings.Settings("BinSizeRiDouble")
+        ' The stored text is converted to Decimal and must lie between the Minimum of 1 and the
+        ' Maximum of 1000, or the assignment throws.
+        Me.NbrBinsNumericUpDown.Value = Me.mDBSettings.Settings("NbrBinsNumericUpDown")
+        ' Each Checked assignment raises CheckedChanged, which rewrites mXScale or mYScale.
+        ' Boolean.Parse throws on anything other than "True" or "False", and every key must be
+        ' present.
+        Me.XAxisAutoMinMaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("XAxisAutoMinMaxRadioButton"))
+        Me.XAxisAuto0MaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("XAxisAuto0MaxRadioButton"))
+        Me.XAxisFixedRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("XAxisFixedRadioButton"))
+
+        Me.YAxis0MaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("YAxis0MaxRadioButton"))
+        Me.YAxisFixedRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("YAxisFixedRadioButton"))
+        Me.YAxisLogRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("YAxisLogRadioButton"))
+        ' Setting Checked from code does not raise Click, so panel visibility is set on its own
+        ' line below.
+        Me.OptionsToolStripButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("OptionsButton"))
+        Me.DisplayOptionsPanel.Visible = Boolean.Parse(Me.mDBSettings.Settings("DisplayOptionsPanel"))
+        ' This goes last because its CheckedChanged handler adds or removes chart tools.
+        Me.tsCrosshairs.Checked = Boolean.Parse(Me.mDBSettings.Settings("tsCrosshairs"))
+
+    End Sub
+
+    ''' <summary>
+    ''' This switches to a fixed scale without checking the Fixed radio button. CStr formats with
+    ''' the current culture.
+    ''' </summary>
+    Public Sub SetXAxisMinMaxValues(ByVal MinValue As Single, ByVal MaxValue As Single)
+        Me.XMinRiDouble.RadiantValue = CStr(MinValue)
+        Me.XMaxRiDouble.RadiantValue = CStr(MaxValue)
+
+        mXScale = XScaleOption.Fixed
+    End Sub
+
+    Public Sub SetXAxisTitle(ByVal Title As String)
+        ' Both the options box and the chart title change at once, so they stay in agreement.
+        Me.XAxisTextBox.Text = Title
+        Me.HistogramChartControl.XAxis.Title.Text = Title
+    End Sub
+
+    Public Sub SetNumberOfBins(ByVal NumBins As Integer)
+        ' The value must lie between 1 and 1000, or the assignment throws.
+        Me.NbrBinsNumericUpDown.Value = NumBins
+    End Sub
+
+    Public Sub SetTopTitle(ByVal Title As String)
+    End Sub
+
+    Private Sub Histogram_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)
+    End Sub
+
+    Private Sub ExportData(ByVal type As DataExport.ExportType, ByVal filename As String)
+    End Sub
+
+    Private Sub ExcelFileToolStripMenuItem_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExcelFileToolStripMenuItem.Click
+
+    End Sub
+
+    'Set the Positions Labels Pointer on move
+    Public Sub SetPositionLabels(ByVal LocX As String, ByVal LocY As String)
+        '
+    End Sub
+
+    Public Property WhiteBackgroundDisplay() As Boolean
+        Get
+            Return True
+        End Get
+        Set(ByVal value As Boolean)
+            '
+        End Set
+    End Property
+
+    Public Property GridDisplay() As Boolean
+        Get
+            Return True
+        End Get
+        Set(ByVal value As Boolean)
+            '
+        End Set
+    End Property
+
+    Public Sub ShowQuantityComboBox(ByVal value As Boolean)
+        '
+    End Sub
+
+#End Region
+
+    Public Property VirtualDetectorRegion() As RegionOfInterest
+        Get
+            Return mVirtualDetector
+        End Get
+        Set(ByVal myValue As RegionOfInterest)
+
+        End Set
+    End Property
+
+End Class

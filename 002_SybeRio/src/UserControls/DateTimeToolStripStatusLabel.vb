@@ -1,0 +1,45 @@
+Imports System.Threading.Timer
+Imports System.Threading
+
+Imports SybeRio.UserControls
+
+Namespace UserControls
+<ToolboxBitmap(GetType(ToolStripStatusLabel))> _
+Public Class DateTimeToolStripStatusLabel
+  Inherits ToolStripStatusLabel
+
+  ''' <summary>
+  ''' System.Threading.Timer calls back on a thread-pool thread, not the UI thread.
+  ''' </summary>
+  Private mTimer As System.Threading.Timer
+
+  Sub New()
+    Me.Text = GetLocalDateTimeString(DefaultDateTimeFormat, Now, Nothing)
+    ' Due time 0 runs the first tick at once. &H1F4 is 500 ms, so the text updates twice a second.
+    mTimer = New System.Threading.Timer(AddressOf Timer_Tick, Nothing, 0, &H1F4)
+  End Sub
+
+#Region "Clean up and dispose"
+  ''' <summary>
+  ''' We do this to clean up, release resources.
+  ''' </summary>
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    If disposing Then
+      If Not mTimer Is Nothing Then
+        mTimer.Dispose()
+        mTimer = Nothing
+      End If
+    End If
+    MyBase.Dispose(disposing)
+  End Sub
+#End Region
+
+  ''' <summary>
+  ''' The timer has expired.
+  ''' </summary>
+  Private Sub Timer_Tick(ByVal state As Object)
+    Me.Text = GetLocalDateTimeString(DefaultDateTimeFormat, Now, Nothing)
+  End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,20 @@
+Public Class RotationY
+    Inherits RotationMatrix
+
+    ''' <summary>
+    ''' A right-handed rotation about Y by RotationAngle radians. For example, pi/2 maps (0,0,1)
+    ''' to (1,0,0).
+    ''' </summary>
+    Public Sub New(ByVal RotationAngle As Double)
+        MyBase.New(0, Nothing)
+        C(0, 0) = Math.Cos(RotationAngle)
+        C(0, 1) = 0
+        C(0, 2) = Math.Sin(RotationAngle)
+        C(1, 0) = 0
+        C(1, 1) = 1
+        C(1, 2) = 0
+        C(2, 0) = -Math.Sin(RotationAngle)
+        C(2, 1) = 0
+        C(2, 2) = Math.Cos(RotationAngle)
+    End Sub
+End Class

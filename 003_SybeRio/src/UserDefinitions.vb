@@ -1,0 +1,3 @@
+Partial Class UserDefinitions
+
+End Class

@@ -1,0 +1,17 @@
+Namespace XSection
+''' <summary>
+''' Line region for cross-section tools; both constructors pass their arguments straight to ROILine.
+''' </summary>
+Friend Class XSectionLine
+	Inherits ROILine
+
+	Friend Sub New(ByVal DistanceScale As DistanceScaleType, ByVal BegPoint As PointF, ByVal EndPoint As PointF)
+		MyBase.New(DistanceScale, BegPoint, EndPoint)
+	End Sub
+
+	Friend Sub New(ByVal DistanceUnit As DistanceUnitType, ByVal BegPoint As PointF, ByVal EndPoint As PointF)
+		MyBase.New(DistanceUnit, BegPoint, EndPoint)
+	End Sub
+
+End Class
+End Namespace

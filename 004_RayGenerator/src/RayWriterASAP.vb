@@ -1,0 +1,119 @@
+Option Explicit On
+
+Imports SybeRio
+Imports System.io
+
+Public Class RayWriterASAP
+    Inherits RayWriterBase
+
+
+    ''' <summary>
+    ''' The header goes first, then one record per ray the source yields. Rays rejected by the
+    ''' filter in WriteASAPRay leave no record.
+    ''' </summary>
+    Protected Overrides Sub protWriteRayFile(ByVal raySetSource As cGenericBinaryRaySetIO)
+        With raySetSource
+            Using fs As New FileStream(MyBase.mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.Read, 8192)
+                Dim bw As New BinaryWriter(fs)
+
+                'Write the header information
+                WriteHeaderASAPBinary(fs, .RaySetInfo)
+
+                Dim ray As Ray
+                ' Stays 0 when the source yields no rays, which makes the export report
+                ' failure.
+                Dim ProgressLoc As Integer
+                Do
+                    ray = .GetNextRay
+                    If (ray Is Nothing) Then
+                        Exit Do
+                    End If
+                    WriteASAPRay(bw, ray)
+                    ' Checked after the current ray is written, so a cancelled file still
+                    ' holds that ray.
+                    If (MyBase.mCancelRequested) Then
+                        MyBase.mRayGenSuccessful = False
+                        Exit Do
+                    End If
+                    ProgressLoc = raySetSource.ProgressLocation
+
+                Loop
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                bw.Close()
+            End Using
+        End With
+
+    End Sub
+
+    Private Sub WriteASAPRay(ByVal bw As BinaryWriter, ByVal myRay As Ray)
+        ' Only active rays with positive flux and a direction length between 0.96 and 1.04 are
+        ' written. Example: (0.6, 0.8, 0) has length 1 and is kept; (0.5, 0.5, 0) has length
+        ' about 0.71 and is dropped.
+        If (myRay.mActive AndAlso myRay.mFlux > 0 AndAlso _
+            Math.Sqrt(myRay.mCosX ^ 2 + myRay.mCosY ^ 2 + myRay.mCosZ ^ 2) > 0.96 AndAlso _
+            Math.Sqrt(myRay.mCosX ^ 2 + myRay.mCosY ^ 2 + myRay.mCosZ ^ 2) < 1.04) Then
+
+            'Position in mm
+            'copy all the source ray information into the ASAP ray
+
+            bw.Write(CSng(myRay.mXPosition * 1000.0)) 'x position in mm
+            bw.Write(CSng(myRay.mYPosition * 1000.0)) 'y position in mm
+            bw.Write(CSng(myRay.mZPosition * 1000.0)) 'z position in mm
+
+            bw.Write(CSng(myRay.mCosX)) 'X direction
+            bw.Write(CSng(myRay.mCosY)) 'Y direction
+            bw.Write(CSng(myRay.mCosZ)) 'Z direction
+
+            ' WavelengthScaleFactor must be set beforehand, or every flux is written as 0.
+            bw.Write(CSng(myRay.mFlux * WavelengthScaleFactor))
+
+            ' The same fixed value is written for every ray, whatever its own wavelength.
+            bw.Write(CSng(590)) 'wavelength
+
+            ' Five zero Singles complete the record: 13 Singles, 52 bytes per ray.
+            bw.Write(0.0!)
+            bw.Write(0.0!)
+            bw.Write(0.0!)
+
+            bw.Write(0.0!)
+            bw.Write(0.0!)
+
+        End If
+    End Sub
+
+    'Writes a string to the disk stream.  This routine covers any special conditions, or overrides.
+    Private Sub WriteStringToDis(ByVal fs As FileStream, ByVal StringObj As String, ByVal length As Integer)
+        Dim count As Integer
+        Dim char_A As Byte
+
+        ' ASCII maps each character to one byte, so the byte count matches the character
+        ' count. Text is cut at length, then padded with spaces. Example: "AB" with length 4
+        ' writes "AB  ".
+        fs.Write(System.Text.ASCIIEncoding.ASCII.GetBytes(StringObj), 0, Math.Min(StringObj.Length, length))
+
+        If (StringObj.Length < length) Then
+            char_A = Asc(" ")
+            For count = StringObj.Length + 1 To length
+                fs.WriteByte(char_A)
+            Next
+        End If
+    End Sub
+
+    Private Sub WriteHeaderASAPBinary(ByVal fs As FileStream, ByVal raySetInfo As cRaySetInfo)
+
+        'Make sure the rays position units are in meters (assume already in meters)
+        Dim SourceUnitScaleFactor As Double = 1.0
+        ' Millimetres scale by 0.001 and inches by 0.0254; any other unit keeps 1.0.
+        Select Case raySetInfo.distanceUnit
+            Case DistanceUnitType.Meters
+                SourceUnitScaleFactor = 1.0
+            Case DistanceUnitType.Millimeters
+                SourceUnitScaleFactor = 0.001
+            Case DistanceUnitType.Inches
+                SourceUnitScaleFactor = 0.0254
+            Case Else
+                'error
+        End Select
+
+    End Sub
+End Class
