@@ -108,7 +108,7 @@ Public Class POISet
         End Set
     End Property
 
-    <ComponentModel.Browsable(False), Xml.Serialization.XmlElement("PassColor")> _
+    <System.ComponentModel.Browsable(False), Xml.Serialization.XmlElement("PassColor")> _
     Public Property XmlPassColor As String
         Get
         End Get
@@ -131,7 +131,7 @@ Public Class POISet
     ''' This is written under the element name "FailColor", so renaming the element breaks reading
     ''' existing XML files. It is hidden from property grids like XmlPassColor.
     ''' </summary>
-    <ComponentModel.Browsable(False), Xml.Serialization.XmlElement("FailColor")> _
+    <System.ComponentModel.Browsable(False), Xml.Serialization.XmlElement("FailColor")> _
     Public Property XmlFailColor As String
         Get
         End Get

@@ -101,6 +101,15 @@ Public Enum PhotometricUnitType
     FFT_ImaginaryPart = 94
     UGR = 101
     Transmission_Percentage = 111
+    ' Names the photometric units go by in PhotoUnitTypeA and the display code: the same unit
+    ' keeps its number (1 cd/m2 is 1 nit), the units not listed above start at 120.
+    Luminous_Intensity_cd = Intensity_Candela
+    Luminous_Candela_cd = Intensity_Candela
+    Luminance_Candela_Per_Square_Meter = Luminance_Nit
+    Luminous_Flux_Lumens = 120
+    Luminance_Candela_Per_Square_Foot = 121
+    Luminance_Candela_Per_Square_Inch = 122
+    Luminance_DegreeLambert = 123
 End Enum
 
 ''' <summary>

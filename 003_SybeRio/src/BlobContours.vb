@@ -155,7 +155,7 @@ Public Class BlobContours
     ''' <summary>
     ''' Contours of one defect only. Index must be valid in mDefectList, or the list access throws.
     ''' </summary>
-    Default Public ReadOnly Property ContourList(ByVal Index As Integer) As List(Of ContourLineF)
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As List(Of ContourLineF)
         Get
             mContourList = New List(Of ContourLineF)
             Dim ROIBBox As Rectangle = mDefectList(Index).BoundingBox

@@ -831,7 +831,7 @@ Partial Public Class ImageProcess
     ''' <returns>Measurement containing the defects found.</returns>
     ''' <remarks></remarks>
     <CLSCompliant(False)> _
-    Public Overloads Shared Function FindAllPixelDefects(ByRef Measurement As Measurement, _
+    Public Shared Function FindAllPixelDefects(ByRef Measurement As Measurement, _
                                    ByVal Mode As ImageProcessUnSafe.PixelDefectMode, _
                                    ByVal DarkThresholdInterior As Single, _
                                    ByVal DarkThresholdEdge As Single, _

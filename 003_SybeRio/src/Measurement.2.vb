@@ -613,7 +613,7 @@ Partial Public Class Measurement
 
     End Function
 
-    Friend Sub GetMaxMinInCircle(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+    Friend Overrides Sub GetMaxMinInCircle(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
 
         Dim Conversion As Single = UOM.GetPhotometricConversionFactor(mSpectralResponse, mPhotometricTerm, mPhotometricUnit)
         Dim UMax As Single
@@ -651,7 +651,7 @@ Partial Public Class Measurement
 
     End Sub
 
-    Friend Sub GetStdDevInCircle(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+    Friend Overrides Sub GetStdDevInCircle(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
 
         Dim LValuesTemp As List(Of Single) = New List(Of Single)
         Dim UThreshold As Short
@@ -693,7 +693,7 @@ Partial Public Class Measurement
 
     End Sub
 
-    Friend Sub GetMaxMinInEllipse(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+    Friend Overrides Sub GetMaxMinInEllipse(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
 
         Dim Conversion As Single = UOM.GetPhotometricConversionFactor(mSpectralResponse, mPhotometricTerm, mPhotometricUnit)
         Dim UMax As Single
@@ -722,7 +722,7 @@ Partial Public Class Measurement
 
     End Sub
 
-    Friend Sub GetStdDevInEllipse(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+    Friend Overrides Sub GetStdDevInEllipse(ByVal Region As System.Drawing.RectangleF, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
 
         Dim LValuesTemp As List(Of Single) = New List(Of Single)
         Dim UThreshold As Short
@@ -761,7 +761,7 @@ Partial Public Class Measurement
 
     End Sub
 
-    Friend Sub GetMaxMinInRectangle(ByVal Region As System.Drawing.Rectangle, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+    Friend Overrides Sub GetMaxMinInRectangle(ByVal Region As System.Drawing.Rectangle, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
 
         Dim Conversion As Single = UOM.GetPhotometricConversionFactor(mSpectralResponse, mPhotometricTerm, mPhotometricUnit)
         Dim UMax As Single

@@ -13,7 +13,7 @@ Partial Public Class Measurement
     ''' Standard deviation of Y inside Region, scaled into the photometric unit. With a threshold,
     ''' ThresholdValue is converted into raw counts before the call.
     ''' </summary>
-    Friend Sub GetStdDevInRectangle(ByVal Region As Rectangle, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, _
+    Friend Overrides Sub GetStdDevInRectangle(ByVal Region As Rectangle, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, _
                                               ByRef VDValuesList As List(Of Single), _
                                               Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0.0!)
         Dim PixelList As New List(Of Single)

@@ -368,7 +368,7 @@ Partial Public Class Measurement
     ''' ColorMatrix row 0 holds the monochromatic coefficient for each image, and rows 1 to 3 hold
     ''' its X, Y and Z coefficients.
     ''' </summary>
-    Public Overloads Sub CreateMeasurement(ByVal Images() As RiImage, ByVal ColorMatrix(,) As Single)
+    Public Sub CreateMeasurement(ByVal Images() As RiImage, ByVal ColorMatrix(,) As Single)
 
         'Purpose: Create a Measurement object from color calibrated data
 
@@ -467,7 +467,7 @@ Partial Public Class Measurement
     ''' This takes the same steps as the RiImage overload, but starts from Single image data, which
     ''' is converted to Short here.
     ''' </summary>
-    Public Overloads Sub CreateMeasurement(ByVal Images() As RiImageF, ByVal ColorMatrix(,) As Single)
+    Public Sub CreateMeasurement(ByVal Images() As RiImageF, ByVal ColorMatrix(,) As Single)
 
         'Purpose: Create a Measurement object from color calibrated data
 

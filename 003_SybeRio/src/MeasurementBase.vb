@@ -607,6 +607,28 @@ Public MustInherit Class MeasurementBase
     Friend MustOverride Function GetThresholdedColorInPolygon(ByVal Region() As Point, ByVal Threshold As Single, Optional ByVal Absolute As Boolean = False) As CIEColor
 
     ''' <summary>
+    '''   Largest and smallest virtual-detector value (VDSize) within the region, for the POI evaluations
+    ''' </summary>
+    Friend MustOverride Sub GetMaxMinInCircle(ByVal Region As RectangleF, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    Friend MustOverride Sub GetMaxMinInRectangle(ByVal Region As Rectangle, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    Friend MustOverride Sub GetMaxMinInEllipse(ByVal Region As RectangleF, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    Friend MustOverride Sub GetMaxMinInPolygon(ByVal Region() As Point, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    ''' <summary>
+    '''   Standard deviation of the virtual-detector values (VDSize) within the region; VDValuesList gets the values
+    ''' </summary>
+    Friend MustOverride Sub GetStdDevInCircle(ByVal Region As RectangleF, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    Friend MustOverride Sub GetStdDevInRectangle(ByVal Region As Rectangle, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    Friend MustOverride Sub GetStdDevInEllipse(ByVal Region As RectangleF, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    Friend MustOverride Sub GetStdDevInPolygon(ByVal Region() As Point, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef VDValuesList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    ''' <summary>
     '''   Seamlessly mirrors, flips and/or transposes the measurement
     ''' </summary>
     Public MustOverride Sub ModifyOrientation(ByVal Mirror As Boolean, ByVal Flip As Boolean, ByVal Transpose As Boolean)

@@ -212,6 +212,14 @@ Public Class MeasurementF
     End Sub
 
     ''' <summary>
+    ''' Searches one channel block by block; an empty SearchArea searches the whole image.
+    ''' </summary>
+    Public Overrides Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, ByVal SearchArea As Rectangle,
+                                    ByRef MaxValue As Single, ByRef MaxLocation As Point, ByRef MinValue As Single, ByRef MinLocation As Point)
+        ImageProcess.FindMinMaxInRegion(Me, TristimlusIndex, IntegrationBlockSize, SearchArea, MinValue, MaxValue, MinLocation, MaxLocation)
+    End Sub
+
+    ''' <summary>
     ''' Returns a cropped copy and leaves this measurement unchanged. The centre is shifted by the
     ''' crop origin as in Crop.
     ''' </summary>

@@ -99,6 +99,16 @@ Public MustInherit Class RegionOfInterest
 
     Public MustOverride Property Center(ByVal m As MeasurementBase) As PointF
 
+    ''' <summary>
+    ''' Largest and smallest virtual-detector value (VDSize) within the region on m, as the POI evaluations use them.
+    ''' </summary>
+    Friend MustOverride Sub GetMaxMinInRegion(ByVal m As MeasurementBase, ByVal VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
+    ''' <summary>
+    ''' Standard deviation of the virtual-detector values (VDSize) within the region on m; StdDevVDList gets the values.
+    ''' </summary>
+    Friend MustOverride Sub GetStdDevInRegion(ByVal m As MeasurementBase, ByVal VDSize As ROICircle, ByRef StdDevValue As Single, ByRef StdDevVDList As List(Of Single), Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
+
 #End Region
 
 #Region "Public Properties"
