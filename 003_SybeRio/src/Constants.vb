@@ -19,7 +19,8 @@ Public Enum PhotoUnitTypeA
     FootLambert = PhotometricUnitType.Luminance_FootLambert
 End Enum
 
-Namespace UnSafe
+Namespace Global.SybeRioCS
+Partial Public Class UnSafe
 Public Enum CalcBinResult
     Success
     FailColStartIsLargerThanCircleBounds
@@ -32,6 +33,7 @@ Public Enum CalcBinResult
     FailRowEndIsSmallerThanCircleBounds
     UnknownError
 End Enum
+End Class
 End Namespace
 
 Public Enum XYColorSpace
@@ -45,12 +47,14 @@ Public Enum XYColorSpace
     sRGB
 End Enum
 
-Namespace UnSafe
+Namespace Global.SybeRioCS
+Partial Public Class UnSafe
 Public Enum FitFuncType
     Linear
     Power
     Logarithmic
 End Enum
+End Class
 End Namespace
 
 

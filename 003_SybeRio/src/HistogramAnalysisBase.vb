@@ -57,6 +57,7 @@ Partial Friend MustInherit Class HistogramAnalysisBase
     Protected mYMaxValue As Double 'Histogram Y Axis max value
     Protected mMaxValue As Double 'Measured max value
     Protected mMinValue As Double 'Measured min value
+    Protected mRect As ROIRectangle
     Protected mRectCenter As New PointF
     Protected mRectBegX As Double
     Protected mRectWidth As Double

@@ -5,6 +5,9 @@ Imports SybeRio.COM
 Public Class ROICircle
   Inherits RegionOfInterest
 
+  Private mDiameter As Single
+  Private mDrawCircleCrosshairs As Boolean
+
   ''' <summary>
   ''' Pixel scale; the diameter keeps the Single default of 0 until it is set.
   ''' </summary>
@@ -365,6 +368,12 @@ Public Class ROICircle
   ''' <param name="m"></param>
   ''' <returns></returns>
   ''' <remarks></remarks>
+  ''' <summary>
+  ''' The circle as a closed polygon of NSides points in image pixels, transformed by mT when set.
+  ''' </summary>
+  Private Function MakePolygon(ByVal NSides As Integer, ByVal m As MeasurementBase) As Point()
+    Return EllipsePolygon(NSides, DefiningRectangle(m), m)
+  End Function
   Private Function DefiningRectangle(ByVal m As MeasurementBase) As RectangleF
     Dim LocationF As PointF = FriendFunctions.GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit)
     ' Both sides come from the X scale, so the box is always a square in CCD pixels. Color, sum,

@@ -3,6 +3,7 @@ Imports SybeRioCS
 
 Public Class ROIDefect
     Inherits DefectBase
+    Private mROIEllipse As ROIEllipse
     Public Enum DefectShapeType As Integer
         All
         Circle

@@ -3,6 +3,8 @@ Imports System.Drawing
 Public Class ROIDotDefect
     Inherits DefectBase
 
+    Private mROICircle As ROICircle
+
     Public Sub New()
         Me.mROICircle = New ROICircle
     End Sub

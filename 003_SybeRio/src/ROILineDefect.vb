@@ -12,6 +12,8 @@ Partial Public Class ROILineDefect
     Private mOrientation As LineDefectOrientation
     Private mNeighborContrast As Single
     Private mNeighborJND As Single
+    Private mROIRectangle As ROIRectangle
+    Private mROIPolygon As ROIPolygon
 
     Public Sub New()
         mROIRectangle = New ROIRectangle
@@ -51,6 +53,18 @@ Partial Public Class ROILineDefect
         mBoundingBoxMeters = ROIDefect.BoundingBoxMeters
     End Sub
 
+
+    ''' <summary>
+    ''' Takes Rect (pixels) as the line's extent; ROIRectangle gets the same extent in the
+    ''' measurement's physical units.
+    ''' </summary>
+    Private Sub NewROILineDefect(ByVal Rect As Rectangle, ByVal m As MeasurementBase)
+        mROIRectangle.DistanceScale = DistanceScaleType.Physical
+        mROIRectangle.DistanceUnit = m.DistanceUnit
+        mROIRectangle.LocationDistanceScale = DistanceScaleType.Physical
+        mROIRectangle.LocationDistanceUnit = m.DistanceUnit
+        Me.Rect(m) = Rect
+    End Sub
 
     Public Enum LineDefectOrientation
         None

@@ -9,6 +9,9 @@ Imports System.Drawing
 Public Class ROIMarker
 	Inherits RegionOfInterest
 
+	Private mCrossSize As Single
+	Private mMarkerSize As Single
+
 #Disable Warning BC42104
 	''' <summary>
 	''' Center is mLocation moved by half the cross size, converted from region units into location

@@ -123,6 +123,10 @@ End Class
 Public Class ROIEllipse
     Inherits RegionOfInterest
 
+    Private mWidth As Single
+    Private mHeight As Single
+    Private mDrawCircleCrosshairs As Boolean
+
 
     Sub New()
         MyBase.New(DistanceScaleType.Pixels)
@@ -313,6 +317,12 @@ Public Class ROIEllipse
         m.GetStdDevInEllipse(DefiningRectangle(m), VDSize, StdDevValue, StdDevVDList, ThresholdType, ThresholdValue)
     End Sub
 
+    ''' <summary>
+    ''' The ellipse as a closed polygon of NSides points in image pixels, transformed by mT when set.
+    ''' </summary>
+    Private Function MakePolygon(ByVal NSides As Integer, ByVal m As MeasurementBase) As Point()
+        Return EllipsePolygon(NSides, DefiningRectangle(m), m)
+    End Function
     Private Function DefiningRectangle(ByVal m As MeasurementBase) As Rectangle
         Dim PixelSize As PointF = GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit)
         Dim Center, Loc As Point

@@ -5,6 +5,14 @@
 Public Class ROIPolygon
     Inherits RegionOfInterest
 
+    ''' <summary>
+    ''' Vertices as offsets from mLocation in the region's distance scale, with their names.
+    ''' mCenterPixel is the offset of the centre from mLocation.
+    ''' </summary>
+    Private mPoints() As PointF
+    Private mPointNames() As String
+    Private mCenterPixel As PointF
+
     Public Sub New()
 
         MyBase.New(DistanceScaleType.Pixels)
@@ -159,6 +167,24 @@ Public Class ROIPolygon
 
     Public Function PointNames() As String()
         PointNames = mPointNames
+    End Function
+
+    ''' <summary>
+    ''' The vertices in image pixels: each offset in mPoints is scaled from the region's distance
+    ''' scale and added to the pixel location of mLocation, as Draw places them on the screen.
+    ''' </summary>
+    Public Function PolyPoints(ByVal m As MeasurementBase) As System.Drawing.Point()
+        Dim ScaleFactor As PointF = FriendFunctions.GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit)
+        Dim Origin As PointF = GetCCDLocationF(m, mLocation)
+        Dim Points(mPoints.GetUpperBound(0)) As Point
+        For i As Integer = 0 To mPoints.GetUpperBound(0)
+            Points(i) = New Point(CInt(Origin.X + mPoints(i).X * ScaleFactor.X), CInt(Origin.Y + mPoints(i).Y * ScaleFactor.Y))
+        Next
+        Return Points
+    End Function
+
+    Private Function TransformPolyPoints(ByVal m As MeasurementBase, ByRef PolyPoints As Point()) As Point()
+        Return TransformPixelPoints(m, PolyPoints)
     End Function
 
     Private Function GetRegionCCDLocationF(ByVal m As MeasurementBase, ByVal Location As PointF) As PointF

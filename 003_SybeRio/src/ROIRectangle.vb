@@ -210,6 +210,16 @@ Public Class ROIRectangle
     ''' +0.49 pulls the top-left up to the next pixel and -0.49 pulls the bottom-right down.
     ''' Example: left 10.2 and width 5.0 give CInt(10.69)=11 and CInt(14.71)=15, so the width is 4.
     ''' </summary>
+    ''' <summary>
+    ''' The rectangle's corners as a closed polygon in image pixels, transformed by mT when set.
+    ''' </summary>
+    Private Function MakePolygon(ByVal m As MeasurementBase) As Point()
+        Dim R As Rectangle = DefiningRectangle(m)
+        Dim Corners() As Point = {New Point(R.Left, R.Top), New Point(R.Right, R.Top), New Point(R.Right, R.Bottom), New Point(R.Left, R.Bottom), New Point(R.Left, R.Top)}
+        If mT Is Nothing Then Return Corners
+        Return TransformPixelPoints(m, Corners)
+    End Function
+
     Private Function DefiningRectangle(ByVal m As MeasurementBase) As Rectangle
         Dim scaleFactor As PointF = GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit)
         Dim roiSize As New SizeF(mWidth * scaleFactor.X, mHeight * scaleFactor.Y)

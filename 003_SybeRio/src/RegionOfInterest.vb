@@ -306,6 +306,70 @@ Public MustInherit Class RegionOfInterest
         ImagePixelToDisplayPixelF.Y = CInt(Scale.Y * (MeasurementPixel.Y + 0.5 + viewRect.Y))
     End Function
 
+    ''' <summary>
+    ''' Applies the transformation mT to image pixels the way Draw does: about the image centre, in
+    ''' scaled units with Y pointing up, and back to pixel columns and rows.
+    ''' </summary>
+    Protected Function TransformPixelPoints(ByVal m As MeasurementBase, ByVal Points As Point()) As Point()
+        Dim Result(Points.GetUpperBound(0)) As Point
+        For i As Integer = 0 To Points.GetUpperBound(0)
+            Dim v As New Vector(CType(Points(i), PointF))
+            v.C(0) = (v.C(0) - m.CenterCol) * m.ScaleFactorCol
+            v.C(1) = (m.CenterRow - v.C(1)) * m.ScaleFactorRow
+            v.Transform(mT)
+            Result(i) = New Point(CInt(m.CenterCol + v.C(0) / m.ScaleFactorCol), CInt(m.CenterRow - v.C(1) / m.ScaleFactorRow))
+        Next
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' A closed polygon (last point repeats the first) of NSides points on the ellipse inscribed in
+    ''' Bounds, in image pixels, with mT applied when it is set.
+    ''' </summary>
+    Protected Function EllipsePolygon(ByVal NSides As Integer, ByVal Bounds As RectangleF, ByVal m As MeasurementBase) As Point()
+        Dim Points(NSides) As Point
+        Dim cx As Double = Bounds.X + Bounds.Width / 2
+        Dim cy As Double = Bounds.Y + Bounds.Height / 2
+        For i As Integer = 0 To NSides - 1
+            Dim Angle As Double = 2 * Math.PI * i / NSides
+            Points(i) = New Point(CInt(cx + Bounds.Width / 2 * Math.Cos(Angle)), CInt(cy + Bounds.Height / 2 * Math.Sin(Angle)))
+        Next
+        Points(NSides) = Points(0)
+        If mT Is Nothing Then Return Points
+        Return TransformPixelPoints(m, Points)
+    End Function
+
+    ''' <summary>
+    ''' Copies the base members into a clone: location, pen (a new Pen of the same colour and width),
+    ''' background brush, label (shared), label list (new array of the same labels), evaluation codes,
+    ''' and the distance scales and units.
+    ''' </summary>
+    Protected Sub CloneBaseMembers(ByRef MyClone As RegionOfInterest, ByVal MySource As RegionOfInterest)
+        CloneBaseMembersWithoutLables(MyClone, MySource)
+        MyClone.mLabel = MySource.mLabel
+    End Sub
+
+    ''' <summary>
+    ''' Everything CloneBaseMembers copies except the label.
+    ''' </summary>
+    Protected Sub CloneBaseMembersWithoutLables(ByRef MyClone As RegionOfInterest, ByVal MySource As RegionOfInterest)
+        MyClone.mLocation = New PointF(MySource.mLocation.X, MySource.mLocation.Y)
+        MyClone.mPen = New Pen(MySource.mPen.Color, MySource.mPen.Width)
+        If MySource.mBackgroundBrush IsNot Nothing Then
+            MyClone.mBackgroundBrush = CType(MySource.mBackgroundBrush.Clone, Brush)
+        End If
+        If MySource.mLabelList IsNot Nothing AndAlso MySource.mLabelList.Length > 0 Then
+            MyClone.mLabelList = CType(MySource.mLabelList.Clone, ROILabel())
+        Else
+            MyClone.mLabelList = Nothing
+        End If
+        If MySource.e IsNot Nothing Then MyClone.e = CType(MySource.e.Clone, Integer())
+        MyClone.mRegionDistanceScale = MySource.mRegionDistanceScale
+        MyClone.mRegionDistanceUnit = MySource.mRegionDistanceUnit
+        MyClone.mLocationDistanceScale = MySource.mLocationDistanceScale
+        MyClone.mLocationDistanceUnit = MySource.mLocationDistanceUnit
+    End Sub
+
 #End Region
 
 End Class
