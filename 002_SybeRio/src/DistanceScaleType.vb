@@ -5,4 +5,6 @@ Public Enum DistanceScaleType
     Pixels
     Physical
     Relative
+    ' The name ROIRectangle uses for the physical scale.
+    Physical_SI = Physical
 End Enum

@@ -1,7 +1,23 @@
+''' <summary>
+''' How an image plane is stored. OldUShort is 0 and the default; JPG, Bitmap8, Uncompressed and
+''' Legacy are the names the measurement code uses for JPEG50, PNG8, None and OldUShort.
+''' </summary>
 Public Enum CompressedFormat
-    [JPG]
-    [PNG]
-    [GIF]
+    OldUShort
+    ICSharpUShort
+    ICSharpShort
+    ICSharpSingle
+    JPEG50
+    PNG8
+    PNG16
+    ColorJPEG
+    None
+    [JPG] = JPEG50
+    [PNG] = 9
+    [GIF] = 10
+    Bitmap8 = PNG8
+    Uncompressed = None
+    Legacy = OldUShort
 End Enum
 
 ''' <summary>

@@ -784,7 +784,53 @@ Partial Public Class Measurement
         If BuildGrayLevelArray Then ReDim LocalGrayLevelArray(NbrCols - 1, NbrRows - 1)
 
         'Process the color conversion row by row in parallel
-        Parallel.For(0, mTrisY.GetUpperBound(1) + 1, AddressOf RowProc)
+        Parallel.For(0, mTrisY.GetUpperBound(1) + 1,
+            Sub(Row As Integer)
+                ' One row of the bitmap: the same colour conversion as MeasurementBase's true-colour
+                ' bitmap, on the gray planes scaled by FactorNormalized.
+                Dim RGB(2) As Double
+                Dim RGBByte(2) As Byte
+                Dim BufferIndex As Integer = Row * (Bmp.Width * 3 + BytesPerRow)
+                For Col As Integer = 0 To mTrisY.GetUpperBound(0)
+                    Dim X As Single = mTrisX(Col, Row) * FactorNormalized
+                    Dim Y As Single = mTrisY(Col, Row) * FactorNormalized
+                    Dim Z As Single = mTrisZ(Col, Row) * FactorNormalized
+                    If (GammaFactor <> 1.0F) And (GammaFactor <> 0) And Y > 0 Then
+                        Dim adj As Single = CType(Math.Max(X, Math.Max(Y, Z)) ^ (GammaFactor - 1.0F), Single)
+                        X = adj * X
+                        Y = adj * Y
+                        Z = adj * Z
+                    End If
+                    X = Math.Max(X, 0)
+                    Z = Math.Max(Z, 0)
+                    If BuildGrayLevelArray Then LocalGrayLevelArray(Col, Row) = CByte(Math.Max(Math.Min(Y * 255, 255), 0))
+                    For i As Integer = 0 To 2
+                        If Y < 0 Then
+                            RGB(i) = 0
+                        Else
+                            RGB(i) = ConvMatrix(i, 0) * X + ConvMatrix(i, 1) * Y + ConvMatrix(i, 2) * Z
+                        End If
+                        If TransformMethod = MeasurementBase.TransformMethod.sRGB_D65 Then
+                            If RGB(i) <= 0.0031308 Then
+                                RGB(i) = 12.92 * RGB(i)
+                            Else
+                                RGB(i) = 1.055 * (RGB(i) ^ 0.4166) - 0.055
+                            End If
+                        End If
+                        RGBByte(i) = CByte(Math.Min(Math.Max(255.0 * RGB(i) * RGBFactor(i), 0.0), 255.0))
+                    Next
+                    If WhiteBackground AndAlso (CInt(RGBByte(0)) + RGBByte(1) + RGBByte(2)) = 0 Then
+                        RGBByte(0) = Color.LightSteelBlue.R
+                        RGBByte(1) = Color.LightSteelBlue.G
+                        RGBByte(2) = Color.LightSteelBlue.B
+                    End If
+                    ' Bitmap bytes run blue, green, red.
+                    BmpByte(BufferIndex) = RGBByte(2)
+                    BmpByte(BufferIndex + 1) = RGBByte(1)
+                    BmpByte(BufferIndex + 2) = RGBByte(0)
+                    BufferIndex += 3
+                Next
+            End Sub)
 
         If BuildGrayLevelArray Then GrayLevelArray = LocalGrayLevelArray
 

@@ -54,6 +54,12 @@ Public MustInherit Class MeasurementBase
         MinToMax = 1
         StdDeviation = 2
         Custom = 3
+        ' No range chosen yet; the iso plot shows it as ZeroToMax.
+        None = 4
+        ' Names other code uses: StdDev for StdDeviation, and SymmetricOG100 for the range of the
+        ' monochromatic bitmap, 0 to the maximum.
+        StdDev = StdDeviation
+        SymmetricOG100 = ZeroToMax
     End Enum
 
     Public Enum MeasurementContentType
