@@ -298,7 +298,7 @@ Partial Class MoireTestCtl
         Me.RiBitmapCtl2.DragMode = SybeRio.RiBitmapDragModeType.Normal
         Me.RiBitmapCtl2.EnhanceColorLevel = CType(0, Short)
         Me.RiBitmapCtl2.FalseColorDisplay = True
-        Me.RiBitmapCtl2.FalseColorOption = SybeRioCS.MeasurementBase.FalseColorOptions.ZeroToMax
+        Me.RiBitmapCtl2.FalseColorOption = MeasurementBase.FalseColorOptions.ZeroToMax
         Me.RiBitmapCtl2.GammaLevel = 0.7!
         Me.RiBitmapCtl2.GridDisplay = False
         Me.RiBitmapCtl2.HelpButtonDisplay = False
@@ -316,7 +316,7 @@ Partial Class MoireTestCtl
         Me.RiBitmapCtl2.QuantityDisplayed = QuantityEnum.Luminance
         Me.RiBitmapCtl2.RegionOfInterest = Nothing
         Me.RiBitmapCtl2.RoadDisplay = False
-        Me.RiBitmapCtl2.ROIArray = New SybeRioCS.RegionOfInterest(-1) {}
+        Me.RiBitmapCtl2.ROIArray = New SybeRio.RegionOfInterest(-1) {}
         Me.RiBitmapCtl2.ROISelectedIndex = -1
         Me.RiBitmapCtl2.ROISelectionEnabled = False
         Me.RiBitmapCtl2.SaveButtonDisplay = False
@@ -361,7 +361,7 @@ Partial Class MoireTestCtl
         Me.RiBitmapCtl3.DragMode = SybeRio.RiBitmapDragModeType.RectangleDraw
         Me.RiBitmapCtl3.EnhanceColorLevel = CType(0, Short)
         Me.RiBitmapCtl3.FalseColorDisplay = True
-        Me.RiBitmapCtl3.FalseColorOption = SybeRioCS.MeasurementBase.FalseColorOptions.ZeroToMax
+        Me.RiBitmapCtl3.FalseColorOption = MeasurementBase.FalseColorOptions.ZeroToMax
         Me.RiBitmapCtl3.GammaLevel = 0.7!
         Me.RiBitmapCtl3.GridDisplay = False
         Me.RiBitmapCtl3.HelpButtonDisplay = False
@@ -379,7 +379,7 @@ Partial Class MoireTestCtl
         Me.RiBitmapCtl3.QuantityDisplayed = QuantityEnum.Luminance
         Me.RiBitmapCtl3.RegionOfInterest = Nothing
         Me.RiBitmapCtl3.RoadDisplay = False
-        Me.RiBitmapCtl3.ROIArray = New SybeRioCS.RegionOfInterest(-1) {}
+        Me.RiBitmapCtl3.ROIArray = New SybeRio.RegionOfInterest(-1) {}
         Me.RiBitmapCtl3.ROISelectedIndex = -1
         Me.RiBitmapCtl3.ROISelectionEnabled = False
         Me.RiBitmapCtl3.SaveButtonDisplay = False

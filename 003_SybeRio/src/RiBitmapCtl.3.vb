@@ -184,7 +184,7 @@ Partial Public Class RiBitmapCtl
 
 #Region "Define PointX & PointY Button Pressed"
 
-    Private Sub DefinePOIButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DefinePOIButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DefinePOIButton.Click
         RaiseEvent DefinePOIButtonClicked(sender, e)
     End Sub
 
