@@ -9,19 +9,19 @@ Public Class DataExportManager
     ''' </summary>
     Public Shared Function CreateExportObj(ByVal type As ExportType) As IDataExport
         Select Case type
-            Case ExportType.ExportNull
+            Case ExportType.[Null]
                 Return New NullExport
-            Case ExportType.ExportExcel
+            Case ExportType.Excel
                 Return New ExcelExport
-            Case ExportType.ExportExcel12
+            Case ExportType.Excel12
                 Return New ExcelExport12
-            Case ExportType.ExportText
+            Case ExportType.Text
                 Return New TextExport
-            Case ExportType.ExportBinary
+            Case ExportType.Binary
                 Return New BinaryExport
-            Case ExportType.ExportClipboard
+            Case ExportType.Clipboard
                 Return New ClipboardExport()
-            Case ExportType.ExportListBox
+            Case ExportType.ListBox
                 Return New ListBoxExport()
             ' Unknown type values fall back to NullExport, so the result is never Nothing.
             Case Else
