@@ -25,7 +25,7 @@ Partial Public Class RIXSection
     Private mRightTitle As String = ""
     Private mEditTitleClicked As Boolean = False
     Private HelpButtonVisible As Boolean = False
-    Private mVirtualDetector As clsVirtualDetector
+    Private mVirtualDetector As RegionOfInterest
     Private mInitialQuantity As Integer = -1
 
     ''' <summary>

@@ -3,6 +3,8 @@ Option Explicit On
 Option Strict On
 
 Imports System.Drawing
+' MeasurementLib is the old library name of SybeRio's own Measurement classes.
+Imports MeasurementLib = SybeRio
 
 Partial Public Class RegisterActiveDisplayArea
     ''' <summary>
