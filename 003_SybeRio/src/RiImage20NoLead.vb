@@ -27,7 +27,7 @@ Public NotInheritable Class RiImage20NoLead
         Public PelsPerMeterX As Single
         Public PelsPerMeterY As Single
         Public SourceDistance As Single
-        Public MaxPelValue As Integer
+        Public MaxPelValue As Single
         Public CenterPelValue As Single
         Public TotalPelValue As Double
     End Structure
