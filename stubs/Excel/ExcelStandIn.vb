@@ -539,7 +539,7 @@ Friend NotInheritable Class SpreadsheetMLFile
     Public Shared Sub Write(ByVal fileName As String, ByVal book As _Workbook)
         Dim styles As New XElement(Ss + "Styles")
         Dim styleIds As New Dictionary(Of String, String)
-        Dim root As New XElement(Ss + "Workbook", New XAttribute(XNamespace.Xmlns + "ss", Ss.NamespaceName), styles)
+        Dim root As New XElement(Ss + "Workbook", New XAttribute("xmlns", Ss.NamespaceName), New XAttribute(XNamespace.Xmlns + "ss", Ss.NamespaceName), styles)
         For Each sheet As _Worksheet In book.SheetList
             Dim table As New XElement(Ss + "Table")
             Dim keys As New List(Of Long)(sheet.CellStore.Keys)
