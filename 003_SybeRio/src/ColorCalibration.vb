@@ -15,11 +15,8 @@ Public Class ColorCalibration
     Public Sub New()
     End Sub
 
-    Public Sub New(ByVal Description As String, ByVal ColorFilterArray() As Boolean, ByVal NDFilterArray() As Boolean)
-        MyBase.New(Description, ColorFilterArray, NDFilterArray)
-    End Sub
-
     ''' <summary>
+    ''' Fills the calibration as it is read (Calibrations.ReadColorCalibrationMatrices in TelriLor).
     ''' Stores Matrix under its Key, replacing a matrix stored under the same key. The matrix itself is
     ''' kept, not a copy.
     ''' </summary>
