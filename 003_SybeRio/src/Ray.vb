@@ -88,4 +88,48 @@ Partial Public Class Ray
         FluxY = BitConverter.ToSingle(bytes, index + NewIndex)
     End Sub
 
+    ' Ray-file record used by RayGenerator's ray writers: start position, direction cosines, flux,
+    ' wavelength, intensity and the position and direction errors, each a Double.
+    Public mXPosition, mYPosition, mZPosition As Double
+    Public mCosX, mCosY, mCosZ As Double
+    Public mFlux, mWavelength_nm, mIntensity, mWaveFrontError As Double
+    Public mPositionErrorX, mPositionErrorY, mPositionErrorZ As Double
+    Public mDirectionErrorX, mDirectionErrorY, mDirectionErrorZ As Double
+    Public mActive As Boolean
+
+    ''' <summary>
+    ''' An active ray leaving Start along Dir (not normalized here); Coordinate and Direction get
+    ''' the same values.
+    ''' </summary>
+    Public Shared Function CreateNewFromStart(ByVal Start As FlexPoint3D, ByVal Dir As FlexVector3D, ByVal Flux As Double, ByVal Wavelength_nm As Double) As Ray
+        Dim NewRay As New Ray
+        NewRay.mXPosition = Start.X : NewRay.mYPosition = Start.Y : NewRay.mZPosition = Start.Z
+        NewRay.mCosX = Dir.X : NewRay.mCosY = Dir.Y : NewRay.mCosZ = Dir.Z
+        NewRay.Coordinate = New Vector(Start.X, Start.Y, Start.Z)
+        NewRay.Direction = New Vector(Dir.X, Dir.Y, Dir.Z)
+        NewRay.mFlux = Flux
+        NewRay.mWavelength_nm = Wavelength_nm
+        NewRay.mActive = True
+        Return NewRay
+    End Function
+
+    ''' <summary>
+    ''' The wavelength in nm as the current culture writes a Double, like the other fields of an
+    ''' ASCII ray line.
+    ''' </summary>
+    Public Shared Function WavelengthToDoubleString(ByVal Wavelength_nm As Double) As String
+        Return Wavelength_nm.ToString
+    End Function
+
+    ''' <summary>
+    ''' Position, direction and flux scaled by the given factors and rounded to whole numbers.
+    ''' </summary>
+    Public Function createIntegers(ByVal ConvFactorPos As Double, ByVal ConvFactorDir As Double, ByVal ConvFactorInt As Double) As RayInteger
+        Dim RayInt As RayInteger
+        RayInt.XPos = CInt(mXPosition * ConvFactorPos) : RayInt.YPos = CInt(mYPosition * ConvFactorPos) : RayInt.ZPos = CInt(mZPosition * ConvFactorPos)
+        RayInt.XDir = CInt(mCosX * ConvFactorDir) : RayInt.YDir = CInt(mCosY * ConvFactorDir) : RayInt.ZDir = CInt(mCosZ * ConvFactorDir)
+        RayInt.Flux = CShort(mFlux * ConvFactorInt)
+        Return RayInt
+    End Function
+
 End Class
