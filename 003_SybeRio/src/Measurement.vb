@@ -14,6 +14,11 @@ Partial Public Class Measurement
 		Initialize()
 	End Sub
 
+	' A copy of M, arrays included (see Clone).
+	Public Sub New(ByVal M As Measurement)
+		M.Clone(Me)
+	End Sub
+
 	Public Sub New(ByVal M As MeasurementF, Optional ByVal NumSigmas As Single = 0)
 
 		Dim SigX As Single
