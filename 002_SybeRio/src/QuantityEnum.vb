@@ -59,6 +59,8 @@ Public Enum PhotometricTermType
     ImaginaryPart = 94
     Blobs = 100
     UGR = 101
+    ' Luminous intensity measured without a lens; shares its number with Intensity_Candela.
+    CIE_1931_CandelasNoLens = 20
 End Enum
 
 ''' <summary>
