@@ -88,6 +88,16 @@ Public Class SpectrometerGraph
             mExposureTimeIsMeaningful = value
         End Set
     End Property
+
+    ' Display options set by hosting forms (e.g. RayGenerator's SpectrometerForm); kept as given.
+    Public Property ColorWheelDiameter As Integer
+    Public Property ShowBorder As Boolean
+    Public Property ShowGrid As Boolean
+    Public Property ShowGridAsFourQuadrants As Boolean
+    Public Property ShowMinutesAndSeconds As Boolean
+    Public Property ShowSpectralLines As Boolean
+    Public Property ShowSpectrum As Boolean
+    Public Property ShowWavelengthLabels As Boolean
 #End Region
 
 #Region " Constructors "
