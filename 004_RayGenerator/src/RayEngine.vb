@@ -339,13 +339,14 @@ Public Class RayEngine
         TrisZ
         TrisColor
         Spectral
+        Monochrome
     End Enum 'RayColorTypeEnum
 
 #End Region ' Region Type Declarations
 
 #Region "Events"
 
-    Public Event UpdatingRayList (ByVal Caller As Object, ByVal NewListSize As Integer)
+    Public Event UpdatingRayList (ByVal Caller As Object, ByVal e As RayStatusEventArg)
     Public Event UpdatingLUT (ByVal Caller As Object, ByVal Msg As String)
     Public Event LUTInitialized (ByVal Caller As Object)
 

@@ -1,0 +1,13 @@
+Namespace LordeLio7DataSetTableAdapters
+
+    '''<summary>
+    '''Adapter of the SourceAlignmentImage table of the RS7 source-model database (SourceModelClass.gRS7SourceAlignmentTA).
+    '''</summary>
+    <Global.System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     Global.System.ComponentModel.ToolboxItem(true),  _
+     Global.System.ComponentModel.DataObjectAttribute(true)>  _
+    Public Class SourceAlignmentImageTableAdapter
+        Inherits Global.System.ComponentModel.Component
+    End Class
+
+End Namespace
