@@ -361,6 +361,7 @@ Public MustInherit Class RayWriterBase
 
         Dim myray = Ray.CreateNewFromStart((New FlexPoint3D(XPosition, YPosition, ZPosition)), (New FlexVector3D(XCos, YCos, ZCos)), Flux, myWaveLength)
 
+        myray.mIntensity = mIntensity
         myray.mWaveFrontError = mWaveFrontErrorX
 
         'Add noise terms, if present.
