@@ -36,7 +36,7 @@ Partial Public Class SIGMeasurement
   ''' <summary>
   ''' RS8: the measurement's image table for one tristimulus value.
   ''' </summary>
-  Private Function GetImage(ByVal MeasurementID As Integer, ByVal TristimulusValue As MeasurementBase.TristimlusType) As MeasurementDataSet.MeasurementDataTable
+  Private Overloads Function GetImage(ByVal MeasurementID As Integer, ByVal TristimulusValue As MeasurementBase.TristimlusType) As MeasurementDataSet.MeasurementDataTable
     Dim MeasurementTA As MeasurementDataSetTableAdapters.MeasurementTableAdapter = SIGApplication.SourceModel.gMeasurementTA
     Select Case TristimulusValue
       Case MeasurementBase.TristimlusType.TrisX
