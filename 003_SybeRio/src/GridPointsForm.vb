@@ -46,6 +46,7 @@ Partial Public Class GridPointsForm
     Friend PhotoTerm As PhotometricTermType     'needed for photo term in above
 
     Private mMeasurement As Measurement
+    Private mSpecifiedRectangle As ROIRectangle
     Private mPOIs As List(Of POI)
     Private Loading As Boolean = True
     Private LocationDistanceScaleType As DistanceScaleType

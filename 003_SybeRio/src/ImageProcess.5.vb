@@ -407,16 +407,16 @@ Partial Public Class ImageProcess
 
         ' Get the defects using the ROI if specified with the Rectangle
         If TristimType = TristimType.TrisY Or TristimType = TristimType.Luminance Then
-            MeasY = ImageProcessUnSafe.SegmentImage(Measurement.GetArray(TristimlusType.TrisY), ClustSize, NbrDefects, Rect)
+            MeasY = ImageProcessUnSafe.SegmentImage(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, NbrDefects, Rect)
         End If
 
         If Measurement.Content = MeasurementContentType.TriStimulus Then
             If TristimType = TristimType.TrisX Or TristimType = TristimType.Luminance Then
-                MeasX = ImageProcessUnSafe.SegmentImage(Measurement.GetArray(TristimlusType.TrisX), ClustSize, Temp, Rect)
+                MeasX = ImageProcessUnSafe.SegmentImage(Measurement.GetTristimulusArray(TristimlusType.TrisX), ClustSize, Temp, Rect)
                 NbrDefects += Temp
             End If
             If TristimType = TristimType.TrisZ Or TristimType = TristimType.Luminance Then
-                MeasZ = ImageProcessUnSafe.SegmentImage(Measurement.GetArray(TristimlusType.TrisZ), ClustSize, Temp, Rect)
+                MeasZ = ImageProcessUnSafe.SegmentImage(Measurement.GetTristimulusArray(TristimlusType.TrisZ), ClustSize, Temp, Rect)
                 NbrDefects += Temp
             End If
         End If
@@ -449,16 +449,16 @@ Partial Public Class ImageProcess
         If TristimType = TristimType.TrisY Or TristimType = TristimType.Luminance Then
             ' Y reports its count straight into NbrDefects. X and Z report through Temp and are
             ' added to it.
-            MeasY = ImageProcessUnSafe.SegmentImage(Measurement.GetArray(TristimlusType.TrisY), ClustSize, NbrDefects, Rect)
+            MeasY = ImageProcessUnSafe.SegmentImage(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, NbrDefects, Rect)
         End If
 
         If Measurement.Content = MeasurementContentType.TriStimulus Then
             If TristimType = TristimType.TrisX Or TristimType = TristimType.Luminance Then
-                MeasX = ImageProcessUnSafe.SegmentImage(Measurement.GetArray(TristimlusType.TrisX), ClustSize, Temp, Rect)
+                MeasX = ImageProcessUnSafe.SegmentImage(Measurement.GetTristimulusArray(TristimlusType.TrisX), ClustSize, Temp, Rect)
                 NbrDefects += Temp
             End If
             If TristimType = TristimType.TrisZ Or TristimType = TristimType.Luminance Then
-                MeasZ = ImageProcessUnSafe.SegmentImage(Measurement.GetArray(TristimlusType.TrisZ), ClustSize, Temp, Rect)
+                MeasZ = ImageProcessUnSafe.SegmentImage(Measurement.GetTristimulusArray(TristimlusType.TrisZ), ClustSize, Temp, Rect)
                 NbrDefects += Temp
             End If
         End If
@@ -483,24 +483,24 @@ Partial Public Class ImageProcess
 
         ' Monochromatic content always uses the Y array, whatever TristimType says.
         If SegMeasurement.Content = MeasurementContentType.Monochromatic Then
-            Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisY), MinSize, TristimType.TrisY)
+            Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisY), MinSize, TristimType.TrisY)
         Else
             ' For tristimulus content, TristimType must be one of these four cases. Any other
             ' value leaves Defects as Nothing for the loop below.
             Select Case TristimType
                 Case TristimType.TrisX
-                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisX), MinSize, TristimType.TrisX)
+                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisX), MinSize, TristimType.TrisX)
                 Case TristimType.TrisY
-                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisY), MinSize, TristimType.TrisY)
+                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisY), MinSize, TristimType.TrisY)
                 Case TristimType.TrisZ
-                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisZ), MinSize, TristimType.TrisZ)
+                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisZ), MinSize, TristimType.TrisZ)
                 Case TristimType.Luminance
                     ' Luminance concatenates the X, Y and Z lists in that order. Defects at the
                     ' same place in different channels stay as separate entries, each tagged with
                     ' its own channel.
-                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisX), MinSize, TristimType.TrisX)
-                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisY), MinSize, TristimType.TrisY))
-                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(SegMeasurement.GetArray(TristimlusType.TrisZ), MinSize, TristimType.TrisZ))
+                    Defects = ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisX), MinSize, TristimType.TrisX)
+                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisY), MinSize, TristimType.TrisY))
+                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(SegMeasurement.GetTristimulusArray(TristimlusType.TrisZ), MinSize, TristimType.TrisZ))
             End Select
         End If
 
@@ -519,22 +519,22 @@ Partial Public Class ImageProcess
 
         ' Monochromatic content always uses the Y array, whatever TristimType says.
         If Measurement.Content = MeasurementContentType.Monochromatic Then
-            Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect, MaxDefectCount)
+            Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect, MaxDefectCount)
         Else
             Select Case TristimType
                 Case TristimType.TrisX
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect, MaxDefectCount)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect, MaxDefectCount)
                 Case TristimType.TrisY
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect, MaxDefectCount)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect, MaxDefectCount)
                 Case TristimType.TrisZ
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect, MaxDefectCount)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect, MaxDefectCount)
                 Case TristimType.Luminance
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect, MaxDefectCount)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect, MaxDefectCount)
                     ' Each channel call receives MaxDefectCount separately, so Luminance can
                     ' gather up to three times that many before the cap below. NbrDefects is
                     ' passed to every call and not read afterwards.
-                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect, MaxDefectCount))
-                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect, MaxDefectCount))
+                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect, MaxDefectCount))
+                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect, MaxDefectCount))
             End Select
         End If
 
@@ -554,22 +554,22 @@ Partial Public Class ImageProcess
         Dim DefectListROI As List(Of ROIDotDefect)
 
         If Measurement.Content = MeasurementContentType.Monochromatic Then
-            Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect)
+            Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect)
         Else
             ' As in the overload above, TristimType must be one of the four cases, or Defects
             ' stays Nothing.
             Select Case TristimType
                 Case TristimType.TrisX
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect)
                 Case TristimType.TrisY
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect)
                 Case TristimType.TrisZ
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect)
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect)
                 Case TristimType.Luminance
                     ' With no count limit, Luminance returns every X, then Y, then Z defect.
-                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect)
-                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect))
-                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect))
+                    Defects = ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisX), ClustSize, MinSize, TristimType.TrisX, NbrDefects, Rect)
+                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect))
+                    Defects.AddRange(ImageProcessUnSafe.GetDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisZ), ClustSize, MinSize, TristimType.TrisZ, NbrDefects, Rect))
             End Select
         End If
 
@@ -585,7 +585,7 @@ Partial Public Class ImageProcess
         Dim NbrDefects As Integer
 
         ' Only the Y array is searched, using GetDotDefectList, whatever the measurement content.
-        Defects = ImageProcessUnSafe.GetDotDefectList(Measurement.GetArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect)
+        Defects = ImageProcessUnSafe.GetDotDefectList(Measurement.GetTristimulusArray(TristimlusType.TrisY), ClustSize, MinSize, TristimType.TrisY, NbrDefects, Rect)
 
         Dim DefectListROI As New List(Of ROIDotDefect)
         For Each DefectItem As SybeRioCS.Defect In Defects

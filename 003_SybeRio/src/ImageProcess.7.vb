@@ -33,9 +33,9 @@ Partial Public Class ImageProcess
         Dim TrisX(,) As Single = Nothing
         Dim TrisY(,) As Single = Nothing
         Dim TrisZ(,) As Single = Nothing
-        TrisX = Meas.Tristimulus(MeasurementBase.TristimlusType.TrisX)
-        TrisY = Meas.Tristimulus(MeasurementBase.TristimlusType.TrisY)
-        TrisZ = Meas.Tristimulus(MeasurementBase.TristimlusType.TrisZ)
+        TrisX = Meas.TristimulusArray(MeasurementBase.TristimlusType.TrisX)
+        TrisY = Meas.TristimulusArray(MeasurementBase.TristimlusType.TrisY)
+        TrisZ = Meas.TristimulusArray(MeasurementBase.TristimlusType.TrisZ)
 
         Dim Sel() As Boolean = TriStimSelected(TristimType)
         Dim TrisType As MeasurementBase.TristimlusType
@@ -112,9 +112,9 @@ Partial Public Class ImageProcess
         Next
 
         ' The planes are stored back into the clone that is returned.
-        Meas.Tristimulus(MeasurementBase.TristimlusType.TrisX) = TrisX
-        Meas.Tristimulus(MeasurementBase.TristimlusType.TrisY) = TrisY
-        Meas.Tristimulus(MeasurementBase.TristimlusType.TrisZ) = TrisZ
+        Meas.TristimulusArray(MeasurementBase.TristimlusType.TrisX) = TrisX
+        Meas.TristimulusArray(MeasurementBase.TristimlusType.TrisY) = TrisY
+        Meas.TristimulusArray(MeasurementBase.TristimlusType.TrisZ) = TrisZ
 
         Return Meas
     End Function
@@ -185,18 +185,18 @@ Partial Public Class ImageProcess
             ' The cut-off is Threshold times the plane average, e.g. an average of 40 with
             ' Threshold 1.5 gives 60. It is computed once, before any smoothing, so every pass
             ' below cuts at the same level.
-            AvgY = CSng(Threshold * UnSafe.GetAvgValue(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisY), -1.0F, SigmaOut, AvgOut))
+            AvgY = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), -1.0F, SigmaOut, AvgOut))
         
-        ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
+        ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
         If (Meas2.Content = MeasurementBase.MeasurementContentType.TriStimulus) Then
             
-                AvgX = CSng(Threshold * UnSafe.GetAvgValue(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisX), -1.0F, SigmaOut, AvgOut))
+                AvgX = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), -1.0F, SigmaOut, AvgOut))
             
             
-                AvgZ = CSng(Threshold * UnSafe.GetAvgValue(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisZ), -1.0F, SigmaOut, AvgOut))
+                AvgZ = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), -1.0F, SigmaOut, AvgOut))
             
-            ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisX), AvgX, Smooth_Rect)
-            ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisZ), AvgZ, Smooth_Rect)
+            ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), AvgX, Smooth_Rect)
+            ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), AvgZ, Smooth_Rect)
         End If
 
         If NbrSmooths > 0 Then
@@ -206,10 +206,10 @@ Partial Public Class ImageProcess
                 ' under the level are cut again. With NbrSmooths of zero or less, only the single
                 ' threshold above applies.
                 Meas2 = Smooth(Meas2, TristimType, SmoothBlockSize, 1, Smooth_Rect, -1.0F)
-                ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
+                ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
                 If (Meas2.Content = MeasurementBase.MeasurementContentType.TriStimulus) Then
-                    ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisX), AvgX, Smooth_Rect)
-                    ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisZ), AvgZ, Smooth_Rect)
+                    ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), AvgX, Smooth_Rect)
+                    ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), AvgZ, Smooth_Rect)
                 End If
             Next
         End If
@@ -253,33 +253,33 @@ Partial Public Class ImageProcess
         AvgX = 0
         AvgZ = 0
 
-            AvgY = CSng(Threshold * UnSafe.GetAvgValue(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisY), -1S, SigmaOut, AvgOut))
+            AvgY = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), -1S, SigmaOut, AvgOut))
         ' CShort raises OverflowException above 32767, so the scaled average is capped first. For
         ' example, an average of 30000 with Threshold 1.5 gives 45000, which is cut to 32767.
         AvgY = Min(AvgY, 32767)
-            ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisY), CShort(AvgY), Smooth_Rect)
+            ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), CShort(AvgY), Smooth_Rect)
         If (Meas2.Content = MeasurementBase.MeasurementContentType.TriStimulus) Then
             
-                AvgX = CSng(Threshold * UnSafe.GetAvgValue(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisX), -1S, SigmaOut, AvgOut))
+                AvgX = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), -1S, SigmaOut, AvgOut))
             
             
-                AvgZ = CSng(Threshold * UnSafe.GetAvgValue(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisZ), -1S, SigmaOut, AvgOut))
+                AvgZ = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), -1S, SigmaOut, AvgOut))
             ' X and Z are capped only here because outside the TriStimulus branch they stay 0 and
             ' are never passed to Threshold.
             AvgX = Min(AvgX, 32767)
             AvgZ = Min(AvgZ, 32767)
-            ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisX), CShort(AvgX), Smooth_Rect)
-            ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisZ), CShort(AvgZ), Smooth_Rect)
+            ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), CShort(AvgX), Smooth_Rect)
+            ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), CShort(AvgZ), Smooth_Rect)
         End If
 
         If NbrSmooths > 0 Then
             Dim LoopCount As Integer
             For LoopCount = 1 To NbrSmooths
                 Meas2 = Smooth(Meas2, TristimType, SmoothBlockSize, 1, Smooth_Rect, -1)
-                ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisY), CShort(AvgY), Smooth_Rect)
+                ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), CShort(AvgY), Smooth_Rect)
                 If (Meas2.Content = MeasurementBase.MeasurementContentType.TriStimulus) Then
-                    ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisX), CShort(AvgX), Smooth_Rect)
-                    ImageProcess.Threshold(Meas2.Tristimulus(MeasurementBase.TristimlusType.TrisZ), CShort(AvgZ), Smooth_Rect)
+                    ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), CShort(AvgX), Smooth_Rect)
+                    ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), CShort(AvgZ), Smooth_Rect)
                 End If
             Next
         End If
@@ -299,14 +299,14 @@ Partial Public Class ImageProcess
         Dim AvgY As Single
         ' The level is Threshold times the average Y of the difference image, e.g. 2 * 0.5 = 1.
         AvgY = Threshold * AvgColor.Y
-        ImageProcess.Threshold(Measurement_ColorLumDiff.Tristimulus(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
+        ImageProcess.Threshold(Measurement_ColorLumDiff.TristimulusArray(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
 
         If NbrSmooths > 0 Then
             Dim LoopCount As Integer
             For LoopCount = 1 To NbrSmooths
                 Smooth(Measurement_ColorLumDiff, TristimType.Y, SmoothBlockSize, 1, Smooth_Rect, 0)
 
-                ImageProcess.Threshold(Measurement_ColorLumDiff.Tristimulus(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
+                ImageProcess.Threshold(Measurement_ColorLumDiff.TristimulusArray(MeasurementBase.TristimlusType.TrisY), AvgY, Smooth_Rect)
             Next
         End If
 
@@ -323,11 +323,11 @@ Partial Public Class ImageProcess
         Dim BestFitMeasurement As MeasurementF = Nothing
         Dim Measurement_Smoothness As MeasurementF = SmoothnessEvaluation(Measurement, TristimType, Params, Rect, BestFitMeasurement)
 
-        ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisY), Threshold, Smooth_Rect)
-        ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisY), Threshold, Smooth_Rect)
+        ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisY), Threshold, Smooth_Rect)
+        ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisY), Threshold, Smooth_Rect)
         If Measurement_Smoothness.Content = MeasurementBase.MeasurementContentType.TriStimulus THen
-            ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisX), Threshold, Smooth_Rect)
-            ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisZ), Threshold, Smooth_Rect)
+            ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisX), Threshold, Smooth_Rect)
+            ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), Threshold, Smooth_Rect)
         End If
 
         If NbrSmooths > 0 Then
@@ -335,10 +335,10 @@ Partial Public Class ImageProcess
             For LoopCount = 1 To NbrSmooths
                 Smooth(Measurement_Smoothness, TristimType, SmoothBlockSize, 1, Smooth_Rect, 0)
 
-                ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisY), Threshold, Smooth_Rect)
+                ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisY), Threshold, Smooth_Rect)
                 If Measurement_Smoothness.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-                    ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisX), Threshold, Smooth_Rect)
-                    ImageProcess.Threshold(Measurement_Smoothness.Tristimulus(MeasurementBase.TristimlusType.TrisZ), Threshold, Smooth_Rect)
+                    ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisX), Threshold, Smooth_Rect)
+                    ImageProcess.Threshold(Measurement_Smoothness.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), Threshold, Smooth_Rect)
                 End If
             Next
         End If
@@ -362,16 +362,16 @@ Partial Public Class ImageProcess
         Dim Smooth_Rect As Rectangle = New Rectangle() 
         ' With a Single(,) plane and a Single level, this unqualified call resolves to the Single
         ' array overload of Threshold.
-        Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisY), NumSigmas, Smooth_Rect)
+        Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisY), NumSigmas, Smooth_Rect)
 
         
         
-            Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisY), NumSigmas, Smooth_Rect)
+            Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisY), NumSigmas, Smooth_Rect)
         
         
         If Std.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-            Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisX), NumSigmas, Smooth_Rect)
-            Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisZ), NumSigmas, Smooth_Rect)
+            Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisX), NumSigmas, Smooth_Rect)
+            Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), NumSigmas, Smooth_Rect)
         End If
 
         If NbrSmooths > 0 Then
@@ -379,11 +379,11 @@ Partial Public Class ImageProcess
             For LoopCount = 1 To NbrSmooths
                 Smooth(Std, TristimType, SmoothBlockSize, 1, Smooth_Rect, 0)
                 
-                    Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisY), NumSigmas, Smooth_Rect)
+                    Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisY), NumSigmas, Smooth_Rect)
                 
                 If Std.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-                    Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisX), NumSigmas, Smooth_Rect)
-                    Threshold(Std.Tristimulus(MeasurementBase.TristimlusType.TrisZ), NumSigmas, Smooth_Rect)
+                    Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisX), NumSigmas, Smooth_Rect)
+                    Threshold(Std.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), NumSigmas, Smooth_Rect)
                 End If
             Next
         End If
@@ -439,14 +439,14 @@ Partial Public Class ImageProcess
         ' Y is replaced whenever it is requested. X and Z are replaced only for TriStimulus
         ' content, so asking for X or Z on a monochromatic measurement changes nothing.
         If TristimType = TristimType.Y Or TristimType = TristimType.All Then
-            ImageProcessUnSafe.ReplaceValue(Measurement.Tristimulus(MeasurementBase.TristimlusType.TrisY), SearchValue, ReplaceValue)
+            ImageProcessUnSafe.ReplaceValue(Measurement.TristimulusArray(MeasurementBase.TristimlusType.TrisY), SearchValue, ReplaceValue)
         End If
         If Measurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
             If TristimType = TristimType.X Or TristimType = TristimType.All THen
-                ImageProcessUnSafe.ReplaceValue(Measurement.Tristimulus(MeasurementBase.TristimlusType.TrisX), SearchValue, ReplaceValue)
+                ImageProcessUnSafe.ReplaceValue(Measurement.TristimulusArray(MeasurementBase.TristimlusType.TrisX), SearchValue, ReplaceValue)
             End If
             If TristimType = TristimType.Z Or TristimType = TristimType.All Then
-                ImageProcessUnSafe.ReplaceValue(Measurement.Tristimulus(MeasurementBase.TristimlusType.TrisZ), SearchValue, ReplaceValue)
+                ImageProcessUnSafe.ReplaceValue(Measurement.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), SearchValue, ReplaceValue)
             End If
         End If
     End Sub
@@ -454,14 +454,14 @@ Partial Public Class ImageProcess
     Public Shared Sub ReplaceValue(ByRef Measurement As MeasurementF, ByVal TristimType As TristimType, ByVal SearchValue As Short, ByVal ReplaceValue As Short)
         ' Same plane rules as the Short measurement overload above.
         If TristimType = TristimType.Y Or TristimType = TristimType.All THen
-            ImageProcessUnSafe.ReplaceValue(Measurement.Tristimulus(MeasurementBase.TristimlusType.TrisY), SearchValue, ReplaceValue)
+            ImageProcessUnSafe.ReplaceValue(Measurement.TristimulusArray(MeasurementBase.TristimlusType.TrisY), SearchValue, ReplaceValue)
         End If
         If Measurement.Content = MeasurementBase.MeasurementContentType.TriStimulus THen
             If TristimType = TristimType.X Or TristimType = TristimType.All THen
-                ImageProcessUnSafe.ReplaceValue(Measurement.Tristimulus(MeasurementBase.TristimlusType.TrisX), SearchValue, ReplaceValue)
+                ImageProcessUnSafe.ReplaceValue(Measurement.TristimulusArray(MeasurementBase.TristimlusType.TrisX), SearchValue, ReplaceValue)
             End If
             If TristimType = TristimType.Z Or TristimType = TristimType.All THen
-                ImageProcessUnSafe.ReplaceValue(Measurement.Tristimulus(MeasurementBase.TristimlusType.TrisZ), SearchValue, ReplaceValue)
+                ImageProcessUnSafe.ReplaceValue(Measurement.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), SearchValue, ReplaceValue)
             End If
         End If
     End Sub

@@ -447,6 +447,20 @@ Partial Public Class SpectrometerMeasurement
 	End Function
 
 	''' <summary>
+	''' Spreads the values evenly from WaveLengthBeg to WavelengthEnd. Five values from 400 to 420
+	''' land on 400, 405, 410, 415 and 420. A single value gives a zero divisor, which makes its
+	''' wavelength NaN.
+	''' </summary>
+	Private Sub ConvertSingleSPDtoPointF(ByVal SPD() As Single, ByVal WaveLengthBeg As Single, ByVal WavelengthEnd As Single)
+		Dim CurrentWavelength As Single
+		ReDim mIrradiance(SPD.Count - 1)
+		For i = 0 To SPD.Count - 1
+			CurrentWavelength = (WavelengthEnd - WaveLengthBeg) / (SPD.Count - 1) * i + WaveLengthBeg
+			mIrradiance(i) = New PointF(CurrentWavelength, SPD(i))
+		Next
+	End Sub
+
+	''' <summary>
 	''' This drops the wavelengths, so the result is only meaningful together with the source's
 	''' start and step.
 	''' </summary>

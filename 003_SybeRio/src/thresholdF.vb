@@ -165,9 +165,9 @@ Public Class ThresholdF
 
         ' All writes go to tM and its arrays, and tM is returned.
         tM = m.Clone
-        x = tM.Tristimulus(MeasurementBase.TristimlusType.TrisX)
-        y = tM.Tristimulus(MeasurementBase.TristimlusType.TrisY)
-        z = tM.Tristimulus(MeasurementBase.TristimlusType.TrisZ)
+        x = tM.TristimulusArray(MeasurementBase.TristimlusType.TrisX)
+        y = tM.TristimulusArray(MeasurementBase.TristimlusType.TrisY)
+        z = tM.TristimulusArray(MeasurementBase.TristimlusType.TrisZ)
 
         Dim ThresholdColor As CIEColor
         Dim ReplacementColor As CIEColor

@@ -99,6 +99,10 @@ Namespace XSection
         Protected mMinValueY As Double
         Protected mMinValueX As Double
         Protected mMeasurement As MeasurementBase
+        ''' <summary>
+        ''' The cross-section lines (up to MAX_LINES; unused entries are Nothing).
+        ''' </summary>
+        Protected mLine() As XSectionLine
         Private mYAxisTitle As String = ""
         ''' <summary>
         ''' TristimulusXSection.Analyze adds three series per present line here without clearing the

@@ -13,5 +13,12 @@ Friend Class XSectionLine
 		MyBase.New(DistanceUnit, BegPoint, EndPoint)
 	End Sub
 
+	''' <summary>
+	''' Graph X position of the line's start and the line's length in the same (physical) units: a
+	''' point at fraction t along the line is drawn at BegGraphPositionX + t × LineLength.
+	''' </summary>
+	Friend Property BegGraphPositionX As Double
+	Friend Property LineLength As Double
+
 End Class
 End Namespace
