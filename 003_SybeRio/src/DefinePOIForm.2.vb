@@ -9,6 +9,28 @@ Partial Public Class DefinePOIForm
     Private CurrentColumn As Integer
     Private GridFilling As Boolean
     Private FromFocusMode As Boolean
+    ''' <summary>
+    ''' True once the POI set on screen differs from the one in the database.
+    ''' </summary>
+    Private ChangesMade As Boolean
+    Private CurrentIndex As Integer
+    ''' <summary>
+    ''' Sort mode given to the grid's sortable columns (SetSortMode); Automatic leaves them as the
+    ''' designer set them.
+    ''' </summary>
+    Friend SortMode As DataGridViewColumnSortMode = DataGridViewColumnSortMode.Automatic
+
+    ''' <summary>
+    ''' The last POI of the current set with the given geometry type, or Nothing; a new region of
+    ''' that type starts as a copy of it.
+    ''' </summary>
+    Private Function FindLastGeometryROITypeMatch(ByVal GeometryType As POISets.GeometryROIType) As POI
+        If CurrentPOISet Is Nothing OrElse CurrentPOISet.POIs Is Nothing Then Return Nothing
+        For i As Integer = CurrentPOISet.POIs.Count - 1 To 0 Step -1
+            If CurrentPOISet.POIs(i).GeometryROIType = GeometryType Then Return CurrentPOISet.POIs(i)
+        Next
+        Return Nothing
+    End Function
 
 #Region "Tools"
     Private Sub MarkerToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkerToolStripButton.Click

@@ -180,7 +180,7 @@ Partial Public Class DefinePOIForm
             f.poi = CurrentPOISet.POIs(e.RowIndex)
             f.UsePixelSum = CurrentPOISet.UsePixelSum
             ' Area entry is offered only for rectangle and polygon ROIs.
-            If TypeOf CurrentPOISet.POIs(e.RowIndex).TheROI Is ROIRectangle Or TypeOf CurrentPOISet.POIs(e.RowIndex).TheROI Is ROIPolygon Then
+            If TypeOf CurrentPOISet.POIs(e.RowIndex).RegionofInterest(mMeasurement) Is ROIRectangle Or TypeOf CurrentPOISet.POIs(e.RowIndex).RegionofInterest(mMeasurement) Is ROIPolygon Then
                 f.AreaEntry = CurrentPOISet.POIs(e.RowIndex).AreaEntry
                 f.AllowAreaEntry = mAllowAreaEntry
             End If

@@ -249,7 +249,7 @@ Partial Public Class DefinePOIForm
             ' one. The measurement is passed so the stored region can be resolved against it.
             Match = FindLastGeometryROITypeMatch(POISets.GeometryROIType.Circle)
             If Match IsNot Nothing Then
-                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.Region(mMeasurement)
+                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.RegionofInterest(mMeasurement)
             Else
                 ' Only an exact 0 falls back to 25 mm. Any other control size, including a
                 ' negative one, is used as it stands.
@@ -298,7 +298,7 @@ Partial Public Class DefinePOIForm
 
             Match = FindLastGeometryROITypeMatch(POISets.GeometryROIType.Ellipse)
             If Match IsNot Nothing Then
-                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.Region(mMeasurement)
+                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.RegionofInterest(mMeasurement)
             Else
                 ' The 25 mm default applies only when both width and height are 0. If just one is
                 ' 0, that zero is kept, so width 10 and height 0 gives a 10 x 0 mm ellipse.
@@ -345,7 +345,7 @@ Partial Public Class DefinePOIForm
             Me.RiBitmapCtl1.DragMode = RiBitmapDragModeType.RectangleDraw
             Match = FindLastGeometryROITypeMatch(POISets.GeometryROIType.Rectangle)
             If Match IsNot Nothing Then
-                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.Region(mMeasurement)
+                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.RegionofInterest(mMeasurement)
             Else
                 ' Same rule as the ellipse: 25 x 25 mm only when both control dimensions are 0.
                 ' Otherwise the control's width and height are used even if one of them is 0.
@@ -387,7 +387,7 @@ Partial Public Class DefinePOIForm
             ' drag mode is set inside each branch here.
             Match = FindLastGeometryROITypeMatch(POISets.GeometryROIType.Polygon)
             If Match IsNot Nothing Then
-                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.Region(mMeasurement)
+                Me.RiBitmapCtl1.VirtualDetectorRegion = Match.RegionofInterest(mMeasurement)
                 ' Normal drag mode here means the reused polygon is placed as it is rather than
                 ' redrawn.
                 Me.RiBitmapCtl1.DragMode = RiBitmapDragModeType.Normal
