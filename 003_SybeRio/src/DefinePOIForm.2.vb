@@ -243,7 +243,7 @@ Partial Public Class DefinePOIForm
             ' highlighted subset through this flag.
             CurrentPOISet.POIs(CurrentRow).CurrentPOI = True
         End If
-        RiBitmapCtl1.ROIArray = CurrentPOISet.get_ROIArraywithValues(mMeasurement)
+        RiBitmapCtl1.ROIArray = CurrentPOISet.ROIArraywithValues(mMeasurement)
         colorGrid()
         GridFilling = False
     End Sub
