@@ -13,14 +13,11 @@ Public Class UOM
 
     ' ReDim discards whatever the ByRef array held. The index order below is the order the list
     ' shows.
-    ReDim SpectralResponseTypes(0 To 2)
+    ReDim SpectralResponseTypes(0 To 1)
 
+    SpectralResponseTypes(0) = New ListItem(SpectralResponseType.Radiometric, GetSpectralResponseTypeLabel(SpectralResponseType.Radiometric))
 
-    SpectralResponseTypes(0).Set(SpectralResponseType.Photonic, GetSpectralResponseTypeLabel(SpectralResponseType.Photonic))
-
-    SpectralResponseTypes(1).Set(SpectralResponseType.Photometric, GetSpectralResponseTypeLabel(SpectralResponseType.Photometric))
-
-    SpectralResponseTypes(2).Set(SpectralResponseType.Luminous, GetSpectralResponseTypeLabel(SpectralResponseType.Luminous))
+    SpectralResponseTypes(1) = New ListItem(SpectralResponseType.Photometric, GetSpectralResponseTypeLabel(SpectralResponseType.Photometric))
 
   End Sub
 
@@ -31,21 +28,18 @@ Public Class UOM
   ''' <returns>A string containing the translated, localized name for the SpectralResponseType.</returns>
   Public Shared Function GetSpectralResponseTypeLabel(ByVal SpectralResponse As SpectralResponseType) As String
 
-    ' There is no Case Else, so a value outside these three falls out of the Select and the
-    ' function returns Nothing.
+    ' Radiometric has no localized label and shows its name.
     Select Case SpectralResponse
-      Case SpectralResponseType.Photonic
-        Return My.Resources.SpectralResponsePhotonic
       Case SpectralResponseType.Photometric
         Return My.Resources.SpectralResponsePhotometric
-      Case SpectralResponseType.Luminous
-        Return My.Resources.SpectralResponseLuminous
+      Case Else
+        Return SpectralResponse.ToString()
     End Select
 
   End Function
 
   ''' <summary>
-  ''' Lists the five linear units in a fixed order; deg and tenthsFoot are never offered here. The
+  ''' Lists the five linear units in a fixed order; Degrees and Micron are not offered here. The
   ''' term argument is passed as Nothing, the enum's default, and GetDistanceUOMLabel does not read
   ''' it.
   ''' </summary>
@@ -53,46 +47,45 @@ Public Class UOM
 
     ReDim DistanceUnitTypes(0 To 4)
 
-    DistanceUnitTypes(0).Set(DistanceUnitType.ft, GetDistanceUOMLabel(DistanceUnitType.ft, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(0) = New ListItem(DistanceUnitType.Feet, GetDistanceUOMLabel(DistanceUnitType.Feet, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(1).Set(DistanceUnitType.inch, GetDistanceUOMLabel(DistanceUnitType.inch, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(1) = New ListItem(DistanceUnitType.Inches, GetDistanceUOMLabel(DistanceUnitType.Inches, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(2).Set(DistanceUnitType.m, GetDistanceUOMLabel(DistanceUnitType.m, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(2) = New ListItem(DistanceUnitType.Meters, GetDistanceUOMLabel(DistanceUnitType.Meters, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(3).Set(DistanceUnitType.cm, GetDistanceUOMLabel(DistanceUnitType.cm, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(3) = New ListItem(DistanceUnitType.Centimeters, GetDistanceUOMLabel(DistanceUnitType.Centimeters, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(4).Set(DistanceUnitType.mm, GetDistanceUOMLabel(DistanceUnitType.mm, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(4) = New ListItem(DistanceUnitType.Millimeters, GetDistanceUOMLabel(DistanceUnitType.Millimeters, Nothing, ShortLabel, IncludeParens))
 
   End Sub
 
   ''' <summary>
-  ''' Fills the same five entries as GetDistanceUnitTypeList, also without deg.
+  ''' Fills the same five entries as GetDistanceUnitTypeList, also without Degrees.
   ''' </summary>
   Public Shared Sub GetDistanceUnitTypeListNoDegrees(ByRef DistanceUnitTypes() As ListItem, ByVal ShortLabel As Boolean, ByVal IncludeParens As Boolean)
 
     ReDim DistanceUnitTypes(0 To 4)
 
-    DistanceUnitTypes(0).Set(DistanceUnitType.ft, GetDistanceUOMLabel(DistanceUnitType.ft, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(0) = New ListItem(DistanceUnitType.Feet, GetDistanceUOMLabel(DistanceUnitType.Feet, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(1).Set(DistanceUnitType.inch, GetDistanceUOMLabel(DistanceUnitType.inch, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(1) = New ListItem(DistanceUnitType.Inches, GetDistanceUOMLabel(DistanceUnitType.Inches, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(2).Set(DistanceUnitType.m, GetDistanceUOMLabel(DistanceUnitType.m, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(2) = New ListItem(DistanceUnitType.Meters, GetDistanceUOMLabel(DistanceUnitType.Meters, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(3).Set(DistanceUnitType.cm, GetDistanceUOMLabel(DistanceUnitType.cm, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(3) = New ListItem(DistanceUnitType.Centimeters, GetDistanceUOMLabel(DistanceUnitType.Centimeters, Nothing, ShortLabel, IncludeParens))
 
-    DistanceUnitTypes(4).Set(DistanceUnitType.mm, GetDistanceUOMLabel(DistanceUnitType.mm, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(4) = New ListItem(DistanceUnitType.Millimeters, GetDistanceUOMLabel(DistanceUnitType.Millimeters, Nothing, ShortLabel, IncludeParens))
 
   End Sub
 
   ''' <summary>
-  ''' Always a one-element list holding deg. GetDistanceConversionFactor has no case for deg and
-  ''' throws for it.
+  ''' Always a one-element list holding Degrees.
   ''' </summary>
   Public Shared Sub GetDistanceUnitTypeListOnlyDegrees(ByRef DistanceUnitTypes() As ListItem, ByVal ShortLabel As Boolean, ByVal IncludeParens As Boolean)
 
     ReDim DistanceUnitTypes(0 To 0)
 
-    DistanceUnitTypes(0).Set(DistanceUnitType.deg, GetDistanceUOMLabel(DistanceUnitType.deg, Nothing, ShortLabel, IncludeParens))
+    DistanceUnitTypes(0) = New ListItem(DistanceUnitType.Degrees, GetDistanceUOMLabel(DistanceUnitType.Degrees, Nothing, ShortLabel, IncludeParens))
 
   End Sub
 
@@ -109,36 +102,25 @@ Public Class UOM
 
     Select Case PhotometricTerm
       Case PhotometricTermType.Illuminance
-        ReDim PhotometricUnits(0 To 1)
-        PhotometricUnits(0) = PhotometricUnitType.fc
-        PhotometricUnits(1) = PhotometricUnitType.lux
-      Case PhotometricTermType.LuminousIntensity
-        ReDim PhotometricUnits(0 To 1)
-        PhotometricUnits(0) = PhotometricUnitType.cd
-        PhotometricUnits(1) = PhotometricUnitType.cp
+        PhotometricUnits = {PhotometricUnitType.Illuminance_Lux, PhotometricUnitType.Illuminance_FtCandles, PhotometricUnitType.Illuminance_MilliLux, PhotometricUnitType.Illuminance_KiloLux}
+      Case PhotometricTermType.Intensity
+        PhotometricUnits = {PhotometricUnitType.Intensity_Candela, PhotometricUnitType.Intensity_MilliCandela}
       Case PhotometricTermType.Luminance
-        ReDim PhotometricUnits(0 To 1)
-        PhotometricUnits(0) = PhotometricUnitType.fl
-        PhotometricUnits(1) = PhotometricUnitType.nit
-      Case PhotometricTermType.LuminousFlux
-        ReDim PhotometricUnits(0 To 0)
-        PhotometricUnits(0) = PhotometricUnitType.lm
-      Case PhotometricTermType.Ppf
-        ReDim PhotometricUnits(0 To 1)
-        PhotometricUnits(0) = PhotometricUnitType.ppf
-        PhotometricUnits(1) = PhotometricUnitType.umolh
+        PhotometricUnits = {PhotometricUnitType.Luminance_Nit, PhotometricUnitType.Luminance_Footlambert, PhotometricUnitType.Luminance_KiloNit, PhotometricUnitType.Luminance_Candela_Per_Square_Foot}
+      Case PhotometricTermType.Lumens
+        PhotometricUnits = {PhotometricUnitType.Luminous_Flux_Lumens}
       Case Else
         Throw New PhotometricTermNotDefinedException
     End Select
 
     Dim Photometric As Integer
-    ' One label per unit, so the list has one or two entries.
+    ' One label per unit.
     ReDim PhotometricUnitLabels(0 To PhotometricUnits.Length - 1)
 
     For Photometric = 0 To PhotometricUnits.Length - 1
       ' The label depends only on the unit and the two flags; SpectralResponse and the term are
       ' passed through but not read.
-      PhotometricUnitLabels(Photometric).Set(PhotometricUnits(Photometric), GetPhotometricUnitLabel(SpectralResponse, PhotometricTerm, PhotometricUnits(Photometric), ShortName, IncludeParens))
+      PhotometricUnitLabels(Photometric) = New ListItem(PhotometricUnits(Photometric), GetPhotometricUnitLabel(SpectralResponse, PhotometricTerm, PhotometricUnits(Photometric), ShortName, IncludeParens))
     Next
 
   End Sub
@@ -152,22 +134,21 @@ Public Class UOM
   ''' <returns>A Single with the conversion factor.</returns>
   Public Shared Function GetDistanceConversionFactor(ByVal DistanceUnit As DistanceUnitType) As Single
 
-    ' Multiply a length in the given unit by this factor to get metres. Example: 12 ft × 0.3048 =
-    ' 3.6576 m. tenthsFoot is one tenth of ft, so 12 × 0.03048 = 0.36576 m. deg and any other
-    ' value throw.
+    ' Units per metre: multiply a length in metres by this factor to get it in the given unit.
+    ' Example: 0.3 m × 1000 = 300 mm. Degrees give 1, so angular measurements keep their scale.
     Select Case DistanceUnit
-      Case DistanceUnitType.inch
-        Return 0.0254
-      Case DistanceUnitType.ft
-        Return 0.3048
-      Case DistanceUnitType.tenthsFoot
-        Return 0.03048
-      Case DistanceUnitType.m
+      Case DistanceUnitType.Meters, DistanceUnitType.Degrees
         Return 1
-      Case DistanceUnitType.cm
-        Return 0.01
-      Case DistanceUnitType.mm
-        Return 0.001
+      Case DistanceUnitType.Inches
+        Return 39.37008
+      Case DistanceUnitType.Feet
+        Return 3.28084
+      Case DistanceUnitType.Centimeters
+        Return 100
+      Case DistanceUnitType.Millimeters
+        Return 1000
+      Case DistanceUnitType.Micron
+        Return 1000000
       Case Else
         Throw New UnexpectedValueException(DistanceUnit)
     End Select
@@ -183,77 +164,43 @@ Public Class UOM
   ''' <returns>A Single containing the conversion factor.</returns>
   Public Shared Function GetPhotometricConversionFactor(ByVal SpectralResponse As SpectralResponseType, ByVal PhotometricTerm As PhotometricTermType, ByVal PhotometricUnit As PhotometricUnitType) As Single
 
-    ' Only the Photometric branch looks at the unit. For Photonic and Luminous, every accepted
-    ' term returns 1 whatever unit is passed. Combinations not listed throw
-    ' PhotometricTermNotDefinedException.
-    Select Case SpectralResponse
-      Case SpectralResponseType.Photonic
-        Select Case PhotometricTerm
-          ' Photonic accepts only Ppf and Illuminance.
-          Case PhotometricTermType.Ppf, PhotometricTermType.Illuminance
-            Return 1
-          Case Else
-            Throw New PhotometricTermNotDefinedException
-        End Select
-
-
-      Case SpectralResponseType.Luminous
-        Select Case PhotometricTerm
-          Case PhotometricTermType.LuminousFlux
-            Return 1
-          Case PhotometricTermType.Illuminance
-            Return 1
-          Case PhotometricTermType.LuminousIntensity
-            Return 1
-          Case PhotometricTermType.Luminance
-            Return 1
-          Case Else
-            Throw New PhotometricTermNotDefinedException
-        End Select
-
-      Case SpectralResponseType.Photometric
-        Select Case PhotometricTerm
-          Case PhotometricTermType.Illuminance
-            ' lux, nit, lm and cd are the units that return 1 within their term.
-            Select Case PhotometricUnit
-              Case PhotometricUnitType.lux
-                Return 1
-              Case PhotometricUnitType.fc
-                Return 0.092903
-              Case Else
-                Throw New PhotometricTermNotDefinedException("Illuminance, " & PhotometricUnit.ToString)
-            End Select
-          Case PhotometricTermType.Luminance
-            Select Case PhotometricUnit
-              Case PhotometricUnitType.nit
-                Return 1
-              Case PhotometricUnitType.fl
-                Return 3.426259
-              Case Else
-                Throw New PhotometricTermNotDefinedException("Luminance, " & PhotometricUnit.ToString)
-            End Select
-          Case PhotometricTermType.LuminousFlux
-            ' This inner Select has no Case Else. A unit other than lm leaves every Select, and
-            ' the function returns 0 instead of throwing.
-            Select Case PhotometricUnit
-              Case PhotometricUnitType.lm
-                Return 1
-            End Select
-          Case PhotometricTermType.LuminousIntensity
-            Select Case PhotometricUnit
-              Case PhotometricUnitType.cd
-                Return 1
-              Case PhotometricUnitType.cp
-                Return 0.9412
-              Case Else
-                Throw New PhotometricTermNotDefinedException("Luminance, " & PhotometricUnit.ToString)
-            End Select
-          Case Else
-            Throw New PhotometricTermNotDefinedException("Luminous, " & PhotometricUnit.ToString)
-        End Select
-
+    ' Values are held in the base unit of their term (lux, cd/m², cd, lm); the factor gives the
+    ' chosen unit per base unit, e.g. 1 lux is 0.0929 fc. Radiometric values and the dimensionless
+    ' units (contrast, gray, CLD ...) are not converted. The term is not read.
+    If SpectralResponse <> SpectralResponseType.Photometric Then Return 1
+    Select Case PhotometricUnit
+      Case PhotometricUnitType.Illuminance_FtCandles
+        Return 0.09290304
+      Case PhotometricUnitType.Illuminance_MilliLux
+        Return 1000
+      Case PhotometricUnitType.Illuminance_KiloLux
+        Return 0.001
+      Case PhotometricUnitType.Illuminance_Megalux
+        Return 0.000001
+      Case PhotometricUnitType.Illuminance_LumensPerCm
+        Return 0.0001
+      Case PhotometricUnitType.Luminance_Footlambert
+        Return 0.2918635
+      Case PhotometricUnitType.Luminance_MilliNit
+        Return 1000
+      Case PhotometricUnitType.Luminance_KiloNit
+        Return 0.001
+      Case PhotometricUnitType.Luminance_MegaNit
+        Return 0.000001
+      Case PhotometricUnitType.Luminance_CandelaPerCm
+        Return 0.0001
+      Case PhotometricUnitType.Luminance_MilliCandelaPerCm
+        Return 0.1
+      Case PhotometricUnitType.Luminance_Candela_Per_Square_Foot
+        Return 0.09290304
+      Case PhotometricUnitType.Luminance_Candela_Per_Square_Inch
+        Return 0.00064516
+      Case PhotometricUnitType.Luminance_DegreeLambert
+        Return 0.000314159
+      Case PhotometricUnitType.Intensity_MilliCandela
+        Return 1000
       Case Else
-        Throw New PhotometricTermNotDefinedException
+        Return 1
     End Select
 
   End Function
@@ -268,88 +215,35 @@ Public Class UOM
   ''' <returns>A String containing the translated, localized name for the PhotometricTerm for the specified SpectralResponse.</returns>
   Public Shared Function GetPhotometricTermLabel(ByVal SpectralResponse As SpectralResponseType, ByVal PhotometricTerm As PhotometricTermType, ByVal ShortName As Boolean) As String
 
-    ' Photonic labels only Ppf and Illuminance. Luminous and Photometric accept the same four
-    ' terms and return the same resource strings. Any other pairing throws, with the response and
-    ' term in the message.
-    Select Case SpectralResponse
-      Case SpectralResponseType.Photonic
-        Select Case PhotometricTerm
-          Case PhotometricTermType.Ppf
-            If ShortName Then
-              Return My.Resources.PhotometricTermPpf
-            Else
-              Return My.Resources.PhotometricTermPpfLong
-            End If
-          Case PhotometricTermType.Illuminance
-            If ShortName Then
-              Return My.Resources.PhotometricTermIlluminance
-            Else
-              Return My.Resources.PhotometricTermIlluminanceLong
-            End If
-          Case Else
-            Throw New PhotometricTermNotDefinedException("Photonic, " & PhotometricTerm.ToString)
-        End Select
-      Case SpectralResponseType.Luminous
-        Select Case PhotometricTerm
-          Case PhotometricTermType.LuminousFlux
-            If ShortName Then
-              Return My.Resources.PhotometricTermLuminousFlux
-            Else
-              Return My.Resources.PhotometricTermLuminousFluxLong
-            End If
-          Case PhotometricTermType.Illuminance
-            If ShortName Then
-              Return My.Resources.PhotometricTermIlluminance
-            Else
-              Return My.Resources.PhotometricTermIlluminanceLong
-            End If
-          Case PhotometricTermType.LuminousIntensity
-            If ShortName Then
-              Return My.Resources.PhotometricTermLuminousIntensity
-            Else
-              Return My.Resources.PhotometricTermLuminousIntensityLong
-            End If
-          Case PhotometricTermType.Luminance
-            If ShortName Then
-              Return My.Resources.PhotometricTermLuminance
-            Else
-              Return My.Resources.PhotometricTermLuminanceLong
-            End If
-          Case Else
-            Throw New PhotometricTermNotDefinedException("Luminous, " & PhotometricTerm.ToString)
-        End Select
-      Case SpectralResponseType.Photometric
-        Select Case PhotometricTerm
-          Case PhotometricTermType.LuminousFlux
-            If ShortName Then
-              Return My.Resources.PhotometricTermLuminousFlux
-            Else
-              Return My.Resources.PhotometricTermLuminousFluxLong
-            End If
-          Case PhotometricTermType.Illuminance
-            If ShortName Then
-              Return My.Resources.PhotometricTermIlluminance
-            Else
-              Return My.Resources.PhotometricTermIlluminanceLong
-            End If
-          Case PhotometricTermType.LuminousIntensity
-            If ShortName Then
-              Return My.Resources.PhotometricTermLuminousIntensity
-            Else
-              Return My.Resources.PhotometricTermLuminousIntensityLong
-            End If
-          Case PhotometricTermType.Luminance
-            If ShortName Then
-              Return My.Resources.PhotometricTermLuminance
-            Else
-              Return My.Resources.PhotometricTermLuminanceLong
-            End If
-          Case Else
-            Throw New PhotometricTermNotDefinedException("Photometric, " & PhotometricTerm.ToString)
-        End Select
-
+    ' The four photometric terms have localized labels, whatever the spectral response; any other
+    ' term shows its name.
+    Select Case PhotometricTerm
+      Case PhotometricTermType.Lumens
+        If ShortName Then
+          Return My.Resources.PhotometricTermLuminousFlux
+        Else
+          Return My.Resources.PhotometricTermLuminousFluxLong
+        End If
+      Case PhotometricTermType.Illuminance
+        If ShortName Then
+          Return My.Resources.PhotometricTermIlluminance
+        Else
+          Return My.Resources.PhotometricTermIlluminanceLong
+        End If
+      Case PhotometricTermType.Intensity
+        If ShortName Then
+          Return My.Resources.PhotometricTermLuminousIntensity
+        Else
+          Return My.Resources.PhotometricTermLuminousIntensityLong
+        End If
+      Case PhotometricTermType.Luminance
+        If ShortName Then
+          Return My.Resources.PhotometricTermLuminance
+        Else
+          Return My.Resources.PhotometricTermLuminanceLong
+        End If
       Case Else
-        Throw New PhotometricTermNotDefinedException("SpectralResponse Unhandled, " & SpectralResponse.ToString)
+        Return PhotometricTerm.ToString()
     End Select
 
   End Function
@@ -399,6 +293,92 @@ Public Class UOM
       End If
     End If
 
+  End Function
+
+  Private Shared Function GetDistanceUnitTypeEnumShortName(ByVal DistanceUnit As DistanceUnitType) As String
+    Select Case DistanceUnit
+      Case DistanceUnitType.Meters
+        Return "m"
+      Case DistanceUnitType.Inches
+        Return "in"
+      Case DistanceUnitType.Centimeters
+        Return "cm"
+      Case DistanceUnitType.Feet
+        Return "ft"
+      Case DistanceUnitType.Millimeters
+        Return "mm"
+      Case DistanceUnitType.Degrees
+        Return "deg"
+      Case DistanceUnitType.Micron
+        Return "µm"
+      Case Else
+        Return DistanceUnit.ToString()
+    End Select
+  End Function
+
+  Private Shared Function GetDistanceUnitTypeEnumLongName(ByVal DistanceUnit As DistanceUnitType) As String
+    Select Case DistanceUnit
+      Case DistanceUnitType.Micron
+        Return "Microns"
+      Case Else
+        Return DistanceUnit.ToString()
+    End Select
+  End Function
+
+  ''' <summary>
+  ''' The unit's symbol, e.g. "cd/m²" for Luminance_Nit; units without a symbol of their own show
+  ''' the part of their name after the term.
+  ''' </summary>
+  Private Shared Function GetPhotometricUnitTypeEnumShortName(ByVal PhotometricUnit As PhotometricUnitType) As String
+    Select Case PhotometricUnit
+      Case PhotometricUnitType.Illuminance_FtCandles
+        Return "fc"
+      Case PhotometricUnitType.Illuminance_Lux
+        Return "lux"
+      Case PhotometricUnitType.Illuminance_MilliLux
+        Return "mlux"
+      Case PhotometricUnitType.Illuminance_KiloLux
+        Return "klux"
+      Case PhotometricUnitType.Illuminance_Megalux
+        Return "Mlux"
+      Case PhotometricUnitType.Illuminance_LuxSec
+        Return "lux·s"
+      Case PhotometricUnitType.Illuminance_LumensPerCm
+        Return "lm/cm²"
+      Case PhotometricUnitType.Luminance_Footlambert
+        Return "fL"
+      Case PhotometricUnitType.Luminance_Nit, PhotometricUnitType.Luminance_CandelaPerMeter
+        Return "cd/m²"
+      Case PhotometricUnitType.Luminance_MilliNit
+        Return "mcd/m²"
+      Case PhotometricUnitType.Luminance_KiloNit
+        Return "kcd/m²"
+      Case PhotometricUnitType.Luminance_MegaNit
+        Return "Mcd/m²"
+      Case PhotometricUnitType.Luminance_CandelaPerCm
+        Return "cd/cm²"
+      Case PhotometricUnitType.Luminance_MilliCandelaPerCm
+        Return "mcd/cm²"
+      Case PhotometricUnitType.Luminance_Candela_Per_Square_Foot
+        Return "cd/ft²"
+      Case PhotometricUnitType.Luminance_Candela_Per_Square_Inch
+        Return "cd/in²"
+      Case PhotometricUnitType.Intensity_Candela
+        Return "cd"
+      Case PhotometricUnitType.Intensity_MilliCandela
+        Return "mcd"
+      Case PhotometricUnitType.Luminous_Flux_Lumens
+        Return "lm"
+      Case PhotometricUnitType.Transmission_Percentage
+        Return "%"
+      Case Else
+        Dim Name As String = PhotometricUnit.ToString()
+        Return Name.Substring(Name.IndexOf("_"c) + 1).Replace("_", " ")
+    End Select
+  End Function
+
+  Private Shared Function GetPhotometricUnitTypeEnumLongName(ByVal PhotometricUnit As PhotometricUnitType) As String
+    Return PhotometricUnit.ToString().Replace("_", " ")
   End Function
 
 #End Region
