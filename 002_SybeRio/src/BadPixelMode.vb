@@ -6,4 +6,7 @@ Public Enum BadPixelMode
     Block
     Column
     Row
+    ' Names the bad pixel removal uses: a single pixel replaced by its 3x3 median, and a block.
+    SinglePixelsMedian = Pixel
+    Area = Block
 End Enum

@@ -4,4 +4,6 @@
 Public Enum ColorLevelTypeEnum
     Value
     PercentOfMax
+    ' Level sets that define a false colour scale.
+    FalseColor
 End Enum

@@ -6,4 +6,6 @@ Public Enum ColorSpace
     CIE1976uv
     Tristimulus
     CIE1960uv
+    CIE1976 = CIE1976uv
+    CIE1960 = CIE1960uv
 End Enum

@@ -1,6 +1,8 @@
 Public Enum POIDependencyType
     difference
     ratio
+    Subtract = difference
+    Divide = ratio
 End Enum
 
 Public Enum POISubSetTypeEnum
@@ -29,6 +31,12 @@ Public Enum SubsetType
     C_MIN_DIV_MAX
     WEIGHTED_AVERAGE
     WEIGHTED_EVALUATIONS
+    ' Mean of the member values (the AVERAGE case of the subset evaluation adds them up).
+    C_AVERAGE = 9
+    ' Names the subset evaluation uses for the extreme-value types.
+    C_MAX = MAX
+    C_MIN = MIN
+    C_MAXMIN = MAX_SUB_MIN
 End Enum
 
 ''' <summary>
@@ -61,6 +69,9 @@ Public Enum PhotometricTermType
     UGR = 101
     ' Luminous intensity measured without a lens; shares its number with Intensity_Candela.
     CIE_1931_CandelasNoLens = 20
+    Transmittance = 111
+    SignalLevel = 112
+    SPD = 113
 End Enum
 
 ''' <summary>
@@ -157,4 +168,27 @@ Public Enum QuantityEnum
     TrisXMagnitude = 9095
     TrisYMagnitude = 9096
     TrisZMagnitude = 9097
+    ' Further quantities the measurement code caps by name (x-like 0.8, y-like 0.85, 0.65 and 0.6).
+    Sx = 40
+    O1x = 41
+    O2x = 42
+    Sy = 43
+    O1y = 44
+    O2y = 45
+    Ty = 46
+    Oy = 47
+    Tz = 48
+    Oz = 49
+    ' Names other code uses for the quantities above.
+    X = TrisX
+    Y = TrisY
+    Z = TrisZ
+    ColorTemp = CCT
+    PercentOfCenterLuminance = LuminancePercentOfCenter
+    PercentOfMaxLuminance = LuminancePercentOfMax
+    CIE1931xy = CxCy
+    CIE1976uvPrime = uv
+    Tristimulus = XYZ
+    DeltaUV = dv
+    CIEu = dv
 End Enum

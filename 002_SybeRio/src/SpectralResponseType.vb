@@ -4,4 +4,5 @@
 Public Enum SpectralResponseType
     Radiometric
     Photometric
+    Radiance = Radiometric
 End Enum

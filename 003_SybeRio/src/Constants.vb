@@ -79,6 +79,15 @@ Public Enum GoniometerType
     TypeA
     TypeB
     TypeC
+    TypeD
+    ' A goniometer whose A and B angles describe the same point (A gives x, B gives y).
+    Symmetrical_XY_TypeA_TypeB
+    ' Spherical angle systems (inclination and azimuth, and their variants).
+    Spherical
+    Spherical_A
+    Spherical_TH
+    Spherical_RzRx
+    NotDefined = -1
 End Enum
 
 ''' <summary>

@@ -71,12 +71,17 @@ Public MustInherit Class MeasurementBase
         sRGB_D65 = 0
         sRGB_D4500 = 1
         UnityMatrix = 2
+        sRGB_D6500 = sRGB_D65
+        sRGB_None = UnityMatrix
     End Enum
 
     Public Enum TristimlusType
         TrisX = 0
         TrisY = 1
         TrisZ = 2
+        X = TrisX
+        Y = TrisY
+        Z = TrisZ
     End Enum
 
     Public Enum CoordinateSystemType

@@ -120,9 +120,9 @@ Public Class MeasurementF
         MinValue = Single.MaxValue
         MaxValue = 0
 
-        'If quantity is UV, and the CIEReference is nothing then
+        'If quantity is DeltaUV, and the CIEReference is nothing then
         'Get the average of the whole measurement
-        If Quantity = QuantityEnum.uv Then
+        If Quantity = QuantityEnum.DeltaUV Then
             ' The uv reference is computed once and kept in mCIEReference for later calls.
             ' Cartesian uses the whole-image average and Polar the colour at the centre pixel; any
             ' other system leaves it Nothing.

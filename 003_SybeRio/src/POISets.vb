@@ -33,6 +33,31 @@ Public Class POISets
         groupMaxLv = 19
         groupMinDivMaxLv = 20
         DefineModule = 21
+        ' Luminance as a percentage of the region's minimum, and the plain luminance in frame or
+        ' as total exitant luminance.
+        NonUniformityLv = 22
+        InFrameLv = 23
+        TotalExitantLum = 24
+        ' Names the evaluation and grid code uses for the types above.
+        Luminance = Luminance_LuminousIntensity
+        x = Cx
+        y = Cy
+        u = Uprime
+        v = Vprime
+        Cu = Uprime
+        Cv = Vprime
+        CorrColorTemp = CCT
+        NonUniformity = PcntofCenter
+        PcntCenterLum = PcntofCenter
+        PcntMaxLum = PcntofMax
+        maxLv = MaxinRegion
+        LumMax = MaxinRegion
+        minLv = MininRegion
+        LumMin = MininRegion
+        stddev = StdDevinRegion
+        LumPOIStdDev = StdDevinRegion
+        StdDevManual = StdDevOverAvg
+        LumPOIStdDevOverAvg = StdDevOverAvg
     End Enum
 
     ''' <summary>

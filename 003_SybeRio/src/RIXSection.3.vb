@@ -28,6 +28,8 @@ Partial Public Class RIXSection
         Off
         Center
         Maximum
+        PercentOfCenter = Center
+        PercentOfMax = Maximum
     End Enum
 
 

@@ -12,6 +12,7 @@ Partial Public Class RIXSection
         ZeroToMax
         MinToMax
         Fixed
+        Autorange = MinToMax
     End Enum
 #End Region
 

@@ -44,6 +44,8 @@ Partial Public Class ImageProcess
         Contrast = 2
         LocalContrast = 3
         Semu = 4
+        ' The blob value in just noticeable differences, as the mura measurements give it.
+        JND = Value
     End Enum
 
     Public Enum BlockDefectType
@@ -57,6 +59,10 @@ Partial Public Class ImageProcess
         Min_To_Max = 1
         Two_Std_Devs = 2
         Custom = 3
+        AvgBased = Zero_To_Max
+        StdBased = Min_To_Max
+        StdAroundMidPoint = Two_Std_Devs
+        UserDefined = Custom
     End Enum
 
     ''' <summary>
@@ -65,6 +71,8 @@ Partial Public Class ImageProcess
     Public Enum CIEColorSpace
         CIE1931xy = 1
         CIE1976uv = 2
+        CIE31xy = CIE1931xy
+        CIE76uv = CIE1976uv
     End Enum
 
     ''' <summary>
@@ -74,12 +82,18 @@ Partial Public Class ImageProcess
         CIE1931xy = 1
         CIE1976uv = 2
         CIE1976Lab = 5
+        ' The points are taken in a reference colour space the caller chooses.
+        User = 6
+        CIE31xy = CIE1931xy
+        CIE76uv = CIE1976uv
     End Enum
 
     Public Enum ConvolutionTypeEnum
         PadWithZeros = 0
         Extend = 1
         Extrapolate = 2
+        Normal = PadWithZeros
+        ExtendEdges = Extend
     End Enum
 
     Public Enum DirectionType
@@ -119,6 +133,7 @@ Partial Public Class ImageProcess
         Center = 0
         Average = 1
         UserDefined = 2
+        DeviceCenter = Center
     End Enum
 
     Public Enum RoadIlluminationType
@@ -128,6 +143,8 @@ Partial Public Class ImageProcess
         Object_Illumination = -999
         Vertical_Targets = -998
         Road_Illumination = -997
+        ' Luminance of the road seen from above (direction 0, 0, -1).
+        Luminance = -996
     End Enum
 
     Public Enum ThresholdMethod
@@ -135,6 +152,23 @@ Partial Public Class ImageProcess
         PercentOfCenter = 1
         PercentOfMax = 2
         PercentOfAverage = 3
+        ' Level found from the median of the image, refined until it settles.
+        MedianIterativeThreshold = 4
+        ' Names the threshold code uses for the same four methods.
+        Absolute = AbsoluteValue
+        Constant = AbsoluteValue
+        eConstant = AbsoluteValue
+        FixedThreshold = AbsoluteValue
+        PercentOfMeanNearCenter = PercentOfCenter
+        ePercent = PercentOfCenter
+        AvgPercent = PercentOfCenter
+        PercentOfMaximum = PercentOfMax
+        PercentMax = PercentOfMax
+        eMax = PercentOfMax
+        PercentOfMean = PercentOfAverage
+        PercentOfROI = PercentOfAverage
+        eAvg = PercentOfAverage
+        StdDevFromAvg = PercentOfAverage
     End Enum
 
     Public Enum ThresholdRegion
