@@ -252,7 +252,7 @@ Public Class UOM
   ''' The term argument is not read; the result depends only on the unit and the flags. With
   ''' IncludeParens the name is wrapped as "(" &amp; name &amp; ")".
   ''' </summary>
-  Public Shared Function GetDistanceUOMLabel(ByVal DistanceUnit As DistanceUnitType, ByVal PhotometricTerm As PhotometricTermType, ByVal ShortLabel As Boolean, ByVal IncludeParens As Boolean) As String
+  Public Shared Function GetDistanceUOMLabel(ByVal DistanceUnit As DistanceUnitType, ByVal PhotometricTerm As PhotometricTermType, ByVal ShortLabel As Boolean, Optional ByVal IncludeParens As Boolean = True) As String
 
     If ShortLabel Then
       If Not IncludeParens Then

@@ -90,6 +90,40 @@ Partial Public MustInherit Class DefectBase
     Public MustOverride Function Clone() As DefectBase
 
     ''' <summary>
+    ''' Copies the members every defect has into a clone; each defect type copies its own region.
+    ''' </summary>
+    Protected Sub CloneBaseMembers(ByRef myClone As DefectBase, ByVal mySource As DefectBase)
+        myClone.mDefectEnum = mySource.mDefectEnum
+        myClone.mUserDefectName = mySource.mUserDefectName
+        myClone.mUserDefectID = mySource.mUserDefectID
+        myClone.mUserClassificationID = mySource.mUserClassificationID
+        myClone.mTristimulusType = mySource.mTristimulusType
+        myClone.mTestID = mySource.mTestID
+        myClone.mTestDescription = mySource.mTestDescription
+        myClone.mPatternDescription = mySource.mPatternDescription
+        myClone.mBoundingBoxMeters = mySource.mBoundingBoxMeters
+        myClone.mNumPixels = mySource.mNumPixels
+        myClone.mValue = mySource.mValue
+        myClone.mAvgValue = mySource.mAvgValue
+        myClone.mMaxValue = mySource.mMaxValue
+        myClone.mCentroid = mySource.mCentroid
+        myClone.mGeometricCenter = mySource.mGeometricCenter
+        myClone.mGeometricCenterRelative = mySource.mGeometricCenterRelative
+        myClone.mLocalContrast = mySource.mLocalContrast
+        myClone.mPenColor = mySource.mPenColor
+        myClone.mUnit = mySource.mUnit
+        myClone.mDefectClassType = mySource.mDefectClassType
+        myClone.mIcon = mySource.mIcon
+        myClone.mPhysicalLocationMM = mySource.mPhysicalLocationMM
+        myClone.mScrap = mySource.mScrap
+        myClone.mIntermittent = mySource.mIntermittent
+        myClone.mNotes = mySource.mNotes
+        myClone.mZone = mySource.mZone
+        myClone.mDUTIndex = mySource.mDUTIndex
+        myClone.mDUTName = mySource.mDUTName
+    End Sub
+
+    ''' <summary>
     ''' Draws only the ROI shape, so a GlobalDefect or any type without a shape draws nothing.
     ''' </summary>
     Public Overridable Sub Draw(g As Graphics, Pen As Pen, ViewRect As Rectangle, Scale As PointF, m As MeasurementBase)

@@ -243,7 +243,7 @@ Partial Public Class DefinePOIForm
     ''' in the same order and count.
     ''' </summary>
     Private Function GetModuleRow(ByVal RowIndex As Integer) As Integer
-        Dim POIPoint As Point = CurrentPOISet.POIs(RowIndex).POIGeometry(mMeasurement)
+        Dim POIPoint As Point = CurrentPOISet.POIs(RowIndex).POIGeometry.CenterLocationPixel(mMeasurement)
         For iLoop = 0 To POIDataGridView.RowCount - 1
             Dim otherPOI As POI = CurrentPOISet.POIs(iLoop)
             If otherPOI.IsModule AndAlso otherPOI(mMeasurement).IsPointInside(POIPoint, mMeasurement) Then

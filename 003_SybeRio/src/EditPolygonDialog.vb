@@ -6,6 +6,10 @@ Friend Class EditPolygonDialog
     Friend POI As POI
     Private mMeasurement As Measurement
     Friend PhotoTerm As PhotometricTermType
+    ''' <summary>
+    ''' Working copy of the POI's region; its location scale follows the scale chosen in the dialog.
+    ''' </summary>
+    Private PolygonRegion As RegionOfInterest
 
     Public Sub New(ByRef Measurement As Measurement)
 

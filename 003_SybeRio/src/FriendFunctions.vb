@@ -92,12 +92,28 @@ Friend Module FriendFunctions
     ''' <summary>
     ''' Even-odd test of a pixel against a polygon given by its vertices.
     ''' </summary>
-    Private Function PointInPolygon(ByVal x As Integer, ByVal y As Integer, ByVal Region() As Point) As Boolean
+    Private Function PixelInPolygon(ByVal x As Integer, ByVal y As Integer, ByVal Region() As Point) As Boolean
         Dim Inside As Boolean = False
         Dim j As Integer = Region.Length - 1
         For i As Integer = 0 To Region.Length - 1
             If ((Region(i).Y > y) <> (Region(j).Y > y)) AndAlso
                (x < (Region(j).X - Region(i).X) * (y - Region(i).Y) / CDbl(Region(j).Y - Region(i).Y) + Region(i).X) Then
+                Inside = Not Inside
+            End If
+            j = i
+        Next
+        Return Inside
+    End Function
+
+    ''' <summary>
+    ''' Even-odd test of a point against a polygon, e.g. a chromaticity against a colour gamut.
+    ''' </summary>
+    Friend Function PointInPolygon(ByVal Vertices() As PointF, ByVal P As PointF) As Boolean
+        Dim Inside As Boolean = False
+        Dim j As Integer = Vertices.Length - 1
+        For i As Integer = 0 To Vertices.Length - 1
+            If ((Vertices(i).Y > P.Y) <> (Vertices(j).Y > P.Y)) AndAlso
+               (P.X < (Vertices(j).X - Vertices(i).X) * (P.Y - Vertices(i).Y) / (Vertices(j).Y - Vertices(i).Y) + Vertices(i).X) Then
                 Inside = Not Inside
             End If
             j = i
@@ -123,7 +139,7 @@ Friend Module FriendFunctions
         Right = Math.Min(Right, ImgArr.GetUpperBound(0)) : Bottom = Math.Min(Bottom, ImgArr.GetUpperBound(1))
         For y As Integer = Top To Bottom
             For x As Integer = Left To Right
-                If PointInPolygon(x, y, Region) Then
+                If PixelInPolygon(x, y, Region) Then
                     If ImgArr(x, y) > MaxValue Then MaxValue = ImgArr(x, y)
                     If ImgArr(x, y) < MinValue Then MinValue = ImgArr(x, y)
                 End If

@@ -661,7 +661,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="MinValue">the minimum value within the measurement</param>
     ''' <param name="MinLocation">the location of the minumum value</param>
     ''' 
-    Public MustOverride Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, ByVal SearchArea As Rectangle,
+    Public MustOverride Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, Optional ByVal SearchArea As Rectangle = Nothing,
                                        ByRef MaxValue As Single, ByRef MaxLocation As Point, ByRef MinValue As Single, ByRef MinLocation As Point)
 
     ''' <summary>
@@ -3119,7 +3119,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="Abbreviate">abbreviate the label</param>
     ''' <returns>String that holds the PhotometricTermType label.</returns>
     ''' <remarks></remarks>
-    Public Function PhotometricTermName(ByVal Abbreviate As Boolean) As String
+    Public Function PhotometricTermName(Optional ByVal Abbreviate As Boolean = False) As String
         Return UOM.GetPhotometricTermLabel(mSpectralResponse, mPhotometricTerm, Abbreviate)
     End Function
 
@@ -3141,7 +3141,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="IncludeParenthesis">wrap the label in parenthesis</param>
     ''' <returns>String that holds the DistanceUnitType label.</returns>
     ''' <remarks></remarks>
-    Public Function DistanceUnitName(ByVal Abbreviate As Boolean, ByVal IncludeParenthesis As Boolean) As String
+    Public Function DistanceUnitName(ByVal Abbreviate As Boolean, Optional ByVal IncludeParenthesis As Boolean = False) As String
         Return UOM.GetDistanceUOMLabel(mDistanceUnit, mPhotometricTerm, Abbreviate, IncludeParenthesis)
     End Function
 

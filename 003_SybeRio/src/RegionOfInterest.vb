@@ -138,6 +138,27 @@ Public MustInherit Class RegionOfInterest
         End Set
     End Property
     ''' <summary>
+    ''' Expresses the location in DistanceScale on measurement m, keeping the pixel it names: pixels
+    ''' as they are, relative as a fraction of the image (0 to 1), physical in the location's
+    ''' distance unit with Y pointing up from the image centre.
+    ''' </summary>
+    Public Sub ChangeLocationDistanceScaleType(ByVal DistanceScale As DistanceScaleType, ByVal m As MeasurementBase)
+        If DistanceScale = mLocationDistanceScale Then Exit Sub
+        Dim Pixel As PointF = GetCCDLocationF(m, mLocation)
+        Select Case DistanceScale
+            Case DistanceScaleType.Pixels
+                mLocation = Pixel
+            Case DistanceScaleType.Relative
+                mLocation = New PointF(Pixel.X / m.NbrCols, Pixel.Y / m.NbrRows)
+            Case DistanceScaleType.Physical
+                Dim Physical As PointF = m.PixelFToPhysical(Pixel)
+                Dim Ratio As Single = UOM.GetDistanceConversionFactor(mLocationDistanceUnit) / UOM.GetDistanceConversionFactor(m.DistanceUnit)
+                mLocation = New PointF(Physical.X * Ratio, Physical.Y * Ratio)
+        End Select
+        mLocationDistanceScale = DistanceScale
+    End Sub
+
+    ''' <summary>
     ''' Only a physical location is rescaled, by the ratio of the new unit's factor to the old
     ''' one's. Pixel and relative locations just take the new unit.
     ''' </summary>

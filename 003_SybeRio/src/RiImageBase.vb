@@ -116,6 +116,32 @@ Partial Public MustInherit Class RiImageBase
     Public Sub New()
         SetDefaultProperties()
     End Sub
+
+    ''' <summary>
+    ''' Common defaults: unit scale factors, a DUT distance of 7250, no angle and no binning.
+    ''' </summary>
+    Private Sub SetDefaultProperties()
+        mScaleFactorCol = 1
+        mScaleFactorRow = 1
+        mDUTDistance = 7250
+        mDUTAngle = 0
+        mBinLevelCol = 1
+        mBinLevelRow = 1
+    End Sub
+
+    ''' <summary>
+    ''' Copies the offset, scale factors, DUT distance and angle and the filter descriptions into a
+    ''' clone; the image data and its statistics stay the clone's own.
+    ''' </summary>
+    Protected Sub CloneBaseMembers(ByRef MyClone As RiImageBase, ByVal MySource As RiImageBase)
+        MyClone.mOffset = MySource.mOffset
+        MyClone.mScaleFactorCol = MySource.mScaleFactorCol
+        MyClone.mScaleFactorRow = MySource.mScaleFactorRow
+        MyClone.mDUTDistance = MySource.mDUTDistance
+        MyClone.mDUTAngle = MySource.mDUTAngle
+        MyClone.mFilterPositionDescr = MySource.mFilterPositionDescr
+        MyClone.mFilterPositionNDDescr = MySource.mFilterPositionNDDescr
+    End Sub
     '
     '  *** Properties ***
     '
