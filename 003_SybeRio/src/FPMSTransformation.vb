@@ -78,6 +78,28 @@ Partial Public Class FPMSTransformation
     End Property
 
     ''' <summary>
+    ''' The box on the DUT plane that the corners of NormalCropRectangle project to for the current
+    ''' goniometer position. Like the crop rectangles it is held with Y pointing up: Top is the
+    ''' largest Y and the box reaches Height below it.
+    ''' </summary>
+    Private Sub GetBoundingBox()
+        mBoundingBox = Nothing
+        If mNormalCropRectangle = Nothing Then Exit Sub
+        Dim r As RectangleF = mNormalCropRectangle
+        Dim Corners() As Vector = {New Vector(r.Left, r.Top), New Vector(r.Left + r.Width, r.Top),
+                                   New Vector(r.Left, r.Top - r.Height), New Vector(r.Left + r.Width, r.Top - r.Height)}
+        Dim MinX As Double = Double.MaxValue, MaxX As Double = Double.MinValue
+        Dim MinY As Double = Double.MaxValue, MaxY As Double = Double.MinValue
+        For Each c As Vector In Corners
+            Dim p As Vector = Transform(c)
+            If p Is Nothing Then Exit Sub
+            MinX = Math.Min(MinX, p.C(0)) : MaxX = Math.Max(MaxX, p.C(0))
+            MinY = Math.Min(MinY, p.C(1)) : MaxY = Math.Max(MaxY, p.C(1))
+        Next
+        mBoundingBox = New RectangleF(CSng(MinX), CSng(MaxY), CSng(MaxX - MinX), CSng(MaxY - MinY))
+    End Sub
+
+    ''' <summary>
     ''' Only X and Y of the input are used; the input Z is replaced by the DUT plane offset.
     ''' </summary>
     Public Overrides Function Transform(ByVal Point As Vector) As Vector

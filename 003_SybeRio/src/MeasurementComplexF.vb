@@ -122,6 +122,23 @@ Public Class MeasurementComplexF
                 mPhotometricTerm = PhotometricTermType.Phase
         End Select
     End Sub
+    ''' <summary>
+    ''' Takes new complex data of NbrCols × NbrRows (row-major); X and Z may be Nothing for
+    ''' monochromatic data. The real view of the selected complex part is rebuilt.
+    ''' </summary>
+    Public Sub SetDataArrays(ByVal DataX() As ComplexF, ByVal DataY() As ComplexF, ByVal DataZ() As ComplexF, ByVal NbrCols As Integer, ByVal NbrRows As Integer)
+        mDataX = DataX
+        mDataY = DataY
+        mDataZ = DataZ
+        mDataSize = New Size(NbrCols, NbrRows)
+        If DataX IsNot Nothing AndAlso DataZ IsNot Nothing Then
+            mContent = MeasurementContentType.TriStimulus
+        Else
+            mContent = MeasurementContentType.Monochromatic
+        End If
+        SetTristimulusArrays(mComplexPart)
+    End Sub
+
     Private Function GetTristimulusValue(ByVal ComplexValue As ComplexF, ByVal ComplexPart As ComplexPart) As Single
 
         ' A value equal to Nothing yields 0 for every part.

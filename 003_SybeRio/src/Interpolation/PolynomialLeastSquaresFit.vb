@@ -93,6 +93,57 @@ Public Class PolynomialLeastSquaresFit
         End Get
     End Property
 
+    ''' <summary>
+    ''' Smooth copy of an image (indexed column, row): a window of BlockSize moves over the image in
+    ''' steps of StepSize, each row of the window and then each column of that result is replaced
+    ''' by its least-squares polynomial of this fit's degree, and where windows overlap their values
+    ''' are averaged. Pixels no window covers keep their value.
+    ''' </summary>
+    Public Function BestFitImage(ByRef ImgArr(,) As Single, ByVal BlockSize As Size, ByVal StepSize As Size) As Single(,)
+        Dim Cols As Integer = ImgArr.GetLength(0)
+        Dim Rows As Integer = ImgArr.GetLength(1)
+        Dim bw As Integer = Math.Min(Math.Max(BlockSize.Width, mDegree + 1), Cols)
+        Dim bh As Integer = Math.Min(Math.Max(BlockSize.Height, mDegree + 1), Rows)
+        Dim sx As Integer = Math.Max(1, StepSize.Width)
+        Dim sy As Integer = Math.Max(1, StepSize.Height)
+        Dim Sum(Cols - 1, Rows - 1) As Double
+        Dim Count(Cols - 1, Rows - 1) As Integer
+        Dim Block(bw - 1, bh - 1) As Double
+        Dim Fit As New PolynomialLeastSquaresFit(mDegree)
+        For Row0 As Integer = 0 To Rows - bh Step sy
+            For Col0 As Integer = 0 To Cols - bw Step sx
+                For y As Integer = 0 To bh - 1
+                    Dim Crv(bw - 1) As PointF
+                    For x As Integer = 0 To bw - 1
+                        Crv(x) = New PointF(x, ImgArr(Col0 + x, Row0 + y))
+                    Next
+                    Dim C() As Double = Fit.ComputeLeastSquares(Crv)
+                    For x As Integer = 0 To bw - 1
+                        Block(x, y) = EvaluatePolynomial(x, C)
+                    Next
+                Next
+                For x As Integer = 0 To bw - 1
+                    Dim Crv(bh - 1) As PointF
+                    For y As Integer = 0 To bh - 1
+                        Crv(y) = New PointF(y, CSng(Block(x, y)))
+                    Next
+                    Dim C() As Double = Fit.ComputeLeastSquares(Crv)
+                    For y As Integer = 0 To bh - 1
+                        Sum(Col0 + x, Row0 + y) += EvaluatePolynomial(y, C)
+                        Count(Col0 + x, Row0 + y) += 1
+                    Next
+                Next
+            Next
+        Next
+        Dim Result(Cols - 1, Rows - 1) As Single
+        For x As Integer = 0 To Cols - 1
+            For y As Integer = 0 To Rows - 1
+                Result(x, y) = If(Count(x, y) > 0, CSng(Sum(x, y) / Count(x, y)), ImgArr(x, y))
+            Next
+        Next
+        Return Result
+    End Function
+
     'Private functions
     Private Function PolynomialLeastSquaresCurve(ByRef Crv() As PointF, ByVal xbeg As Double, ByVal xend As Double, ByVal xstep As Double) As PointF()
         'assigns a new Crv which is the result of a least squares curve fit of curve points
