@@ -75,7 +75,7 @@ Partial Public Class ImageProcess
                         Dim MinValue As Single
                         ' The maximum is searched with a 3x3 block. The level is ThresholdValue
                         ' percent of it, e.g. a maximum of 800 at 10 gives 80.
-                        Measurement.FindMinMax(TrisType, New Size(3, 3), , MaxValue, MaxLoc, MinValue, MinLoc)
+                        Measurement.FindMinMax(TrisType, New Size(3, 3), Nothing, MaxValue, MaxLoc, MinValue, MinLoc)
                         ThresholdValue_Actual = CSng(MaxValue * ThresholdValue / 100.0)
                     Case ImageProcess.ThresholdMethod.StdDevFromAvg
                         Dim AvgX, SigmaY, AvgY As Single

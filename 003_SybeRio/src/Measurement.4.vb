@@ -1150,7 +1150,7 @@ Partial Public Class Measurement
     ''' <summary>
     ''' Searches one channel block by block (raw counts, before TrisScaleFactor); an empty SearchArea searches the whole image.
     ''' </summary>
-    Public Overrides Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, Optional ByVal SearchArea As Rectangle = Nothing,
+    Public Overrides Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, ByVal SearchArea As Rectangle,
                                     ByRef MaxValue As Single, ByRef MaxLocation As Point, ByRef MinValue As Single, ByRef MinLocation As Point)
         ImageProcess.FindMinMaxInRegion(Me, TristimlusIndex, IntegrationBlockSize, SearchArea, MinValue, MaxValue, MinLocation, MaxLocation)
     End Sub

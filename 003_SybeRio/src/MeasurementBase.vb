@@ -661,7 +661,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="MinValue">the minimum value within the measurement</param>
     ''' <param name="MinLocation">the location of the minumum value</param>
     ''' 
-    Public MustOverride Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, Optional ByVal SearchArea As Rectangle = Nothing,
+    Public MustOverride Sub FindMinMax(ByVal TristimlusIndex As TristimlusType, ByVal IntegrationBlockSize As Size, ByVal SearchArea As Rectangle,
                                        ByRef MaxValue As Single, ByRef MaxLocation As Point, ByRef MinValue As Single, ByRef MinLocation As Point)
 
     ''' <summary>
