@@ -165,6 +165,25 @@ Partial Public Class SpectrometerMeasurement
       MHC100_U_MP_3K
       MHC100_U_MP_4K
       SDW_T_100W_LV
+      ' Names the light source constructor uses for the sources above.
+      LED3_473_545_612 = LED3_473_545_616
+      LED_Ph_Yag = Ph_LED_YAG
+      Luxilon_WW2880 = LuxilonWW2880
+      Imagine_D65 = EEW
+      Ideal_Prime_Color = IdealPrimeColor
+      F1 = CIEF1
+      F2 = CIEF2
+      F3 = CIEF3
+      F4 = CIEF4
+      F5 = CIEF5
+      F6 = CIEF6
+      F7 = CIEF7
+      F8 = CIEF8
+      F9 = CIEF9
+      F10 = CIEF10
+      F11 = CIEF11
+      F12 = CIEF12
+      H38HT100Spectrum = H38HT100
    End Enum
 
 
@@ -188,6 +207,8 @@ Partial Public Class SpectrometerMeasurement
       MonochromeLED
       ThreeColorLED
       Fluourescent
+      White3Color = ThreeColorLED
+      WhiteBlackBody = BlackBody
    End Enum
 
 #Region "Variables used as properties"
