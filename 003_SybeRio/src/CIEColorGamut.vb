@@ -57,6 +57,20 @@ Public Class CIEColorGamut
     '               returns true if the color is in the gamut, false otherwise
     '******************************************************************
     Private mCxCyVertices() As PointF = Nothing
+
+    ''' <summary>
+    ''' A gamut spanned by the given colours; the cx, cy outline is closed by repeating the first
+    ''' vertex. The array is copied, so later changes to the caller's array do not move the gamut.
+    ''' </summary>
+    Public Sub New(ByVal CIEColorPoints As CIEColor())
+        mCIEColorVertices = CType(CIEColorPoints.Clone, CIEColor())
+        Dim nColors As Integer = mCIEColorVertices.Length
+        ReDim mCxCyVertices(nColors)
+        For iColor As Integer = 0 To nColors - 1
+            mCxCyVertices(iColor) = New PointF(mCIEColorVertices(iColor).Cx, mCIEColorVertices(iColor).Cy)
+        Next iColor
+        If nColors > 0 Then mCxCyVertices(nColors) = mCxCyVertices(0)
+    End Sub
     Public Function ColorInGamut(ByVal CIEColor As CIEColor) As Boolean
         Return PointInPolygon(mCxCyVertices, New PointF(CIEColor.Cx, CIEColor.Cy))
     End Function

@@ -50,7 +50,7 @@ Partial Public Class IsoPlot2dCtl
 
         Try
             If mMeasurementLowRes Is Nothing OrElse mMeasurementLowRes.NbrCols = 0 OrElse mMeasurementLowRes.NbrRows = 0 Then Exit Sub
-            Dim dblDataArray As Single(,) = mMeasurementLowRes.Item(MeasurementBase.TristimlusType.TrisY)
+            Dim dblDataArray As Single(,) = mMeasurementLowRes.TristimulusArray(MeasurementBase.TristimlusType.TrisY)
             Dim maxVal As Single = 0
             ' Area of one low-res cell. For example, ScaleFactorCol 0.5 and ScaleFactorRow 0.25
             ' give 0.125, so an Lv of 200 is written as 25 in the area column.
@@ -123,8 +123,8 @@ Partial Public Class IsoPlot2dCtl
                         Next
                     Next
                 Else
-                    Dim dblXArray As Single(,) = mMeasurementLowRes.Item(MeasurementBase.TristimlusType.TrisX)
-                    Dim dblZArray As Single(,) = mMeasurementLowRes.Item(MeasurementBase.TristimlusType.TrisZ)
+                    Dim dblXArray As Single(,) = mMeasurementLowRes.TristimulusArray(MeasurementBase.TristimlusType.TrisX)
+                    Dim dblZArray As Single(,) = mMeasurementLowRes.TristimulusArray(MeasurementBase.TristimlusType.TrisZ)
                     For j As Integer = 0 To mMeasurementLowRes.NbrRows - 1
                         For i As Integer = 0 To mMeasurementLowRes.NbrCols - 1
                             Dim XYPoint As PointF = CType(IIf(mMeasurementLowRes.CoordinateSystem = MeasurementBase.CoordinateSystemType.Polar, _
