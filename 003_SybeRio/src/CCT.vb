@@ -379,7 +379,7 @@ Friend Class CCT
         CCTArrayNew(28) = New CCTPoint(1069.7401!, 0.432269!, 0.3559513!)
         CCTArrayNew(29) = New CCTPoint(1072.4146!, 0.43168893!, 0.35599855!)
         CCTArrayNew(30) = New CCTPoint(1075.0956!, 0.4311091!, 0.35604563!)
-        CCTArrayNew(31) = New CCTPoint(0.000482542!, 0.43052953!, 0.3560926!)
+        CCTArrayNew(31) = New CCTPoint(1077.7833!, 0.43052953!, 0.3560926!)
         CCTArrayNew(32) = New CCTPoint(1080.4778!, 0.4299502!, 0.3561394!)
         CCTArrayNew(33) = New CCTPoint(1083.179!, 0.42937118!, 0.35618603!)
         CCTArrayNew(34) = New CCTPoint(1085.8868!, 0.4287924!, 0.35623255!)
