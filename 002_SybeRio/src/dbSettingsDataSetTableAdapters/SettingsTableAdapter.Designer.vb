@@ -31,7 +31,10 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Private ReadOnly Property Adapter() As Global.System.Data.SqlServerCe.SqlCeDataAdapter
       Get
-        Return Nothing
+        If (Me._adapter Is Nothing) Then
+          Me.InitAdapter
+        End If
+        Return Me._adapter
       End Get
     End Property
     
@@ -39,9 +42,29 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Friend Property Connection() As Global.System.Data.SqlServerCe.SqlCeConnection
       Get
-        Return Nothing
+        If (Me._connection Is Nothing) Then
+          Me.InitConnection
+        End If
+        Return Me._connection
       End Get
       Set
+        Me._connection = value
+        If (Not (Me.Adapter.InsertCommand) Is Nothing) Then
+          Me.Adapter.InsertCommand.Connection = value
+        End If
+        If (Not (Me.Adapter.DeleteCommand) Is Nothing) Then
+          Me.Adapter.DeleteCommand.Connection = value
+        End If
+        If (Not (Me.Adapter.UpdateCommand) Is Nothing) Then
+          Me.Adapter.UpdateCommand.Connection = value
+        End If
+        Dim i As Integer = 0
+        Do While (i < Me.CommandCollection.Length)
+          If (Not (Me.CommandCollection(i)) Is Nothing) Then
+            CType(Me.CommandCollection(i),Global.System.Data.SqlServerCe.SqlCeCommand).Connection = value
+          End If
+          i = (i + 1)
+        Loop
       End Set
     End Property
     
@@ -49,7 +72,10 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Protected ReadOnly Property CommandCollection() As Global.System.Data.SqlServerCe.SqlCeCommand()
       Get
-        Return Nothing
+        If (Me._commandCollection Is Nothing) Then
+          Me.InitCommandCollection
+        End If
+        Return Me._commandCollection
       End Get
     End Property
     
@@ -57,25 +83,67 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Public Property ClearBeforeFill() As Boolean
       Get
-        Return true
+        Return Me._clearBeforeFill
       End Get
       Set
+        Me._clearBeforeFill = value
       End Set
     End Property
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Private Sub InitAdapter()
+      Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+      Dim tableMapping As Global.System.Data.Common.DataTableMapping = New Global.System.Data.Common.DataTableMapping()
+      tableMapping.SourceTable = "Table"
+      tableMapping.DataSetTable = "Settings"
+      tableMapping.ColumnMappings.Add("Category", "Category")
+      tableMapping.ColumnMappings.Add("Setting", "Setting")
+      tableMapping.ColumnMappings.Add("Value", "Value")
+      tableMapping.ColumnMappings.Add("DateAdded", "DateAdded")
+      Me._adapter.TableMappings.Add(tableMapping)
+      Me._adapter.DeleteCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+      Me._adapter.DeleteCommand.Connection = Me.Connection
+      Me._adapter.DeleteCommand.CommandText = "DELETE FROM [Settings] WHERE (([Category] = @p1) AND ([Setting] = @p2))"
+      Me._adapter.DeleteCommand.CommandType = Global.System.Data.CommandType.Text
+      Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Category", Global.System.Data.DataRowVersion.Original, Nothing))
+      Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p2", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Setting", Global.System.Data.DataRowVersion.Original, Nothing))
+      Me._adapter.InsertCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+      Me._adapter.InsertCommand.Connection = Me.Connection
+      Me._adapter.InsertCommand.CommandText = "INSERT INTO [Settings] ([Category], [Setting], [Value], [DateAdded]) VALUES (@p1, @p2, @p3, @p4)"
+      Me._adapter.InsertCommand.CommandType = Global.System.Data.CommandType.Text
+      Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Category", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p2", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Setting", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p3", Global.System.Data.SqlDbType.NText, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Value", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p4", Global.System.Data.SqlDbType.DateTime, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "DateAdded", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.UpdateCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+      Me._adapter.UpdateCommand.Connection = Me.Connection
+      Me._adapter.UpdateCommand.CommandText = "UPDATE [Settings] SET [Category] = @p1, [Setting] = @p2, [Value] = @p3, [DateAdded] = @p4 WHERE (([Ca"& _ 
+          "tegory] = @p5) AND ([Setting] = @p6))"
+      Me._adapter.UpdateCommand.CommandType = Global.System.Data.CommandType.Text
+      Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Category", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p2", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Setting", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p3", Global.System.Data.SqlDbType.NText, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Value", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p4", Global.System.Data.SqlDbType.DateTime, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "DateAdded", Global.System.Data.DataRowVersion.Current, Nothing))
+      Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p5", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Category", Global.System.Data.DataRowVersion.Original, Nothing))
+      Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p6", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Setting", Global.System.Data.DataRowVersion.Original, Nothing))
     End Sub
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Private Sub InitConnection()
+      Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
+      Me._connection.ConnectionString = Global.SybeRio.My.MySettings.Default.dbSettingsConnectionString
     End Sub
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Private Sub InitCommandCollection()
+      Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(0) {}
+      Me._commandCollection(0) = New Global.System.Data.SqlServerCe.SqlCeCommand()
+      Me._commandCollection(0).Connection = Me.Connection
+      Me._commandCollection(0).CommandText = "SELECT Category, Setting, Value, DateAdded FROM Settings"
+      Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
     End Sub
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -135,7 +203,29 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
      Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, true)>  _
     Public Overloads Overridable Function Delete(ByVal p1 As String, ByVal p2 As String) As Integer
-      Return 0
+      If (p1 Is Nothing) Then
+        Throw New Global.System.ArgumentNullException("p1")
+      Else
+        Me.Adapter.DeleteCommand.Parameters(0).Value = CType(p1,String)
+      End If
+      If (p2 Is Nothing) Then
+        Throw New Global.System.ArgumentNullException("p2")
+      Else
+        Me.Adapter.DeleteCommand.Parameters(1).Value = CType(p2,String)
+      End If
+      Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.DeleteCommand.Connection.State
+      If ((Me.Adapter.DeleteCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
+            <> Global.System.Data.ConnectionState.Open) Then
+        Me.Adapter.DeleteCommand.Connection.Open
+      End If
+      Try 
+        Dim returnValue As Integer = Me.Adapter.DeleteCommand.ExecuteNonQuery
+        Return returnValue
+      Finally
+        If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
+          Me.Adapter.DeleteCommand.Connection.Close
+        End If
+      End Try
     End Function
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -143,7 +233,35 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
      Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Insert, true)>  _
     Public Overloads Overridable Function Insert(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As Date) As Integer
-      Return 0
+      If (p1 Is Nothing) Then
+        Throw New Global.System.ArgumentNullException("p1")
+      Else
+        Me.Adapter.InsertCommand.Parameters(0).Value = CType(p1,String)
+      End If
+      If (p2 Is Nothing) Then
+        Throw New Global.System.ArgumentNullException("p2")
+      Else
+        Me.Adapter.InsertCommand.Parameters(1).Value = CType(p2,String)
+      End If
+      If (p3 Is Nothing) Then
+        Me.Adapter.InsertCommand.Parameters(2).Value = Global.System.DBNull.Value
+      Else
+        Me.Adapter.InsertCommand.Parameters(2).Value = CType(p3,String)
+      End If
+      Me.Adapter.InsertCommand.Parameters(3).Value = CType(p4,Date)
+      Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.InsertCommand.Connection.State
+      If ((Me.Adapter.InsertCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
+            <> Global.System.Data.ConnectionState.Open) Then
+        Me.Adapter.InsertCommand.Connection.Open
+      End If
+      Try 
+        Dim returnValue As Integer = Me.Adapter.InsertCommand.ExecuteNonQuery
+        Return returnValue
+      Finally
+        If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
+          Me.Adapter.InsertCommand.Connection.Close
+        End If
+      End Try
     End Function
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
