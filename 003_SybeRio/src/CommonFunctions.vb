@@ -320,8 +320,8 @@ Public Class CommonFunctions
     End Function
 
     ''' <summary>
-    ''' Returns the folder of this assembly's file without a trailing backslash, or "" when Location
-    ''' has no backslash.
+    ''' Returns the folder of this assembly's file without a trailing separator, or "" when Location
+    ''' has none (this system's separator: a backslash on Windows, a slash on Linux).
     ''' </summary>
     Friend Shared Function DLLPath() As String
         Dim sPath As String
@@ -329,7 +329,7 @@ Public Class CommonFunctions
         Dim CurrentAssembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
 
         sPath = CurrentAssembly.Location
-        nSlashPos = InStrRev(sPath, "\")
+        nSlashPos = InStrRev(sPath, IO.Path.DirectorySeparatorChar)
         If nSlashPos <> 0 Then
             Return Left(sPath, nSlashPos - 1)
         Else

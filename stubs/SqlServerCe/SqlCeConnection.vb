@@ -77,9 +77,10 @@ Namespace System.Data.SqlServerCe
 
         ''' <summary>
         ''' The file path SQLite opens: |DataDirectory| stands for the application domain's DataDirectory (its base
-        ''' directory when unset), and the backslashes the code writes become this system's separator.
+        ''' directory when unset), and the backslashes the code writes become this system's separator (unless separators
+        ''' is False).
         ''' </summary>
-        Friend Shared Function FilePath(ByVal source As String) As String
+        Friend Shared Function FilePath(ByVal source As String, Optional ByVal separators As Boolean = True) As String
             Dim result As String = If(source, "").Trim()
             Const Marker As String = "|DataDirectory|"
             If result.StartsWith(Marker, StringComparison.OrdinalIgnoreCase) Then
@@ -89,7 +90,7 @@ Namespace System.Data.SqlServerCe
                 End If
                 result = folder.TrimEnd("\"c, "/"c) & "\" & result.Substring(Marker.Length).TrimStart("\"c, "/"c)
             End If
-            If Path.DirectorySeparatorChar <> "\"c Then
+            If separators AndAlso Path.DirectorySeparatorChar <> "\"c Then
                 result = result.Replace("\"c, Path.DirectorySeparatorChar)
             End If
             Return result
@@ -107,7 +108,12 @@ Namespace System.Data.SqlServerCe
                 Throw New InvalidOperationException("The ConnectionString property has not been initialized.")
             End If
             If Not IO.File.Exists(file) Then
-                Throw New SqlCeException("The database file cannot be found. Check the path to the database. [ Data Source = " & mDataSource & " ]")
+                ' Without MONO_IOMAP the code's file operations keep the backslashes as part of the name.
+                Dim literal As String = FilePath(mDataSource, False)
+                If Not IO.File.Exists(literal) Then
+                    Throw New SqlCeException("The database file cannot be found. Check the path to the database. [ Data Source = " & mDataSource & " ]")
+                End If
+                file = literal
             End If
             Dim builder As New SqliteConnectionStringBuilder()
             builder.DataSource = file

@@ -9,6 +9,7 @@ Namespace System.Data.SqlServerCe
         Private mCommand As SqliteCommand
         Private mReader As SqliteDataReader
         Private mCloseConnection As SqlCeConnection
+        Private mRecordsAffected As Integer = -1
 
         Friend Sub New(ByVal command As SqliteCommand, ByVal reader As SqliteDataReader, ByVal closeConnection As SqlCeConnection)
             mCommand = command
@@ -20,6 +21,7 @@ Namespace System.Data.SqlServerCe
         Public Overrides Sub Close()
             If mReader IsNot Nothing Then
                 mReader.Close()
+                mRecordsAffected = mReader.RecordsAffected
                 mReader = Nothing
                 mCommand.Dispose()
                 mCommand = Nothing
@@ -61,8 +63,12 @@ Namespace System.Data.SqlServerCe
             End Get
         End Property
 
+        '''<summary>Also read after Close, as DbDataAdapter.Update does.</summary>
         Public Overrides ReadOnly Property RecordsAffected() As Integer
             Get
+                If mReader Is Nothing Then
+                    Return mRecordsAffected
+                End If
                 Return mReader.RecordsAffected
             End Get
         End Property
