@@ -1,0 +1,142 @@
+Imports System.Data.SqlServerCe
+Imports System.IO
+Imports SybeRio
+
+''' <summary>
+''' SybeRio's data layer on databases made from the shipped schemas (Databases/*.sql beside SybeRio.dll), through
+''' SQL Server Compact's replacement over SQLite.
+''' </summary>
+Public Class DataTests
+
+    ''' <summary>A new database file in the temp folder, made by running the shipped schema.</summary>
+    Private Shared Function DatabaseFromSchema(ByVal schema As String) As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), schema & "_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.WriteAllBytes(file, New Byte() {})
+        Using connection As New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            connection.Open()
+            Dim command As SqlCeCommand = connection.CreateCommand()
+            command.CommandText = IO.File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Databases", schema & ".sql"))
+            command.ExecuteNonQuery()
+        End Using
+        Return file
+    End Function
+
+    Private Shared Function Scalar(ByVal file As String, ByVal sql As String) As Object
+        Using connection As New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            connection.Open()
+            Dim command As SqlCeCommand = connection.CreateCommand()
+            command.CommandText = sql
+            Return command.ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DBSettingsSavesAndReadsBackSettings()
+        Dim file As String = DatabaseFromSchema("Settings")
+        Dim writer As New DBSettings()
+        writer.Database = file
+        writer.SaveSetting("Camera", "Exposure", "12.5")
+        writer.SaveSetting("Camera", "Gain", "2")
+        writer.SaveSetting("Camera", "Exposure", "20")
+
+        Dim reader As New DBSettings()
+        reader.Database = file
+        Assert.Equal("20", reader.GetSetting("Camera", "Exposure"))
+        Assert.Equal(20.0F, reader.GetSingleSetting("Camera", "Exposure", 0))
+        Assert.Equal(New String() {"Exposure", "Gain"}, reader.GetSettings("Camera").OrderBy(Function(s) s).ToArray())
+        Assert.Equal("none", reader.GetSetting("Camera", "Offset", "none"))
+
+        reader.DeleteSetting("Camera", "Gain")
+        Dim after As New DBSettings()
+        after.Database = file
+        Assert.Equal(New String() {"Exposure"}, after.GetSettings("Camera"))
+    End Sub
+
+    Private Shared Function CirclePOI(ByVal owner As POISet, ByVal description As String, ByVal x As Single, ByVal y As Single, ByVal diameter As Single) As POI
+        Dim point As New POI(owner)
+        point.Description = description
+        Dim circle As New POIGeomC(diameter)
+        circle.CenterLocationX = x
+        circle.CenterLocationY = y
+        point.POIGeometry = circle
+        Return point
+    End Function
+
+    <Fact>
+    Public Sub POISetIsWrittenAndReadBack()
+        Dim file As String = DatabaseFromSchema("RiPoints")
+        Dim sets As New POISets()
+        sets.SetPOIDatabase(file)
+
+        Dim written As New POISet()
+        written.POISetDescription = "Display corners"
+        written.POIs.Add(CirclePOI(written, "Upper left", 100, 50, 10))
+        written.POIs.Add(CirclePOI(written, "Lower right", 900, 650, 12))
+        Dim criteria As New EvaluationCriteria()
+        criteria.EvaluationType = POISets.EvaluationType.Cx
+        criteria.Minimum = 0.3
+        criteria.Maximum = 0.32
+        written.POIs(0).EvaluationTypes.Add(criteria)
+        sets.WritePOISet(written)
+        Assert.NotEqual(0, written.ID)
+
+        ' Writing the set again replaces its points rather than adding to them.
+        written.POIs(1).Description = "Lower right corner"
+        sets.WritePOISet(written)
+
+        Dim readSets As New POISets()
+        readSets.SetPOIDatabase(file)
+        Dim list(-1) As ListItem
+        readSets.GetPOISetList(list, False)
+        Assert.Equal(New String() {"Display corners"}, list.Select(Function(item) item.Description).ToArray())
+
+        Dim read As POISet = readSets.GetPOISet(written.ID)
+        Assert.Equal(New String() {"Upper left", "Lower right corner"}, read.POIs.Select(Function(p) p.Description).ToArray())
+        Dim first As POIGeomC = CType(read.POIs(0).POIGeometry, POIGeomC)
+        Assert.Equal(100.0F, first.CenterLocationX)
+        Assert.Equal(50.0F, first.CenterLocationY)
+        Assert.Equal(10.0F, first.Diameter)
+        Assert.Equal(12.0F, CType(read.POIs(1).POIGeometry, POIGeomC).Diameter)
+        Assert.Equal(written.POIs(0).guid, read.POIs(0).guid)
+        Dim readCriteria As EvaluationCriteria = Assert.Single(read.POIs(0).EvaluationTypes)
+        Assert.Equal(POISets.EvaluationType.Cx, readCriteria.EvaluationType)
+        Assert.Equal(0.3F, readCriteria.Minimum)
+        Assert.Equal(0.32F, readCriteria.Maximum)
+        Assert.Empty(read.POIs(1).EvaluationTypes)
+    End Sub
+
+    <Fact>
+    Public Sub UpdaterBringsA2010RiPointsDatabaseUpToDate()
+        ' The 2010 layout: no UsePixelSum on the sets, no GUID on the points, version 20100101.
+        Dim file As String = DatabaseFromSchema("RiPoints")
+        Using connection As New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            connection.Open()
+            Dim command As SqlCeCommand = connection.CreateCommand()
+            For Each sql As String In New String() {
+                    "ALTER TABLE POISetTable DROP COLUMN UsePixelSum",
+                    "ALTER TABLE POIPointsTable DROP COLUMN GUID",
+                    "ALTER TABLE DatabaseInfo ALTER COLUMN DatabaseVer SET DEFAULT 20100101",
+                    "UPDATE DatabaseInfo SET DatabaseVer = 20100101",
+                    "INSERT INTO POISetTable (POISetDescription) VALUES ('Old set')",
+                    "INSERT INTO POIPointsTable (POIDescription, POISetID, GeometryType, LocationDistanceScale, LocationX, LocationY) VALUES ('A', 1, 0, 0, 10, 20)",
+                    "INSERT INTO POIPointsTable (POIDescription, POISetID, GeometryType, LocationDistanceScale, LocationX, LocationY) VALUES ('B', 1, 0, 0, 30, 40)"}
+                command.CommandText = sql
+                command.ExecuteNonQuery()
+            Next
+        End Using
+
+        Dim sets As New POISets()
+        sets.SetPOIDatabase(file)
+
+        Assert.Equal("20121108", CStr(Scalar(file, "SELECT column_default FROM information_schema.columns WHERE TABLE_NAME = 'DatabaseInfo' AND COLUMN_NAME = 'DatabaseVer'")))
+        Assert.Equal(20121108, Convert.ToInt32(Scalar(file, "SELECT DatabaseVer FROM DatabaseInfo")))
+        ' Each existing point gets a GUID of its own.
+        Assert.Equal(2, Convert.ToInt32(Scalar(file, "SELECT COUNT(DISTINCT GUID) FROM POIPointsTable")))
+
+        Dim read As POISet = sets.GetPOISet(1)
+        Assert.Equal("Old set", read.POISetDescription)
+        Assert.False(read.UsePixelSum)
+        Assert.Equal(New String() {"A", "B"}, read.POIs.Select(Function(p) p.Description).ToArray())
+        Assert.NotEqual(read.POIs(0).guid, read.POIs(1).guid)
+    End Sub
+End Class
