@@ -15,8 +15,8 @@ Namespace UserDefinitionsTableAdapters
         Private WithEvents _adapter As Global.System.Data.SqlServerCe.SqlCeDataAdapter
         
         ''' <summary>
-        ''' Stays Nothing until Connection is read or assigned. Commands receive a connection only
-        ''' through the Connection setter, so it must be assigned before any query or update runs.
+        ''' Stays Nothing until Connection is read or assigned. Read first, it is made on the user
+        ''' definitions database that CEUserColorLevelsConnectionString names.
         ''' </summary>
         Private _connection As Global.System.Data.SqlServerCe.SqlCeConnection
         
@@ -114,17 +114,31 @@ Namespace UserDefinitionsTableAdapters
             tableMapping.SourceTable = "Table"
             tableMapping.DataSetTable = "ColorGamut"
             tableMapping.ColumnMappings.Add("ColorGamutID", "ColorGamutID")
-            tableMapping.ColumnMappings.Add("Description", "Description")
+            tableMapping.ColumnMappings.Add("Description", "ColorGamutDescription")
             tableMapping.ColumnMappings.Add("Selected", "Selected")
             Me._adapter.TableMappings.Add(tableMapping)
+            Me._adapter.DeleteCommand = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._adapter.DeleteCommand.Connection = Me.Connection
+            Me._adapter.DeleteCommand.CommandText = "DELETE FROM [ColorGamut] WHERE (([ColorGamutID] = @p1))"
+            Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "ColorGamutID", Global.System.Data.DataRowVersion.Original, Nothing))
+            Me._adapter.InsertCommand = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._adapter.InsertCommand.Connection = Me.Connection
+            Me._adapter.InsertCommand.CommandText = "INSERT INTO [ColorGamut] ([Description], [Selected]) VALUES (@p1, @p2)"
+            Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "ColorGamutDescription", Global.System.Data.DataRowVersion.Current, Nothing))
+            Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p2", Global.System.Data.SqlDbType.Bit, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Selected", Global.System.Data.DataRowVersion.Current, Nothing))
+            Me._adapter.UpdateCommand = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._adapter.UpdateCommand.Connection = Me.Connection
+            Me._adapter.UpdateCommand.CommandText = "UPDATE [ColorGamut] SET [Description] = @p1, [Selected] = @p2 WHERE (([ColorGamutID] = @p3))"
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "ColorGamutDescription", Global.System.Data.DataRowVersion.Current, Nothing))
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p2", Global.System.Data.SqlDbType.Bit, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "Selected", Global.System.Data.DataRowVersion.Current, Nothing))
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p3", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "ColorGamutID", Global.System.Data.DataRowVersion.Original, Nothing))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
-            ' No connection string is set here. One must be supplied, or Connection assigned,
-            ' before a command runs.
             Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection
+            Me._connection.ConnectionString = Global.SybeRio.My.MySettings.Default.CEUserColorLevelsConnectionString
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -135,31 +149,38 @@ Namespace UserDefinitionsTableAdapters
             ' adapter as it was.
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(6) {}
             Me._commandCollection(0) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(0).Connection = Me.Connection
             Me._commandCollection(0).CommandText = "SELECT * FROM ColorGamut ORDER BY ColorGamutID"
             Me._commandCollection(1) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(1).Connection = Me.Connection
             Me._commandCollection(1).CommandText = "SELECT * FROM ColorGamut WHERE ColorGamutID = @Param1"
             ' Arguments after the type are size, direction, nullable flag, precision, scale,
             ' source column, row version and value. The source column matters only when the
             ' adapter maps a DataRow; here the value is set directly.
             Me._commandCollection(1).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, false, CType(10,Byte), CType(0,Byte), "ColorGamutID", Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(2) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(2).Connection = Me.Connection
             Me._commandCollection(2).CommandText = "DELETE FROM ColorGamut WHERE (ColorGamutID = @P1)"
             Me._commandCollection(2).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@P1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, false, CType(10,Byte), CType(0,Byte), Nothing, Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(3) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(3).Connection = Me.Connection
             ' ColorGamutID is not in the column list, so it is left for the database to supply.
             ' Insert returns only the affected-row count, not the new ID.
             Me._commandCollection(3).CommandText = "INSERT INTO ColorGamut (Description, Selected) VALUES (@P1,@P2)"
             Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@P1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, false, CType(0,Byte), CType(0,Byte), Nothing, Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@P2", Global.System.Data.SqlDbType.Bit, 0, Global.System.Data.ParameterDirection.Input, false, CType(1,Byte), CType(0,Byte), Nothing, Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(4) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(4).Connection = Me.Connection
             Me._commandCollection(4).CommandText = "UPDATE ColorGamut SET Description = @P1, Selected = @P2 WHERE (ColorGamutID = @P3)"
             Me._commandCollection(4).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@P1", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, false, CType(0,Byte), CType(0,Byte), Nothing, Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(4).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@P2", Global.System.Data.SqlDbType.Bit, 0, Global.System.Data.ParameterDirection.Input, false, CType(1,Byte), CType(0,Byte), Nothing, Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(4).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@P3", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, false, CType(10,Byte), CType(0,Byte), Nothing, Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(5) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(5).Connection = Me.Connection
             Me._commandCollection(5).CommandText = "DELETE FROM ColorGamut WHERE (ColorGamutID = @Param1)"
             Me._commandCollection(5).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, false, CType(10,Byte), CType(0,Byte), "ColorGamutID", Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(6) = New Global.System.Data.SqlServerCe.SqlCeCommand
+            Me._commandCollection(6).Connection = Me.Connection
             ' Touches only Selected, so Description stays as stored.
             Me._commandCollection(6).CommandText = "UPDATE ColorGamut SET Selected = @Param1 WHERE (ColorGamutID = @Param2)"
             Me._commandCollection(6).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param1", Global.System.Data.SqlDbType.Bit, 0, Global.System.Data.ParameterDirection.Input, false, CType(1,Byte), CType(0,Byte), "Selected", Global.System.Data.DataRowVersion.Current, Nothing))
@@ -228,9 +249,9 @@ Namespace UserDefinitionsTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataTable As UserDefinitions.ColorGamutDataTable) As Integer
-            ' Sends pending row changes through whatever InsertCommand, UpdateCommand and
-            ' DeleteCommand the adapter holds. InitAdapter sets none of them; they exist only
-            ' after Insert, Update(p1, p2, p3) or Delete has run on this instance.
+            ' Sends pending row changes through the adapter's InsertCommand, UpdateCommand and
+            ' DeleteCommand; Insert, Update(p1, p2, p3) and Delete put their own commands there
+            ' once they have run on this instance.
             Return Me.Adapter.Update(dataTable)
         End Function
         

@@ -17,7 +17,7 @@ CREATE TABLE [Levels] (
 );
 CREATE TABLE [ColorGamut] (
     [ColorGamutID] INTEGER PRIMARY KEY AUTOINCREMENT,
-    [ColorGamutDescription] nvarchar(50) COLLATE NOCASE,
+    [Description] nvarchar(50) COLLATE NOCASE,
     [Selected] bit NOT NULL DEFAULT 0
 );
 CREATE TABLE [ColorGamutVertex] (
