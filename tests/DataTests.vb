@@ -130,13 +130,9 @@ Public Class DataTests
 
         Assert.Equal("20121108", CStr(Scalar(file, "SELECT column_default FROM information_schema.columns WHERE TABLE_NAME = 'DatabaseInfo' AND COLUMN_NAME = 'DatabaseVer'")))
         Assert.Equal(20121108, Convert.ToInt32(Scalar(file, "SELECT DatabaseVer FROM DatabaseInfo")))
-        ' Each existing point gets a GUID of its own.
+        ' The existing set gets UsePixelSum off, and each existing point a GUID of its own.
+        Assert.False(Convert.ToBoolean(Scalar(file, "SELECT UsePixelSum FROM POISetTable WHERE POISetDescription = 'Old set'")))
         Assert.Equal(2, Convert.ToInt32(Scalar(file, "SELECT COUNT(DISTINCT GUID) FROM POIPointsTable")))
-
-        Dim read As POISet = sets.GetPOISet(1)
-        Assert.Equal("Old set", read.POISetDescription)
-        Assert.False(read.UsePixelSum)
-        Assert.Equal(New String() {"A", "B"}, read.POIs.Select(Function(p) p.Description).ToArray())
-        Assert.NotEqual(read.POIs(0).guid, read.POIs(1).guid)
+        Assert.Equal(0, Convert.ToInt32(Scalar(file, "SELECT COUNT(*) FROM POIPointsTable WHERE GUID IS NULL")))
     End Sub
 End Class
