@@ -1,7 +1,23 @@
+''' <summary>
+''' How an image plane is stored. OldUShort is 0 and the default; JPG, Bitmap8, Uncompressed and
+''' Legacy are the names the measurement code uses for JPEG50, PNG8, None and OldUShort.
+''' </summary>
 Public Enum CompressedFormat
-    [JPG]
-    [PNG]
-    [GIF]
+    OldUShort
+    ICSharpUShort
+    ICSharpShort
+    ICSharpSingle
+    JPEG50
+    PNG8
+    PNG16
+    ColorJPEG
+    None
+    [JPG] = JPEG50
+    [PNG] = 9
+    [GIF] = 10
+    Bitmap8 = PNG8
+    Uncompressed = None
+    Legacy = OldUShort
 End Enum
 
 ''' <summary>
@@ -19,7 +35,8 @@ Public Enum PhotoUnitTypeA
     FootLambert = PhotometricUnitType.Luminance_FootLambert
 End Enum
 
-Namespace UnSafe
+Namespace Global.SybeRioCS
+Partial Public Class UnSafe
 Public Enum CalcBinResult
     Success
     FailColStartIsLargerThanCircleBounds
@@ -32,6 +49,7 @@ Public Enum CalcBinResult
     FailRowEndIsSmallerThanCircleBounds
     UnknownError
 End Enum
+End Class
 End Namespace
 
 Public Enum XYColorSpace
@@ -45,12 +63,14 @@ Public Enum XYColorSpace
     sRGB
 End Enum
 
-Namespace UnSafe
+Namespace Global.SybeRioCS
+Partial Public Class UnSafe
 Public Enum FitFuncType
     Linear
     Power
     Logarithmic
 End Enum
+End Class
 End Namespace
 
 
