@@ -19,7 +19,6 @@ Public Enum PhotoUnitTypeA
     FootLambert = PhotometricUnitType.Luminance_FootLambert
 End Enum
 
-Namespace UnSafe
 Public Enum CalcBinResult
     Success
     FailColStartIsLargerThanCircleBounds
@@ -32,7 +31,6 @@ Public Enum CalcBinResult
     FailRowEndIsSmallerThanCircleBounds
     UnknownError
 End Enum
-End Namespace
 
 Public Enum XYColorSpace
     NoColorSpace
@@ -45,13 +43,11 @@ Public Enum XYColorSpace
     sRGB
 End Enum
 
-Namespace UnSafe
 Public Enum FitFuncType
     Linear
     Power
     Logarithmic
 End Enum
-End Namespace
 
 
 Public Enum GoniometerType
