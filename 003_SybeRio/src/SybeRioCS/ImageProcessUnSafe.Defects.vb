@@ -403,7 +403,7 @@ Namespace Global.SybeRioCS
                     If Map(x, y) <> 0 Then Found.Add(New Point(x, y))
                 Next
             Next
-            For Each Img As Single(,) In New Single(,)() {Img1, Img2, Img3}
+            For Each Img As Single(,) In New List(Of Single(,)) From {Img1, Img2, Img3}
                 If Img IsNot Nothing Then ReplacePixels(Img, Map, Found, Mode, AvgFilter, FilterSize, Single.MinValue)
             Next
             Return Found

@@ -175,6 +175,16 @@ Namespace Global.SybeRioCS
             Return Result
         End Function
 
+        ''' <summary>The two-mask Convolution of a Short image.</summary>
+        Public Shared Function Convolution(ByVal ImgArr As Short(,), ByVal MaskArr1 As Single(,), ByVal MaskArr2 As Single(,)) As Short(,)
+            Return ToShort(Convolution(ToSingle(ImgArr), MaskArr1, MaskArr2))
+        End Function
+
+        ''' <summary>The two-mask, block-size Convolution of a Short image.</summary>
+        Public Shared Function Convolution(ByVal ImgArr As Short(,), ByVal MaskArr1 As Single(,), ByVal MaskArr2 As Single(,), ByVal BlockSize As Size) As Short(,)
+            Return ToShort(Convolution(ToSingle(ImgArr), MaskArr1, MaskArr2, BlockSize))
+        End Function
+
         ''' <summary>Convolution with a 3 x 3 kernel; any other size returns Nothing.</summary>
         Public Shared Function Convolution3x3(ByVal ImgArr As Single(,), ByVal Kernel As Single(,)) As Single(,)
             If Kernel Is Nothing OrElse Kernel.GetUpperBound(0) <> 2 OrElse Kernel.GetUpperBound(1) <> 2 Then Return Nothing

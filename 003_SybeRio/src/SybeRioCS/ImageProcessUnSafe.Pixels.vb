@@ -185,6 +185,61 @@ Namespace Global.SybeRioCS
             Next
         End Sub
 
+        Public Shared Sub CeilingImage(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Replacement As Short, ByVal Rect As Rectangle)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0, 0, Rect, True)
+        End Sub
+
+        ''' <summary>
+        ''' Thresholds three channels by the first, in place: where Img1 in Rect is below Threshold,
+        ''' Img1, Img2 and Img3 are set to Replacement1, 2 and 3.
+        ''' </summary>
+        Public Shared Sub ThresholdImage(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Threshold As Short, ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v < Threshold, Replacement1, Replacement2, Replacement3, Rect, True)
+        End Sub
+
+        ''' <summary>As the three channel ThresholdImage, for Img1 above Threshold.</summary>
+        Public Shared Sub CeilingImage(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Threshold As Short, ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v > Threshold, Replacement1, Replacement2, Replacement3, Rect, True)
+        End Sub
+
+        ''' <summary>ThresholdImage applied to the pixels outside Rect instead of inside.</summary>
+        Public Shared Sub ThresholdBorder(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Replacement As Short, ByVal Rect As Rectangle)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v < Threshold, Replacement, 0, 0, Rect, False)
+        End Sub
+
+        ''' <summary>CeilingImage applied to the pixels outside Rect instead of inside.</summary>
+        Public Shared Sub CeilingBorder(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Replacement As Short, ByVal Rect As Rectangle)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0, 0, Rect, False)
+        End Sub
+
+        Public Shared Sub ThresholdBorder(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Threshold As Short, ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v < Threshold, Replacement1, Replacement2, Replacement3, Rect, False)
+        End Sub
+
+        Public Shared Sub CeilingBorder(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Threshold As Short, ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v > Threshold, Replacement1, Replacement2, Replacement3, Rect, False)
+        End Sub
+
+        ''' <summary>
+        ''' Where Test holds for Img1, sets Img1, Img2 and Img3 (those given) to their replacement,
+        ''' for the pixels inside Rect (Inside) or outside it. An empty Rect is the whole image, so
+        ''' nothing lies outside it.
+        ''' </summary>
+        Private Shared Sub ApplyInOut(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Test As Func(Of Short, Boolean), ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle, ByVal Inside As Boolean)
+            If Img1 Is Nothing Then Return
+            Dim L, T, R, B As Integer
+            GetBounds(Rect, Img1.GetUpperBound(0) + 1, Img1.GetUpperBound(1) + 1, L, T, R, B)
+            For y As Integer = 0 To Img1.GetUpperBound(1)
+                For x As Integer = 0 To Img1.GetUpperBound(0)
+                    Dim IsIn As Boolean = x >= L And x <= R And y >= T And y <= B
+                    If IsIn <> Inside OrElse Not Test(Img1(x, y)) Then Continue For
+                    Img1(x, y) = Replacement1
+                    If Img2 IsNot Nothing Then Img2(x, y) = Replacement2
+                    If Img3 IsNot Nothing Then Img3(x, y) = Replacement3
+                Next
+            Next
+        End Sub
+
         ''' <summary>Sets every value to Value, in place.</summary>
         Public Shared Sub InitializeImage(ByVal ImgArr As Single(,), ByVal Value As Single)
             If ImgArr Is Nothing Then Return

@@ -343,13 +343,13 @@ Namespace Global.SybeRioCS
             Return CSng(Sum)
         End Function
 
-        Public Shared Function GetPixelSum(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByRef PixelCount As Integer) As Single
-            Dim Sum As Double = 0
+        Public Shared Function GetPixelSum(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByRef PixelCount As Integer) As Long
+            Dim Sum As Long = 0
             PixelCount = 0
             For Each v As Short In ImgArr
                 If v > Threshold Then Sum += v : PixelCount += 1
             Next
-            Return CSng(Sum)
+            Return Sum
         End Function
 
         ''' <summary>The smallest value.</summary>
