@@ -7,7 +7,6 @@ Namespace Global.SybeRioCS
     ''' pixels of the searched array, (Col, Row). The defect searches of ImageProcessUnSafe fill
     ''' every member through SetPixels; a Defect built by hand carries only what its maker sets.
     ''' </summary>
-    <Serializable()>
     Public Class Defect
         Private mPixelList As New List(Of Point)
         Private mBoundingBox As Rectangle

@@ -33,7 +33,6 @@ Namespace Global.SybeRioCS.Fourier
     ''' A single precision complex number. Re and Im are fields, so they can be set on array
     ''' elements in place.
     ''' </summary>
-    <Serializable()>
     Public Structure ComplexF
         Public Re As Single
         Public Im As Single

@@ -186,7 +186,7 @@ Namespace Global.SybeRioCS
         End Sub
 
         Public Shared Sub CeilingImage(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Replacement As Short, ByVal Rect As Rectangle)
-            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0, 0, Rect, True)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0S, 0S, Rect, True)
         End Sub
 
         ''' <summary>
@@ -204,12 +204,12 @@ Namespace Global.SybeRioCS
 
         ''' <summary>ThresholdImage applied to the pixels outside Rect instead of inside.</summary>
         Public Shared Sub ThresholdBorder(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Replacement As Short, ByVal Rect As Rectangle)
-            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v < Threshold, Replacement, 0, 0, Rect, False)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v < Threshold, Replacement, 0S, 0S, Rect, False)
         End Sub
 
         ''' <summary>CeilingImage applied to the pixels outside Rect instead of inside.</summary>
         Public Shared Sub CeilingBorder(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Replacement As Short, ByVal Rect As Rectangle)
-            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0, 0, Rect, False)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0S, 0S, Rect, False)
         End Sub
 
         Public Shared Sub ThresholdBorder(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Threshold As Short, ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle)
@@ -220,18 +220,42 @@ Namespace Global.SybeRioCS
             ApplyInOut(Img1, Img2, Img3, Function(v) v > Threshold, Replacement1, Replacement2, Replacement3, Rect, False)
         End Sub
 
+        Public Shared Sub ThresholdImage(ByVal Img1 As Single(,), ByVal Img2 As Single(,), ByVal Img3 As Single(,), ByVal Threshold As Single, ByVal Replacement1 As Single, ByVal Replacement2 As Single, ByVal Replacement3 As Single, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v < Threshold, Replacement1, Replacement2, Replacement3, Rect, True)
+        End Sub
+
+        Public Shared Sub CeilingImage(ByVal Img1 As Single(,), ByVal Img2 As Single(,), ByVal Img3 As Single(,), ByVal Threshold As Single, ByVal Replacement1 As Single, ByVal Replacement2 As Single, ByVal Replacement3 As Single, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v > Threshold, Replacement1, Replacement2, Replacement3, Rect, True)
+        End Sub
+
+        Public Shared Sub ThresholdBorder(ByVal ImgArr As Single(,), ByVal Threshold As Single, ByVal Replacement As Single, ByVal Rect As Rectangle)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v < Threshold, Replacement, 0.0F, 0.0F, Rect, False)
+        End Sub
+
+        Public Shared Sub CeilingBorder(ByVal ImgArr As Single(,), ByVal Threshold As Single, ByVal Replacement As Single, ByVal Rect As Rectangle)
+            ApplyInOut(ImgArr, Nothing, Nothing, Function(v) v > Threshold, Replacement, 0.0F, 0.0F, Rect, False)
+        End Sub
+
+        Public Shared Sub ThresholdBorder(ByVal Img1 As Single(,), ByVal Img2 As Single(,), ByVal Img3 As Single(,), ByVal Threshold As Single, ByVal Replacement1 As Single, ByVal Replacement2 As Single, ByVal Replacement3 As Single, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v < Threshold, Replacement1, Replacement2, Replacement3, Rect, False)
+        End Sub
+
+        Public Shared Sub CeilingBorder(ByVal Img1 As Single(,), ByVal Img2 As Single(,), ByVal Img3 As Single(,), ByVal Threshold As Single, ByVal Replacement1 As Single, ByVal Replacement2 As Single, ByVal Replacement3 As Single, ByVal Rect As Rectangle)
+            ApplyInOut(Img1, Img2, Img3, Function(v) v > Threshold, Replacement1, Replacement2, Replacement3, Rect, False)
+        End Sub
+
         ''' <summary>
         ''' Where Test holds for Img1, sets Img1, Img2 and Img3 (those given) to their replacement,
         ''' for the pixels inside Rect (Inside) or outside it. An empty Rect is the whole image, so
         ''' nothing lies outside it.
         ''' </summary>
-        Private Shared Sub ApplyInOut(ByVal Img1 As Short(,), ByVal Img2 As Short(,), ByVal Img3 As Short(,), ByVal Test As Func(Of Short, Boolean), ByVal Replacement1 As Short, ByVal Replacement2 As Short, ByVal Replacement3 As Short, ByVal Rect As Rectangle, ByVal Inside As Boolean)
+        Private Shared Sub ApplyInOut(Of T)(ByVal Img1 As T(,), ByVal Img2 As T(,), ByVal Img3 As T(,), ByVal Test As Func(Of T, Boolean), ByVal Replacement1 As T, ByVal Replacement2 As T, ByVal Replacement3 As T, ByVal Rect As Rectangle, ByVal Inside As Boolean)
             If Img1 Is Nothing Then Return
-            Dim L, T, R, B As Integer
-            GetBounds(Rect, Img1.GetUpperBound(0) + 1, Img1.GetUpperBound(1) + 1, L, T, R, B)
+            Dim L, Tp, R, B As Integer
+            GetBounds(Rect, Img1.GetUpperBound(0) + 1, Img1.GetUpperBound(1) + 1, L, Tp, R, B)
             For y As Integer = 0 To Img1.GetUpperBound(1)
                 For x As Integer = 0 To Img1.GetUpperBound(0)
-                    Dim IsIn As Boolean = x >= L And x <= R And y >= T And y <= B
+                    Dim IsIn As Boolean = x >= L And x <= R And y >= Tp And y <= B
                     If IsIn <> Inside OrElse Not Test(Img1(x, y)) Then Continue For
                     Img1(x, y) = Replacement1
                     If Img2 IsNot Nothing Then Img2(x, y) = Replacement2

@@ -6,9 +6,8 @@ Namespace Global.SybeRioCS
     ''' Array level image processing behind SybeRio.ImageProcess. Images are two dimensional arrays
     ''' indexed (Col, Row). A Rectangle region is read inclusively, with Right and Bottom on the last
     ''' pixel, and an empty Rectangle (Nothing, or zero width and height) stands for the whole image.
-    ''' Functions named ...Image or taking an array ByRef without returning one change the array in
-    ''' place; the others return a new array and leave their input alone. Short results are rounded
-    ''' and limited to the Short range.
+    ''' Subs change the array they are given in place; Functions return a new array and leave their
+    ''' input alone. Short results are rounded and limited to the Short range.
     ''' </summary>
     Partial Public Class ImageProcessUnSafe
 
@@ -28,7 +27,7 @@ Namespace Global.SybeRioCS
 
         ''' <summary>The surround value a pixel is compared with.</summary>
         Public Enum AverageFilter
-            ''' <summary>The pixel is compared with 0, so its own value is its contrast.</summary>
+            ''' <summary>No local filter: the mean of the whole region searched.</summary>
             None = 0
             ''' <summary>The mean of the surround.</summary>
             Sum = 1

@@ -192,6 +192,10 @@ Namespace Global.SybeRioCS
             Return GetBlockAvgEllipse(ArrX, ArrY, ArrZ, Region, Threshold, Count, AvgX, AvgZ)
         End Function
 
+        Public Shared Function GetBlockAvgCircle(ByVal ArrX As Short(,), ByVal ArrY As Short(,), ByVal ArrZ As Short(,), ByVal Region As RectangleF, ByVal Threshold As Short, ByRef Count As Integer, ByRef AvgX As Single, ByRef AvgZ As Single) As Single
+            Return GetBlockAvgEllipse(ArrX, ArrY, ArrZ, Region, Threshold, Count, AvgX, AvgZ)
+        End Function
+
         ''' <summary>Sum of the pixels in the ellipse inscribed in Region; PixelCount returns how many.</summary>
         Public Shared Function GetBlockSumEllipse(ByVal ImgArr As Single(,), ByVal Region As RectangleF, ByRef PixelCount As Integer) As Single
             Return EllipseSum(Wrap(ImgArr), Region, False, PixelCount)
@@ -215,6 +219,14 @@ Namespace Global.SybeRioCS
         End Function
 
         Public Shared Function GetABSBlockSumCircle(ByVal ImgArr As Single(,), ByVal Region As RectangleF, ByRef PixelCount As Integer) As Single
+            Return EllipseSum(Wrap(ImgArr), Region, True, PixelCount)
+        End Function
+
+        Public Shared Function GetBlockSumCircle(ByVal ImgArr As Short(,), ByVal Region As RectangleF, ByRef PixelCount As Integer) As Single
+            Return EllipseSum(Wrap(ImgArr), Region, False, PixelCount)
+        End Function
+
+        Public Shared Function GetABSBlockSumCircle(ByVal ImgArr As Short(,), ByVal Region As RectangleF, ByRef PixelCount As Integer) As Single
             Return EllipseSum(Wrap(ImgArr), Region, True, PixelCount)
         End Function
 

@@ -176,6 +176,37 @@ Namespace Global.SybeRioCS
             Return Result
         End Function
 
+        ''' <summary>
+        ''' Counts from Single values at ScaleFactor units per count (count = value / ScaleFactor,
+        ''' limited to the Short range). A ScaleFactor of 0 or below is first chosen so that the
+        ''' peak becomes 32767, and returned: the peak is the largest magnitude, or with NumSigmas
+        ''' above 0 the mean plus NumSigmas standard deviations, so a few bright pixels do not take
+        ''' up the range (they are limited instead). An image of zeros gets a ScaleFactor of 1.
+        ''' </summary>
+        Public Shared Function SingleToShort(ByVal ImgArr As Single(,), ByVal NumSigmas As Single, ByRef ScaleFactor As Single) As Short(,)
+            If ImgArr Is Nothing Then Return Nothing
+            If ScaleFactor <= 0 Then
+                Dim Peak As Double
+                If NumSigmas > 0 Then
+                    Dim Mean As Single
+                    Dim Sd As Single = CalcStdDev(ImgArr, Mean)
+                    Peak = Mean + NumSigmas * Sd
+                Else
+                    For Each v As Single In ImgArr
+                        Peak = Math.Max(Peak, Math.Abs(v))
+                    Next
+                End If
+                ScaleFactor = If(Peak > 0, CSng(Peak / Short.MaxValue), 1.0F)
+            End If
+            Dim Result(ImgArr.GetUpperBound(0), ImgArr.GetUpperBound(1)) As Short
+            For y As Integer = 0 To ImgArr.GetUpperBound(1)
+                For x As Integer = 0 To ImgArr.GetUpperBound(0)
+                    Result(x, y) = ImageProcessUnSafe.ClampShort(ImgArr(x, y) / CDbl(ScaleFactor))
+                Next
+            Next
+            Return Result
+        End Function
+
         ''' <summary>Unsigned counts to Short; values above 32767 are limited to 32767.</summary>
         Public Shared Function UShortToShort(ByVal ImgArr As UShort(,)) As Short(,)
             If ImgArr Is Nothing Then Return Nothing
@@ -347,6 +378,29 @@ Namespace Global.SybeRioCS
             Dim Sum As Long = 0
             PixelCount = 0
             For Each v As Short In ImgArr
+                If v > Threshold Then Sum += v : PixelCount += 1
+            Next
+            Return Sum
+        End Function
+
+        ''' <summary>The largest value of the three arrays (those given); Min returns the smallest.</summary>
+        Public Shared Function GetMaxValue(ByVal ArrX As Single(,), ByVal ArrY As Single(,), ByVal ArrZ As Single(,), ByRef Min As Single) As Single
+            Dim Max As Single = Single.MinValue
+            Min = Single.MaxValue
+            For Each Arr As Single(,) In New List(Of Single(,)) From {ArrX, ArrY, ArrZ}
+                If Arr Is Nothing Then Continue For
+                For Each v As Single In Arr
+                    If v > Max Then Max = v
+                    If v < Min Then Min = v
+                Next
+            Next
+            Return Max
+        End Function
+
+        Public Shared Function GetPixelSum(ByVal ImgArr As UShort(,), ByVal Threshold As Integer, ByRef PixelCount As Integer) As Long
+            Dim Sum As Long = 0
+            PixelCount = 0
+            For Each v As UShort In ImgArr
                 If v > Threshold Then Sum += v : PixelCount += 1
             Next
             Return Sum
