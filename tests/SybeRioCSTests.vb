@@ -9,7 +9,7 @@ Imports SybeRioCS
 Public Class SybeRioCSTests
 
     ''' <summary>An image of NbrCols x NbrRows indexed (col, row).</summary>
-    Private Shared Function Image(ByVal NbrCols As Integer, ByVal NbrRows As Integer, ByVal Value As Func(Of Integer, Integer, Single)) As Single(,)
+    Private Shared Function MakeImage(ByVal NbrCols As Integer, ByVal NbrRows As Integer, ByVal Value As Func(Of Integer, Integer, Single)) As Single(,)
         Dim Result(NbrCols - 1, NbrRows - 1) As Single
         For y As Integer = 0 To NbrRows - 1
             For x As Integer = 0 To NbrCols - 1
@@ -39,14 +39,14 @@ Public Class SybeRioCSTests
     Public Sub BinAveragesEachBlock()
         ' Columns 0..3, rows 0..1, value col + 10·row: the 2 x 2 blocks average to
         ' (0 + 1 + 10 + 11) / 4 = 5.5 and (2 + 3 + 12 + 13) / 4 = 7.5.
-        Dim m As MeasurementF = Mono(Image(4, 2, Function(x, y) x + 10 * y))
+        Dim m As MeasurementF = Mono(MakeImage(4, 2, Function(x, y) x + 10 * y))
         Dim binned As MeasurementF = ImageProcess.Bin(m, TristimType.Y, New Size(2, 2), True)
         AssertImage(New Single(,) {{5.5F}, {7.5F}}, binned(MeasurementBase.TristimlusType.TrisY))
     End Sub
 
     <Fact>
     Public Sub BinWithoutAveragingKeepsTopLeftPixelOfEachBlock()
-        Dim m As MeasurementF = Mono(Image(4, 2, Function(x, y) x + 10 * y))
+        Dim m As MeasurementF = Mono(MakeImage(4, 2, Function(x, y) x + 10 * y))
         Dim binned As MeasurementF = ImageProcess.Bin(m, TristimType.Y, New Size(2, 2), False)
         AssertImage(New Single(,) {{0.0F}, {2.0F}}, binned(MeasurementBase.TristimlusType.TrisY))
     End Sub
@@ -54,7 +54,7 @@ Public Class SybeRioCSTests
     <Fact>
     Public Sub BinDropsPixelsBeyondTheLastWholeBlock()
         ' 5 columns binned by 2 give 2 columns; column 4 is dropped.
-        Dim m As MeasurementF = Mono(Image(5, 1, Function(x, y) x))
+        Dim m As MeasurementF = Mono(MakeImage(5, 1, Function(x, y) x))
         Dim binned As MeasurementF = ImageProcess.Bin(m, TristimType.Y, New Size(2, 1), True)
         AssertImage(New Single(,) {{0.5F}, {2.5F}}, binned(MeasurementBase.TristimlusType.TrisY))
     End Sub
@@ -66,7 +66,7 @@ Public Class SybeRioCSTests
     ''' <summary>Rows 9 1 8 / 2 7 3 / 6 4 100.</summary>
     Private Shared Function MedianImage() As Single(,)
         Dim v As Single() = {9, 1, 8, 2, 7, 3, 6, 4, 100}
-        Return Image(3, 3, Function(x, y) v(y * 3 + x))
+        Return MakeImage(3, 3, Function(x, y) v(y * 3 + x))
     End Function
 
     <Fact>
@@ -106,7 +106,7 @@ Public Class SybeRioCSTests
     Public Sub RotateSpecialTurnsAQuarterClockwise()
         ' 1 2 3 / 4 5 6 turned a quarter clockwise is 4 1 / 5 2 / 6 3, and the centre (1, 1)
         ' becomes (NbrRows - 1 - 1, 1) = (0, 1).
-        Dim m As MeasurementF = Mono(Image(3, 2, Function(x, y) 1 + x + 3 * y))
+        Dim m As MeasurementF = Mono(MakeImage(3, 2, Function(x, y) 1 + x + 3 * y))
         m.CenterCol = 1
         m.CenterRow = 1
         Dim result As MeasurementF = ImageProcess.RotateSpecial(m, ImageProcessUnSafe.RotateAngle.Rot90Grad)
@@ -118,7 +118,7 @@ Public Class SybeRioCSTests
     <Fact>
     Public Sub RotateByNinetyDegreesMatchesTheQuarterTurn()
         ' 1 2 3 / 4 5 6 / 7 8 9 about its centre: 7 4 1 / 8 5 2 / 9 6 3; nothing is cropped.
-        Dim m As MeasurementF = Mono(Image(3, 3, Function(x, y) 1 + x + 3 * y))
+        Dim m As MeasurementF = Mono(MakeImage(3, 3, Function(x, y) 1 + x + 3 * y))
         m.CenterCol = 1
         m.CenterRow = 1
         Dim result As MeasurementF = ImageProcess.Rotate(m, 90)
@@ -133,7 +133,7 @@ Public Class SybeRioCSTests
 
     <Fact>
     Public Sub FourierTransformRoundTripGivesTheImageBack()
-        Dim img As Single(,) = Image(4, 4, Function(x, y) x * x + 3 * y + 1)
+        Dim img As Single(,) = MakeImage(4, 4, Function(x, y) x * x + 3 * y + 1)
         Dim forward As New FourierTransform(img)
         forward.Execute()
         ' The zero frequency sits at the centre, element 2 · 4 + 2, and is the sum of the image,
@@ -148,7 +148,7 @@ Public Class SybeRioCSTests
     <Fact>
     Public Sub FourierTransformPadsToAPowerOfTwoAndCropsBack()
         ' A 3 x 3 image is padded with zeros to 4 x 4 and cut back to 3 x 3 by the inverse.
-        Dim img As Single(,) = Image(3, 3, Function(x, y) 1 + x + 3 * y)
+        Dim img As Single(,) = MakeImage(3, 3, Function(x, y) 1 + x + 3 * y)
         Dim forward As New FourierTransform(img, Fourier.PaddingMethod.None)
         forward.Execute()
         Assert.Equal(New Size(4, 4), forward.NewSize)
@@ -213,7 +213,7 @@ Public Class SybeRioCSTests
     Public Sub PolynomialSurfaceFitCentresAndFitsABilinearSurface()
         ' z = 1 + 2x + 3y + 0.5xy on 5 x 4 is centred at (2, 1.5): with u = x - 2 and v = y - 1.5
         ' it reads 11 + 4v + 2.75u + 0.5uv, stored (x degree, y degree) as 11, 4, 2.75, 0.5.
-        Dim z As Single(,) = Image(5, 4, Function(x, y) 1 + 2 * x + 3 * y + 0.5F * x * y)
+        Dim z As Single(,) = MakeImage(5, 4, Function(x, y) 1 + 2 * x + 3 * y + 0.5F * x * y)
         Dim fit As New PolynomialSurfaceFit(z, 1)
         Assert.Equal(2.0, fit.CenterCol, 6)
         Assert.Equal(1.5, fit.CenterRow, 6)
@@ -228,7 +228,7 @@ Public Class SybeRioCSTests
     Public Sub PolynomialSurfaceFitCanLeaveZeroPixelsOut()
         ' A hole of 0 at (1, 1) is left out with NonZeroOnly, so the fit there is the surface's
         ' 1 + 2 + 3 + 0.5 = 6.5; fitted with the hole the plane is pulled away from it.
-        Dim z As Single(,) = Image(5, 4, Function(x, y) 1 + 2 * x + 3 * y + 0.5F * x * y)
+        Dim z As Single(,) = MakeImage(5, 4, Function(x, y) 1 + 2 * x + 3 * y + 0.5F * x * y)
         z(1, 1) = 0
         Assert.Equal(6.5F, New PolynomialSurfaceFit(z, 1, True).FitImage()(1, 1), 3)
         Assert.NotEqual(6.5F, New PolynomialSurfaceFit(z, 1, False).FitImage()(1, 1))
@@ -241,7 +241,7 @@ Public Class SybeRioCSTests
     <Fact>
     Public Sub AbsWithETrisAllWorksOnEveryChannel()
         ' eTrisAll is the same selection as All, as GetROIDefectList relies on.
-        Dim m As New MeasurementF(Image(2, 1, Function(x, y) -1), Image(2, 1, Function(x, y) -2), Image(2, 1, Function(x, y) -3))
+        Dim m As New MeasurementF(MakeImage(2, 1, Function(x, y) -1), MakeImage(2, 1, Function(x, y) -2), MakeImage(2, 1, Function(x, y) -3))
         Dim result As MeasurementF = ImageProcess.Abs(m, TristimType.eTrisAll)
         Assert.Equal(1.0F, result(MeasurementBase.TristimlusType.TrisX)(1, 0))
         Assert.Equal(2.0F, result(MeasurementBase.TristimlusType.TrisY)(1, 0))
@@ -253,9 +253,9 @@ Public Class SybeRioCSTests
         ' SpatialFilter passes CType(3, TristimType) for a plain convolution. With a 3 x 3 mean
         ' kernel and the edge pixel repeated: centre of 1..9 is 5; corner (0, 0) is
         ' (4·1 + 2·2 + 2·4 + 5) / 9 = 21 / 9. X and Z are 2 and 3 times Y.
-        Dim y As Single(,) = Image(3, 3, Function(c, r) 1 + c + 3 * r)
-        Dim m As New MeasurementF(Image(3, 3, Function(c, r) 2 * y(c, r)), y, Image(3, 3, Function(c, r) 3 * y(c, r)))
-        Dim kernel As Single(,) = Image(3, 3, Function(c, r) 1 / 9.0F)
+        Dim y As Single(,) = MakeImage(3, 3, Function(c, r) 1 + c + 3 * r)
+        Dim m As New MeasurementF(MakeImage(3, 3, Function(c, r) 2 * y(c, r)), y, MakeImage(3, 3, Function(c, r) 3 * y(c, r)))
+        Dim kernel As Single(,) = MakeImage(3, 3, Function(c, r) 1 / 9.0F)
         Dim result As MeasurementF = ImageProcess.Convolution(m, CType(3, TristimType), kernel)
         Assert.Equal(5.0F, result(MeasurementBase.TristimlusType.TrisY)(1, 1), 4)
         Assert.Equal(21.0F / 9.0F, result(MeasurementBase.TristimlusType.TrisY)(0, 0), 4)
@@ -267,7 +267,7 @@ Public Class SybeRioCSTests
     Public Sub ThresholdRegionIncludesItsRightAndBottomEdge()
         ' Rectangle (1, 0, 1, 0) covers columns 1 and 2: only the 2 in column 2 falls below 4.
         ' An empty rectangle covers the whole row.
-        Dim row As Single(,) = Image(4, 1, Function(x, y) New Single() {1, 5, 2, 8}(x))
+        Dim row As Single(,) = MakeImage(4, 1, Function(x, y) New Single() {1, 5, 2, 8}(x))
         ImageProcess.Threshold(row, 4.0F, New Rectangle(1, 0, 1, 0))
         AssertImage(New Single(,) {{1}, {5}, {0}, {8}}, row)
         ImageProcess.Threshold(row, 4.0F, New Rectangle())
