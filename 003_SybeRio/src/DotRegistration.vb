@@ -680,7 +680,7 @@ Partial Public Class DotRegistration
             ReturnROIArray(CurrentROI).Center(M) = MaxInSearchAreaLocation
             ReturnROIArray(CurrentROI).PenColor = New Pen(mCircleColor)
             If mDrawLabels Then
-                ReturnROIArray(CurrentROI).Label = New ROILabel(CurrentROI.ToString, mCircleColor, Nothing)
+                ReturnROIArray(CurrentROI).Label = New ROILabel(CurrentROI.ToString, mCircleColor)
             End If
             If TypeOf Detector Is ROICircle Then
                 DirectCast(ReturnROIArray(CurrentROI), ROICircle).DrawCircleCrosshairs = mDrawCircleCrosshairs

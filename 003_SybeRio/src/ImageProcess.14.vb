@@ -679,7 +679,7 @@ Partial Public Class ImageProcess
             End If
 
             ' The label text is the name of the defect kind, drawn in the pen's colour.
-            defect.Label = New ROILabel(defect.DefectEnum.ToString, defect.PenColor.Color, Nothing)
+            defect.Label = New ROILabel(defect.DefectEnum.ToString, defect.PenColor.Color)
         Next
 
 

@@ -186,7 +186,7 @@ Partial Public Class ImageProcess
       End If
 
       'reset Label to the defect type
-      Dot.Label = New ROILabel(Dot.DefectEnum.ToString, Dot.PenColor.Color, Nothing)
+      Dot.Label = New ROILabel(Dot.DefectEnum.ToString, Dot.PenColor.Color)
 
     Next
 

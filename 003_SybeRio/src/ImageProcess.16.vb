@@ -621,7 +621,7 @@ Partial Public Class ImageProcess
                 ' "dxy = 0.0123" after rounding to 4 decimals.
                 If colorBlob.PixelList.Count > 100 Then
                     Dim unit As String = referencePrefix & Math.Round(colorBlob.Value, 4).ToString
-                    colorBlob.Label = New ROILabel(unit, pen.Color, Nothing)
+                    colorBlob.Label = New ROILabel(unit, pen.Color)
                 End If
 
                 BlobList.Add(colorBlob)

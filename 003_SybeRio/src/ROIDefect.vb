@@ -13,6 +13,41 @@ Public Class ROIDefect
     Public Sub New()
         mROIEllipse = New ROIEllipse
     End Sub
+    ''' <summary>
+    ''' A defect found by the SybeRioCS searches, whose pixels are (Col, Row) of m's arrays: the
+    ''' pixels are kept in meters about m's centre, as everywhere in this class, and the equivalent
+    ''' ellipse, bounding box, area and centre follow from them. Value, tristimulus channel and pen
+    ''' come from the defect.
+    ''' </summary>
+    Public Sub New(ByVal Defect As SybeRioCS.Defect, ByVal m As MeasurementBase)
+        Me.New(Defect.PixelList, m)
+        mValue = Defect.Value
+        mTristimulusType = Defect.TristimulusType
+        If Defect.PenColor IsNot Nothing Then mPenColor = Defect.PenColor
+        If Defect.PixelList IsNot Nothing AndAlso Defect.PixelList.Count > 0 Then
+            mCentroid = m.PixelFToPhysical(Defect.Centroid)
+        End If
+    End Sub
+    ''' <summary>
+    ''' A defect made of the given pixels, (Col, Row) of m's arrays; see New(Defect, m).
+    ''' </summary>
+    Public Sub New(ByVal PixelList As List(Of System.Drawing.Point), ByVal m As MeasurementBase)
+        Me.New()
+        ContourList = New List(Of ContourLineF)
+        BinLevel = New Size(CInt(m.BinLevelCol), CInt(m.BinLevelRow))
+        ScaleFactorCol = m.ScaleFactorCol
+        ScaleFactorRow = m.ScaleFactorRow
+        CenterCol = m.CenterCol
+        CenterRow = m.CenterRow
+        If PixelList Is Nothing Then PixelList = New List(Of System.Drawing.Point)
+        Me.PixelList = GetPixelListInMeters(PixelList, m)
+        mNumPixels = PixelList.Count
+        If PixelList.Count = 0 Then Exit Sub
+
+        CalcEquivalentEllipse(m)
+        mCentroid = mGeometricCenter
+        SetPhysicalLocationMM()
+    End Sub
     Public Property ROIEllipse() As ROIEllipse
         Get
             Return mROIEllipse

@@ -9,6 +9,15 @@ Public Class ROIDotDefect
         Me.mROICircle = New ROICircle
     End Sub
 
+    ''' <summary>
+    ''' A dot from a defect found by the SybeRioCS searches: built through the ROIDefect made of the
+    ''' same pixels, with SEMU the defect's SEMU weight (SEW).
+    ''' </summary>
+    Public Sub New(ByVal Defect As SybeRioCS.Defect, ByVal m As MeasurementBase)
+        Me.New(New ROIDefect(Defect, m), m)
+        mSEMU = Defect.SEW
+    End Sub
+
     Public Sub New(ByVal ROIDefect As ROIDefect, ByVal m As MeasurementBase)
         mROICircle = New ROICircle
         mROICircle.DistanceScale = DistanceScaleType.Physical

@@ -39,7 +39,7 @@ Partial Public Class ROILineDefect
             If Me.Label IsNot Nothing Then
                 Me.Label.Label = mDefectEnum.ToString()
             Else
-                Me.Label = New ROILabel(mDefectEnum.ToString(), ROIDefect.PenColor.Color, Nothing)
+                Me.Label = New ROILabel(mDefectEnum.ToString(), ROIDefect.PenColor.Color)
             End If
         End If
         mTristimulusType = ROIDefect.TristimulusType
@@ -347,8 +347,8 @@ Partial Public Class ROILineDefect
                 ' negative side is weighted more. Example: PL = 10, PR = 4, MaxWeight = 3,
                 ' MinWeight = 1 gives (30 + 4) / 4 = 8.5. MaxWeight + MinWeight must not be zero.
                 mNeighborContrast = (DL * MaxWeight + DR * MinWeight) / (MaxWeight + MinWeight)
-                LineLeft.Label = New ROILabel(Format(Math.Round(PL, 1), "0.0") & "%", Color.HotPink, Nothing)
-                LineRight.Label = New ROILabel(Format(Math.Round(PR, 1), "0.0") & "%", Color.Green, Nothing)
+                LineLeft.Label = New ROILabel(Format(Math.Round(PL, 1), "0.0") & "%", Color.HotPink)
+                LineRight.Label = New ROILabel(Format(Math.Round(PR, 1), "0.0") & "%", Color.Green)
                 NeighborLines.Add(LineLeft.RegionOfInterest)
                 NeighborLines.Add(LineRight.RegionOfInterest)
             Else
@@ -358,7 +358,7 @@ Partial Public Class ROILineDefect
                     If PNB1 <> 0 Then
                         mNeighborContrast = 100 * (P0 - PNB1) / PNB1
                     End If
-                    LineLeft.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.HotPink, Nothing)
+                    LineLeft.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.HotPink)
                     NeighborLines.Add(LineLeft.RegionOfInterest)
                 Else
                     If LineRight IsNot Nothing Then
@@ -366,7 +366,7 @@ Partial Public Class ROILineDefect
                         If PNB1 <> 0 Then
                             mNeighborContrast = 100 * (P0 - PNB1) / PNB1
                         End If
-                        LineRight.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.Green, Nothing)
+                        LineRight.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.Green)
                         NeighborLines.Add(LineRight.RegionOfInterest)
                     End If
                 End If
@@ -420,8 +420,8 @@ Partial Public Class ROILineDefect
                     DB = PA
                 End If
                 mNeighborContrast = (DA * MaxWeight + DB * MinWeight) / (MaxWeight + MinWeight)
-                LineAbove.Label = New ROILabel(Format(Math.Round(PA, 1), "0.0") & "%", Color.HotPink, Nothing)
-                LineBelow.Label = New ROILabel(Format(Math.Round(PB, 1), "0.0") & "%", Color.Green, Nothing)
+                LineAbove.Label = New ROILabel(Format(Math.Round(PA, 1), "0.0") & "%", Color.HotPink)
+                LineBelow.Label = New ROILabel(Format(Math.Round(PB, 1), "0.0") & "%", Color.Green)
                 NeighborLines.Add(LineAbove.RegionOfInterest)
                 NeighborLines.Add(LineBelow.RegionOfInterest)
             Else
@@ -431,7 +431,7 @@ Partial Public Class ROILineDefect
                     If PNB1 <> 0 Then
                         mNeighborContrast = 100 * (P0 - PNB1) / PNB1
                     End If
-                    LineAbove.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.HotPink, Nothing)
+                    LineAbove.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.HotPink)
                     NeighborLines.Add(LineAbove.RegionOfInterest)
                 Else
                     If LineBelow IsNot Nothing Then
@@ -439,7 +439,7 @@ Partial Public Class ROILineDefect
                         If PNB1 <> 0 Then
                             mNeighborContrast = 100 * (P0 - PNB1) / PNB1
                         End If
-                        LineBelow.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.Green, Nothing)
+                        LineBelow.Label = New ROILabel(Format(Math.Round(mNeighborContrast, 1), "0.0") & "%", Color.Green)
                         NeighborLines.Add(LineBelow.RegionOfInterest)
                     End If
                 End If

@@ -55,7 +55,33 @@ Partial Public Class RegisterActiveDisplayArea
     ''' </summary>
     Private mCoeff() As Double
     Private mCropRect As Rectangle
+    ''' <summary>
+    ''' The region the corner search thresholded and cropped to, kept for display after the corner
+    ''' circles in CornerPoints.
+    ''' </summary>
+    Private mClipRectangle As ROIRectangle
 
+
+    ''' <summary>
+    ''' Defaults: CorrectDistortion, the clip threshold 30 percent of the image maximum, no
+    ''' smoothing before the crop, and corner windows starting at 5 percent of the crop rectangle.
+    ''' </summary>
+    Public Sub New()
+        Me.New(30.0F, Nothing, ModeEnum.CorrectDistortion)
+    End Sub
+
+    ''' <summary>
+    ''' ClipThreshold is read in CropMode, which starts as PercentOfMax: 30 keeps the pixels at or
+    ''' above 30 percent of the image maximum. AdditionalClipping may be Nothing.
+    ''' </summary>
+    Public Sub New(ByVal ClipThreshold As Single, ByVal AdditionalClipping As AdditionalClipping, Optional ByVal Mode As ModeEnum = ModeEnum.CorrectDistortion)
+        mClipThreshold = ClipThreshold
+        mAdditionalClipping = AdditionalClipping
+        mMode = Mode
+        mCropMode = CropModeEnum.PercentOfMax
+        mFilterSize = New Size(1, 1)
+        mCornerSearchAreaFactor = 5.0F
+    End Sub
 
     Public Property Mode() As ModeEnum
         Get
@@ -193,7 +219,7 @@ Partial Public Class RegisterActiveDisplayArea
                 ' A region 10 percent of the width by 10 percent of the height, placed at the
                 ' relative centre (0.5, 0.5) of the measurement.
                 Dim RedBoxCenter As New ROIRectangle(DistanceScaleType.Relative, 0.1F, 0.1F) With {.LocationDistanceScale = DistanceScaleType.Relative}
-                RedBoxCenter(m) = New PointF(0.5F, 0.5F)
+                RedBoxCenter.Center(m) = New PointF(0.5F, 0.5F)
                 Dim Lv As Single = m.GetColor(RedBoxCenter).Lv
                 ' Lv is divided by the same photometric factor and TrisScaleFactor that
                 ' AbsoluteValue mode divides by, so both modes compare against TrisY in the same
@@ -280,7 +306,7 @@ Partial Public Class RegisterActiveDisplayArea
                 BrightSpotThreshold = AverageValue * mBrightSpotCropThreshold / 100.0F
             Case CropModeEnum.PercentOfCenter
                 Dim RedBoxCenter As New ROIRectangle(DistanceScaleType.Relative, 0.1F, 0.1F) With {.LocationDistanceScale = DistanceScaleType.Relative}
-                RedBoxCenter(m) = New PointF(0.5F, 0.5F)
+                RedBoxCenter.Center(m) = New PointF(0.5F, 0.5F)
                 Dim Lv As Single = m.GetColor(RedBoxCenter).Lv
                 Lv /= UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit)
                 ClipValue = Lv * mClipThreshold / 100.0F
@@ -552,6 +578,29 @@ Partial Public Class RegisterActiveDisplayArea
 
 #Region "Private Function"
 
+    ''' <summary>
+    ''' Where the four measured corners (top-left, top-right, bottom-right, bottom-left, as offsets
+    ''' from the image centre in full-resolution pixels) go after correction: the corners of the
+    ''' output image, whose pixel (0, 0) lies at minus the centre, so the display fills the image.
+    ''' Example: a 2048 x 1536 image, 2 x 2 binned, centre (512, 384), gives (-1024, -768),
+    ''' (1022, -768), (1022, 766), (-1024, 766). Nothing when no measurement has been given.
+    ''' </summary>
+    Private Function GetCornerListExpected(ByVal CornerListMeasured As List(Of PointF)) As List(Of PointF)
+        If mMeasurement Is Nothing Then Return Nothing
+        Dim BinCol As Single = mMeasurement.BinLevelCol
+        Dim BinRow As Single = mMeasurement.BinLevelRow
+        Dim Left As Single = -mMeasurement.CenterCol * BinCol
+        Dim Top As Single = -mMeasurement.CenterRow * BinRow
+        Dim Right As Single = Left + (mMeasurement.NbrCols - 1) * BinCol
+        Dim Bottom As Single = Top + (mMeasurement.NbrRows - 1) * BinRow
+        Dim CornerList As New List(Of PointF)
+        CornerList.Add(New PointF(Left, Top))
+        CornerList.Add(New PointF(Right, Top))
+        CornerList.Add(New PointF(Right, Bottom))
+        CornerList.Add(New PointF(Left, Bottom))
+        Return CornerList
+    End Function
+
     Private Function PerformRegistration(ByVal m As MeasurementLib.Measurement, ByVal CornerPoints As List(Of PointF)) As MeasurementLib.Measurement
 
         'Make Sure the corners are added as ROI object, so that we can perform filtering on it.
@@ -566,7 +615,7 @@ Partial Public Class RegisterActiveDisplayArea
                 ptroiCircle.Center(m) = New PointF(CornerPoints(iIndex).X, CornerPoints(iIndex).Y)
                 ptroiCircle.DrawCircleCrosshairs = True
                 ptroiCircle.PenColor = Pens.Red
-                ptroiCircle.Label = New SybeRio.ROILabel((iIndex + 1).ToString, Color.Red, Nothing)
+                ptroiCircle.Label = New SybeRio.ROILabel((iIndex + 1).ToString, Color.Red)
                 mCornerPoints(iIndex) = DirectCast(ptroiCircle, SybeRio.RegionOfInterest)
             Next
             mCornerPoints(iCornerCount) = mClipRectangle
@@ -611,6 +660,8 @@ Partial Public Class RegisterActiveDisplayArea
                     m = m.CropOut(CropRect)
                     mCropRect = CropRect
                 Case ModeEnum.CorrectDistortion
+                    ' The corrected image has the full-resolution size of the input.
+                    mImageSize = New Size(CInt(m.NbrCols * m.BinLevelCol), CInt(m.NbrRows * m.BinLevelRow))
                     Dim CirclePoints As New List(Of PointF)
                     For i As Integer = 0 To 3
                         ' Corners become offsets from the image centre in full-resolution pixels,
@@ -646,7 +697,7 @@ Partial Public Class RegisterActiveDisplayArea
                 ptroiCircle.Center(m) = New PointF(CornerPoints(iIndex).X, CornerPoints(iIndex).Y)
                 ptroiCircle.DrawCircleCrosshairs = True
                 ptroiCircle.PenColor = Pens.Red
-                ptroiCircle.Label = New SybeRio.ROILabel((iIndex + 1).ToString, Color.Red, Nothing)
+                ptroiCircle.Label = New SybeRio.ROILabel((iIndex + 1).ToString, Color.Red)
                 mCornerPoints(iIndex) = DirectCast(ptroiCircle, SybeRio.RegionOfInterest)
             Next
             mCornerPoints(iCornerCount) = mClipRectangle
