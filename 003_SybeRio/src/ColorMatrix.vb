@@ -300,7 +300,7 @@ Public Class MultiAreaColorCalibration
     ''' </summary>
     ''' <param name="Index"></param>
     ''' <param name="m"></param>
-    Public ReadOnly Property PixelRects(ByVal Index As Integer, ByVal m As MeasurementBase) As System.Drawing.Rectangle
+    Default Public ReadOnly Property PixelRects(ByVal Index As Integer, ByVal m As MeasurementBase) As System.Drawing.Rectangle
         Get
             ' CType throws InvalidCastException unless the ROI is an ROIRectangle. An Index
             ' outside ColorCalRectangles throws ArgumentOutOfRangeException.

@@ -187,10 +187,11 @@ Friend Module FriendFunctions
 
     ''' <summary>
     ''' Grows Arr by the given numbers of zero columns on the left and right and zero rows at the
-    ''' top and bottom.
+    ''' top and bottom. A missing array (Nothing) stays missing.
     ''' </summary>
-    Friend Sub PadArray(ByRef Arr(,) As Single, ByVal Left As Integer, ByVal Right As Integer, ByVal Top As Integer, ByVal Bottom As Integer)
-        Dim Result(Arr.GetUpperBound(0) + Left + Right, Arr.GetUpperBound(1) + Top + Bottom) As Single
+    Friend Sub PadArray(Of T)(ByRef Arr(,) As T, ByVal Left As Integer, ByVal Right As Integer, ByVal Top As Integer, ByVal Bottom As Integer)
+        If Arr Is Nothing Then Exit Sub
+        Dim Result(Arr.GetUpperBound(0) + Left + Right, Arr.GetUpperBound(1) + Top + Bottom) As T
         For x As Integer = 0 To Arr.GetUpperBound(0)
             For y As Integer = 0 To Arr.GetUpperBound(1)
                 Result(x + Left, y + Top) = Arr(x, y)

@@ -205,7 +205,7 @@ Friend Class ImageHistogram
     Public Sub New(ByVal measurement As MeasurementBase, ByVal NbrBins As Integer, ByVal Image1Checked As Boolean, ByVal Image2Checked As Boolean, ByVal Image3Checked As Boolean, ByVal Image4Checked As Boolean, _
                    ByVal Image5Checked As Boolean, ByVal Image6Checked As Boolean, ByVal YMaxValue As Double, ByVal XMaxValue As Double, ByVal XMinValue As Double)
         MyBase.New(measurement, NbrBins, Image1Checked, Image2Checked, Image3Checked, Image4Checked, Image5Checked, Image6Checked, YMaxValue, XMaxValue, XMinValue)
-        XAxisTitle = GrayValueString
+        XAxisTitle = My.Resources.GrayValueString
     End Sub
 
 #End Region '"CONSTRUCTOR"

@@ -91,9 +91,9 @@ Public Class ImageHistogramCtl
                     Item = ToolStripSeparator7
             End Select
             ' A checkbox and its separator are hidden when that image position holds no image.
-            If (Not (mMeasurement.Image(i) Is Nothing)) Then
-                If (mMeasurement.Image(i).FilterPositionDescr <> "") Then
-                    CheckBox.Text = mMeasurement.Image(i).FilterPositionDescr
+            If (Not (mMeasurement.ImageStats(i) Is Nothing)) Then
+                If (mMeasurement.ImageStats(i).FilterPositionDescr <> "") Then
+                    CheckBox.Text = mMeasurement.ImageStats(i).FilterPositionDescr
                 Else
                     CheckBox.Text = FilterPosition(i)
                 End If
@@ -104,17 +104,17 @@ Public Class ImageHistogramCtl
         Next
         ' Only the first present image is checked by default, so that one series is plotted at
         ' first.
-        If (Not (mMeasurement.Image(1) Is Nothing)) Then
+        If (Not (mMeasurement.ImageStats(1) Is Nothing)) Then
             image1RiCheckBox.Checked = True
-        ElseIf (Not (mMeasurement.Image(2) Is Nothing)) Then
+        ElseIf (Not (mMeasurement.ImageStats(2) Is Nothing)) Then
             image2RiCheckBox.Checked = True
-        ElseIf (Not (mMeasurement.Image(3) Is Nothing)) Then
+        ElseIf (Not (mMeasurement.ImageStats(3) Is Nothing)) Then
             image3RiCheckBox.Checked = True
-        ElseIf (Not (mMeasurement.Image(4) Is Nothing)) Then
+        ElseIf (Not (mMeasurement.ImageStats(4) Is Nothing)) Then
             image4RiCheckBox.Checked = True
-        ElseIf (Not (mMeasurement.Image(5) Is Nothing)) Then
+        ElseIf (Not (mMeasurement.ImageStats(5) Is Nothing)) Then
             image5RiCheckBox.Checked = True
-        ElseIf (Not (mMeasurement.Image(6) Is Nothing)) Then
+        ElseIf (Not (mMeasurement.ImageStats(6) Is Nothing)) Then
             image6RiCheckBox.Checked = True
         End If
     End Sub

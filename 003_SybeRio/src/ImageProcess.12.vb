@@ -272,6 +272,88 @@ Partial Public Class ImageProcess
 
 
     ''' <summary>
+    ''' Returns a copy of the measurement grown by nl columns on the left, nr on the right, nt rows
+    ''' at the top and nb at the bottom. The original pixels keep their values (and the centre
+    ''' moves with them); each new pixel takes the value of a polynomial surface of the given
+    ''' degree fitted, channel by channel, to the whole image. With NumSamples above 1 the fit is
+    ''' made, as in FitMeasurement, on the image averaged down to NumSamples along its longer side.
+    ''' MaxPixelsToExtrapolate above 0 limits how far out the surface is followed: a pixel further
+    ''' from the image takes the value at that distance. 0 leaves either one out.
+    ''' </summary>
+    Public Shared Function ExtrapolateMeasurement(ByVal Measurement As MeasurementF, ByVal Degree As Integer, ByVal nl As Integer, ByVal nr As Integer, ByVal nt As Integer, ByVal nb As Integer, Optional ByVal NumSamples As Integer = 0, Optional ByVal MaxPixelsToExtrapolate As Integer = 0) As MeasurementF
+        Dim Extended(2)(,) As Single
+        Parallel.For(0, 3, Sub(jjj)
+                               Dim Tris As MeasurementBase.TristimlusType
+                               Select Case jjj
+                                   Case 0
+                                       Tris = MeasurementBase.TristimlusType.TrisX
+                                   Case 1
+                                       Tris = MeasurementBase.TristimlusType.TrisY
+                                   Case Else
+                                       Tris = MeasurementBase.TristimlusType.TrisZ
+                               End Select
+                               Dim Arr As Single(,) = Measurement.GetTristimulusArrayF(Tris)
+                               If Arr Is Nothing Then Return
+                               Extended(jjj) = ExtrapolateArray(Arr, Degree, nl, nr, nt, nb, NumSamples, MaxPixelsToExtrapolate)
+                           End Sub)
+        Dim Result As MeasurementF = Measurement.CloneBase
+        Result.SetTristimulusArrays(Extended(0), Extended(1), Extended(2))
+        Result.CenterColF = Measurement.CenterColF + nl
+        Result.CenterRowF = Measurement.CenterRowF + nt
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' The array work of ExtrapolateMeasurement for one (col, row) array.
+    ''' </summary>
+    Private Shared Function ExtrapolateArray(ByVal ImgArr As Single(,), ByVal Degree As Integer, ByVal nl As Integer, ByVal nr As Integer, ByVal nt As Integer, ByVal nb As Integer, ByVal NumSamples As Integer, ByVal MaxPixelsToExtrapolate As Integer) As Single(,)
+        Dim NbrCols As Integer = ImgArr.GetUpperBound(0) + 1
+        Dim NbrRows As Integer = ImgArr.GetUpperBound(1) + 1
+        ' Sample (i, j) stands for image pixel (OffsetCol + i * StepCol, OffsetRow + j * StepRow).
+        Dim Sampled As Single(,) = ImgArr
+        Dim StepCol As Double = 1.0R
+        Dim StepRow As Double = 1.0R
+        Dim Offset As Double = 0.0R
+        If NumSamples > 1 AndAlso Math.Max(NbrCols, NbrRows) > NumSamples Then
+            Dim SampleCols As Integer = NumSamples
+            Dim SampleRows As Integer = NumSamples
+            If NbrCols > NbrRows Then
+                SampleRows = Math.Max(2, CInt(NumSamples * NbrRows / NbrCols))
+            Else
+                SampleCols = Math.Max(2, CInt(NumSamples * NbrCols / NbrRows))
+            End If
+            ' MakeSyntheticImgArr averages 3 x 3 blocks whose top-left corners are spread evenly
+            ' from 0 to (size - 1) - 3, so a sample lies at the block centre, one pixel further on.
+            Sampled = MakeSyntheticImgArr(ImgArr, SampleCols, SampleRows, 3, 0)
+            StepCol = (NbrCols - 1 - 3) / CDbl(SampleCols - 1)
+            StepRow = (NbrRows - 1 - 3) / CDbl(SampleRows - 1)
+            Offset = 1.0R
+        End If
+        Dim Fit As New PolynomialSurfaceFit(Sampled, Degree)
+        Dim NewArr(NbrCols + nl + nr - 1, NbrRows + nt + nb - 1) As Single
+        Parallel.For(0, NbrRows + nt + nb, Sub(NewRow As Integer)
+                                                Dim Row As Integer = NewRow - nt
+                                                For NewCol As Integer = 0 To NbrCols + nl + nr - 1
+                                                    Dim Col As Integer = NewCol - nl
+                                                    If Col >= 0 AndAlso Col < NbrCols AndAlso Row >= 0 AndAlso Row < NbrRows Then
+                                                        NewArr(NewCol, NewRow) = ImgArr(Col, Row)
+                                                    Else
+                                                        Dim c As Integer = Col
+                                                        Dim r As Integer = Row
+                                                        If MaxPixelsToExtrapolate > 0 Then
+                                                            c = Math.Min(Math.Max(c, -MaxPixelsToExtrapolate), NbrCols - 1 + MaxPixelsToExtrapolate)
+                                                            r = Math.Min(Math.Max(r, -MaxPixelsToExtrapolate), NbrRows - 1 + MaxPixelsToExtrapolate)
+                                                        End If
+                                                        Dim x As Double = (c - Offset) / StepCol - Fit.CenterCol
+                                                        Dim y As Double = (r - Offset) / StepRow - Fit.CenterRow
+                                                        NewArr(NewCol, NewRow) = CSng(Fit.Evaluate(x, y))
+                                                    End If
+                                                Next
+                                            End Sub)
+        Return NewArr
+    End Function
+
+    ''' <summary>
     ''' Extends the measurement by half the kernel on each side with a polynomial fit of the
     ''' given degree instead of padding. It then convolves as ListConvolve does.
     ''' </summary>
@@ -397,8 +479,8 @@ Partial Public Class ImageProcess
                 ' Sin(a) / Sin(PI/2 - a) is Tan(a), so yD is newDistance times (|tan(left)| +
                 ' |tan(right)|). With edges at -30 and 30 degrees and newDistance 10, this is
                 ' about 11.55.
-                yD = newDistance * (Abs(Sin(m.PhysicalLeft * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalLeft * CSng(PI / 180)))) + Abs(Sin(m.PhysicalRight * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalRight * CSng(PI / 180)))))
-                xD = newDistance * (Abs(Sin(m.PhysicalTop * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalTop * CSng(PI / 180)))) + Abs(Sin(m.PhysicalBottom * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalBottom * CSng(PI / 180)))))
+                yD = newDistance * (Math.Abs(Sin(m.PhysicalLeft * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalLeft * CSng(PI / 180)))) + Math.Abs(Sin(m.PhysicalRight * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalRight * CSng(PI / 180)))))
+                xD = newDistance * (Math.Abs(Sin(m.PhysicalTop * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalTop * CSng(PI / 180)))) + Math.Abs(Sin(m.PhysicalBottom * CSng(PI / 180)) / Sin(PI / 2 - (m.PhysicalBottom * CSng(PI / 180)))))
                 ' The longer side sets a single scale for both axes. 11.55 over 200 columns
                 ' gives about 0.0577 per pixel.
                 If Meas.NbrCols > Meas.NbrRows Then
@@ -417,7 +499,7 @@ Partial Public Class ImageProcess
                 ' so the range is symmetric about the centre.
                 Dim angle As PointF = m.PixelToAngle(New Point(0, m.CenterRow))
 
-                Dim totalRnge As Single = newDistance * 2 * Abs(Sin(angle.X * CSng(PI / 180)) / Sin(PI / 2 - (angle.X * CSng(PI / 180))))
+                Dim totalRnge As Single = newDistance * 2 * Math.Abs(Sin(angle.X * CSng(PI / 180)) / Sin(PI / 2 - (angle.X * CSng(PI / 180))))
                 If Meas.NbrCols > Meas.NbrRows Then
                     Meas.ScaleFactorCol = totalRnge / Meas.NbrCols
                     Meas.ScaleFactorRow = CSng(Meas.ScaleFactorCol)
@@ -698,8 +780,8 @@ Partial Public Class ImageProcess
         SAC1.Y = CSng(newDUTDistance * Sin(anguloSBTapa) / Sin(PI / 2 - anguloSBTapa))
 
         ' Each axis gets its own scale: the new extent divided by the pixel count.
-        Meas.ScaleFactorCol = Abs(SAC1.X - SAC2.X) / Meas.NbrCols
-        Meas.ScaleFactorRow = Abs(SAC2.Y - SAC1.Y) / Meas.NbrRows
+        Meas.ScaleFactorCol = Math.Abs(SAC1.X - SAC2.X) / Meas.NbrCols
+        Meas.ScaleFactorRow = Math.Abs(SAC2.Y - SAC1.Y) / Meas.NbrRows
 
         Meas.DUTDistance = newDUTDistance
 

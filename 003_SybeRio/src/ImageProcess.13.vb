@@ -69,7 +69,7 @@ Partial Public Class ImageProcess
         ' Row k lies at xleft - k*deltaX, so with xleft > xright the rows run from xleft to
         ' xright. Example: xleft 10, xright -10 and Height 21 give deltaX 1. Resolution.Height
         ' must be above 1.
-        Dim deltaX As Double = Abs(xleft - xright) / (Resolution.Height - 1) '[roads are from left to right]
+        Dim deltaX As Double = Math.Abs(xleft - xright) / (Resolution.Height - 1) '[roads are from left to right]
 
         Dim Road(Resolution.Width - 1, Resolution.Height - 1) As Single
         TriX = Nothing
@@ -163,7 +163,7 @@ Partial Public Class ImageProcess
         End If
 
         m3.ScaleFactorCol = CSng(MaxDistance / m3.NbrCols)
-        m3.ScaleFactorRow = CSng(Abs(xleft - xright) / m3.NbrRows)
+        m3.ScaleFactorRow = CSng(Math.Abs(xleft - xright) / m3.NbrRows)
 
         m3.SpectralResponse = m.SpectralResponse
         ' DUTDistance stores the IlluminationType value as a number. CalculateTotalLuminousFlux

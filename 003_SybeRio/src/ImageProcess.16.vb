@@ -393,7 +393,7 @@ Partial Public Class ImageProcess
         'Create blobArr
         Dim blobMeasurement As New Measurement(Measurement.CloneBase)
         Dim blobArr(nbrCols - 1, nbrRows - 1) As Short
-        blobMeasurement.SetTristimulusArrays(Nothing, blobArr, Nothing)
+        blobMeasurement.SetTristimulusArrays(Nothing, blobArr, Nothing, 1)
 
         ' With LuminanceThreshold at 0 or below, maxLuminance stays 0 and the cut below becomes Lv
         ' < 0.

@@ -512,6 +512,26 @@ Public MustInherit Class MeasurementBase
     Public MustOverride Function GetColor(ByVal Col As Single, ByVal Row As Single) As CIEColor
 
     ''' <summary>
+    '''   The colour of tristimulus value Y with the chromaticity this measurement has at its
+    '''   centre (the sums of X, Y and Z over the 5 x 5 pixels there): X = Y * Xc / Yc and
+    '''   Z = Y * Zc / Yc. Example: a centre of (95, 100, 108) and Y = 50 give (47.5, 50, 54).
+    '''   Like the pixel overloads, monochromatic content, or a black centre, gives X = Z = 0.
+    ''' </summary>
+    Public Function GetColor(ByVal Y As Single) As CIEColor
+        Dim SumX, SumY, SumZ As Double
+        For Row As Integer = Math.Max(0, CenterRow - 2) To Math.Min(NbrRows - 1, CenterRow + 2)
+            For Col As Integer = Math.Max(0, CenterCol - 2) To Math.Min(NbrCols - 1, CenterCol + 2)
+                Dim c As CIEColor = GetColor(Col, Row)
+                SumX += c.X
+                SumY += c.Y
+                SumZ += c.Z
+            Next
+        Next
+        If Content <> MeasurementContentType.TriStimulus OrElse SumY <= 0 Then Return New CIEColor(0.0F, Y, 0.0F)
+        Return New CIEColor(CSng(Y * SumX / SumY), Y, CSng(Y * SumZ / SumY))
+    End Function
+
+    ''' <summary>
     '''   Returns a CIEColor of the average integrated within the provided unit circle.
     ''' </summary>
     ''' <param name="Region">unit circle of the CIEColor to be averaged</param>

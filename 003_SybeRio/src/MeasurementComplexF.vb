@@ -97,7 +97,7 @@ Public Class MeasurementComplexF
     ''' Rebuilds all three cached arrays at once, even if they are already set. mComplexPart is not
     ''' changed, so a later ComplexPart set replaces these arrays.
     ''' </summary>
-    Sub SetTristimulusArrays(ByVal ComplexPart As ComplexPart)
+    Overloads Sub SetTristimulusArrays(ByVal ComplexPart As ComplexPart)
         ' Sets the tristimulus arrays from the selected complex part of the data arrays
         Select Case ComplexPart
             Case ComplexPart.Re

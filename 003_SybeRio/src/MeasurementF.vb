@@ -3203,6 +3203,22 @@ Public Class MeasurementF
         End Set
     End Property
 
+    ''' <summary>
+    ''' One pixel of one channel, Meas(TrisY, Col, Row). A channel that is not there reads 0 and
+    ''' ignores writes.
+    ''' </summary>
+    Default Public Property TristimulusArray(ByVal TristimlusIndex As TristimlusType, ByVal Col As Integer, ByVal Row As Integer) As Single
+        Get
+            Dim Arr As Single(,) = TristimulusArray(TristimlusIndex)
+            If Arr Is Nothing Then Return 0
+            Return Arr(Col, Row)
+        End Get
+        Set(ByVal Value As Single)
+            Dim Arr As Single(,) = TristimulusArray(TristimlusIndex)
+            If Arr IsNot Nothing Then Arr(Col, Row) = Value
+        End Set
+    End Property
+
     'Returns the Compressed Bytes of One Tristimulus array
     Public Overrides Function GetCompressedTristimulusArray(ByVal TristimlusIndex As TristimlusType, ByRef Format As CompressedFormat, Optional ByVal CompressionLevel As Long = 100) As Byte()
         ' Always reports ICSharpShort. A missing channel returns Nothing.

@@ -81,7 +81,7 @@ Public Class POIGeomM
         mROIMarker.LocationDistanceUnit = LocationDistanceUnit
         ' The location depends on the measurement: the centre plus that measurement's shift. For
         ' example, centre (10, 20) with shift (1.5, -2) gives (11.5, 18).
-        mROIMarker.Location(mMeasurement) = New PointF(CenterLocationX + ShiftinUnits(mMeasurement).Width, CenterLocationY + ShiftinUnits(mMeasurement).Height)
+        mROIMarker.Center(mMeasurement) = New PointF(CenterLocationX + ShiftinUnits(mMeasurement).Width, CenterLocationY + ShiftinUnits(mMeasurement).Height)
         Return mROIMarker
     End Function
 
@@ -95,8 +95,8 @@ Public Class POIGeomM
         Me.LocationDistanceUnit = ROIMarker.LocationDistanceUnit
         ' Location is indexed by measurement, so the centre is read in terms of the given
         ' measurement.
-        CenterLocationX = ROIMarker.Location(mMeasurement).X
-        CenterLocationY = ROIMarker.Location(mMeasurement).Y
+        CenterLocationX = ROIMarker.Center(mMeasurement).X
+        CenterLocationY = ROIMarker.Center(mMeasurement).Y
     End Sub
 
     Private Sub ClonePMMeasBaseMembers(ByVal MyClone As POIGeomM, ByVal MySource As POIGeomM)

@@ -194,4 +194,24 @@ Public Class PolynomialSurfaceFit
                                   End Sub)
         Return NewImage
     End Function
+    ''' <summary>
+    ''' Evaluates this fit resampled onto NbrColsNew by NbrRowsNew pixels, (Col, Row) as FitImage():
+    ''' each new pixel takes the value at the nearest pixel of the fitted grid, the corners mapping
+    ''' onto the corners. Example: 100 columns resampled to 50 map new column 49 to column 99. Both
+    ''' new sizes must be at least 2. PositiveOnly clips negative values to 0.
+    ''' </summary>
+    Public Function FitImage(ByVal NbrColsNew As Integer, ByVal NbrRowsNew As Integer, Optional ByVal PositiveOnly As Boolean = False) As Single(,)
+        Dim NewImage(NbrColsNew - 1, NbrRowsNew - 1) As Single
+        Dim sx As Double = CDbl(mNbrCols - 1) / CDbl(NbrColsNew - 1)
+        Dim sy As Double = CDbl(mNbrRows - 1) / CDbl(NbrRowsNew - 1)
+        Parallel.For(0, NbrRowsNew, Sub(RowNew As Integer)
+                                        Dim y As Integer = CInt(RowNew * sy)
+                                        For ColNew As Integer = 0 To NbrColsNew - 1
+                                            Dim Value As Single = CSng(Evaluate(CInt(ColNew * sx), y))
+                                            If PositiveOnly Then Value = Math.Max(0.0F, Value)
+                                            NewImage(ColNew, RowNew) = Value
+                                        Next
+                                    End Sub)
+        Return NewImage
+    End Function
 End Class

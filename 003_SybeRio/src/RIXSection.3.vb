@@ -264,7 +264,7 @@ Partial Public Class RIXSection
     ''' </summary>
     Private Sub VDSizeToolStripRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not mVDExternalChange Then
-            mVirtualDetector = New ROIRectangle(DistanceUnitType.Millimeters, VDSizeToolStripRiDouble.Value, VDSizeToolStripRiDouble.Value)
+            mVirtualDetector = New ROIRectangle(DistanceUnitType.Millimeters, CSng(VDSizeToolStripRiDouble.Value), CSng(VDSizeToolStripRiDouble.Value))
             mVirtualDetector.LocationDistanceScale = DistanceScaleType.Pixels
             RaiseEvent VDSizeChanged(sender, e)
         End If

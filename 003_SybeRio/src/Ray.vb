@@ -48,6 +48,17 @@ Partial Public Class Ray
         Return New PointF(CSng(IntPt.C(0)), CSng(IntPt.C(1)))
 
     End Function
+    ''' <summary>
+    ''' True when the infinite lines of the two rays cross, with the crossing in IntPt (even behind
+    ''' either origin); False for parallel rays, IntPt then left as it was.
+    ''' </summary>
+    Public Function Intersect(ByVal Ray As Ray, ByRef IntPt As PointF) As Boolean
+        Dim Rprime As New Vector(-Ray.Direction.C(1), Ray.Direction.C(0))
+        Rprime.Normalize()
+        If Rprime * Direction = 0 Then Return False
+        IntPt = Intersect(Ray)
+        Return True
+    End Function
     Public Function Intersect(ByVal Line As LineF, ByRef IntPt As PointF) As Boolean
         'returns true if this ray intersects with Line and false if not
         'If an intersection occurs, the intersection coordinates are returned via IntPt

@@ -78,6 +78,18 @@ Public MustInherit Class RegionOfInterest
     End Property
 
     ''' <summary>
+    ''' For a measurement known only as MeasurementBase: the PixelList of its own type (Measurement
+    ''' or MeasurementF); any other type gives an empty list.
+    ''' </summary>
+    Public ReadOnly Property PixelList(ByVal m As MeasurementBase, ByVal Threshold As Single, Optional ThresholdType As ImageProcess.ThresholdType = ImageProcess.ThresholdType.Floor) As List(Of Point)
+        Get
+            If TypeOf m Is MeasurementF Then Return PixelList(DirectCast(m, MeasurementF), Threshold, ThresholdType)
+            If TypeOf m Is Measurement Then Return PixelList(DirectCast(m, Measurement), Threshold, ThresholdType)
+            Return New List(Of Point)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' The base version shows a message box, sets PixelCount to 0 and returns a zero colour instead
     ''' of throwing.
     ''' </summary>

@@ -133,7 +133,7 @@ Partial Public MustInherit Class RiImageBase
     ''' Copies the offset, scale factors, DUT distance and angle and the filter descriptions into a
     ''' clone; the image data and its statistics stay the clone's own.
     ''' </summary>
-    Protected Sub CloneBaseMembers(ByRef MyClone As RiImageBase, ByVal MySource As RiImageBase)
+    Protected Sub CloneBaseMembers(ByVal MyClone As RiImageBase, ByVal MySource As RiImageBase)
         MyClone.mOffset = MySource.mOffset
         MyClone.mScaleFactorCol = MySource.mScaleFactorCol
         MyClone.mScaleFactorRow = MySource.mScaleFactorRow
