@@ -500,7 +500,7 @@ Partial Public Class DotRegistration
                 Case FindCornerMethodEnum.FurthestPoint
                     Dim BinaryThreshold As New Threshold(CSng(mCropThreshold), ImageProcess.ThresholdMethod.PercentOfMax, ImageProcess.ThresholdType.Floor, 0, False)
                     Dim NewclipRange As Rectangle
-                    M = BinaryThreshold.cd(M, TristimType.Y, NewclipRange, ImageProcess.ThresholdRegion.Inside_Rect)
+                    M = BinaryThreshold.Threshold(M, TristimType.Y, NewclipRange, ImageProcess.ThresholdRegion.Inside_Rect)
                     ' CornerCoordinates is indexed by the RegistrationStartCornerEnum value. The
                     ' list order from FindCornersFromBinaryImage (upper left, upper right, lower
                     ' right, lower left) must match the enum values 0 to 3.

@@ -345,9 +345,9 @@ Public Class ProMath
             Next i
             'Invert square real array sP(),
             'store result in SPI()
-            MatInvDbl(SP, SPI, 4)
+            MATRIX.MatInvDbl(SP, SPI, 4)
             'multiply matrix sPi and sPz, store result in sPc
-            MatPrdDbl(SPI, SPZ, SPC, 4, 4, 1)
+            MATRIX.MatPrdDbl(SPI, SPZ, SPC, 4, 4, 1)
             'calculate value
             z = SPC(1, 1) * X + SPC(2, 1) * Y + SPC(3, 1) * X * Y + SPC(4, 1)
             ' Results are floored at -32768; there is no upper limit.

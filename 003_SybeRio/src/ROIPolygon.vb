@@ -24,6 +24,23 @@ Public Class ROIPolygon
 
     End Sub
 
+    ''' <summary>
+    ''' A polygon through Points, offsets from its centre in DistanceScale (so Center places the
+    ''' polygon); it is closed by repeating the first point when the last differs. The vertices get
+    ''' empty names.
+    ''' </summary>
+    Public Sub New(ByVal DistanceScale As DistanceScaleType, ByVal Points As List(Of PointF))
+        MyBase.New(DistanceScale)
+        Dim Vertices As New List(Of PointF)(Points)
+        If Vertices.Count > 0 AndAlso Vertices(Vertices.Count - 1) <> Vertices(0) Then Vertices.Add(Vertices(0))
+        If Vertices.Count = 0 Then Vertices.Add(New PointF(0, 0))
+        mPoints = Vertices.ToArray
+        ReDim mPointNames(mPoints.GetUpperBound(0))
+        For i As Integer = 0 To mPointNames.GetUpperBound(0)
+            mPointNames(i) = ""
+        Next
+    End Sub
+
     Public Overrides ReadOnly Property SizePixels(ByVal m As MeasurementBase) As Integer
         Get
 

@@ -9,7 +9,7 @@ Public Class RotationMatrix
     ''' </summary>
     Public Sub New(RotationAngle As Double, RotationAxis As Vector)
 
-        Dim ptcIdentity As Goniometry.PointTypeC
+        Dim ptcIdentity As PointTypeC
 
         If RotationAxis Is Nothing Then Exit Sub
         If RotationAxis.Dimension <> 3 Then Exit Sub
