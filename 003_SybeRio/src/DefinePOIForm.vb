@@ -9,6 +9,8 @@ Imports Xceed.Chart.Utilities
 Partial Public Class DefinePOIForm
     Inherits System.Windows.Forms.Form
 
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
     Friend WithEvents FindLEDsSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RiBitmapCtl1 As RiBitmapCtl
     Friend WithEvents FindLedsThresholdLabel As System.Windows.Forms.ToolStripLabel

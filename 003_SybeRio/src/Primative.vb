@@ -117,6 +117,13 @@ Public Class EvaluationCriteria
         Return MyClone
     End Function
     ''' <summary>
+    ''' The short name of this evaluation, as POISets.GetEvaluationTypeDescription gives it (Lv, or
+    ''' Iv when the set sums its pixels).
+    ''' </summary>
+    Public Function GetEvaluationName(ByVal UsePixelSum As Boolean) As String
+        Return POISets.GetEvaluationTypeDescription(mEvaluationType, UsePixelSum)
+    End Function
+    ''' <summary>
     ''' Maximum, Minimum and Size are Singles copied by value, so changing them on the copy does
     ''' not touch the source.
     ''' </summary>
