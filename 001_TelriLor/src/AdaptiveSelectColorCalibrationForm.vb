@@ -323,7 +323,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
 #Region "Color Eventhandlers"
 
-  Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.MouseClick
+  Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseClick
 
     Dim ClickedStruct As New SybeRio.RiImagePixelInfo
 

@@ -514,7 +514,7 @@ Class LuminanceScalingForm
 
     End Sub
 
-    Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As RiMouseMoveEventArg) Handles RiBitmapCtl1.MouseClick
+    Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseClick
         'Sets Center of measurement region
 
         XLocationRiDouble.Value = CInt(CSng(e.X) - CSng(WidthRiDouble.Value) / CSng(2))

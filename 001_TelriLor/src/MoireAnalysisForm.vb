@@ -37,7 +37,7 @@ Public Class MoireAnalysisForm
         SaveRADAParams(e.RADAParams, e.RADARect, MeasurementData.ULISSerialNumber, MeasurementData.CameraSerialNumber)
     End Sub
 
-    Private Sub MoireTestCtl_SaveMeasurementToDB(ByVal sender As Object, ByVal e As MoireSaveMeasToDBEventArg) Handles MoireTestCtl1.SaveMeasurementToDB
+    Private Sub MoireTestCtl_SaveMeasurementToDB(ByVal sender As Object, ByVal e As MoireSaveMeasToDBEventArg) Handles MoireTestCtl1.SaveMeasurementToDatabase
         Dim MeasToSave As MeasurementF
         Dim MoireRegionRow As DeviceManagerDataSet.MoireRegionRow
         MeasToSave = New MeasurementF(e.Measurement, 34, True)

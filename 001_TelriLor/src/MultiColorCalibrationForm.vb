@@ -622,7 +622,7 @@ Friend Class MultiColorCalibrationForm
 
 #Region "Detector Changes"
 
-    Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.MouseDown
+    Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseDown
 
         If GetControlAdjust(ControlAdjustType.MCC) Then
             ' Only a press at a new pixel triggers a spectrometer measurement. Repeated presses at

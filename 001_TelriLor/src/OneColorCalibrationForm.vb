@@ -779,7 +779,7 @@ Partial Class OneColorCalibrationForm
 
 
     'when a location is clicked set the detector and update the chromaticity 
-    Private Sub RiBitmapCtl1_MouseClick(sender As Object, e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.MouseClick
+    Private Sub RiBitmapCtl1_MouseClick(sender As Object, e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseClick
 
         Dim pt As Drawing.Point = e.GetPoint
         Dim ptcam As System.Drawing.Point = RiBitmapCtl1.RelativePointToRICameraPoint(pt)

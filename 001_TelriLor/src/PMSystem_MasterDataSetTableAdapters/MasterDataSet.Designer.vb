@@ -3,7 +3,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
     '''<summary>
     '''Represents the connection and commands used to retrieve and save data.
     '''</summary>
-    <Global.System.Diagnostics.DesignerCategoryAttribute("code"),  _
+    <Global.System.ComponentModel.DesignerCategoryAttribute("code"),  _
      Global.System.ComponentModel.ToolboxItem(true),  _
      Global.System.ComponentModel.DataObjectAttribute(true),  _
      Global.System.ComponentModel.DesignerAttribute("Microsoft.VSDesigner.DataSource.Design.TableAdapterDesigner, Microsoft.VSDesigner"& _ 
@@ -382,7 +382,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
     '''<summary>
     '''Represents the connection and commands used to retrieve and save data.
     '''</summary>
-    <Global.System.Diagnostics.DesignerCategoryAttribute("code"),  _
+    <Global.System.ComponentModel.DesignerCategoryAttribute("code"),  _
      Global.System.ComponentModel.ToolboxItem(true),  _
      Global.System.ComponentModel.DataObjectAttribute(true),  _
      Global.System.ComponentModel.DesignerAttribute("Microsoft.VSDesigner.DataSource.Design.TableAdapterDesigner, Microsoft.VSDesigner"& _ 

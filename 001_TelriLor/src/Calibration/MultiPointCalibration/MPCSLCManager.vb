@@ -2,6 +2,7 @@ Imports System.Threading
 Imports System.Windows.Forms
 Imports SybeRio
 Imports RadiantImaging
+Imports RadiantImaging.Camera
 
 Namespace Calibration.MultiPointCalibration
     ''' <summary>
