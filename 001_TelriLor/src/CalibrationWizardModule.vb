@@ -10,6 +10,8 @@ Module CalibrationWizardModule
     ''' </summary>
     Private StepFieldImageTableAdapter As RiCalibrationDataSetTableAdapters.StepFieldImageTableAdapter = New RiCalibrationDataSetTableAdapters.StepFieldImageTableAdapter
     Private StepFieldTableAdapter As RiCalibrationDataSetTableAdapters.StepFieldTableAdapter = New RiCalibrationDataSetTableAdapters.StepFieldTableAdapter
+    Private StepFieldImageDataTable As RiCalibrationDataSet.StepFieldImageDataTable
+    Private StepFieldDataTable As RiCalibrationDataSet.StepFieldDataTable
 
     ''' <summary>
     ''' A module constructor runs once, before first access to any module member. Until filled, both

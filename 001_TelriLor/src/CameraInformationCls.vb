@@ -842,7 +842,7 @@ Public Class CameraInformationCls
 
         GetCamerasList(CamerasList)
         CameraTypeComboBox.Items.Clear()
-        CameraTypeComboBox.Items.AddRange(CamerasList)
+        CameraTypeComboBox.Items.AddRange(CamerasList.Cast(Of Object).ToArray)
         CameraTypeComboBox.SelectedIndex = 3
 
 

@@ -105,11 +105,11 @@ Friend Class FlatFieldCalibrationListForm
 
                 Case "X-Ray Flat Field"
                     HelpContextID = 3004
-                    Help.ShowHelp(Me, SybeRioCS30.CurrentSettings.HelpFilePath, HelpContextID)
+                    Help.ShowHelp(Me, SybeRioCS30.CurrentSettings.HelpFilePath, HelpNavigator.TopicId, HelpContextID)
 
                 Case "Open Flat Field"
                     HelpContextID = 3005
-                    Help.ShowHelp(Me, SybeRioCS30.CurrentSettings.HelpFilePath, HelpContextID)
+                    Help.ShowHelp(Me, SybeRioCS30.CurrentSettings.HelpFilePath, HelpNavigator.TopicId, HelpContextID)
 
                 Case Else
 

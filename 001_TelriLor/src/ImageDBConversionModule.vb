@@ -40,10 +40,10 @@ Friend Module ImageDBConversionModule
         Return True
     End Function
     Private Function GetPhotometricTermType(ByVal LightContentType As Integer) As SybeRio.PhotometricTermType
-        Return SybeRio.PhotometricTermType.Photometric
+        Return SybeRio.PhotometricTermType.Luminance
     End Function
     Private Function GetPhotometricUnitType(ByVal LightContentUnit As Integer, ByVal PhotometricTerm As SybeRio.PhotometricTermType) As SybeRio.PhotometricUnitType
-        Return SybeRio.PhotometricUnitType.CandelasPerMeterSquared
+        Return SybeRio.PhotometricUnitType.Luminance_CandelaPerMeter
     End Function
     Private Function GetOldPMDBImages(ByVal MeasurementID As Long, ByVal NbrColors As Integer, ByVal ColorMatrix(,) As Single, ByRef cm As OleDbCommand) As Boolean
         Return True

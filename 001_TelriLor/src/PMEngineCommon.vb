@@ -100,7 +100,7 @@ Module PMEngineCommon
     ''' Created during module initialisation, so all callers share this one instance. Each of the
     ''' seven exposure times below starts at 100.
     ''' </summary>
-    Friend AppSTY As New RIHWSty.STYClass
+    Friend AppSTY As New SybeRio.STYClass
     'expose the current exposure times via PMEngineCommon
     Friend gCurrentExposureTimes() As Single = {100.0F, 100.0F, 100.0F, 100.0F, 100.0F, 100.0F, 100.0F}
 

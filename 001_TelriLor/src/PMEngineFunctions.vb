@@ -11,8 +11,8 @@ Public Class PMEngineFunctions
 		' Clearing first stops repeated calls from adding the two entries again. The item text is
 		' the enum member name, so the selection can be parsed back into GoniometerType.
 		Combobox.Items.Clear()
-		Combobox.Items.Add(GoniometerType.B.ToString)
-		Combobox.Items.Add(GoniometerType.C.ToString)
+		Combobox.Items.Add(GoniometerType.TypeB.ToString)
+		Combobox.Items.Add(GoniometerType.TypeC.ToString)
 	End Sub
 
     ''' <summary>

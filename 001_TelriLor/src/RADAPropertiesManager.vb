@@ -32,7 +32,7 @@ Class RADAPropertiesManager
 			Dim propertyName As String = propInfo.Name
 			Dim propertyCurrentValue As Object = propInfo.GetValue(RADAParams, Nothing)
 
-			Dim ptyValue = DBSettings.PropertyLookup(propertyName, cat)
+			Dim ptyValue = DBSettings.GetSetting(cat, propertyName)
 			' An empty stored value falls back to the property's current value, which for a fresh
 			' RADAParams is its default.
 			If ptyValue.Length = 0 Then
@@ -88,7 +88,7 @@ Class RADAPropertiesManager
 			Dim propertyName As String = pty.Name
 			Dim propertyCurrentValue As String = pty.GetValue(RADAParams, Nothing).ToString
 
-			DBSettings.PropertySet(propertyCurrentValue, propertyName, cat)
+			DBSettings.SaveSetting(cat, propertyName, propertyCurrentValue)
 
 		Next
 

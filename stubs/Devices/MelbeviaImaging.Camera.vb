@@ -164,6 +164,11 @@ Namespace MelbeviaImaging.Camera
             Return RadiantImaging.Camera.CameraBase.GetDefaultCamera()
         End Function
 
+        ''' <summary>The camera types the driver knows.</summary>
+        Public Shared Function GetCameraTypes() As Integer()
+            Return New Integer() {0, 1, 2, 3}
+        End Function
+
         Public Shared Function GetCameraDescription(ByVal cameraType As Integer) As String
             Return "Simulated camera " & CStr(cameraType) & " (" & CStr(SensorCols) & " x " & CStr(SensorRows) & ")"
         End Function

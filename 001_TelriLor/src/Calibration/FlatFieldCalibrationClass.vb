@@ -305,7 +305,7 @@ Namespace Calibration
             mCalOffsetHorz = 0
             mCalOffsetVert = 0
             ' The ref point is the center of the screen
-            DistanceUnit = SybeRio.DistanceUnitType.cm
+            DistanceUnit = SybeRio.DistanceUnitType.Centimeters
             ' Set after DistanceUnit so the pair starts consistent; changing only one of them
             ' leaves the other unchanged.
             DUTDistance = 80

@@ -1,5 +1,6 @@
 Imports MelroLia.BadPixelMap
 Imports MelroLia
+Imports SybeRio
 
 Namespace Calibration.BadPixelMap
 

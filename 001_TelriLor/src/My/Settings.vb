@@ -1,0 +1,27 @@
+Namespace My
+
+    ' The settings the table adapters name that the generated settings class lacks. Both point at
+    ' the system master database, the calibration database of this computer.
+    Partial Friend NotInheritable Class MySettings
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),
+         Global.System.Configuration.DefaultSettingValueAttribute("Max Database Size=4090;Data Source=|DataDirectory|\Data\PMCalibration_Master.sdf")>
+        Public ReadOnly Property PMSystem_MasterConnectionString() As String
+            Get
+                Return CType(Me("PMSystem_MasterConnectionString"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),
+         Global.System.Configuration.DefaultSettingValueAttribute("Max Database Size=4090;Data Source=|DataDirectory|\Data\PMCalibration_Master.sdf")>
+        Public ReadOnly Property ProgramLocal() As String
+            Get
+                Return CType(Me("ProgramLocal"), String)
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
