@@ -25,6 +25,7 @@ Partial Class ImageScalingCalibrationListForm
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ImageScalingCalibrationListForm))
         Me.PMSystem_MasterDataSet = New PMSystem_MasterDataSet
+        Me.ImageScalingCalibrationTableAdapter = New PMSystem_MasterDataSetTableAdapters.ImageScalingCalibrationTableAdapter
         Me.ImageScalingCalibrationBindingSource = New System.Windows.Forms.BindingSource(Me.components)
         Me.ImageScalingCalibrationBindingNavigator = New System.Windows.Forms.BindingNavigator(Me.components)
         Me.BindingNavigatorCountItem = New System.Windows.Forms.ToolStripLabel
@@ -220,6 +221,7 @@ Partial Class ImageScalingCalibrationListForm
 
     End Sub
     Friend WithEvents PMSystem_MasterDataSet As PMSystem_MasterDataSet
+    Friend WithEvents ImageScalingCalibrationTableAdapter As PMSystem_MasterDataSetTableAdapters.ImageScalingCalibrationTableAdapter
     Friend WithEvents ImageScalingCalibrationBindingSource As System.Windows.Forms.BindingSource
     Friend WithEvents ImageScalingCalibrationBindingNavigator As System.Windows.Forms.BindingNavigator
     Friend WithEvents BindingNavigatorCountItem As System.Windows.Forms.ToolStripLabel

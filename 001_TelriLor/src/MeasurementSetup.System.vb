@@ -1,5 +1,5 @@
 ''' <summary>
-''' The system settings a measurement setup is checked against: the filter position of the XB
+''' Whether a measurement setup makes a color measurement, and the system settings it is checked against: the filter position of the XB
 ''' filter of the color calibration, and the largest shift between the images of the filters it
 ''' captures.
 ''' </summary>
@@ -7,6 +7,20 @@ Partial Public Class MeasurementSetup
 
     Private ReadOnly mSystemMeasurementSetup As New SystemSettings
     Private mVerifyMeasurementSetup As Verification
+
+    ''' <summary>
+    ''' True when the setup captures more than one filter, so its images make a color
+    ''' (tristimulus) measurement.
+    ''' </summary>
+    Public ReadOnly Property Colorimetric As Boolean
+        Get
+            Dim captured As Integer = 0
+            For i As Integer = 0 To MelbeviaImaging.Spectrometer.SpectrometerMeasurementSetup.MaxNbrCaptureFilters - 1
+                If Me(i) Then captured += 1
+            Next
+            Return captured > 1
+        End Get
+    End Property
 
     Public ReadOnly Property SystemMeasurementSetup As SystemSettings
         Get

@@ -22,6 +22,9 @@ Partial Class SpectrometerSetupForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.SpectrometerSetupUserControl1 = New RadiantImaging.Spectrometer.SpectrometerSetupUserControl()
+        Me.SpectrometersTableAdapter = New DeviceManagerDataSetTableAdapters.SpectrometersTableAdapter()
+        Me.FiltersTableAdapter = New DeviceManagerDataSetTableAdapters.FiltersTableAdapter()
+        Me.SpectralEfficiencyTableAdapter = New DeviceManagerDataSetTableAdapters.SpectralEfficiencyTableAdapter()
         Me.ExitButton = New System.Windows.Forms.Button()
         Me.OkButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -62,6 +65,9 @@ Partial Class SpectrometerSetupForm
 
     End Sub
     Private WithEvents SpectrometerSetupUserControl1 As SpectrometerSetupUserControl
+    Friend WithEvents SpectrometersTableAdapter As DeviceManagerDataSetTableAdapters.SpectrometersTableAdapter
+    Friend WithEvents FiltersTableAdapter As DeviceManagerDataSetTableAdapters.FiltersTableAdapter
+    Friend WithEvents SpectralEfficiencyTableAdapter As DeviceManagerDataSetTableAdapters.SpectralEfficiencyTableAdapter
     Private WithEvents ExitButton As System.Windows.Forms.Button
     Private WithEvents OkButton As System.Windows.Forms.Button
 End Class

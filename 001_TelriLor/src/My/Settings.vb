@@ -1,7 +1,8 @@
 Namespace My
 
-    ' The settings the table adapters name that the generated settings class lacks. Both point at
-    ' the system master database, the calibration database of this computer.
+    ' The settings the table adapters name that the generated settings class lacks: the system
+    ' master database (the calibration database of this computer), and the device manager database
+    ' of the spectrometers.
     Partial Friend NotInheritable Class MySettings
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),
@@ -19,6 +20,15 @@ Namespace My
         Public ReadOnly Property ProgramLocal() As String
             Get
                 Return CType(Me("ProgramLocal"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),
+         Global.System.Configuration.DefaultSettingValueAttribute("Max Database Size=4090;Data Source=|DataDirectory|\Data\DeviceManager.sdf")>
+        Public ReadOnly Property DeviceManagerConnectionString() As String
+            Get
+                Return CType(Me("DeviceManagerConnectionString"), String)
             End Get
         End Property
 

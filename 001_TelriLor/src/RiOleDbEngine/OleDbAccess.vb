@@ -48,14 +48,14 @@ Namespace Global.RiOleDbEngine
                 ' The Access database has no such table.
                 Return
             End Try
-            Using adapter As New SqlCeDataAdapter("SELECT * FROM [" & Table & "] WHERE 1 = 0", Target)
+            Using adapter As New SqlCeDataAdapter()
+                adapter.SelectCommand = TelriLor.SQL_DBClass.NewCommand(Target, "SELECT * FROM [" & Table & "] WHERE 1 = 0")
                 adapter.Fill(targetColumns)
             End Using
             Dim columns As List(Of String) = rows.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).
                 Where(Function(name) targetColumns.Columns.Contains(name)).ToList
             If columns.Count = 0 Then Return
-            Using command As New SqlCeCommand()
-                command.Connection = Target
+            Using command As SqlCeCommand = TelriLor.SQL_DBClass.NewCommand(Target, "")
                 command.CommandText = "INSERT INTO [" & Table & "] (" & String.Join(", ", columns.Select(Function(c) "[" & c & "]")) &
                                       ") VALUES (" & String.Join(", ", Enumerable.Range(0, columns.Count).Select(Function(i) "@p" & CStr(i))) & ")"
                 For Each row As DataRow In rows.Rows

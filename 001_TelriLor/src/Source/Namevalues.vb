@@ -40,11 +40,11 @@ Friend Class Namevalues
         End If
         If tableobj = SQL_DBClass.GenericTable.CalibrationBase AndAlso Id <> 0 Then
             Using connection As SqlCeConnection = SQL_DBClass.OpenConnection()
-                Using command As New SqlCeCommand("DELETE FROM [CalibrationBase] WHERE [Id] = @Id", connection)
+                Using command As SqlCeCommand = SQL_DBClass.NewCommand(connection, "DELETE FROM [CalibrationBase] WHERE [Id] = @Id")
                     command.Parameters.AddWithValue("@Id", CStr(Id))
                     command.ExecuteNonQuery()
                 End Using
-                Using command As New SqlCeCommand("INSERT INTO [CalibrationBase] ([Id], [TableNumber], [AssocTable], [AssocID], [ObjectType]) VALUES (@Id, @TableNumber, @AssocTable, @AssocID, @ObjectType)", connection)
+                Using command As SqlCeCommand = SQL_DBClass.NewCommand(connection, "INSERT INTO [CalibrationBase] ([Id], [TableNumber], [AssocTable], [AssocID], [ObjectType]) VALUES (@Id, @TableNumber, @AssocTable, @AssocID, @ObjectType)")
                     command.Parameters.AddWithValue("@Id", CStr(Id))
                     command.Parameters.AddWithValue("@TableNumber", valueobj)
                     command.Parameters.AddWithValue("@AssocTable", AssocTable)
@@ -65,8 +65,7 @@ Friend Class Namevalues
         Dim columns As New List(Of String) From {"[Name]"}
         Dim values As New List(Of String) From {"@Name"}
         Using connection As SqlCeConnection = SQL_DBClass.OpenConnection()
-            Using command As New SqlCeCommand()
-                command.Connection = connection
+            Using command As SqlCeCommand = SQL_DBClass.NewCommand(connection, "")
                 command.Parameters.AddWithValue("@Name", UpdateName)
                 For i As Integer = 0 To pmarr.Length \ 2 - 1
                     columns.Add("[" & pmarr(2 * i) & "]")
@@ -76,7 +75,7 @@ Friend Class Namevalues
                 command.CommandText = "INSERT INTO [" & table & "] (" & String.Join(", ", columns) & ") VALUES (" & String.Join(", ", values) & ")"
                 command.ExecuteNonQuery()
             End Using
-            Using command As New SqlCeCommand("SELECT MAX([Id]) FROM [" & table & "]", connection)
+            Using command As SqlCeCommand = SQL_DBClass.NewCommand(connection, "SELECT MAX([Id]) FROM [" & table & "]")
                 Id = Convert.ToInt32(command.ExecuteScalar())
             End Using
         End Using

@@ -28,6 +28,15 @@ Friend NotInheritable Class SQL_DBClass
     End Function
 
     ''' <summary>
+    ''' A command of the given text on the connection.
+    ''' </summary>
+    Friend Shared Function NewCommand(ByVal Connection As SqlCeConnection, ByVal Text As String) As SqlCeCommand
+        Dim command As SqlCeCommand = Connection.CreateCommand()
+        command.CommandText = Text
+        Return command
+    End Function
+
+    ''' <summary>
     ''' Reads the columns Data of the records of Table whose columns match NameValuePairs (a name,
     ''' then its value, and so on; none reads every record). Closing the reader closes its
     ''' connection.
@@ -37,8 +46,7 @@ Friend NotInheritable Class SQL_DBClass
         sql.Append(String.Join(", ", Data.Select(Function(column) "[" & column & "]")))
         sql.Append(" FROM [").Append(Table).Append("]")
         Dim connection As SqlCeConnection = OpenConnection()
-        Dim command As New SqlCeCommand()
-        command.Connection = connection
+        Dim command As SqlCeCommand = NewCommand(connection, "")
         If NameValuePairs IsNot Nothing AndAlso NameValuePairs.Length > 1 Then
             For i As Integer = 0 To NameValuePairs.Length \ 2 - 1
                 sql.Append(If(i = 0, " WHERE ", " AND "))
