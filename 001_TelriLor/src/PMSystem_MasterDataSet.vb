@@ -246,6 +246,7 @@ Partial Public Class PMSystem_MasterDataSet
             Columns.Add("SpectralResponse", GetType(Short))
             Columns.Add("PhotometricUnit", GetType(Short))
             Columns.Add("WillDeleteSw", GetType(String))
+            Columns("WillDeleteSw").DefaultValue = "n"
             With Columns("ID")
                 .AutoIncrement = True
                 .AutoIncrementSeed = -1
