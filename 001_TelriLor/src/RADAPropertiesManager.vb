@@ -26,6 +26,7 @@ Class RADAPropertiesManager
 		Dim PropertyInfoList = GetTypeMembers(GetType(RADAParams))
 
 		For Each propInfo As PropertyInfo In PropertyInfoList
+			If Not (propInfo.CanRead AndAlso propInfo.CanWrite) Then Continue For
 
 			Dim cat As String = RADA_CAT
 
@@ -84,6 +85,7 @@ Class RADAPropertiesManager
 		Dim PropertyInfoList = GetTypeMembers(RADAParams.GetType)
 
 		For Each pty As PropertyInfo In PropertyInfoList
+			If Not (pty.CanRead AndAlso pty.CanWrite) Then Continue For
 
 			Dim propertyName As String = pty.Name
 			Dim propertyCurrentValue As String = pty.GetValue(RADAParams, Nothing).ToString
