@@ -6,6 +6,7 @@ Imports TelriLor
 ''' TelriLor's measurements: the angular data of a PMMeasurement and the IES file written from it.
 ''' Expected values are worked out by hand.
 ''' </summary>
+<Collection("TelriLor process settings")>
 Public Class TelriLorMeasurementTests
 
     Private Shared Function TempFolder() As String

@@ -8,7 +8,14 @@ Imports TelriLor.Calibration.Linearity
 ''' TelriLor's jobs that run without the engine's camera code: the measurement setup, the
 ''' linearity look-up table and the lens distortion maths. Expected values are worked out by hand.
 ''' </summary>
+<Collection(TelriLorTests.ProcessSettings)>
 Public Class TelriLorTests
+
+    ''' <summary>
+    ''' The tests that change the process's data directory or current directory run apart from
+    ''' all others.
+    ''' </summary>
+    Friend Const ProcessSettings As String = "TelriLor process settings"
 
     Private Shared Function TempFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "TelriLorTests_" & Guid.NewGuid().ToString("N"))
@@ -145,4 +152,8 @@ Public Class TelriLorTests
 
 #End Region
 
+End Class
+
+<CollectionDefinition(TelriLorTests.ProcessSettings, DisableParallelization:=True)>
+Public Class TelriLorProcessSettingsCollection
 End Class
