@@ -65,8 +65,9 @@ Public Class frmMeasurementInformation
     End Sub
 
     ''' <summary>
-    ''' Shows the information of Measurement and, on OK, stores the edits in Target. The settings
-    ''' database is the one the engine's dialogs use.
+    ''' Shows the information of Measurement and, on OK, stores the edits in Target (and writes it
+    ''' through WriteDelegate when one is given). Settings is the engine's settings database; the
+    ''' dialog keeps nothing there.
     ''' </summary>
     Public Function DoShowDialog(ByVal Measurement As PMMeasurement, ByVal Target As PMMeasurement, ByVal Settings As DBSettings,
                                  Optional ByVal WriteDelegate As PMMeasurement.writeToDatabaseDelegate = Nothing) As DialogResult
