@@ -180,7 +180,7 @@ Partial Public Class DefinePOIForm
             f.poi = CurrentPOISet.POIs(e.RowIndex)
             f.UsePixelSum = CurrentPOISet.UsePixelSum
             ' Area entry is offered only for rectangle and polygon ROIs.
-            If TypeOf CurrentPOISet.POIs(e.RowIndex).TheROI Is ROIRectangle Or TypeOf CurrentPOISet.POIs(e.RowIndex).TheROI Is ROIPolygon Then
+            If TypeOf CurrentPOISet.POIs(e.RowIndex).RegionofInterest(mMeasurement) Is ROIRectangle Or TypeOf CurrentPOISet.POIs(e.RowIndex).RegionofInterest(mMeasurement) Is ROIPolygon Then
                 f.AreaEntry = CurrentPOISet.POIs(e.RowIndex).AreaEntry
                 f.AllowAreaEntry = mAllowAreaEntry
             End If
@@ -243,7 +243,7 @@ Partial Public Class DefinePOIForm
     ''' in the same order and count.
     ''' </summary>
     Private Function GetModuleRow(ByVal RowIndex As Integer) As Integer
-        Dim POIPoint As Point = CurrentPOISet.POIs(RowIndex).POIGeometry(mMeasurement)
+        Dim POIPoint As Point = CurrentPOISet.POIs(RowIndex).POIGeometry.CenterLocationPixel(mMeasurement)
         For iLoop = 0 To POIDataGridView.RowCount - 1
             Dim otherPOI As POI = CurrentPOISet.POIs(iLoop)
             If otherPOI.IsModule AndAlso otherPOI(mMeasurement).IsPointInside(POIPoint, mMeasurement) Then
