@@ -19,6 +19,13 @@ Namespace System.Data.SqlServerCe
             Return Add(New SqlCeParameter(parameterName, type))
         End Function
 
+        Public Overloads Function Add(ByVal parameterName As String, ByVal type As SqlDbType, ByVal size As Integer, ByVal sourceColumn As String) As SqlCeParameter
+            Dim parameter As New SqlCeParameter(parameterName, type)
+            parameter.Size = size
+            parameter.SourceColumn = sourceColumn
+            Return Add(parameter)
+        End Function
+
         Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As SqlCeParameter
             Dim parameter As New SqlCeParameter()
             parameter.ParameterName = parameterName
