@@ -71,12 +71,17 @@ Public MustInherit Class MeasurementBase
         sRGB_D65 = 0
         sRGB_D4500 = 1
         UnityMatrix = 2
+        sRGB_D6500 = sRGB_D65
+        sRGB_None = UnityMatrix
     End Enum
 
     Public Enum TristimlusType
         TrisX = 0
         TrisY = 1
         TrisZ = 2
+        X = TrisX
+        Y = TrisY
+        Z = TrisZ
     End Enum
 
     Public Enum CoordinateSystemType
@@ -3114,7 +3119,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="Abbreviate">abbreviate the label</param>
     ''' <returns>String that holds the PhotometricTermType label.</returns>
     ''' <remarks></remarks>
-    Public Function PhotometricTermName(ByVal Abbreviate As Boolean) As String
+    Public Function PhotometricTermName(Optional ByVal Abbreviate As Boolean = False) As String
         Return UOM.GetPhotometricTermLabel(mSpectralResponse, mPhotometricTerm, Abbreviate)
     End Function
 
@@ -3136,7 +3141,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="IncludeParenthesis">wrap the label in parenthesis</param>
     ''' <returns>String that holds the DistanceUnitType label.</returns>
     ''' <remarks></remarks>
-    Public Function DistanceUnitName(ByVal Abbreviate As Boolean, ByVal IncludeParenthesis As Boolean) As String
+    Public Function DistanceUnitName(ByVal Abbreviate As Boolean, Optional ByVal IncludeParenthesis As Boolean = False) As String
         Return UOM.GetDistanceUOMLabel(mDistanceUnit, mPhotometricTerm, Abbreviate, IncludeParenthesis)
     End Function
 
