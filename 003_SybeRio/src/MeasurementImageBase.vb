@@ -295,12 +295,16 @@ Friend MustInherit Class MeasurementImageBase
 
     ''' <summary>The image pixel under a display point, or (-1, -1) outside the image.</summary>
     Protected Function DisplayToImagePixel(ByVal p As Point) As Point
+        Dim pixel As Point = DisplayToImagePixelUnclipped(p)
+        If mBitmap Is Nothing OrElse pixel.X < 0 OrElse pixel.Y < 0 OrElse pixel.X >= mBitmap.Width OrElse pixel.Y >= mBitmap.Height Then Return New Point(-1, -1)
+        Return pixel
+    End Function
+
+    ''' <summary>The image pixel under a display point, also where that lies beside the image; (-1, -1) when nothing is shown.</summary>
+    Protected Function DisplayToImagePixelUnclipped(ByVal p As Point) As Point
         If mBitmap Is Nothing Then Return New Point(-1, -1)
         Dim scale As PointF = CurrentScale()
-        Dim x As Integer = CInt(Math.Floor(mViewRect.X + p.X / scale.X))
-        Dim y As Integer = CInt(Math.Floor(mViewRect.Y + p.Y / scale.Y))
-        If x < 0 OrElse y < 0 OrElse x >= mBitmap.Width OrElse y >= mBitmap.Height Then Return New Point(-1, -1)
-        Return New Point(x, y)
+        Return New Point(CInt(Math.Floor(mViewRect.X + p.X / scale.X)), CInt(Math.Floor(mViewRect.Y + p.Y / scale.Y)))
     End Function
 
 #End Region

@@ -444,6 +444,15 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  Looks up a localized string similar to Gray Value.
+        '''</summary>
+        Friend ReadOnly Property GrayValueString() As String
+            Get
+                Return ResourceManager.GetString("GrayValueString", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
         Friend ReadOnly Property Help() As System.Drawing.Bitmap
