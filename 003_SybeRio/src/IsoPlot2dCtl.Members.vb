@@ -4,6 +4,10 @@
 ''' </summary>
 Partial Public Class IsoPlot2dCtl
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Private mInitialized As Boolean
     ''' <summary>
     ''' Set when the plotted copy must be rebuilt (resolution or colour reference changed).

@@ -35,13 +35,17 @@ Friend MustInherit Class MeasurementImageBase
 
 #Region "What is shown"
 
-    ''' <summary>Assigning a measurement (or Nothing) renders it anew.</summary>
+    ''' <summary>
+    ''' Assigning a measurement (or Nothing) renders it anew and ends the setting up (Initialized):
+    ''' owners switch Initialized off and then assign the measurement they have prepared.
+    ''' </summary>
     Public Property Measurement() As MeasurementBase
         Get
             Return mMeasurement
         End Get
         Set(ByVal value As MeasurementBase)
             mMeasurement = value
+            Initialized = True
             RefreshBitmap()
         End Set
     End Property

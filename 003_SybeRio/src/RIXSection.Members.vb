@@ -4,7 +4,8 @@ Partial Public Class RIXSection
 
     ''' <summary>
     ''' The measurement whose cross sections are charted; it is shown in the bitmap control, where
-    ''' the section lines are drawn. Setting one builds the chart.
+    ''' the section lines are drawn. Setting one offers its quantities, places the section lines of
+    ''' the grid on it and builds the chart.
     ''' </summary>
     Public Property Measurement() As MeasurementBase
         Get
@@ -13,10 +14,40 @@ Partial Public Class RIXSection
         Set(ByVal value As MeasurementBase)
             mMeasurement = value
             XSectionRiBitmapCtl.Measurement = value
+            If value IsNot Nothing Then LoadQuantityComboBox()
+            ' Until a detector size is entered, the sections sample single pixels.
+            If mVirtualDetector Is Nothing Then mVirtualDetector = New ROIRectangle(DistanceScaleType.Pixels, 1, 1)
+            LinePositionChanged()
             mInitialized = value IsNot Nothing
             GenerateGraph()
         End Set
     End Property
+
+    ''' <summary>
+    ''' Fills the quantity list with the sections charted for the measurement: its photometric
+    ''' quantity (e.g. luminance) as it is and as percent of the centre and of the maximum, and for a
+    ''' measurement with colour the CIE 1931 and 1976 chromaticities, delta uv, CCT and the
+    ''' tristimulus values. The quantity kept in the settings is chosen when it is offered, else the
+    ''' first.
+    ''' </summary>
+    Private Sub LoadQuantityComboBox()
+        Dim Name As String = mMeasurement.PhotometricTermName()
+        QuantityToolStripComboBox.Items.Clear()
+        QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Luminance, Name))
+        QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.PercentOfCenterLuminance, Name & " " & My.Resources.PercentOfCenterString))
+        QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.PercentOfMaxLuminance, Name & " " & My.Resources.PercentOfMaxString))
+        If mMeasurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CIE1931xy, My.Resources.CIE1931String))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CIE1976uvPrime, My.Resources.CIE1976String))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.DeltaUV, My.Resources.DeltaUVString))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CCT, My.Resources.CCTString))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Tristimulus, My.Resources.TristimulusValuesString))
+        End If
+        QuantityToolStripComboBox.SelectedIndex = 0
+        For i As Integer = 0 To QuantityToolStripComboBox.Items.Count - 1
+            If CInt(CType(QuantityToolStripComboBox.Items(i), Quantity).ID) = mInitialQuantity Then QuantityToolStripComboBox.SelectedIndex = i
+        Next
+    End Sub
 
     ''' <summary>
     ''' A chart label at the top of the chart, VerticalMargin down from it, in 6 point text.

@@ -162,6 +162,7 @@ Partial Public Class RiBitmapCtl
         End Get
         Set(ByVal Value As QuantityEnum)
             ImageCtl.Quantity = Value
+            ImageCtl.RefreshBitmap()
             RaiseEvent QuantityDisplayedChanged(Me, New QuantityDisplayedEventArg(Value))
         End Set
     End Property
@@ -183,6 +184,7 @@ Partial Public Class RiBitmapCtl
         End Get
         Set(ByVal Value As Boolean)
             ImageCtl.FalseColor = Value
+            ImageCtl.RefreshBitmap()
             FalseColorToolStripButton.Checked = Value
         End Set
     End Property
@@ -193,6 +195,7 @@ Partial Public Class RiBitmapCtl
         End Get
         Set(ByVal Value As MeasurementBase.FalseColorOptions)
             ImageCtl.FalseColorOption = Value
+            ImageCtl.RefreshBitmap()
             ZeroToMaxRadioButton.Checked = (Value = MeasurementBase.FalseColorOptions.ZeroToMax)
             MinToMaxRadioButton.Checked = (Value = MeasurementBase.FalseColorOptions.MinToMax)
             StdDeviationRadioButton.Checked = (Value = MeasurementBase.FalseColorOptions.StdDeviation)
@@ -235,6 +238,7 @@ Partial Public Class RiBitmapCtl
         End Get
         Set(ByVal Value As Boolean)
             ImageCtl.LogScale = Value
+            ImageCtl.RefreshBitmap()
             LogScaleCheckBox.Checked = Value
         End Set
     End Property
@@ -245,6 +249,7 @@ Partial Public Class RiBitmapCtl
         End Get
         Set(ByVal Value As Boolean)
             ImageCtl.WhiteBackground = Value
+            ImageCtl.RefreshBitmap()
             WhiteBackgroundCheckBox.Checked = Value
         End Set
     End Property
@@ -592,6 +597,7 @@ Partial Public Class RiBitmapCtl
         ImageCtl.ShowContourLines = ContourLinesCheckBox.Checked
         ImageCtl.RoadDisplay = RoadDisplayCheckBox.Checked
         ImageCtl.InterpolateImage = InterpolateImageCheckBox.Checked
+        ImageCtl.RefreshBitmap()
     End Sub
 
     Private Sub FalseColorRange_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ZeroToMaxRadioButton.CheckedChanged, MinToMaxRadioButton.CheckedChanged, StdDeviationRadioButton.CheckedChanged, CustomRadioButton.CheckedChanged
@@ -600,11 +606,13 @@ Partial Public Class RiBitmapCtl
         If MinToMaxRadioButton.Checked Then ImageCtl.FalseColorOption = MeasurementBase.FalseColorOptions.MinToMax
         If StdDeviationRadioButton.Checked Then ImageCtl.FalseColorOption = MeasurementBase.FalseColorOptions.StdDeviation
         If CustomRadioButton.Checked Then ImageCtl.FalseColorOption = MeasurementBase.FalseColorOptions.Custom
+        ImageCtl.RefreshBitmap()
     End Sub
 
     Private Sub CustomRange_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MinValueRiDouble.ValueChanged, MaxValueRiDouble.ValueChanged
         ImageCtl.FalseColorCustomMinValue = MinValueRiDouble.SingleValue
         ImageCtl.FalseColorCustomMaxValue = MaxValueRiDouble.SingleValue
+        ImageCtl.RefreshBitmap()
     End Sub
 
     Private Sub VDReadout_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TristimulusCheckBox.CheckedChanged, CCTCheckBox.CheckedChanged, PixelLocCheckBox.CheckedChanged, LABCheckBox.CheckedChanged, SEMUCheckBox.CheckedChanged, ShowMinMaxCheckBox.CheckedChanged
