@@ -70,6 +70,7 @@ Public Class DataTests
 
         Dim written As New POISet()
         written.POISetDescription = "Display corners"
+        written.Notes = ""
         written.POIs.Add(CirclePOI(written, "Upper left", 100, 50, 10))
         written.POIs.Add(CirclePOI(written, "Lower right", 900, 650, 12))
         Dim criteria As New EvaluationCriteria()

@@ -153,11 +153,13 @@ Friend Module FriendFunctions
 #Region " Crop, pad and orientation "
 
     ''' <summary>
-    ''' Copy of the part of Arr inside Rect (columns Rect.X to Rect.Right - 1, rows Rect.Y to
-    ''' Rect.Bottom - 1). Parts of Rect outside Arr, e.g. a negative origin, come out as 0.
+    ''' Copy of the part of Arr inside Rect, whose Right and Bottom are the last column and row
+    ''' kept (columns Rect.X to Rect.Right, rows Rect.Y to Rect.Bottom), as the crop rectangles of
+    ''' CalcClipRange and MakeEvenDimensions are built. Parts of Rect outside Arr, e.g. a negative
+    ''' origin, come out as 0.
     ''' </summary>
     Private Function CropOut(Of T)(ByVal Arr(,) As T, ByVal Rect As Rectangle) As T(,)
-        Dim Result(Math.Max(Rect.Width, 1) - 1, Math.Max(Rect.Height, 1) - 1) As T
+        Dim Result(Math.Max(Rect.Width, 0), Math.Max(Rect.Height, 0)) As T
         For x As Integer = 0 To Result.GetUpperBound(0)
             Dim sx As Integer = x + Rect.X
             If sx < 0 OrElse sx > Arr.GetUpperBound(0) Then Continue For
