@@ -43,6 +43,7 @@ Public Class MainForm
                                                             job()
                                                         Catch ex As OperationCanceledException
                                                         Catch ex As Exception
+                                                            Console.Error.WriteLine(text & ": " & ex.ToString())
                                                             MessageBox.Show(Me, ex.GetType().Name & ": " & ex.Message, text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                                         End Try
                                                     End Sub)
@@ -60,7 +61,7 @@ Public Class MainForm
 
     ''' <summary>Shows a control in a new window inside the main window.</summary>
     Private Function ShowChild(ByVal content As Control, ByVal title As String) As Form
-        Dim child As New Form With {.MdiParent = Me, .Text = title, .Size = New Size(640, 480)}
+        Dim child As New Form With {.MdiParent = Me, .Text = title, .Size = New Size(800, 560)}
         content.Dock = DockStyle.Fill
         child.Controls.Add(content)
         child.Show()
@@ -178,7 +179,7 @@ Public Class MainForm
     ''' <summary>
     ''' A small synthetic camera image: a dim background, a bright display area whose light falls off towards its
     ''' corners and shifts from reddish (left) to bluish (right), a 5 x 4 grid of brighter dots, a faint diagonal
-    ''' moiré ripple, and a few dark and bright pixel defects.
+    ''' moiré ripple, and a few dark and bright pixel defects; with the statistics of the three filter images it was made from.
     ''' </summary>
     Private Shared Function TestMeasurement() As Measurement
         Const Cols As Integer = 320, Rows As Integer = 240
@@ -207,6 +208,13 @@ Public Class MainForm
         Dim m As New Measurement(x, y, z, 0.1F)
         m.Description = "Test measurement"
         m.MeasurementDateTime = Now
+        m.BinLevelCol = 1
+        m.BinLevelRow = 1
+        m.CenterCol = Cols \ 2
+        m.CenterRow = Rows \ 2
+        m.ImageStats(1) = New RiImageStats(x) With {.FilterPosition = 1, .FilterPositionDescr = "X filter", .ExposureMS = 100}
+        m.ImageStats(2) = New RiImageStats(y) With {.FilterPosition = 2, .FilterPositionDescr = "Y filter", .ExposureMS = 100}
+        m.ImageStats(3) = New RiImageStats(z) With {.FilterPosition = 3, .FilterPositionDescr = "Z filter", .ExposureMS = 100}
         Return m
     End Function
 
@@ -231,14 +239,15 @@ Public Class MainForm
                                                         End Sub),
                 Entry("Film strip of the open measurements", Sub()
                                                                  Dim strip As New HFilmStrip
-                                                                 For Each child As Form In MdiChildren
-                                                                     For Each view As RiBitmapCtl In child.Controls.OfType(Of RiBitmapCtl)()
+                                                                 Dim children() As Form = MdiChildren
+                                                                 For i As Integer = 0 To children.Length - 1
+                                                                     For Each view As RiBitmapCtl In children(i).Controls.OfType(Of RiBitmapCtl)()
                                                                          If view.Measurement Is Nothing Then Continue For
                                                                          Dim gray(,) As Byte = Nothing
-                                                                         strip.Add(view.Measurement.CreateBitmapTrueColor(MeasurementBase.TransformMethod.sRGB_D65, {1, 1, 1}, False, 1, False, gray), child.Text, child)
+                                                                         strip.Add(view.Measurement.CreateBitmapTrueColor(MeasurementBase.TransformMethod.sRGB_D65, {1, 1, 1}, False, 1, False, gray), children(i).Text, i)
                                                                      Next
                                                                  Next
-                                                                 AddHandler strip.ImageDoubleClicked, Sub(s, e) DirectCast(e.Tag, Form).Activate()
+                                                                 AddHandler strip.ImageDoubleClicked, Sub(s, e) children(CInt(e.Tag)).Activate()
                                                                  ShowChild(strip, "Film strip")
                                                              End Sub)),
             Menu("View",
@@ -274,12 +283,12 @@ Public Class MainForm
                 Entry("Low-pass frequency filter (Butterworth)", Sub()
                                                                      Dim m As MeasurementF = CurrentMeasurementF()
                                                                      Dim size As Size = FourierTransform.CalculateFFTSize(New Size(m.NbrCols, m.NbrRows))
-                                                                     Dim filter As New ButterworthFilter(size, Fourier.FrequencyFilters.ButterworthFilters.LowPass, 2, 0.1F)
+                                                                     Dim filter As New ButterworthFilter(size, Fourier.FrequencyFilters.ButterworthFilters.LowPass, 2, 30)
                                                                      ShowMeasurement(filter * m, "Low-pass of " & Title())
                                                                  End Sub),
                 Entry("Remove moiré", Sub()
                                           Dim mask As New FrequencyFilter
-                                          ShowMeasurement(CurrentMeasurement().RemoveMoire(New MoireParameters, mask), "Moiré removed from " & Title())
+                                          ShowMeasurement(CurrentMeasurementF().RemoveMoire(mask, New MoireParameters), "Moiré removed from " & Title())
                                       End Sub),
                 Entry("Moiré test", Sub()
                                         Dim test As New MoireTestCtl With {.MoireParameters = New MoireParameters, .RADAParameters = New RADAParams}
@@ -291,23 +300,25 @@ Public Class MainForm
                 Entry("Find pixel defects", Sub()
                                                 Dim view As RiBitmapCtl = ActiveView()
                                                 Dim m As Measurement = CurrentMeasurement()
-                                                Dim found As New List(Of RegionOfInterest)
+                                                Dim found As New List(Of ROIDefect)
                                                 found.AddRange(ImageProcess.FindDarkNeighborDefects(m, 50, MeasurementBase.TristimlusType.TrisY))
                                                 found.AddRange(ImageProcess.FindBrightNeighborDefects(m, 50, MeasurementBase.TristimlusType.TrisY))
-                                                view.ROIArray = found.ToArray()
+                                                view.ROIArray = found.Select(Function(d) d.RegionOfInterest).ToArray()
                                                 Report("Defects", found.Count & " pixel defects found in " & Title() & ".")
                                             End Sub),
                 Entry("Register active display area", Sub()
                                                           Dim view As RiBitmapCtl = ActiveView()
                                                           Dim corners() As RegionOfInterest = Nothing
-                                                          Dim registered As Measurement = CurrentMeasurement().RegisterActiveDisplayArea(50, New AdditionalClipping(), SybeRio.RegisterActiveDisplayArea.ModeEnum.CorrectDistortion, corners)
+                                                          Dim registered As Measurement = CurrentMeasurement().RegisterActiveDisplayArea(20, New AdditionalClipping(), SybeRio.RegisterActiveDisplayArea.ModeEnum.CorrectDistortion, corners)
                                                           view.ROIArray = corners
                                                           ShowMeasurement(registered, "Registered " & Title())
                                                       End Sub),
-                Entry("Register dot grid (5 x 4)", Sub()
+                Entry("Register dot grid (5 x 4, pitch 48 x 46 pixels)", Sub()
                                                        Dim view As RiBitmapCtl = ActiveView()
-                                                       Dim registration As New DotRegistration With {.GridSize = New Size(5, 4), .Pitch = New SizeF(48, 46), .DotSize = New SizeF(7, 7)}
-                                                       view.ROIArray = registration.RegisterGrid(CurrentMeasurement())
+                                                       Dim m As Measurement = CurrentMeasurement()
+                                                       Dim registration As New DotRegistration With {.GridSize = New Size(5, 4), .Pitch = New SizeF(48 * m.ScaleFactorCol, 46 * m.ScaleFactorRow),
+                                                           .DotSize = New SizeF(7 * m.ScaleFactorCol, 7 * m.ScaleFactorRow), .CropThreshold = 20, .CentroidThreshold = 200, .DotFoundThreshold = 200}
+                                                       view.ROIArray = registration.RegisterGrid(m)
                                                        Report("Dot grid", registration.NumberFoundDots & " dots found, " & registration.NumberMissingDots & " missing.")
                                                    End Sub),
                 Entry("Find corners", Sub()
@@ -346,7 +357,7 @@ Public Class MainForm
                 Entry("Log out", Sub() Users().LogoutCurrentUser()),
                 Entry("Licence check", Sub()
                                            Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
-                                           Report("Licence", If(check.IsSecurityOK(Settings()) = 0, "Licensed.", "Not licensed."))
+                                           Report("Licence", LicenceState(check.IsSecurityOK(Settings())))
                                        End Sub)),
             Menu("Dialogs",
                 Entry("Road lines...", Sub()
@@ -355,7 +366,8 @@ Public Class MainForm
                                            End Using
                                        End Sub),
                 Entry("L*a*b* reference colour...", Sub()
-                                                        Dim reference As CIEColor = If(ActiveMdiChild Is Nothing, New CIEColor(95.047F, 100.0F, 108.883F), Current().GetAverageColor())
+                                                        Dim view As RiBitmapCtl = If(ActiveMdiChild Is Nothing, Nothing, ActiveMdiChild.Controls.OfType(Of RiBitmapCtl)().FirstOrDefault())
+                                                        Dim reference As CIEColor = If(view Is Nothing OrElse view.Measurement Is Nothing, New CIEColor(95.047F, 100.0F, 108.883F), view.Measurement.GetAverageColor())
                                                         Using dialog As New LABReferenceDialog(reference)
                                                             If dialog.ShowDialog(Me) = DialogResult.OK Then Report("L*a*b* reference", "Lv " & dialog.RefCIEColor.Lv & ", x " & dialog.RefCIEColor.Cx & ", y " & dialog.RefCIEColor.Cy)
                                                         End Using
@@ -378,6 +390,14 @@ Public Class MainForm
     Private Shared Function EngineLicence() As STYSettings
         Return New STYSettings With {.ApplicationTitle = "PMEngine", .Version = 1, .ProductCode = 94002,
                                      .ParmA = 41231, .ParmB = 1.734F, .ParmC = 0.618F, .ParmD = 1.25F, .ParmE = 2711}
+    End Function
+
+    Private Shared Function LicenceState(ByVal result As Long) As String
+        Select Case result
+            Case 0 : Return "Licensed."
+            Case -2, -3 : Return "Not licensed: no camera serial number."
+            Case Else : Return "Not licensed."
+        End Select
     End Function
 
     Private Shared Function CameraSerialNumber() As Integer
@@ -430,8 +450,7 @@ Public Class MainForm
                                           Dim serial As String = TelriLor.CameraInformationCls.GetInstance().CameraSerialNumber
                                           mEngine.SetCalibrationDatabase(CommonFunctions.CalDataFolder() & "\" & CommonFunctions.BuildCalibrationDBName(serial))
                                           Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
-                                          Dim licence As Long = check.IsSecurityOK(Settings())
-                                          Report("Engine", "Camera " & TelriLor.CameraInformationCls.GetInstance().CameraDescription & ", serial " & serial & " (initialize: " & camera & ")." & vbCrLf & If(licence = 0, "Licensed.", "Not licensed."))
+                                          Report("Engine", "Camera " & TelriLor.CameraInformationCls.GetInstance().CameraDescription & ", serial " & serial & " (initialize: " & camera & ")." & vbCrLf & LicenceState(check.IsSecurityOK(Settings())))
                                       End Sub),
             Entry("Shut down the engine", Sub()
                                               Engine().Shutdown()

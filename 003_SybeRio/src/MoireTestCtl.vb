@@ -32,7 +32,7 @@ Public Class MoireTestCtl
     Private mLPFapplied As Boolean = False
 
     Private Class MoireTestCtlParams
-        Private mRADA As RegisterActiveDisplayArea
+        Private mRADA As New RegisterActiveDisplayArea
         Private mLowpassFilterSize As Size
         Private mWaitTime As Integer
 
