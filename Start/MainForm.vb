@@ -436,6 +436,12 @@ Public Class MainForm
         Return mEngine
     End Function
 
+    Private Function Calibrations() As TelriLor.Calibrations
+        Dim calibration As TelriLor.Calibrations = Engine().Calibration
+        If calibration Is Nothing Then Throw New InvalidOperationException("The engine returned no calibrations.")
+        Return calibration
+    End Function
+
     Private Function CurrentPMMeasurement() As TelriLor.PMMeasurement
         Dim m As Measurement = CurrentMeasurement()
         If TypeOf m Is TelriLor.PMMeasurement Then Return DirectCast(m, TelriLor.PMMeasurement)
@@ -448,7 +454,7 @@ Public Class MainForm
                                           mEngine = New TelriLor.PMEngine()
                                           Dim camera As Integer = mEngine.InitializeCamera()
                                           Dim serial As String = TelriLor.CameraInformationCls.GetInstance().CameraSerialNumber
-                                          mEngine.SetCalibrationDatabase(CommonFunctions.CalDataFolder() & "\" & CommonFunctions.BuildCalibrationDBName(serial))
+                                          If Not String.IsNullOrEmpty(serial) Then mEngine.SetCalibrationDatabase(CommonFunctions.CalDataFolder() & "\" & CommonFunctions.BuildCalibrationDBName(serial))
                                           Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
                                           Report("Engine", "Camera " & TelriLor.CameraInformationCls.GetInstance().CameraDescription & ", serial " & serial & " (initialize: " & camera & ")." & vbCrLf & LicenceState(check.IsSecurityOK(Settings())))
                                       End Sub),
@@ -516,19 +522,19 @@ Public Class MainForm
                                                     End Sub),
                 Entry("Compact the measurement database", Sub() Engine().CompactAndRepairMeasurementDatabase())),
             Menu("Calibrate",
-                Entry("Flat field wizard...", Sub() Engine().Calibration.ShowFlatFieldCalibrationWizard(mSetup)),
-                Entry("Flat field calibrations...", Sub() Engine().Calibration.ShowFlatFieldCalibrationList()),
-                Entry("One colour calibration...", Sub() Engine().Calibration.ShowOneColorCalibration(mSetup)),
-                Entry("Four colour calibration...", Sub() Engine().Calibration.ShowFourColorCalibration(mSetup)),
-                Entry("Multi colour calibration...", Sub() Engine().Calibration.ShowMultiColorCalibration(mSetup)),
-                Entry("Adaptive colour calibration...", Sub() Engine().Calibration.ShowAdaptiveSelectColorCalibration(mSetup)),
-                Entry("Luminance scaling...", Sub() Engine().Calibration.ShowLuminanceScalingDialog(mSetup)),
-                Entry("Lens distortion calibration...", Sub() Engine().Calibration.ShowLensDistortionCalibrationForm(mSetup)),
-                Entry("Image scaling calibration...", Sub() Engine().Calibration.ShowImageScalingCalibrationForm(mSetup, True)),
-                Entry("Image scaling calibrations...", Sub() Engine().Calibration.ShowImageScalingCalibrationList()),
-                Entry("Colour shift corrections...", Sub() Engine().Calibration.ShowColorShiftCorrectionList()),
-                Entry("Multi-point calibration...", Sub() Engine().Calibration.ShowMultiPointCalibration(mSetup)),
-                Entry("Stray light calibration...", Sub() Engine().Calibration.ShowStraylightCalibration(mSetup))),
+                Entry("Flat field wizard...", Sub() Calibrations().ShowFlatFieldCalibrationWizard(mSetup)),
+                Entry("Flat field calibrations...", Sub() Calibrations().ShowFlatFieldCalibrationList()),
+                Entry("One colour calibration...", Sub() Calibrations().ShowOneColorCalibration(mSetup)),
+                Entry("Four colour calibration...", Sub() Calibrations().ShowFourColorCalibration(mSetup)),
+                Entry("Multi colour calibration...", Sub() Calibrations().ShowMultiColorCalibration(mSetup)),
+                Entry("Adaptive colour calibration...", Sub() Calibrations().ShowAdaptiveSelectColorCalibration(mSetup)),
+                Entry("Luminance scaling...", Sub() Calibrations().ShowLuminanceScalingDialog(mSetup)),
+                Entry("Lens distortion calibration...", Sub() Calibrations().ShowLensDistortionCalibrationForm(mSetup)),
+                Entry("Image scaling calibration...", Sub() Calibrations().ShowImageScalingCalibrationForm(mSetup, True)),
+                Entry("Image scaling calibrations...", Sub() Calibrations().ShowImageScalingCalibrationList()),
+                Entry("Colour shift corrections...", Sub() Calibrations().ShowColorShiftCorrectionList()),
+                Entry("Multi-point calibration...", Sub() Calibrations().ShowMultiPointCalibration(mSetup)),
+                Entry("Stray light calibration...", Sub() Calibrations().ShowStraylightCalibration(mSetup))),
             Menu("Analyse",
                 Entry("Image histogram", Sub()
                                              Dim form As New TelriLor.ImageHistogramForm With {.Measurement = CurrentMeasurement(), .MdiParent = Me}
@@ -568,7 +574,8 @@ Public Class MainForm
                                                                                                              .PlaneResolutionX = 200, .PlaneResolutionY = 200, .IlluminanceUnit = PhotometricUnitType.Illuminance_Lux}
                                                 Dim result As RayGenerator.SIGMeasurement = Nothing
                                                 generator.GenerateIllumOnAPlaneMeasurement(result)
-                                                If result IsNot Nothing Then ShowMeasurement(result, "Illuminance on a plane")
+                                                If result Is Nothing Then Throw New InvalidOperationException("No illuminance measurement was generated.")
+                                                ShowMeasurement(result, "Illuminance on a plane")
                                             End Sub))
     End Function
 
