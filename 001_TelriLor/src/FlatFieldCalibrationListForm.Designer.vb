@@ -66,7 +66,6 @@ Partial Class FlatFieldCalibrationListForm
         Me.FlatFieldCalibrationBindingSource.DataMember = "FlatFieldCalibration"
         Me.FlatFieldCalibrationBindingSource.DataSource = Me.PMSystem_MasterDataSet
         Me.FlatFieldCalibrationBindingSource.Filter = "WillDeleteSw = 'n'"
-        Me.FlatFieldCalibrationBindingSource.Sort = "MeasurementType, HorzBinLevel, VertBinLevel, CameraDistance, fNumber"
         '
         'FlatFieldCalibrationBindingNavigator
         '
@@ -281,6 +280,7 @@ Partial Class FlatFieldCalibrationListForm
         Me.Text = "Flat Field Calibration Factor List"
         CType(Me.PMSystem_MasterDataSet, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.FlatFieldCalibrationBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FlatFieldCalibrationBindingSource.Sort = "MeasurementType, HorzBinLevel, VertBinLevel, CameraDistance, fNumber"
         CType(Me.FlatFieldCalibrationBindingNavigator, System.ComponentModel.ISupportInitialize).EndInit()
         Me.FlatFieldCalibrationBindingNavigator.ResumeLayout(False)
         Me.FlatFieldCalibrationBindingNavigator.PerformLayout()
