@@ -75,12 +75,12 @@ Public Class ECERegPassingBeam
 
         ' getECERegPOISet and the Zone 3 point lists read these fields. On an instance that never
         ' ran this method, they keep their defaults of zero, False and classA.
-        m_RH_DUTDistance = SybeRio.Settings.RH_DUTDistance_mm
-        m_LH_DUTDistance = SybeRio.Settings.LH_DUTDistance_mm
-        m_RH_ApplyProjection = SybeRio.Settings.RH_ApplyProjection
-        m_LH_ApplyProjection = SybeRio.Settings.LH_ApplyProjection
-        m_RH_HeadLampClass = SybeRio.Settings.RH_HeadLampClass
-        m_LH_HeadLampClass = SybeRio.Settings.LH_HeadLampClass
+        m_RH_DUTDistance = HeadlampSettings.RH_DUTDistance_mm
+        m_LH_DUTDistance = HeadlampSettings.LH_DUTDistance_mm
+        m_RH_ApplyProjection = HeadlampSettings.RH_ApplyProjection
+        m_LH_ApplyProjection = HeadlampSettings.LH_ApplyProjection
+        m_RH_HeadLampClass = HeadlampSettings.RH_HeadLampClass
+        m_LH_HeadLampClass = HeadlampSettings.LH_HeadLampClass
 
         getECERegPOISet(m:=m, HeadLampClass:=HeadLampClass, regulationType:=regulationType, patternType:=patternType, pPOISet:=pSet)
 
@@ -121,69 +121,69 @@ Public Class ECERegPassingBeam
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
         ' This takes the last POIList entry as the POI that addPOIPoint just added, so nothing
         ' else may append to pSet between the two calls.
-        middleRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        middleRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         'Point 75R
         tp = Point75R_Right
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        topRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        topRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
         tp = Point75R_Left
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        topRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        topRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
 
         'point 7
         tp = point7_Right
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        topRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        topRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
         tp = point7_Left
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        topRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        topRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
 
         'POINT 75L
         tp = Point75L_Right
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        bottomRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        bottomRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
         tp = Point75L_Left
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        bottomRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        bottomRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
 
 
         ' POINT 8
         tp = point8_Right
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        bottomRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        bottomRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
         tp = point8_Left
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        bottomRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        bottomRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         'POINT 50L
         tp = Point50L_Right
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        point50LRPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        point50LRPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
         tp = Point50L_Left
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        point50LLPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        point50LLPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         ' POINT 50V
         tp = Point50V
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        bottomRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        bottomRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         'POINT 50R 
         tp = Point50R_Right
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        point50LRPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        point50LRPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
         tp = Point50R_Left
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        point50LLPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        point50LLPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         'POINT2 
         tp = point2
         addPOIPoint(tp, pPOISet, DUTDistance, HeadLampClass, m)
-        middleRowPOI.Add(pPOISet.POIList(pPOISet.POIList.Count - 1))
+        middleRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         ' Elbow group
         addPOIGroup(bottomRowPOI, pPOISet, 0.1, 1.6, "Zone 3")
@@ -397,8 +397,8 @@ Public Class ECERegPassingBeam
 
 
         'AX variables
-        eval.MinimumScalarQty = Min
-        eval.MaximumScalarQty = Max
+        eval.Minimum = Min
+        eval.Maximum = Max
     End Sub
     Private Sub prepareEvaluation(ByRef eval As SybeRio.EvaluationCriteria, minimum As Single, maximum As Single)
 
@@ -406,8 +406,8 @@ Public Class ECERegPassingBeam
         eval.GraduatedCriteriaEnabled = False
 
 
-        eval.MinimumScalarQty = minimum
-        eval.MaximumScalarQty = maximum
+        eval.Minimum = minimum
+        eval.Maximum = maximum
     End Sub
 
     Private Sub prepareGeometryCircle(ByRef geometry As SybeRio.POIGeomC, tp As ECETestPoint, dutDistance As Single)
