@@ -19,7 +19,7 @@ Friend Class MoirePropertiesManager
     Public Shared Function GetTypeMembers(ByVal type As Type) As List(Of MemberInfo)
         Dim Members As New List(Of MemberInfo)
         Dim piArr() As PropertyInfo = type.GetProperties(BindingFlags.Instance Or BindingFlags.Public)
-        For Each pi In piArr
+        For Each pi As PropertyInfo In piArr
             Members.Add(pi)
         Next
 
