@@ -8,4 +8,10 @@ Public Enum ColorSpace
     CIE1960uv
     CIE1976 = CIE1976uv
     CIE1960 = CIE1960uv
+    ' Names the calibration forms use: chromaticity x, y (with luminance Y), u', v', and luminance alone.
+    x_y_ = CIE1931xy
+    xyY = CIE1931xy
+    u_v_ = CIE1976uv
+    uv = CIE1976uv
+    Y_ = Tristimulus
 End Enum
