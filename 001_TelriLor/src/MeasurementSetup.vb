@@ -876,6 +876,7 @@ Public Class MeasurementSetup
                 .ApplyRADA = MySource.ApplyRADA
                 .RemoveMoire = MySource.RemoveMoire
             End With
+            MySource.CloneCalibrationMembers(MyClone)
         End If
 
     End Sub

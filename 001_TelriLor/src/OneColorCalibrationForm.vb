@@ -132,7 +132,7 @@ Partial Class OneColorCalibrationForm
 
         ' mColorSpace is set before the radio buttons so their CheckedChanged handlers find it
         ' already matching and skip RefreshMeasurement.
-        mColorSpace = mMeasurementSetup.mStandardColorSpace
+        mColorSpace = mMeasurementSetup.Detector.ColorSpace
 
 
         'check to see if color space is set and make appropriate selection
@@ -238,7 +238,7 @@ Partial Class OneColorCalibrationForm
         'check if find and go to max
         If Not (NeutralNDFilter) AndAlso (TempMeasurementSetup.State = EnumMeasurementState.DoColor OrElse TempMeasurementSetup.State = EnumMeasurementState.DoImage) AndAlso AdjustExposureCheckBox.Checked = True Then
 
-            TempMeasurementSetup.AutoExpose = True
+            TempMeasurementSetup.AutoAdjustExposure = True
 
         End If
 
@@ -246,7 +246,7 @@ Partial Class OneColorCalibrationForm
         TempMeasurementSetup.PhotometerDistance = PhotometerDistanceRiDouble.Value
 
         'lets create a refmeasurement
-        RefMeasurement = New Measurement(TempMeasurementSetup)
+        RefMeasurement = New PMMeasurement(TempMeasurementSetup)
         RefMeasurement.DoMeasurement()
 
         'call redraw image on the RefMeasurement using TempMeasurement setup, all it does is use color space from color setup
@@ -671,7 +671,7 @@ Partial Class OneColorCalibrationForm
     Private mDetectorWidth As Single
     Private mDetectorHeight As Single
 
-    Private RefMeasurement As Measurement 'refMeasurement
+    Private RefMeasurement As PMMeasurement 'refMeasurement
     Private NewColorCalibration As ColorCalibration
     Private mMeasurementSetup As MeasurementSetup 'current color setup. I'am hooking it up to pass it to MS set up form
     Private OriginalMeasurementSetup As MeasurementSetup
@@ -781,8 +781,8 @@ Partial Class OneColorCalibrationForm
     'when a location is clicked set the detector and update the chromaticity 
     Private Sub RiBitmapCtl1_MouseClick(sender As Object, e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseClick
 
-        Dim pt As Drawing.Point = e.GetPoint
-        Dim ptcam As System.Drawing.Point = RiBitmapCtl1.RelativePointToRICameraPoint(pt)
+        Dim pt As Drawing.Point = e.CCDLocation
+        Dim ptcam As System.Drawing.Point = pt
 
         ' The converted camera point, not the control point, is stored in the detector.
         mMeasurementSetup.Detector.Location.XCenter = ptcam.X
@@ -863,7 +863,7 @@ Partial Class OneColorCalibrationForm
 
     Private Sub Help_Button_Click(sender As System.Object, e As System.EventArgs) Handles Help_Button.Click
         Dim f As FormEx = New FormEx(Application.ProductName)
-        f.FromURL(".#color_calibration-one_color_calibration-at_this_point", Application.ActiveForm.Handle)
+        f.FromURL(".#color_calibration-one_color_calibration-at_this_point", Form.ActiveForm.Handle)
     End Sub
 
     Private Sub OneColorCalibrationForm_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
