@@ -71,7 +71,7 @@ Friend Class ColorMatrixViewerForm
     Private Sub ShowMatrixValues()
 
         With Me
-            .CalDescriptionTextBox.Text = mColorCal.CalDescript
+            .CalDescriptionTextBox.Text = mColorCal.Description
             ' Rows 0 to 2 are the Cx, Cy and Cz rows, and columns 0 to 3 are Ch1 to Ch4. For
             ' example, Coeffs(1, 2) goes to Y3RiDouble.
             .X1RiDouble.Value = CDbl(mColorCal.Coeffs(0, 0))
