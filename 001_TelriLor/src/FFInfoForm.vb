@@ -40,7 +40,7 @@ Friend Class FFInfoForm
     Private Sub FFInfoForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         With Me
-            .Text = FFCalObj.CoreName & " Flat Field Calibration Info"
+            .Text = FFCalObj.CalibrationDesc & " Flat Field Calibration Info"
 
             ' With averaged camera data, the camera group and its "OR average camera parameters"
             ' label are hidden, but CameraPanel itself stays visible.
@@ -67,16 +67,16 @@ Friend Class FFInfoForm
         With distancinglabels
             .SetDistanceLabel(DUTDistanceLabel, FFCalObj.DUTDistance)
 
-            .SetDistanceLabel(CalibrationDistanceUnitLabel, FFCalObj.CalDetailsInst.CalSourceDistance)
-            .SetDistanceLabel(CalibrationHorzOffsetUnitLabel, FFCalObj.CalDetailsInst.CalSourceHorzOffset)
-            .SetDistanceLabel(CalibrationVertOffsetUnitLabel, FFCalObj.CalDetailsInst.CalSourceVertOffset)
+            .SetDistanceLabel(CalibrationDistanceUnitLabel, FFCalObj.SourceDist)
+            .SetDistanceLabel(CalibrationHorzOffsetUnitLabel, FFCalObj.CalOffsetHorz)
+            .SetDistanceLabel(CalibrationVertOffsetUnitLabel, FFCalObj.CalOffsetVert)
 
             ' The camera unit labels are set even when their group is hidden.
-            .SetDistanceLabel(CameraDistanceUnitLabel, FFCalObj.CameraDistance)
-            .SetDistanceLabel(CameraHorzOffsetUnitLabel, FFCalObj.CameraHorzOffset)
-            .SetDistanceLabel(CameraVertOffsetUnitLabel, FFCalObj.CameraVertOffset)
+            .SetDistanceLabel(CameraDistanceUnitLabel, FFCalObj.CameraDist)
+            .SetDistanceLabel(CameraHorzOffsetUnitLabel, FFCalObj.CamOffsetHoriz)
+            .SetDistanceLabel(CameraVertOffsetUnitLabel, FFCalObj.CamOffsetVert)
 
-            .SetDistanceLabel(CylRadiusUnitLabel, FFCalObj.ScreenCylinderRadius)
+            .SetDistanceLabel(CylRadiusUnitLabel, FFCalObj.ScreenRadius)
 
         End With
 
