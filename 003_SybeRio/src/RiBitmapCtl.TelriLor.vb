@@ -25,4 +25,29 @@ Partial Public Class RiBitmapCtl
         ViewRect = New Rectangle(0, 0, mMeasurement.NbrCols, mMeasurement.NbrRows)
     End Sub
 
+    Private mShowCoordinates As Boolean
+
+    ''' <summary>
+    ''' True shows the pixel location under the cursor.
+    ''' </summary>
+    Public Property ShowCoordinates As Boolean
+        Get
+            Return mShowCoordinates
+        End Get
+        Set(ByVal value As Boolean)
+            mShowCoordinates = value
+            ShowPixelLocations(value)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Whether the regions of interest given to the control are meant to be drawn over the image.
+    ''' </summary>
+    Public Property ShowRegions As Boolean = True
+
+    ''' <summary>
+    ''' True when the values along a drawn line are plotted beside the image.
+    ''' </summary>
+    Public Property ShowPlotData As Boolean
+
 End Class
