@@ -16,7 +16,7 @@ Friend Class cwRecordCalibrationImage
         RaiseEvent RecordCalibrationImage() 'Pass it up--this will read the image, place it in the AdjustmentImage property.
         ' RaiseEvent runs the handlers synchronously, so a handler must assign AdjustmentImage
         ' before returning; if none does, AdjustmentImage is Nothing here.
-        RiBitmapCtl1.Image = AdjustmentImage.Image
+        RiBitmapCtl1.Measurement = AdjustmentImage
     End Sub
 
     Public Property AdjustmentImage() As SybeRio.Measurement
