@@ -14,8 +14,9 @@ Public Class MoireAnalysisForm
         InitializeComponent()
     End Sub
     Private Sub MoireAnalysisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        MoireTestCtl1.LoadImage(mOriginalMeasurement)
-        DebugPrint("Camera Sensor Type=" & mOriginalMeasurement.CameraSettings.SensorType.ToString)
+        MoireTestCtl1.Measurement = mOriginalMeasurement
+        MoireTestCtl1.RefreshBitmaps()
+        Debug.Print("Camera Sensor Type=" & mOriginalMeasurement.CameraSettings.SensorType.ToString)
         ' Only CCD and CMOS set SpectrumMode. Any other sensor type leaves SpectrumMode as it was.
         Select Case mOriginalMeasurement.CameraSettings.SensorType
             Case enumSensorType.CCD
@@ -25,25 +26,23 @@ Public Class MoireAnalysisForm
         End Select
     End Sub
     Private Sub MoireAnalysisForm_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.FormClosed
-        MoireTestCtl1.Close()
+        MoireTestCtl1.Dispose()
     End Sub
 
     Private Sub MoireTestCtl_SaveMoireParamsToDatabase(ByVal sender As Object, ByVal e As SaveMoireParamsToDBEventArg) Handles MoireTestCtl1.SaveMoireParamsToDatabase
-        SaveMoireParams(e.MoireParams, e.MoireArea, e.TVRotationAngle, mDBSettings)
+        MoirePropertiesManager.SetMoireParamObj(mDBSettings, e.MoireParameters)
     End Sub
     Private Sub MoireTestCtl_SaveRADAParamsToDatabase(ByVal sender As Object, ByVal e As SaveRADAParamsToDBEventArg) Handles MoireTestCtl1.SaveRADAParamsToDatabase
-        ' The serial numbers come from MeasurementData, not from the event, so they reflect
-        ' whatever MeasurementData holds when the save is raised.
-        SaveRADAParams(e.RADAParams, e.RADARect, MeasurementData.ULISSerialNumber, MeasurementData.CameraSerialNumber)
+        RADAPropertiesManager.SetRADAParamObj(mDBSettings, e.RADAParameters)
     End Sub
 
     Private Sub MoireTestCtl_SaveMeasurementToDB(ByVal sender As Object, ByVal e As MoireSaveMeasToDBEventArg) Handles MoireTestCtl1.SaveMeasurementToDatabase
         Dim MeasToSave As MeasurementF
         Dim MoireRegionRow As DeviceManagerDataSet.MoireRegionRow
-        MeasToSave = New MeasurementF(e.Measurement, 34, True)
+        MeasToSave = e.MeasurementF.Clone()
         ' This always takes the first row of MoireRegionTable. An empty table throws here, before
         ' anything is saved.
         MoireRegionRow = CType(MeasurementData.MoireRegionTable.Rows(0), DeviceManagerDataSet.MoireRegionRow)
-        SaveMoireMeasureMent(MeasToSave.Image, MeasToSave.FilterName, MoireRegionRow)
+        SaveMoireMeasureMent(MeasToSave.GetImageF(MeasurementBase.TristimlusType.TrisY), "Y", MoireRegionRow)
     End Sub
 End Class
