@@ -20,11 +20,11 @@ Class MultiAreaColorCalibrationForm
         Dim Ids() As Integer
         Dim Strings() As String
         Dim Names() As String
-        ColorCalID = SybeRio.Calibrations.LoadDefaultColorCalibration(Ids, Strings, Names)
+        ColorCalID = Calibrations.LoadDefaultColorCalibration(Ids, Strings, Names)
         ' Binding a new DataSource raises SelectedIndexChanged. The flag makes that handler skip
         ' the save prompt and LoadColorCal, so filling the list does not switch calibrations.
         mLoadingDescriptComboBox = True
-        DescriptionToolStripComboBox.ComboBox.DataSource = SybeRio.Calibrations.FillDescriptionComboBox(ColorCalID)
+        DescriptionToolStripComboBox.ComboBox.DataSource = Calibrations.FillDescriptionComboBox(ColorCalID)
         DescriptionToolStripComboBox.ComboBox.DisplayMember = "Text"
         DescriptionToolStripComboBox.ComboBox.ValueMember = "Value"
         mLoadingDescriptComboBox = False
@@ -65,7 +65,7 @@ Class MultiAreaColorCalibrationForm
         Property1.SetValue(POIDataGridView, True, Nothing)
         LoadDescriptionToolStripComboBox()
         mLookingtoMove = False
-        Me.Text = "Multi-Area Color Calibration - " & mMeasurement.FriendlyName
+        Me.Text = "Multi-Area Color Calibration - " & mMeasurement.Description
         Me.KeyPreview = True
 
     End Sub
@@ -78,7 +78,7 @@ Class MultiAreaColorCalibrationForm
     Private Sub RiBitmapCtl1_RegionDrawn(sender As Object, e As SybeRio.RegionDrawnEventArg) Handles RiBitmapCtl1.RegionDrawn
 
         If CrossHairsToolStripButton.Checked Then
-            Dim Measurementindex As Integer = IsPointInsideofPOI(e.StartPoint, mMeasurement)
+            Dim Measurementindex As Integer = IsPointInsideofPOI(Point.Round(e.Region.Location), mMeasurement)
             Dim POIs As List(Of SybeRio.PointOfInterest) = mMeasurement.POIs
             'Point Change Happened
             Measurementindex = POIs(0).ColorCalIndex
@@ -87,7 +87,7 @@ Class MultiAreaColorCalibrationForm
         Else
             Dim m As SybeRio.Measurement
             Dim POI As SybeRio.PointOfInterest
-            Dim RC As New SybeRio.SybeRioCS
+            Dim RC As New InstrumentCoordinates
             Dim POIs As List(Of SybeRio.PointOfInterest) = mMeasurement.POIs
             POI = POIs(0)
             Dim LPTemp As New Point
@@ -100,7 +100,7 @@ Class MultiAreaColorCalibrationForm
     Private Function IsPointInsideofPOI(ByVal CCDLocation As Point, ByVal m As SybeRio.Measurement) As Integer
         Dim I As Integer
         Dim m1 As SybeRio.Measurement
-        Dim RC As New SybeRio.SybeRioCS
+        Dim RC As New InstrumentCoordinates
 
         Dim POIs As List(Of SybeRio.PointOfInterest) = m.POIs
         Dim POI As SybeRio.PointOfInterest
@@ -315,7 +315,7 @@ Class MultiAreaColorCalibrationForm
     ''' The list is rebuilt on every drop-down, so descriptions saved since the form opened appear.
     ''' </summary>
     Private Sub DescriptionToolStripComboBox_DropDown(sender As Object, e As System.EventArgs) Handles DescriptionToolStripComboBox.DropDown
-        DescriptionToolStripComboBox.ComboBox.DataSource = SybeRio.Calibrations.FillDescriptionComboBox(ColorCalID)
+        DescriptionToolStripComboBox.ComboBox.DataSource = Calibrations.FillDescriptionComboBox(ColorCalID)
         DescriptionToolStripComboBox.ComboBox.DisplayMember = "Text"
         DescriptionToolStripComboBox.ComboBox.ValueMember = "Value"
     End Sub
