@@ -34,26 +34,13 @@ Partial Public Class PMMeasurement
     Public Sub DoMeasurement()
         Dim setup As MeasurementSetup = mApplyMeasurementSetup
         If setup.AutoAdjustExposure Then setup.SetOptimumExposureSettings(False)
-        Dim camera As RadiantImaging.Camera.CameraBase = RadiantImaging.Camera.CameraBase.GetDefaultCamera
-        Dim capture As New MelbeviaImaging.Camera.CaptureProperty With {.BinningX = Math.Max(1, setup.BinningX), .BinningY = Math.Max(1, setup.BinningY), .SubFrame = setup.SubFrameRegion}
-        Dim nbrFilters As Integer = Math.Min(setup.NumFilters, 6)
-        Dim images(6) As RiImageF
-        ReDim mFilterSaturated(nbrFilters - 1)
-        For i As Integer = 0 To nbrFilters - 1
-            If setup.FilterState(i) <> EnumRiResourceState.rs_enabled Then Continue For
-            Dim filter As New MelbeviaImaging.Camera.CaptureFilterProperty With {.ColorFilterPosition = i, .NDFilterPosition = setup.NDFilterPosition(i), .ExposureTime = setup.ExposureTime(i)}
-            Dim frame(,) As UShort = camera.TakeExposure(capture, filter, mFilterSaturated(i))
-            Dim pixels(frame.GetUpperBound(0), frame.GetUpperBound(1)) As Single
-            For c As Integer = 0 To frame.GetUpperBound(0)
-                For r As Integer = 0 To frame.GetUpperBound(1)
-                    pixels(c, r) = frame(c, r)
-                Next
-            Next
-            images(i + 1) = New RiImageF(pixels)
-            images(i + 1).FilterPosition = CShort(i + 1)
-            images(i + 1).FilterPositionND = CShort(filter.NDFilterPosition)
-            images(i + 1).Exposure = filter.ExposureTime
+        Dim used(Math.Min(setup.NumFilters, 6) - 1) As Boolean
+        For i As Integer = 0 To used.Length - 1
+            used(i) = setup.FilterState(i) = EnumRiResourceState.rs_enabled
         Next
+        Dim taken() As RiImageF = setup.CaptureImages(used, 0, mFilterSaturated)
+        Dim images(6) As RiImageF
+        Array.Copy(taken, 0, images, 1, taken.Length)
         CreateMeasurement(images, New ColorMatrix().Matrix)
     End Sub
 

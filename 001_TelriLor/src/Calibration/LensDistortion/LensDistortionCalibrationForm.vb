@@ -120,16 +120,16 @@ Partial Class LensDistortionCalibrationForm
         Try
 
             'set the capture rectangle
-            Dim Rect As RiRectangle = mMeasurementSetup.Sensor.Camera.SetCaptureRectangle()
+            Dim Rect As Rectangle = mMeasurementSetup.Sensor.Camera.SetCaptureRectangle()
 
             'get the image from the sensor
             Dim riImageF As RiImageF = (mMeasurementSetup.Sensor.Camera.GetImagesAsRiImageFs(mMeasurementSetup.Filters, FirstFilter, mMeasurementSetup.Sensor.Filters))(FirstFilter)
 
             'store the measurement
-            mMeasurement = New Measurement(riImageF, RadiantConstants.RadianceImage, "Resources\LensDistortion.xml", 1.0, mColorFilter, 25, mMeasurementSetup.Illuminant, True, Now, True)
+            mMeasurement = MeasurementFromImage(riImageF)
 
             'add the measurement to the bitmapctl1
-            AddMeasurementToBitmap(Me.RiBitmapCtl1, mMeasurement)
+            Me.RiBitmapCtl1.Measurement = mMeasurement
 
         Catch
 
@@ -218,7 +218,7 @@ Partial Class LensDistortionCalibrationForm
 
                 Dim temproi(0) As RegionOfInterest
 
-                temproi(0) = New RegionOfInterest("UndistortedMarkers")
+                temproi(0) = New ROIMarker
 
                 .DeleteBitmapRegionsOfInterest(temproi)
 
@@ -257,13 +257,13 @@ Partial Class LensDistortionCalibrationForm
                             l = 0
 
                             'return the distance that the diagonal dots are placed apart
-                            Dim radiiSquared As Double = ((riImageFObj.Milliseconds / 1000) / 2 / 2) ^ 2
+                            Dim radiiSquared As Double = ((riImageFObj.Exposure / 1000) / 2 / 2) ^ 2
 
                             ' This offsets the grid so it sits centred in the image, then steps 2
                             ' per dot. For a width of 1023 and 10 dots across, 0.5 * (1024 - 20) /
                             ' 2 = 251, so j = 3 gives 257.
-                            Dim Xcenters As Single = (0.5 * ((riImageFObj.Width + 1) - (mNumberDots.X * 2))) / 2 + j * 2 'Note dots are spaced 2 pixels apart, picks out every other dot
-                            Dim Ycenters As Single = (0.5 * ((riImageFObj.Height + 1) - (mNumberDots.Y * 2))) / 2 + i * 2
+                            Dim Xcenters As Single = (0.5 * ((riImageFObj.NbrCols + 1) - (mNumberDots.X * 2))) / 2 + j * 2 'Note dots are spaced 2 pixels apart, picks out every other dot
+                            Dim Ycenters As Single = (0.5 * ((riImageFObj.NbrRows + 1) - (mNumberDots.Y * 2))) / 2 + i * 2
 
                             Dim Xcenter As Single = kDelta * Xcenters ' converts the two pixel distance to the distortion grid
                             Dim Ycenter As Single = kDelta * Ycenters
@@ -271,8 +271,8 @@ Partial Class LensDistortionCalibrationForm
                             For m As Integer = 0 To mNumberDots.X - 1
                                 For n As Integer = 0 To mNumberDots.Y - 1
 
-                                    Dim Xprime As Single = kDelta * (0.5 * ((riImageFObj.Width + 1) - (mNumberDots.X * 2))) / 2 + l * 2 'creates the ellipse to add up
-                                    Dim Yprime As Single = kDelta * (0.5 * ((riImageFObj.Height + 1) - (mNumberDots.Y * 2))) / 2 + k * 2
+                                    Dim Xprime As Single = kDelta * (0.5 * ((riImageFObj.NbrCols + 1) - (mNumberDots.X * 2))) / 2 + l * 2 'creates the ellipse to add up
+                                    Dim Yprime As Single = kDelta * (0.5 * ((riImageFObj.NbrRows + 1) - (mNumberDots.Y * 2))) / 2 + k * 2
 
                                     ' Both axes divide by the same radiiSquared, so this is a
                                     ' circle test. A grid point counts when its squared distance
