@@ -143,6 +143,54 @@ Partial Public Class RiBitmapCtl
         ROIArray = ROIArray.Where(Function(region) Not kinds.Contains(region.GetType)).ToArray
     End Sub
 
+    ''' <summary>
+    ''' Clears the control: no measurement and no regions are shown.
+    ''' </summary>
+    Public Sub Cleanup()
+        ROIArray = Nothing
+        RegionOfInterest = Nothing
+        Measurement = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Shows one image as a monochrome measurement.
+    ''' </summary>
+    Public Sub DisplayImageF(ByVal Image As RiImageF)
+        If Image Is Nothing Then Return
+        Dim images(6) As RiImageF
+        images(1) = Image
+        Dim shown As New Measurement
+        shown.CreateMeasurement(images, New ColorMatrix().Matrix)
+        Measurement = shown
+    End Sub
+
+    ''' <summary>
+    ''' The drawings over the image (crosses, markers), which the control shows as regions.
+    ''' </summary>
+    Public ReadOnly Property Overlay As BitmapOverlay
+        Get
+            Return New BitmapOverlay(Me)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Removes the drawings over the image and redraws it.
+    ''' </summary>
+    Public Sub ClearRebuild()
+        Overlay.Clear()
+        Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Fills Info with the image pixel at X, Y (image pixels) and its luminance; False when the
+    ''' point is off the measurement shown.
+    ''' </summary>
+    Public Function ImageInfo(ByVal X As Integer, ByVal Y As Integer, ByRef Info As RiImagePixelInfo) As Boolean
+        If mMeasurement Is Nothing OrElse X < 0 OrElse Y < 0 OrElse X >= mMeasurement.NbrCols OrElse Y >= mMeasurement.NbrRows Then Return False
+        Info = New RiImagePixelInfo With {.XImage = X, .YImage = Y, .Luminance = mMeasurement.GetColor(X, Y).Y}
+        Return True
+    End Function
+
 End Class
 
 ''' <summary>
@@ -151,3 +199,36 @@ End Class
 Public Enum QueryGraphics
     AllGraphics
 End Enum
+
+''' <summary>
+''' A pixel of the image a RiBitmapCtl shows: where it is and its luminance.
+''' </summary>
+Public Class RiImagePixelInfo
+    Public Property XImage As Single
+    Public Property YImage As Single
+    Public Property Luminance As Single
+End Class
+
+''' <summary>
+''' The drawings over a RiBitmapCtl's image, kept as the control's regions of interest.
+''' </summary>
+Public Class BitmapOverlay
+
+    Private ReadOnly mControl As RiBitmapCtl
+
+    Friend Sub New(ByVal Control As RiBitmapCtl)
+        mControl = Control
+    End Sub
+
+    Public Sub Add(ByVal Drawing As RegionOfInterest)
+        Dim drawings As New List(Of RegionOfInterest)
+        If mControl.ROIArray IsNot Nothing Then drawings.AddRange(mControl.ROIArray)
+        drawings.Add(Drawing)
+        mControl.ROIArray = drawings.ToArray
+    End Sub
+
+    Public Sub Clear()
+        mControl.ROIArray = Nothing
+    End Sub
+
+End Class
