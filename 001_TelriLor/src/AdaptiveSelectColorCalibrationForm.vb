@@ -22,7 +22,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
   'Define circular detector 
   Private ReferencePoint As System.Drawing.Point
-  Private RefMeasurement As SybeRio.Measurement
+  Private RefMeasurement As PMMeasurement
 
   Dim AfterFirstMeasured As Boolean
 #End Region
@@ -157,7 +157,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
   Private Sub RefreshImageButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshImageButton.Click
 
     'Temp Measurement
-    Dim TempMeas As SybeRio.Measurement
+    Dim TempMeas As PMMeasurement
 
     TempMeas = Globals.PMEngine.AddMeasurement
 
@@ -300,7 +300,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
     Dim ColorCal As New SybeRio.ColorCalibration(Globals.PMEngine.ColorCalibrations, Globals.PMEngine.MeasurementSetup.Camera.Calibrations)
 
     ' Stored under the current camera's serial number.
-    AdaptiveColorCal.WriteToDatabase(Globals.PMEngine.MeasurementSetup.CameraSerialNumber)
+    Calibrations.WriteAdaptiveColorCalibration(AdaptiveColorCal, Globals.PMEngine.MeasurementSetup.CameraSerialNumber)
 
     ColorCal.Dispose()
     ColorCal = Nothing
@@ -329,7 +329,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
     ' ImageInfo returns False for a click off the image; the point is then unchanged and the
     ' button is not enabled, though the cross is still redrawn.
-    If RiBitmapCtl1.ImageInfo(e.X, e.Y, ClickedStruct) Then
+    If RiBitmapCtl1.ImageInfo(e.CCDLocation.X, e.CCDLocation.Y, ClickedStruct) Then
       ReferencePoint.X = CInt(ClickedStruct.XImage)
       ReferencePoint.Y = CInt(ClickedStruct.YImage)
       CreateCalibrationButton.Enabled = True
@@ -460,7 +460,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
   Private Sub MeasureColor(ByVal Primary As Integer, ByVal NewMeas As Boolean)
 
     Dim PrimCalID As SybeRio.ColorParameters
-    Dim CurrentMeas As New SybeRio.Measurement
+    Dim CurrentMeas As New PMMeasurement(Globals.PMEngine.MeasurementSetup)
     Dim ColorCalComboCell As DataGridViewComboBoxCell
     Dim Irr As Single
     Dim Brightnesses() As Single
