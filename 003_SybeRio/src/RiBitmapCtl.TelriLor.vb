@@ -191,6 +191,65 @@ Partial Public Class RiBitmapCtl
         Return True
     End Function
 
+    ''' <summary>
+    ''' The defects found in the image shown.
+    ''' </summary>
+    <System.ComponentModel.Browsable(False)> Public Property DefectList As List(Of SybeRioCS.Defect)
+        Get
+            Return ImageCtl.DefectList
+        End Get
+        Set(ByVal value As List(Of SybeRioCS.Defect))
+            ImageCtl.DefectList = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Shows one image as a monochrome measurement.
+    ''' </summary>
+    Public Sub DoImage(ByVal Image As RiImage)
+        If Image Is Nothing Then Return
+        Dim shown As New Measurement
+        shown.CreateMeasurement(Image)
+        Measurement = shown
+    End Sub
+
+    ''' <summary>
+    ''' Shows the images (one per filter, in filter order) as one measurement with the standard
+    ''' color matrix.
+    ''' </summary>
+    Public Sub RiDisplay(ByVal Images As RiImage())
+        If Images Is Nothing Then Return
+        Dim byFilter(6) As RiImage
+        For i As Integer = 0 To Math.Min(Images.Length, 6) - 1
+            byFilter(i + 1) = Images(i)
+        Next
+        If byFilter.All(Function(image) image Is Nothing) Then Return
+        Dim shown As New Measurement
+        shown.CreateMeasurement(byFilter, New ColorMatrix().Matrix)
+        Measurement = shown
+    End Sub
+
+    ''' <summary>
+    ''' Redraws the image.
+    ''' </summary>
+    Public Sub UpdateBitmap()
+        Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' The percentiles of the image's values shown as black and as white (0 and 1: the whole range).
+    ''' </summary>
+    Public Property LowPercent As Single
+    Public Property HighPercent As Single = 1
+
+    ''' <summary>
+    ''' The title of the image, how long (ms) a message over it stays, and whether it is shown as
+    ''' red, green and blue planes.
+    ''' </summary>
+    Public Property Caption As String = ""
+    Public Property Duration As Integer
+    Public Property vbRGBMode As Boolean
+
 End Class
 
 ''' <summary>
