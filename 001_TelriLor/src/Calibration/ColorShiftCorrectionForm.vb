@@ -207,8 +207,7 @@ Friend Class ColorShiftCorrectionForm
     End Property
 
     ''' <summary>
-    ''' One ROI per defect in the bitmap control; CInt rounds half to even, so a bound of 2.5
-    ''' becomes 2 and 3.5 becomes 4.
+    ''' One ROI per defect in the bitmap control: the defect's bounding box.
     ''' </summary>
     Private ReadOnly Property BitmapROIArray As RegionOfInterest()
         Get
@@ -216,11 +215,7 @@ Friend Class ColorShiftCorrectionForm
             Dim i As Integer = 0
 
             For i = 0 To ROIarray.Length - 1
-                ROIarray(i).x0 = CInt(RiBitmapCtl1.DefectList(i).Xmin)
-                ROIarray(i).x1 = CInt(RiBitmapCtl1.DefectList(i).Xmax)
-
-                ROIarray(i).y0 = CInt(RiBitmapCtl1.DefectList(i).Ymin)
-                ROIarray(i).y1 = CInt(RiBitmapCtl1.DefectList(i).Ymax)
+                ROIarray(i) = New ROIRectangle(RiBitmapCtl1.DefectList(i).BoundingBox)
             Next
 
             Return ROIarray
@@ -241,9 +236,9 @@ Friend Class ColorShiftCorrectionForm
             Exit Sub
         End If
 
-        ImageArraySenv(0) = RiImageFToVBRiImage(RiImageF.CreateCopy(ColorShiftCorrectionObj.CorrectedCapturedImagesF(0)), 0)
+        ImageArraySenv(0) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(0).Clone, 0)
 
-        ImageArraySenv(1) = RiImageFToVBRiImage(RiImageF.CreateCopy(ColorShiftCorrectionObj.CorrectedCapturedImagesF(1)), 0)
+        ImageArraySenv(1) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(1).Clone, 0)
 
         If RadioButton1.Checked = True Then
             RiBitmapCtl1.RiDisplay(ColorShiftCorrectionObj.DisplayedCorrectedImage)
