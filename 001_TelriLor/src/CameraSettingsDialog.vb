@@ -94,7 +94,7 @@ Friend Class CameraSettingsDialog
             'First, transfer the contents of the Filter datagridview to the filter datatable
             dt = PMSystem_MasterDataSet.Filter
             Dim NewDR As PMSystem_MasterDataSet.FilterRow
-            Dim NewNDDR As PMSystem_MasterDataSet.NDFilterRow
+            Dim NewNDDR As PMSystem_MasterDataSet.FilterNDRow
             Dim ctr As Integer
             ' Grid columns are read by index: 0 FilterID, 4 XShift, 5 YShift, 6 Magnification.
             ' Reordering the designer columns breaks these reads.
@@ -114,7 +114,7 @@ Friend Class CameraSettingsDialog
             Next ctr
 
             'Second transfer the contents of the ND filter datagridview to the filter datatable
-            dt = PMSystem_MasterDataSet.NDFilter
+            dt = PMSystem_MasterDataSet.FilterND
             ' ND grid columns are read by index: 0 FilterID, 3 Transmission, 4 XShift, 5 YShift.
             For ctr = 0 To FilterNDDataGridView.Rows.Count - 1
                 With Me.FilterNDDataGridView(0, ctr)

@@ -1058,6 +1058,9 @@ Partial Public Class PMSystem_MasterDataSet
             Columns.Add("WavelengthEnd", GetType(Double))
             Columns.Add("WavelengthCenter", GetType(Double))
             Columns.Add("SpectrometerTestID", GetType(Integer))
+            Columns.Add("XShift", GetType(Integer))
+            Columns.Add("YShift", GetType(Integer))
+            Columns.Add("Magnification", GetType(Double))
             With Columns("FilterID")
                 .AutoIncrement = True
                 .AutoIncrementSeed = -1

@@ -223,7 +223,10 @@ CREATE TABLE [Filter] (
     [WavelengthBegin] float,
     [WavelengthEnd] float,
     [WavelengthCenter] float,
-    [SpectrometerTestID] int
+    [SpectrometerTestID] int,
+    [XShift] int,
+    [YShift] int,
+    [Magnification] float
 );
 
 CREATE TABLE [MeasurementSetup] (
@@ -372,4 +375,10 @@ CREATE TABLE [ColorLUT] (
     [TargetLuminance] real,
     [Inputs] image,
     [Outputs] image
+);
+
+CREATE TABLE [Camera] (
+    [CameraID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [CameraType] nvarchar(100),
+    [SwitchChange] bit
 );

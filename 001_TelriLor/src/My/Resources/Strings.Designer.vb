@@ -53,6 +53,18 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property Error_() As String
+            Get
+                Return ResourceManager.GetString("Error_", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property CantConnectToDatabase_() As String
+            Get
+                Return ResourceManager.GetString("CantConnectToDatabase_", resourceCulture)
+            End Get
+        End Property
+
     End Module
 
 End Namespace
