@@ -1,5 +1,5 @@
 ''' <summary>
-''' Numbering starts at 1; an unset field holds 0, which names no member.
+''' Numbering starts at 1; an unset field holds 0, which names no color space.
 ''' </summary>
 Public Enum ColorSpace
     CIE1931xy = 1
@@ -14,4 +14,10 @@ Public Enum ColorSpace
     u_v_ = CIE1976uv
     uv = CIE1976uv
     Y_ = Tristimulus
+    ' Channel numbers the luminance scaling form indexes arrays with: X (red), Y (green), Z (blue).
+    CIE_X = 0
+    CIE_Y = 1
+    CIE_Z = 2
+    R = CIE_X
+    B = CIE_Z
 End Enum
