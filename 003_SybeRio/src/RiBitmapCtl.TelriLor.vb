@@ -250,6 +250,116 @@ Partial Public Class RiBitmapCtl
     Public Property Duration As Integer
     Public Property vbRGBMode As Boolean
 
+    ''' <summary>
+    ''' Kinds of drawing over the image: a line.
+    ''' </summary>
+    Public Enum DefinedDrawingList
+        OnLine
+    End Enum
+
+    ''' <summary>
+    ''' Removes the drawings over the image.
+    ''' </summary>
+    Public Sub FreeDrawingList()
+        Overlay.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Draws a line from X1, Y1 to X2, Y2 (image pixels) over the image.
+    ''' </summary>
+    Public Sub AddToDrawingList(ByVal Kind As DefinedDrawingList, ByVal X1 As Single, ByVal Y1 As Single, ByVal X2 As Single, ByVal Y2 As Single)
+        Overlay.Add(New ROILine(DistanceScaleType.Pixels, New PointF(X1, Y1), New PointF(X2, Y2)))
+    End Sub
+
+    ''' <summary>
+    ''' Marks the reference point (image pixels) with a cross.
+    ''' </summary>
+    Public Sub AddRefPoint(ByVal Point As Point)
+        Dim cross As New ROIMarker(DistanceScaleType.Pixels, 10)
+        cross.Location = Point
+        Overlay.Add(cross)
+    End Sub
+
+    ''' <summary>
+    ''' Draws the image and the drawings over it again (Resize: also fit the image to the control).
+    ''' </summary>
+    Public Sub RedisplayBitmap(ByVal Resize As Boolean)
+        If Resize Then ResetTransforms()
+        Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' True draws a grid over the image.
+    ''' </summary>
+    Public Property ShowGrid As Boolean
+        Get
+            Return GridDisplay
+        End Get
+        Set(ByVal value As Boolean)
+            GridDisplay = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True smooths the image when it is zoomed.
+    ''' </summary>
+    Public Property InterpolateOnZoom As Boolean
+        Get
+            Return InterpolateImage
+        End Get
+        Set(ByVal value As Boolean)
+            InterpolateImage = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The part of the image in view (an empty rectangle leaves the view as it is).
+    ''' </summary>
+    <System.ComponentModel.Browsable(False)> Public Property SourceRect As Rectangle
+        Get
+            Return ViewRect
+        End Get
+        Set(ByVal value As Rectangle)
+            If Not value.IsEmpty Then ViewRect = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Whether saturated pixels of the blue, green and red channels are marked.
+    ''' </summary>
+    Public Property BlueSaturated As Boolean
+    Public Property GreenSaturated As Boolean
+    Public Property RedSaturated As Boolean
+
+    ''' <summary>
+    ''' The description of what the image shows, a text shown over it and the unit of its values.
+    ''' </summary>
+    Public Property ClassDescription As String = ""
+    Public Property TextToDisplay As String
+    Public Property UnitString As String
+
+    ''' <summary>
+    ''' The number of vertical grid lines.
+    ''' </summary>
+    Public Property NbrVertLines As Integer = 1
+
+    ''' <summary>
+    ''' The zoom asked for (0: fit the image to the control), whether any zoom factor is allowed
+    ''' rather than steps, and whether the overview of the whole image is shown.
+    ''' </summary>
+    Public Property ZoomValue As Double
+    Public Property ArbitraryZoom As Boolean
+    Public Property OverviewVisible As Boolean
+
+    ''' <summary>
+    ''' Whether the image has an alpha plane, its pixel format, and whether the mouse drags a
+    ''' tracking rectangle or square.
+    ''' </summary>
+    Public Property AlphaPlane As Boolean
+    Public Property Format As FormatType
+    Public Property TrackingRectangle As Boolean
+    Public Property TrackingSquare As Boolean
+
 End Class
 
 ''' <summary>
@@ -291,3 +401,10 @@ Public Class BitmapOverlay
     End Sub
 
 End Class
+
+''' <summary>
+''' Pixel formats of a shown image.
+''' </summary>
+Public Enum FormatType
+    Color8Bit
+End Enum
