@@ -12,6 +12,48 @@ Public Class Detector
     Public Property Mask As New DetectorMask
     Public Property ColorSpace As ColorSpace = ColorSpace.CIE1931xy
 
+    ''' <summary>
+    ''' The diameter of a circular detector, and the width and height of a rectangular one.
+    ''' </summary>
+    Public Property Size As Single
+        Get
+            Return Location.Width
+        End Get
+        Set(ByVal value As Single)
+            Location.Width = value
+        End Set
+    End Property
+
+    Public Property Width As Single
+        Get
+            Return Location.Width
+        End Get
+        Set(ByVal value As Single)
+            Location.Width = value
+        End Set
+    End Property
+
+    Public Property Height As Single
+        Get
+            Return Location.Height
+        End Get
+        Set(ByVal value As Single)
+            Location.Height = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True for a circular detector (UseCircle).
+    ''' </summary>
+    Public Property RectangleCircle As Boolean
+        Get
+            Return UseCircle
+        End Get
+        Set(ByVal value As Boolean)
+            UseCircle = value
+        End Set
+    End Property
+
     Public Function Clone() As Detector
         Dim copy As Detector = DirectCast(MemberwiseClone(), Detector)
         copy.Location = DirectCast(Location.Clone, DetectorLocation)

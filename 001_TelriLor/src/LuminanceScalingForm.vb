@@ -517,11 +517,11 @@ Class LuminanceScalingForm
     Private Sub RiBitmapCtl1_MouseClick(ByVal sender As Object, ByVal e As RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseClick
         'Sets Center of measurement region
 
-        XLocationRiDouble.Value = CInt(CSng(e.X) - CSng(WidthRiDouble.Value) / CSng(2))
+        XLocationRiDouble.Value = CInt(CSng(e.CCDLocation.X) - CSng(WidthRiDouble.Value) / CSng(2))
         ' Centers the region on the click. A click at (100,80) with a 30x30 region gives X=85,
         ' Y=65. CInt rounds halves to even, so with width 31, 100-15.5 gives 84. Clicks near the
         ' left or top edge give negative positions.
-        YLocationRiDouble.Value = CInt(CSng(e.Y) - CSng(HeightRiDouble.Value) / CSng(2))
+        YLocationRiDouble.Value = CInt(CSng(e.CCDLocation.Y) - CSng(HeightRiDouble.Value) / CSng(2))
         ApplyDetector()
     End Sub
 

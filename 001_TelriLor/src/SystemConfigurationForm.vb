@@ -46,4 +46,25 @@ Public Class SystemConfigurationForm
         End Get
     End Property
 
+    ''' <summary>
+    ''' The configured records offered (e.g. the calibration photometers), each shown by its caption.
+    ''' </summary>
+    Public Property ObjectProperties As ObjectPropertyRecords
+        Get
+            Dim records As New ObjectPropertyRecords
+            For Each device As ListItem In mList.Items
+                records.Add(New ObjectPropertyRecord(ObjectPropertyType, CInt(device.Item), device.Label))
+            Next
+            Return records
+        End Get
+        Set(ByVal value As ObjectPropertyRecords)
+            Devices = value.Select(Function(record) New ListItem With {.Label = record.Caption, .Item = record.ID}).ToArray
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The kind of record offered.
+    ''' </summary>
+    Public Property ObjectPropertyType As ObjectPropertyTypes
+
 End Class
