@@ -62,6 +62,39 @@ Public Class SetupCamera
     Public Property ColorCalDescription As String = ""
 
     ''' <summary>
+    ''' Puts the ND filter at Position in front of every filter the setup takes.
+    ''' </summary>
+    Friend Sub SwapNDFilter(ByVal Position As Integer)
+        Dim filters() As Boolean = mSetup.Filters
+        For i As Integer = 0 To filters.Length - 1
+            If filters(i) Then mSetup.NDFilterPosition(i) = Position
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Turns the color filter at Position on or off in the setup.
+    ''' </summary>
+    Friend Sub SwapColorWheel(ByVal Position As Integer)
+        mSetup.CaptureFilter(Position) = Not mSetup.CaptureFilter(Position)
+    End Sub
+
+    ''' <summary>
+    ''' Sets exposures that bring each filter the setup takes near saturation.
+    ''' </summary>
+    Friend Sub AdjustExposure()
+        mSetup.SetOptimumExposureSettings(False)
+    End Sub
+
+    ''' <summary>
+    ''' The setup the camera measures with.
+    ''' </summary>
+    Friend ReadOnly Property Setup As MeasurementSetup
+        Get
+            Return mSetup
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Sends the settings to the camera; returns 0 when the camera takes them (the default camera
     ''' is set up for each capture from the setup, so nothing is refused).
     ''' </summary>

@@ -89,7 +89,7 @@ Friend Class MultiColorCalibrationForm
         mMeasurementSetup = MeasurementSetup
         ' Detector defaults are read from this setup, not from mMeasurementSetup, which the
         ' handlers change.
-        OriginalMeasurementSetup = ObjectCopier.Copy(MeasurementSetup)
+        OriginalMeasurementSetup = MeasurementSetup.Clone
 
         ' VB is case-insensitive, so Xyy and xyY name the same member. This value is overwritten
         ' at the end of New, so the grid first sees ColorSpace.uv.
@@ -222,7 +222,7 @@ Friend Class MultiColorCalibrationForm
         ' Detaching first keeps the Checked assignment below from calling SwapColorWheel.
         RemoveHandler TempCheckBox.CheckedChanged, AddressOf CaptureFilter1CheckBox_CheckedChanged
         ' FilterNumber is 1-based; ColorFilterStates is 0-based.
-        If Not OriginalMeasurementSetup.ColorFilterStates(FilterNumber - 1) Then
+        If Not OriginalMeasurementSetup.CaptureFilter(FilterNumber - 1) Then
             TempCheckBox.Checked = False
             TempCheckBox.Enabled = False
         Else
@@ -327,7 +327,7 @@ Friend Class MultiColorCalibrationForm
         End If
 
         ' The image is always shown in uv units, whatever mColorSpace holds.
-        RiBitmapCtl1.SetImage(mdsiColor.Image(Units))
+        RiBitmapCtl1.DisplayImageF(mdsiColor.Image(Units))
 
     End Sub
 
@@ -627,15 +627,15 @@ Friend Class MultiColorCalibrationForm
         If GetControlAdjust(ControlAdjustType.MCC) Then
             ' Only a press at a new pixel triggers a spectrometer measurement. Repeated presses at
             ' the same xPosition and yPosition do nothing.
-            If yPosition <> e.yPosition Or xPosition <> e.xPosition Then
+            If yPosition <> e.CCDLocation.Y Or xPosition <> e.CCDLocation.X Then
 
-                xPosition = e.xPosition
-                yPosition = e.yPosition
+                xPosition = e.CCDLocation.X
+                yPosition = e.CCDLocation.Y
 
                 Dim Units As ImageUnits
                 Units = ImageUnits.uv
 
-                Me.RiBitmapCtl1.SetImage(mSpectrometer.Measure(mMeasurementSetup.WavelengthRange).Image(Units))
+                Me.RiBitmapCtl1.DisplayImageF(mSpectrometer.Measure(mMeasurementSetup.WavelengthRange).Image(Units))
 
             End If
         End If
@@ -894,7 +894,7 @@ Friend Class MultiColorCalibrationForm
 
         Get
             ' The ID is that of the ColorCalibration created in New.
-            Return NewColorCalibration.ColorCalID
+            Return NewColorCalibration.ID
         End Get
 
     End Property
