@@ -122,7 +122,7 @@ Namespace MelbeviaImaging.Camera
     ''' filters cut that rate; a fixed dark offset is added and the result is clipped at the saturation
     ''' level.
     ''' </summary>
-    Public Class CameraBase
+    Partial Public Class CameraBase
 
         Public Event ExposureCompleted As EventHandler
         Public Event ImageCaptureCompleted As EventHandler(Of ImageCaptureCompleteEventArgs)
