@@ -41,6 +41,7 @@ Partial Public Class PMMeasurement
         Dim taken() As RiImageF = setup.CaptureImages(used, 0, mFilterSaturated)
         Dim images(6) As RiImageF
         Array.Copy(taken, 0, images, 1, taken.Length)
+        KeepImages(taken)
         CreateMeasurement(images, New ColorMatrix().Matrix)
     End Sub
 

@@ -15,6 +15,14 @@ Namespace Calibration.MultiPointCalibration
         ''' </summary>
         StrayLight
 
+        ''' <summary>
+        ''' Specifies the sensitivity calibrations of a camera: its dark, its gain and its SLC (sensitivity
+        ''' images)
+        ''' </summary>
+        SensitivityDark
+        SensitivityGain
+        SensitivitySLC
+
     End Enum
 
 End Namespace

@@ -186,11 +186,11 @@ Namespace Calibration.MultiPointCalibration
             Dim imageFilterTypes As String = ""
             Dim filterMagnification As String = ""
 
-            ' Adds one entry for each FilterType except Unknown, in enum order, as names, numeric
+            ' Adds one entry for each FilterType except None, in enum order, as names, numeric
             ' values and a magnification of 1. For example, types with values 1 and 2 give "1,2"
             ' and "1,1".
             For Each fType As FilterType In GetType(FilterType).GetEnumValues
-                If fType <> FilterType.Unknown Then
+                If fType <> FilterType.None Then
                     imageFilters &= fType.ToString & ","
                     imageFilterTypes &= CStr(CInt(fType)) & ","
                     filterMagnification &= "1,"

@@ -65,6 +65,24 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property UnsupportedMPCType() As String
+            Get
+                Return ResourceManager.GetString("UnsupportedMPCType", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property NullReferenceMeasurement() As String
+            Get
+                Return ResourceManager.GetString("NullReferenceMeasurement", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property EmptyMeasurement() As String
+            Get
+                Return ResourceManager.GetString("EmptyMeasurement", resourceCulture)
+            End Get
+        End Property
+
     End Module
 
 End Namespace
