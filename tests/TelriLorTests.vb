@@ -6,7 +6,8 @@ Imports TelriLor.Calibration.Linearity
 
 ''' <summary>
 ''' TelriLor's jobs that run without the engine's camera code: the measurement setup, the
-''' linearity look-up table and the lens distortion maths. Expected values are worked out by hand.
+''' linearity look-up table, the lens distortion maths and the color calibrations. Expected values
+''' are worked out by hand.
 ''' </summary>
 <Collection(TelriLorTests.ProcessSettings)>
 Public Class TelriLorTests
@@ -148,6 +149,116 @@ Public Class TelriLorTests
                 Assert.Equal(CSng(8 * c * c + 16 * c), grid(c, r).Y)
             Next
         Next
+    End Sub
+
+#End Region
+
+#Region "Color calibrations"
+
+    ''' <summary>
+    ''' A setup taking green, red and blue (positions 1 to 3, green through ND filter 1): a
+    ''' reference of X 50, Y 40, Z 30 read as green 200 (with its ND), red 100 and blue 60 gives
+    ''' Y = 40 / 200 = 0.2 on green, X = 50 / 100 = 0.5 on red, Z = 30 / 60 = 0.5 on blue, under the
+    ''' key of the setup's ND positions; with XB (position 4) read as 20 and X1 = X2, X is shared:
+    ''' 50 / (100 + 20) on red and on XB. Scaling by a pixel sum of 2 doubles the coefficients.
+    ''' </summary>
+    <Fact>
+    Public Sub OneColorCalibrationMatrixComesFromTheReferenceReadings()
+        Dim setup As New MeasurementSetup
+        setup.NumFilters = 3
+        For i As Integer = 0 To 2
+            setup.FilterState(i) = EnumRiResourceState.rs_enabled
+        Next
+        setup.UseNDfilter(0) = True
+        Dim reference As New SybeRio.CIEColor(50.0F, 40.0F, 30.0F)
+        Dim calibration As New SybeRio.ColorCalibration
+
+        calibration.AddOneColorCalibrationPoint({100, 0}, {999, 200}, {60, 0}, {20, 0}, reference, 0.313F, 0.313F, setup, 10, 20)
+
+        Dim matrix(,) As Single = calibration.GetColorMatrix("1000000").Matrix
+        Assert.Equal(0.2F, matrix(2, 1), 5)
+        Assert.Equal(0.5F, matrix(1, 2), 5)
+        Assert.Equal(0.5F, matrix(3, 3), 5)
+        Assert.Equal(0.0F, matrix(1, 4))
+        Assert.Equal(40.0F, calibration.MeasuredLuminance)
+
+        setup.NumFilters = 4
+        setup.FilterState(3) = EnumRiResourceState.rs_enabled
+        calibration.AddOneColorCalibrationPoint({100, 0}, {999, 200}, {60, 0}, {20, 0}, reference, 0.313F, 0.313F, setup, 10, 20)
+        calibration.AddOneColorMeasurementData(2, 100, SybeRio.ColorSpace.x_y_, "Y", "camera")
+
+        matrix = calibration.GetColorMatrix("1000000").Matrix
+        Assert.Equal(CSng(2 * 50 / 120), matrix(1, 2), 5)
+        Assert.Equal(CSng(2 * 50 / 120), matrix(1, 4), 5)
+        Assert.Equal(0.4F, matrix(2, 1), 5)
+        Assert.Equal(1.0F, matrix(3, 3), 5)
+    End Sub
+
+    ''' <summary>
+    ''' The color matrix viewer shows a calibration's filters as its input channels and the first
+    ''' matrix's coefficients of those filters: for filters 1 and 3, input 1 is filter 1, input 2
+    ''' filter 3, inputs 3 and 4 none.
+    ''' </summary>
+    <Fact>
+    Public Sub ColorCalibrationShowsItsFiltersAsInputChannels()
+        Dim calibration As New SybeRio.ColorCalibration
+        calibration.ColorFilters(1) = True
+        calibration.ColorFilters(3) = True
+        Dim values(3, 6) As Single
+        values(1, 1) = 0.1F
+        values(2, 3) = 0.7F
+        calibration.Add(New SybeRio.ColorMatrix(values, "101"))
+
+        Assert.Equal(New String() {"Filter 1", "Filter 3"}, calibration.Channels.Collection.Select(Function(channel) channel.name).ToArray)
+        Assert.Equal("Filter 1", calibration.Cal1ChId)
+        Assert.Equal("Filter 3", calibration.Cal2ChId)
+        Assert.Equal("", calibration.Cal3ChId)
+        Assert.Equal(0.1F, calibration.Coeffs(0, 0))
+        Assert.Equal(0.7F, calibration.Coeffs(1, 1))
+        Assert.Equal(0.0F, calibration.Coeffs(2, 3))
+    End Sub
+
+    ''' <summary>
+    ''' An adaptive calibration's colors carry their luminance relative to the brightest (100, 50
+    ''' and 25 give 1, 0.5 and 0.25), and a measurement set up for a color of intensity 0.5 doubles
+    ''' its exposures.
+    ''' </summary>
+    <Fact>
+    Public Sub AdaptiveColorsAreScaledToTheBrightest()
+        Dim colors As New SybeRio.ColorCalibrations
+        Dim setup As New MeasurementSetup With {.NumFilters = 1}
+        setup.FilterState(0) = EnumRiResourceState.rs_enabled
+        For Each luminance As Single In {100.0F, 50.0F, 25.0F}
+            Dim color As New SybeRio.ColorCalibration
+            color.ID = CInt(luminance)
+            color.AddOneColorCalibrationPoint({1}, {1}, {1}, {1}, New SybeRio.CIEColor(luminance, luminance, luminance), 1, 1, setup, 0, 0)
+            colors.Add(color)
+        Next
+        Dim adaptive As New SybeRio.ColorCalibration(colors, New SybeRio.CameraCalibrations)
+
+        Dim parameters() As SybeRio.ColorParameters = adaptive.ColorParameters(SybeRio.ColorSpace.x_y_)
+        Assert.Equal(New Single() {1.0F, 0.5F, 0.25F}, parameters.Select(Function(color) color.IntensityFactor).ToArray)
+
+        setup.ExposureTime(0) = 40.0F
+        Dim measurement As New PMMeasurement(setup)
+        measurement.SetExposureTimeFromIntensity(parameters(1).IntensityFactor)
+        Assert.Equal(80.0F, setup.ExposureTime(0))
+    End Sub
+
+    ''' <summary>
+    ''' A sensitivity image at 25 °C from images at 20 °C (all 10) and 40 °C (all 30) is 15 in
+    ''' every pixel; below the first temperature the first image is taken.
+    ''' </summary>
+    <Fact>
+    Public Sub SensitivityImagesAreInterpolatedByTemperature()
+        Dim cold As New SybeRio.RiImageF(New Single(,) {{10, 10}, {10, 10}})
+        Dim warm As New SybeRio.RiImageF(New Single(,) {{30, 30}, {30, 30}})
+
+        Dim between As SybeRio.RiImageF = SybeRio.Interpolation.Interpolate(New Double() {20, 40}, {cold, warm}, 25)
+        Dim below As SybeRio.RiImageF = SybeRio.Interpolation.Interpolate(New Double() {20, 40}, {cold, warm}, 0)
+
+        Assert.Equal(15.0F, between.GetPixel(1, 1), 4)
+        Assert.Equal(10.0F, below.GetPixel(0, 0))
     End Sub
 
 #End Region
