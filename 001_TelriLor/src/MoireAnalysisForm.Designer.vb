@@ -19,11 +19,18 @@ Partial Class MoireAnalysisForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.MoireTestCtl1 = New SybeRio.MoireTestCtl()
         Me.SuspendLayout()
+        '
+        'MoireTestCtl1
+        '
+        Me.MoireTestCtl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MoireTestCtl1.Name = "MoireTestCtl1"
         '
         'MoireAnalysisForm
         '
         Me.ClientSize = New System.Drawing.Size(1116, 923)
+        Me.Controls.Add(Me.MoireTestCtl1)
         Me.Name = "MoireAnalysisForm"
         Me.ResumeLayout(False)
 

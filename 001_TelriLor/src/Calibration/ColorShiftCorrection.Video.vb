@@ -20,7 +20,7 @@ Namespace Calibration
         Public ReadOnly Property CorrectedCapturedImagesF As RiImageF()
 
         ''' <summary>
-        ''' The frames of the last capture as RiImages, in capture order.
+        ''' The frames of the last capture as RiImages, in capture order (Nothing when none was taken).
         ''' </summary>
         Public ReadOnly Property ColorCapturedImagesRiImages As RiImage()
 
@@ -76,7 +76,7 @@ Namespace Calibration
                 MeasurementSetup.ImageList.Add(New LiveImage With {.Name = name, .ColorType = ColorTypeOf(name), .Image = _OriginalCapturedImagesF(i)})
                 captured.Add(New RiImage(_OriginalCapturedImagesF(i)))
             Next
-            _ColorCapturedImagesRiImages = captured.ToArray
+            _ColorCapturedImagesRiImages = If(captured.Count = 0, Nothing, captured.ToArray)
         End Sub
 
         Private Shared Function ColorTypeOf(ByVal FilterName As String) As PMEngineDLL.eColorType

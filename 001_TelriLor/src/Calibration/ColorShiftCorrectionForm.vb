@@ -69,11 +69,13 @@ Friend Class ColorShiftCorrectionForm
 
     ''' <summary>
     ''' Builds one RiImage per ImageList entry and shows the entry at mSelectedRefImage, which no
-    ''' shown code assigns, so it stays 0 and the first image is shown. An empty ImageList gives an
-    ''' empty array and the final index throws.
+    ''' shown code assigns, so it stays 0 and the first image is shown. Before the setup is given
+    ''' (the designer checks ImageCheckBox1 during InitializeComponent) or while ImageList is empty
+    ''' there is nothing to show.
     ''' </summary>
     Private Sub DisplayUnAnalyzedMeasurement()
         'Displays one of the images from the camera if analysis did not take place
+        If mMeasurementSetup Is Nothing OrElse mMeasurementSetup.ImageList.Count = 0 Then Exit Sub
 
         Dim GrayScale As Integer
         If ColorCheckBox.Checked Then
