@@ -89,7 +89,7 @@ Partial Class DefinePOIForm
         Me.ToolStripButton3 = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
         Me.FindLEDsButton = New System.Windows.Forms.ToolStripButton()
-        Me.FindLedsThresholdToolStripRiDouble = New RiDoubleCtl.ToolStripRiDouble(Me.components)
+        Me.FindLedsThresholdToolStripRiDouble = New SybeRio.ToolStripRiDouble(Me.components)
         Me.FindLedsThresholdLabel = New System.Windows.Forms.ToolStripLabel()
         Me.FindLEDsSeparator = New System.Windows.Forms.ToolStripSeparator()
         Me.HelpToolStripButton = New System.Windows.Forms.ToolStripButton()
@@ -151,7 +151,7 @@ Partial Class DefinePOIForm
         Me.RiBitmapCtl1.DisplayLegend = True
         resources.ApplyResources(Me.RiBitmapCtl1, "RiBitmapCtl1")
         Me.RiBitmapCtl1.DoubleBuffering = True
-        Me.RiBitmapCtl1.DragMode = RiVideoCtl.RiBitmapDragModeType.Normal
+        Me.RiBitmapCtl1.DragMode = SybeRio.RiBitmapDragModeType.Normal
         Me.RiBitmapCtl1.EnhanceColorLevel = 0
         Me.RiBitmapCtl1.FalseColorDisplay = False
         Me.RiBitmapCtl1.FalseColorOption = MeasurementBase.FalseColorOptions.ZeroToMax
