@@ -28,6 +28,20 @@ Public Class MainForm
                                                                    f.ShowDialog(Me)
                                                                End Using
                                                            End Sub))
+        m.DropDownItems.Add(Entry("Define points of interest...", Sub()
+                                                                      ' A 160 x 120 image: a dim background with two bright round spots.
+                                                                      Dim x(159, 119) As Short, y(159, 119) As Short, z(159, 119) As Short
+                                                                      For c As Integer = 0 To 159
+                                                                          For r As Integer = 0 To 119
+                                                                              Dim level As Short = 100
+                                                                              If (c - 50) ^ 2 + (r - 60) ^ 2 <= 225 OrElse (c - 110) ^ 2 + (r - 60) ^ 2 <= 225 Then level = 2000
+                                                                              x(c, r) = level : y(c, r) = level : z(c, r) = level
+                                                                          Next
+                                                                      Next
+                                                                      Dim image As New SybeRio.Measurement(x, y, z, 1)
+                                                                      Dim sets As New SybeRio.POISets()
+                                                                      sets.ShowDefinePOIForm(image)
+                                                                  End Sub))
         Return m
     End Function
 

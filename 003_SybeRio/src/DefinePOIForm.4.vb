@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The handlers of the form's toolbars, grid and image, and the members the other pieces of the
-''' form read. POIs are added to CurrentPOISet from the regions drawn on RiBitmapCtl1, edited in
+''' form's designer code reads. POIs are added to CurrentPOISet from the regions drawn on RiBitmapCtl1, edited in
 ''' the grid, and saved through CurrentPOISets.
 ''' </summary>
 Partial Public Class DefinePOIForm
@@ -9,18 +9,9 @@ Partial Public Class DefinePOIForm
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>True while the current set holds edits that are not in the database.</summary>
-    Private ChangesMade As Boolean
-    ''' <summary>The combo box index of the current set, restored when a set switch is cancelled.</summary>
-    Private CurrentIndex As Integer
     ''' <summary>The POI dragged by the Move tool, and the pixel it was last dragged to.</summary>
     Private mMovingPOI As POI
     Private mMoveFrom As Point
-
-    ''' <summary>
-    ''' The sort mode SetSortMode gives the grid columns. Automatic leaves the designer's modes.
-    ''' </summary>
-    Public Property SortMode As DataGridViewColumnSortMode = DataGridViewColumnSortMode.Automatic
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -29,17 +20,6 @@ Partial Public Class DefinePOIForm
         End If
         MyBase.Dispose(disposing)
     End Sub
-
-    ''' <summary>
-    ''' The last POI of the current set with this geometry, or Nothing. A new region of a tool
-    ''' takes its size from it.
-    ''' </summary>
-    Private Function FindLastGeometryROITypeMatch(ByVal GeometryType As POISets.GeometryROIType) As POI
-        For iLoop As Integer = CurrentPOISet.POIs.Count - 1 To 0 Step -1
-            If CurrentPOISet.POIs(iLoop).GeometryROIType = GeometryType Then Return CurrentPOISet.POIs(iLoop)
-        Next
-        Return Nothing
-    End Function
 
 #Region "Points on the image"
 
@@ -113,7 +93,6 @@ Partial Public Class DefinePOIForm
         If Not mMoving Then Exit Sub
         mMoving = False
         CurrentPOISet.ClearAllStoredEvaluationsReferencePOI(mMovingPOI)
-        mMovingPOI.clearStoredEvaluations()
         mMovingPOI = Nothing
         FilltheGridwiththePOISet()
         ChangesMade = True
@@ -379,7 +358,9 @@ Partial Public Class DefinePOIForm
     ''' </summary>
     Private Sub SetCurrentRow(ByVal Index As Integer)
         CurrentRow = Index
-        CurrentPOISet.ClearAllCurrentPOIs()
+        For Each ThisPOI As POI In CurrentPOISet.POIs
+            ThisPOI.CurrentPOI = False
+        Next
     End Sub
 
     ''' <summary>
@@ -423,7 +404,6 @@ Partial Public Class DefinePOIForm
         End Select
 
         CurrentPOISet.ClearAllStoredEvaluationsReferencePOI(ThisPOI)
-        ThisPOI.clearStoredEvaluations()
         CurrentColumn = e.ColumnIndex
         SetCurrentRow(e.RowIndex)
         ChangesMade = True
