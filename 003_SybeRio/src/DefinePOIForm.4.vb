@@ -262,6 +262,8 @@ Partial Public Class DefinePOIForm
         If CheckForChanges() Then
             Dim f As New POIImportExportForm(CurrentPOISets.POIDBName)
             f.ShowDialog()
+            ' The form's own POISets point the shared connection setting at the databases they
+            ' open; it is pointed back at the current one.
             CurrentPOISets.SetPOIDatabase(CurrentPOISets.POIDBName)
             LoadPOISetComboBox(CurrentPOISet.ID)
         End If
