@@ -26,13 +26,14 @@ Class RADAPropertiesManager
 		Dim PropertyInfoList = GetTypeMembers(GetType(RADAParams))
 
 		For Each propInfo As PropertyInfo In PropertyInfoList
+			If Not (propInfo.CanRead AndAlso propInfo.CanWrite) Then Continue For
 
 			Dim cat As String = RADA_CAT
 
 			Dim propertyName As String = propInfo.Name
 			Dim propertyCurrentValue As Object = propInfo.GetValue(RADAParams, Nothing)
 
-			Dim ptyValue = DBSettings.PropertyLookup(propertyName, cat)
+			Dim ptyValue = DBSettings.GetSetting(cat, propertyName)
 			' An empty stored value falls back to the property's current value, which for a fresh
 			' RADAParams is its default.
 			If ptyValue.Length = 0 Then
@@ -84,11 +85,12 @@ Class RADAPropertiesManager
 		Dim PropertyInfoList = GetTypeMembers(RADAParams.GetType)
 
 		For Each pty As PropertyInfo In PropertyInfoList
+			If Not (pty.CanRead AndAlso pty.CanWrite) Then Continue For
 
 			Dim propertyName As String = pty.Name
 			Dim propertyCurrentValue As String = pty.GetValue(RADAParams, Nothing).ToString
 
-			DBSettings.PropertySet(propertyCurrentValue, propertyName, cat)
+			DBSettings.SaveSetting(cat, propertyName, propertyCurrentValue)
 
 		Next
 

@@ -151,7 +151,7 @@ Partial Class DefinePOIForm
         Me.RiBitmapCtl1.DisplayLegend = True
         resources.ApplyResources(Me.RiBitmapCtl1, "RiBitmapCtl1")
         Me.RiBitmapCtl1.DoubleBuffering = True
-        Me.RiBitmapCtl1.DragMode = SybeRio.RiBitmapDragModeType.Normal
+        Me.RiBitmapCtl1.DragMode = RiBitmapDragModeType.Normal
         Me.RiBitmapCtl1.EnhanceColorLevel = 0
         Me.RiBitmapCtl1.FalseColorDisplay = False
         Me.RiBitmapCtl1.FalseColorOption = MeasurementBase.FalseColorOptions.ZeroToMax

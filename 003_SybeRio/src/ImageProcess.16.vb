@@ -393,7 +393,7 @@ Partial Public Class ImageProcess
         'Create blobArr
         Dim blobMeasurement As New Measurement(Measurement.CloneBase)
         Dim blobArr(nbrCols - 1, nbrRows - 1) As Short
-        blobMeasurement.SetTristimulusArrays(Nothing, blobArr, Nothing)
+        blobMeasurement.SetTristimulusArrays(Nothing, blobArr, Nothing, 1)
 
         ' With LuminanceThreshold at 0 or below, maxLuminance stays 0 and the cut below becomes Lv
         ' < 0.
@@ -621,7 +621,7 @@ Partial Public Class ImageProcess
                 ' "dxy = 0.0123" after rounding to 4 decimals.
                 If colorBlob.PixelList.Count > 100 Then
                     Dim unit As String = referencePrefix & Math.Round(colorBlob.Value, 4).ToString
-                    colorBlob.Label = New ROILabel(unit, pen.Color, Nothing)
+                    colorBlob.Label = New ROILabel(unit, pen.Color)
                 End If
 
                 BlobList.Add(colorBlob)

@@ -71,12 +71,17 @@ Public MustInherit Class MeasurementBase
         sRGB_D65 = 0
         sRGB_D4500 = 1
         UnityMatrix = 2
+        sRGB_D6500 = sRGB_D65
+        sRGB_None = UnityMatrix
     End Enum
 
     Public Enum TristimlusType
         TrisX = 0
         TrisY = 1
         TrisZ = 2
+        X = TrisX
+        Y = TrisY
+        Z = TrisZ
     End Enum
 
     Public Enum CoordinateSystemType
@@ -505,6 +510,26 @@ Public MustInherit Class MeasurementBase
     '''   Get color from a measurement using column,row coordinates
     ''' </summary>
     Public MustOverride Function GetColor(ByVal Col As Single, ByVal Row As Single) As CIEColor
+
+    ''' <summary>
+    '''   The colour of tristimulus value Y with the chromaticity this measurement has at its
+    '''   centre (the sums of X, Y and Z over the 5 x 5 pixels there): X = Y * Xc / Yc and
+    '''   Z = Y * Zc / Yc. Example: a centre of (95, 100, 108) and Y = 50 give (47.5, 50, 54).
+    '''   Like the pixel overloads, monochromatic content, or a black centre, gives X = Z = 0.
+    ''' </summary>
+    Public Function GetColor(ByVal Y As Single) As CIEColor
+        Dim SumX, SumY, SumZ As Double
+        For Row As Integer = Math.Max(0, CenterRow - 2) To Math.Min(NbrRows - 1, CenterRow + 2)
+            For Col As Integer = Math.Max(0, CenterCol - 2) To Math.Min(NbrCols - 1, CenterCol + 2)
+                Dim c As CIEColor = GetColor(Col, Row)
+                SumX += c.X
+                SumY += c.Y
+                SumZ += c.Z
+            Next
+        Next
+        If Content <> MeasurementContentType.TriStimulus OrElse SumY <= 0 Then Return New CIEColor(0.0F, Y, 0.0F)
+        Return New CIEColor(CSng(Y * SumX / SumY), Y, CSng(Y * SumZ / SumY))
+    End Function
 
     ''' <summary>
     '''   Returns a CIEColor of the average integrated within the provided unit circle.
@@ -3114,7 +3139,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="Abbreviate">abbreviate the label</param>
     ''' <returns>String that holds the PhotometricTermType label.</returns>
     ''' <remarks></remarks>
-    Public Function PhotometricTermName(ByVal Abbreviate As Boolean) As String
+    Public Function PhotometricTermName(Optional ByVal Abbreviate As Boolean = False) As String
         Return UOM.GetPhotometricTermLabel(mSpectralResponse, mPhotometricTerm, Abbreviate)
     End Function
 
@@ -3136,7 +3161,7 @@ Public MustInherit Class MeasurementBase
     ''' <param name="IncludeParenthesis">wrap the label in parenthesis</param>
     ''' <returns>String that holds the DistanceUnitType label.</returns>
     ''' <remarks></remarks>
-    Public Function DistanceUnitName(ByVal Abbreviate As Boolean, ByVal IncludeParenthesis As Boolean) As String
+    Public Function DistanceUnitName(ByVal Abbreviate As Boolean, Optional ByVal IncludeParenthesis As Boolean = False) As String
         Return UOM.GetDistanceUOMLabel(mDistanceUnit, mPhotometricTerm, Abbreviate, IncludeParenthesis)
     End Function
 

@@ -120,9 +120,9 @@ Public Class MeasurementF
         MinValue = Single.MaxValue
         MaxValue = 0
 
-        'If quantity is UV, and the CIEReference is nothing then
+        'If quantity is DeltaUV, and the CIEReference is nothing then
         'Get the average of the whole measurement
-        If Quantity = QuantityEnum.uv Then
+        If Quantity = QuantityEnum.DeltaUV Then
             ' The uv reference is computed once and kept in mCIEReference for later calls.
             ' Cartesian uses the whole-image average and Polar the colour at the centre pixel; any
             ' other system leaves it Nothing.
@@ -3200,6 +3200,22 @@ Public Class MeasurementF
                 mContent = MeasurementContentType.Monochromatic
             End If
 
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' One pixel of one channel, Meas(TrisY, Col, Row). A channel that is not there reads 0 and
+    ''' ignores writes.
+    ''' </summary>
+    Default Public Property TristimulusArray(ByVal TristimlusIndex As TristimlusType, ByVal Col As Integer, ByVal Row As Integer) As Single
+        Get
+            Dim Arr As Single(,) = TristimulusArray(TristimlusIndex)
+            If Arr Is Nothing Then Return 0
+            Return Arr(Col, Row)
+        End Get
+        Set(ByVal Value As Single)
+            Dim Arr As Single(,) = TristimulusArray(TristimlusIndex)
+            If Arr IsNot Nothing Then Arr(Col, Row) = Value
         End Set
     End Property
 
