@@ -1,13 +1,10 @@
 ''' <summary>
-''' The handlers of the form's toolbars, grid and image, and the members the other pieces of the
-''' form's designer code reads. POIs are added to CurrentPOISet from the regions drawn on RiBitmapCtl1, edited in
-''' the grid, and saved through CurrentPOISets.
+''' The handlers of the form's toolbars, grid and image, and the disposal of its components. POIs
+''' are added to CurrentPOISet from the regions drawn on RiBitmapCtl1, edited in the grid, and
+''' saved through CurrentPOISets.
 ''' </summary>
 Partial Public Class DefinePOIForm
     Inherits System.Windows.Forms.Form
-
-    'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
 
     ''' <summary>The POI dragged by the Move tool, and the pixel it was last dragged to.</summary>
     Private mMovingPOI As POI
