@@ -38,6 +38,8 @@ Public Class DefinePOIFormTests
         written.PhotometricTermType = m.PhotometricTerm
         written.PhotometricUnitType = m.PhotometricUnit
         written.GeometryDistanceUnit = m.DistanceUnit
+        ' As the properties dialog leaves it.
+        written.Notes = ""
         For i As Integer = 0 To points.Length - 1
             Dim point As New POI(written)
             point.Description = points(i)
