@@ -138,6 +138,40 @@ Public Class DefinePOIFormTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Two bright discs (radius 15 pixels, 2000 on a background of 100) centred on pixels (50, 60)
+    ''' and (110, 60) become two circle POIs there. The image has 1 mm pixels and its centre at
+    ''' pixel (0, 0), so the centres are at x = 0.05 m and 0.11 m, y = -0.06 m.
+    ''' </summary>
+    <Fact>
+    Public Sub FindLEDsPutsACircleOnEachBrightSpot()
+        Dim x(159, 119) As Short, y(159, 119) As Short, z(159, 119) As Short
+        For c As Integer = 0 To 159
+            For r As Integer = 0 To 119
+                Dim level As Short = 100
+                If (c - 50) ^ 2 + (r - 60) ^ 2 <= 225 OrElse (c - 110) ^ 2 + (r - 60) ^ 2 <= 225 Then level = 2000
+                x(c, r) = level : y(c, r) = level : z(c, r) = level
+            Next
+        Next
+        Dim m As New Measurement(x, y, z, 1)
+        Dim file As String = Nothing
+        Dim sets As POISets = NewPOIDatabase(file)
+        Dim f As DefinePOIForm = OpenForm(m, sets, WriteSet(sets, m).ID)
+        Try
+            f.ShowFindLEDsButton = True
+            f.FindLEDsButton.PerformClick()
+
+            Assert.Equal(New String() {"Circle", "Circle"}, Column(f, "GeometryColumn"))
+            Dim centres = Numbers(f, "LocationXColumn").Zip(Numbers(f, "LocationYColumn"), Function(cx, cy) New PointF(cx, cy)).OrderBy(Function(p) p.X).ToArray()
+            Assert.Equal(0.05, centres(0).X, 4)
+            Assert.Equal(-0.06, centres(0).Y, 4)
+            Assert.Equal(0.11, centres(1).X, 4)
+            Assert.Equal(-0.06, centres(1).Y, 4)
+        Finally
+            CloseForm(f)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Grid buttons"
