@@ -289,4 +289,56 @@ Public Class DefinePOIFormTests
 
 #End Region
 
+#Region "POI editors"
+
+    ''' <summary>
+    ''' Clicking a circle's geometry cell opens EditCircleDialog; a diameter of 25 pixels and an X
+    ''' location of 30 typed there and confirmed show in the grid and are saved with the set.
+    ''' </summary>
+    <Fact>
+    Public Sub EditingACircleThroughItsDialogChangesItsGeometry()
+        Dim file As String = Nothing
+        Dim m As Measurement = SyntheticMeasurement()
+        Dim sets As POISets = NewPOIDatabase(file)
+        Dim written As POISet = WriteSet(sets, m, "A")
+        ' Correction factors of 1 (no view angle correction), so the click asks nothing first.
+        written.POIs(0).POIGeometry.Xcorr = 1
+        written.POIs(0).POIGeometry.Ycorr = 1
+        written.POIs(0).POIGeometry.Zcorr = 1
+        sets.WritePOISet(written)
+        Dim setID As Integer = written.ID
+        Dim f As DefinePOIForm = OpenForm(m, sets, setID)
+        Dim opened As Boolean = False
+        ' The dialog is modal, so it is filled in and confirmed from a timer tick inside its loop.
+        Dim typist As New Timer With {.Interval = 50}
+        AddHandler typist.Tick, Sub()
+                                    Dim dialog As EditCircleDialog = Application.OpenForms.OfType(Of EditCircleDialog)().FirstOrDefault()
+                                    If dialog Is Nothing Then Exit Sub
+                                    typist.Stop()
+                                    opened = True
+                                    dialog.DiameterRiDouble.Value = 25
+                                    dialog.XLocationRiDouble.Value = 30
+                                    dialog.OK_Button.PerformClick()
+                                End Sub
+        Try
+            typist.Start()
+            Dim geometry As Integer = f.POIDataGridView.Columns("GeometryColumn").Index
+            GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.POIDataGridView, New Object() {New DataGridViewCellEventArgs(geometry, 0)})
+
+            Assert.True(opened)
+            Assert.Equal(New Single() {30}, Numbers(f, "LocationXColumn"))
+        Finally
+            typist.Dispose()
+            CloseForm(f)
+        End Try
+
+        Dim readSets As New POISets()
+        readSets.SetPOIDatabase(file)
+        Dim circle As POIGeomC = Assert.IsType(Of POIGeomC)(readSets.GetPOISet(setID).POIs(0).POIGeometry)
+        Assert.Equal(25.0F, circle.Diameter)
+        Assert.Equal(30.0F, circle.CenterLocationX)
+    End Sub
+
+#End Region
+
 End Class
