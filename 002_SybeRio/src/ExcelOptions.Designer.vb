@@ -79,13 +79,13 @@ Partial Class ExcelOptions
         '
         'RowRiInt
         '
-        Me.RowRiInt.IntValue = 0
+        Me.RowRiInt.Value = 0
         Me.RowRiInt.Location = New System.Drawing.Point(107, 130)
-        Me.RowRiInt.MaxValue = 100
-        Me.RowRiInt.MinValue = 0
+        Me.RowRiInt.Maximum = 100
+        Me.RowRiInt.Minimum = 0
         Me.RowRiInt.Name = "RowRiInt"
         Me.RowRiInt.Size = New System.Drawing.Size(37, 20)
-        Me.RowRiInt.StringLength = 3
+        Me.RowRiInt.MaxLength = 3
         Me.RowRiInt.TabIndex = 1
         '
         'ColumnComboBox

@@ -35,10 +35,27 @@ Public Class ExcelOptions
         End Set
     End Property
 
+    ''' <summary>
+    ''' Stores the starting cell (the column letter as its 1-based number, e.g. "D" is 4) and one
+    ''' "1" or "0" a column box for SelectedColumns, then closes the dialog with OK.
+    ''' </summary>
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        mColumn = Me.Column
-        mRow = Me.Row
+        mColumn = Me.ColumnComboBox.Items.IndexOf(Me.ColumnComboBox.Text) + 1
+        mRow = Me.RowRiInt.Value
+        mSelectedColumns = ""
+        For Each Box As CheckBox In ColumnCheckBoxes()
+            mSelectedColumns &= If(Box.Checked, "1", "0")
+        Next
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
+
+    ''' <summary>
+    ''' The optional column boxes in the order they stand on the form: the left column top to
+    ''' bottom, then the right column top to bottom, then CheckBox3 below it.
+    ''' </summary>
+    Private Function ColumnCheckBoxes() As CheckBox()
+        Return New CheckBox() {CheckBox1, CheckBox2, CheckBox4, CheckBox5, CheckBox6, CheckBox11, CheckBox10, CheckBox9, CheckBox8, CheckBox7, CheckBox3}
+    End Function
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
             Me.Close()
@@ -48,6 +65,19 @@ Public Class ExcelOptions
         For i = 1 To 22 Step 1
         Me.ColumnComboBox.Items.Add(Me.GetExcelColumnLabel(i))
         Next
+        ' Each given column name labels one box, checked to start with; boxes beyond the names are
+        ' hidden.
+        If mColumnNames IsNot Nothing Then
+            Dim Boxes As CheckBox() = ColumnCheckBoxes()
+            For i = 0 To Boxes.Length - 1
+                If i < mColumnNames.Length Then
+                    Boxes(i).Text = mColumnNames(i)
+                    Boxes(i).Checked = True
+                Else
+                    Boxes(i).Visible = False
+                End If
+            Next
+        End If
     End Sub
 
     'Convert a 1-based column number to its corresponding Excel column letter.

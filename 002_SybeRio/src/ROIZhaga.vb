@@ -4,38 +4,34 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Round module-outline region. Its size is the single Diameter value, held in the units of
-''' _DistanceScale, which defaults to module units.
+''' DistanceScale, which defaults to pixels.
 ''' </summary>
 Public Class ROIZhaga
     Inherits RegionOfInterest
 
+    ''' <summary>
+    ''' Pixel scale; Diameter keeps its zero default. _Diameter is the backing field of the
+    ''' Diameter auto property.
+    ''' </summary>
     Public Sub New()
-        _ROIEnumType = RegionOfInterestEnum.Zhaga
-        _DistanceScale = DistanceScaleType.CCDModule
-
-        Dim activeModule As CCDModule = CCDModuleInUse()
-
-        ' The 40000 default is applied only when a module is in use; with none, Diameter keeps its
-        ' zero default. _Diameter is the backing field of the Diameter auto property.
-        If activeModule IsNot Nothing Then
-            Me._Diameter = 40000
-        End If
+        MyBase.New(DistanceScaleType.Pixels)
     End Sub
 
+    ''' <summary>
+    ''' The diameter is given in DistanceScale, which becomes the scale of the region and of its
+    ''' location.
+    ''' </summary>
     Public Sub New(ByVal DistanceScale As DistanceScaleType, ByVal Diameter As Single)
-        Me.New()
-        ' The scale must be assigned before the call below, because scale() is passed
-        ' _DistanceScale to convert the given diameter.
-        Me._DistanceScale = DistanceScale
-
-
-        Me._Diameter = scale(_DistanceScale,Diameter)
-
+        MyBase.New(DistanceScale)
+        Me._Diameter = Diameter
     End Sub
 
+    ''' <summary>
+    ''' The diameter is given in DistanceUnit, on the physical scale.
+    ''' </summary>
     Public Sub New(ByVal DistanceUnit As DistanceUnitType, ByVal Diameter As Single)
-        ' Maps the unit to its scale type and reuses the scale-based constructor.
-        Me.New(DistanceUnitToDistanceScaleType(DistanceUnit), Diameter)
+        MyBase.New(DistanceUnit)
+        Me._Diameter = Diameter
     End Sub
 
     Public Overrides Function Clone(Optional includeLabels As Boolean = True) As RegionOfInterest
@@ -44,7 +40,7 @@ Public Class ROIZhaga
         ' whatever includeLabels says.
         Dim ROIClone As ROIZhaga = Me.MemberwiseClone()
         ROIClone.DrawCircleCrosshairs = Me.DrawCircleCrosshairs
-        ROIClone._Label = ""
+        ROIClone.mLabel = New ROILabel(String.Empty, Color.Transparent)
 
         Return ROIClone
     End Function
@@ -56,7 +52,8 @@ Public Class ROIZhaga
 
     Public Overloads Overrides ReadOnly Property SizePixels(ByVal m As MeasurementBase) As Integer
         Get
-            Return GetPixelDistanceFromScalemm(_Diameter, _DistanceScale, m)
+            ' Only the X scale is used, as for ROICircle.
+            Return _Diameter * FriendFunctions.GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit).X
         End Get
     End Property
 
@@ -64,7 +61,8 @@ Public Class ROIZhaga
         Get
             ' Goes through the integer pixel count, so the result is quantised to whole pixels
             ' rather than taken straight from Diameter.
-            Return GetScalemmFromPixels(SizePixels(m), _DistanceScale, m)
+            ' ScaleFactorCol is meters a pixel; a measurement in degrees is returned unscaled.
+            Return SizePixels(m) * m.ScaleFactorCol * If(m.DistanceUnit = DistanceUnitType.Degrees, 1, 1000)
         End Get
     End Property
 
@@ -72,7 +70,13 @@ Public Class ROIZhaga
 
     Public Overrides Property Center(ByVal m As MeasurementBase) As PointF
         Get
-            Return _Center
+            ' The location is the top-left corner of the bounding square, so the center lies one
+            ' radius (converted from region to location units) right and down of it, up for a
+            ' physical location whose Y runs opposite to the rows.
+            Dim RegionScale As PointF = FriendFunctions.GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit)
+            Dim LocationScale As PointF = FriendFunctions.GetDistanceToPixelsScaleFactor(mLocationDistanceScale, m, mLocationDistanceUnit)
+            Dim dY As Single = _Diameter * RegionScale.Y / (2 * LocationScale.Y)
+            Return New PointF(mLocation.X + _Diameter * RegionScale.X / (2 * LocationScale.X), If(mLocationDistanceScale = DistanceScaleType.Physical, mLocation.Y - dY, mLocation.Y + dY))
         End Get
         Set(ByVal value As PointF)
         End Set
@@ -138,10 +142,10 @@ Public Class ROIZhaga
     ''' <remarks></remarks>
     Public Sub ChangeRegionDistanceScaleType(ByVal DistanceScale As DistanceScaleType, ByVal m As MeasurementBase)
         ' Converts with the current scale as the source before that scale is overwritten;
-        ' assigning _DistanceScale first would make the conversion start from the wrong scale.
+        ' assigning the scale first would make the conversion start from the wrong scale.
         Dim d As Single = Me.Diameter
-        Me.Diameter = GetParmScale(d, _DistanceScale, DistanceScale, m)
-        _DistanceScale = DistanceScale
+        Me.Diameter = d * FriendFunctions.GetDistanceToPixelsScaleFactor(mRegionDistanceScale, m, mRegionDistanceUnit).X / FriendFunctions.GetDistanceToPixelsScaleFactor(DistanceScale, m, mRegionDistanceUnit).X
+        mRegionDistanceScale = DistanceScale
 
     End Sub
 

@@ -73,17 +73,16 @@ Public MustInherit Class RegisterBase
     End Set
   End Property
   ''' <summary>
-  ''' Built from the first four ROIs in CornerPoints, each giving its outer corner. If CornerPoints
-  ''' is Nothing or has fewer than four ROIs, this throws. The result is not tied to
+  ''' Built from the locations of the first four ROIs in CornerPoints, rounded to whole pixels. If
+  ''' CornerPoints is Nothing or has fewer than four ROIs, this throws. The result is not tied to
   ''' mCornerPointList.
   ''' </summary>
   Public ReadOnly Property CornerPointList() As Generic.List(Of Drawing.Point)
     Get
       Dim CornerList As New Generic.List(Of Drawing.Point)
-      CornerList.Add(New Drawing.Point(CornerPoints(0).Left, CornerPoints(0).Top))
-      CornerList.Add(New Drawing.Point(CornerPoints(1).Right, CornerPoints(1).Top))
-      CornerList.Add(New Drawing.Point(CornerPoints(2).Right, CornerPoints(2).Bottom))
-      CornerList.Add(New Drawing.Point(CornerPoints(3).Left, CornerPoints(3).Bottom))
+      For i As Integer = 0 To 3
+        CornerList.Add(Drawing.Point.Round(CornerPoints(i).Location))
+      Next
       Return CornerList
     End Get
   End Property
@@ -250,7 +249,7 @@ Public MustInherit Class RegisterBase
   End Sub
 
   Public Sub New(ByVal ClipThreshold As Single)
-
+    Me.ClipThreshold = ClipThreshold
   End Sub
 
   Public Sub New(ByVal ClipThreshold As Single, ByVal AdditionalClipping As AdditionalClipping)
@@ -259,8 +258,9 @@ Public MustInherit Class RegisterBase
   End Sub
 
   ''' <summary>
-  ''' All four modes currently yield RegisterActiveDisplayArea. An undefined enum value throws
-  ''' InvalidOperationException.
+  ''' The clip modes yield RegisterDisplayClip with the matching clip option; RegisterInside and
+  ''' CorrectDistortion yield RegisterInsideDisplayArea, which corrects the distortion only in the
+  ''' latter. An undefined enum value throws InvalidOperationException.
   ''' </summary>
   Public Shared Function CreateNew(ByVal Mode As ModeEnum, ByVal ClipThreshold As Single, ByVal AdditionalClipping As AdditionalClipping) As RegisterBase
     'Factory method for creating the correct RegisterXxxxxx Object
@@ -268,13 +268,13 @@ Public MustInherit Class RegisterBase
     Dim ReturnObject As RegisterBase
     Select Case Mode
       Case ModeEnum.ClipInside
-        ReturnObject = New RegisterActiveDisplayArea(ClipThreshold, AdditionalClipping)
+        ReturnObject = New RegisterDisplayClip(ClipThreshold, AdditionalClipping, RegisterDisplayClip.ClipOptionEnum.ClipInside)
       Case ModeEnum.ClipOutside
-        ReturnObject = New RegisterActiveDisplayArea(ClipThreshold, AdditionalClipping)
+        ReturnObject = New RegisterDisplayClip(ClipThreshold, AdditionalClipping, RegisterDisplayClip.ClipOptionEnum.ClipOutside)
       Case ModeEnum.RegisterInside
-        ReturnObject = New RegisterActiveDisplayArea(ClipThreshold, AdditionalClipping)
+        ReturnObject = New RegisterInsideDisplayArea(ClipThreshold, AdditionalClipping) With {.CorrectDistortion = False}
       Case ModeEnum.CorrectDistortion
-        ReturnObject = New RegisterActiveDisplayArea(ClipThreshold, AdditionalClipping)
+        ReturnObject = New RegisterInsideDisplayArea(ClipThreshold, AdditionalClipping)
       Case Else
         Throw New InvalidOperationException("Invalid Mode = " & Mode.ToString)
     End Select
@@ -379,27 +379,19 @@ Public MustInherit Class RegisterBase
   Protected Function CloneMeasurementBaseTrisY(ByVal Measurement As MeasurementBase) As MeasurementBase
     'Clones the Measurement for registration
 
-    Dim NewMeasurement As MeasurementBase = Measurement.Clone(CloneOptionsEnum.PixelData)
+    ' Measurement and MeasurementF each clone with their pixel data.
+    Dim NewMeasurement As MeasurementBase = CType(CObj(Measurement).Clone(), MeasurementBase)
 
     Return NewMeasurement
 
   End Function
   ''' <summary>
-  ''' Up-run and down-run scans are rotated by 90 degrees. Any direction that is not up/per after
-  ''' that throws ArgumentException.
+  ''' Measurements are always held in the standard orientation, so the clone needs no rotation.
   ''' </summary>
   Protected Function CloneMeasurementBase(ByVal Measurement As MeasurementBase) As MeasurementBase
 
     'first clone active measurement
     Dim CloneMeasurement As MeasurementBase = CloneMeasurementBaseTrisY(Measurement)
-
-    ' Change to standard rotation 0, if necessary
-    If CloneMeasurement.ScanDirection = DirectionEnum.UpRun OrElse CloneMeasurement.ScanDirection = DirectionEnum.DownRun Then
-      CloneMeasurement = CloneMeasurement.RotatedClone90()
-    End If
-    If CloneMeasurement.ScanDirection <> DirectionEnum.UpPer Then
-      Throw New ArgumentException("CloneMeasurementBase: no longer supporting anything but up/per scan direction")
-    End If
 
     Return CloneMeasurement
 
@@ -408,7 +400,8 @@ Public MustInherit Class RegisterBase
   Protected Function CropOutMeasurementBase(ByVal Measurement As MeasurementBase, ByVal CropRect As Drawing.Rectangle) As MeasurementBase
 
     Measurement = CloneMeasurementBaseTrisY(Measurement)
-    Return CropMeasurement(Measurement, CropRect.Left, CropRect.Top, CropRect.Right, CropRect.Bottom)
+    Measurement.Crop(CropRect)
+    Return Measurement
 
   End Function
 
@@ -426,11 +419,28 @@ Public MustInherit Class RegisterBase
     Return FindCorners(m)
   End Function
 
+  ''' <summary>
+  ''' The corner search is RegisterActiveDisplayArea's, run with this object's threshold settings on
+  ''' a copy of m: the pixels at or above the clip threshold are cropped to, and the four corners of
+  ''' the lit area are returned, upper left first, clockwise.
+  ''' </summary>
   Public Overridable Function FindCorners(m As MeasurementBase) As Generic.List(Of Drawing.Point)
 
-    Dim ImgArr As Single(,) = Nothing
+    Dim Search As New RegisterActiveDisplayArea(ClipThreshold, AdditionalClipping, RegisterActiveDisplayArea.ModeEnum.ClipOutside)
+    Search.CropMode = CType(CropMode, RegisterActiveDisplayArea.CropModeEnum)
+    Search.BrightSpotCropThreshold = BrightSpotCropThreshold
+    If FilterSize.Width > 0 AndAlso FilterSize.Height > 0 Then Search.FilterSize = FilterSize
+    If CornerSearchAreaFactor > 0 Then Search.CornerSearchAreaFactor = CornerSearchAreaFactor
+    ' Execute takes a Measurement or a MeasurementF; the search leaves m itself unchanged.
+    CObj(Search).Execute(CObj(m))
 
-    Return FindCornersFromThresholdedImage(ImgArr, New Drawing.Rectangle(0, 0, m.ImageWidth, m.ImageHeight))
+    Dim CornerList As New Generic.List(Of Drawing.Point)
+    If Search.CornerPointList IsNot Nothing Then
+      For Each p As Drawing.PointF In Search.CornerPointList
+        CornerList.Add(Drawing.Point.Round(p))
+      Next
+    End If
+    Return CornerList
 
   End Function
 
@@ -447,7 +457,7 @@ Public MustInherit Class RegisterBase
     Dim ImageHeight As Integer = cropRect.Bottom - cropRect.Top + 1, ImageWidth As Integer = cropRect.Right - cropRect.Left + 1
     ' Heights measured from first optical boundary (black -> white) encountered when moving up or down a column.
     Dim Height(), MaxHeight As Integer
-    Height = CreateArray(Of Integer)(ImageHeight)
+    Height = New Integer(ImageHeight - 1) {}
     ' List of right isolated pixels
     Dim Pos As New Drawing.Point
     Dim ArrFindPanels As New Generic.List(Of Drawing.Point)
@@ -591,7 +601,7 @@ Public MustInherit Class RegisterBase
   Private Function IsIsolatedPixel(ByVal ImgArr As Single(,), ByVal col As Integer, ByVal row As Integer) As Boolean
 
     ' Pixel on the extreme edge of the buffer is considered an isolated pixel
-    If col = 0 OrElse col = (ImgArr.Rows - 1) OrElse row = 0 OrElse row = (ImgArr.Cols - 1) Then
+    If col = 0 OrElse col = (ImgArr.GetLength(0) - 1) OrElse row = 0 OrElse row = (ImgArr.GetLength(1) - 1) Then
       Return True
     Else
       If (ImgArr(col, row) = 0) Then
@@ -612,13 +622,11 @@ Public MustInherit Class RegisterBase
   End Function
 
   ''' <summary>
-  ''' The copy is taken before Apply runs. After this, mCornerPointList and the caller's list are
-  ''' the same object.
+  ''' After this, mCornerPointList and the caller's list are the same object. The additional
+  ''' clipping itself is applied to the registered measurement, not to corner lists.
   ''' </summary>
   Private Sub ApplyNegativeAdditionalClipping(CornerPoints As Generic.List(Of Drawing.Point))
-    '' Reculcute additional clipping here to allow multiply Apply, but still get the result of full clipping
     Dim CornerPointsCopyForNegativeAdditionalClipping As New Generic.List(Of System.Drawing.Point)(CornerPoints)
-    AdditionalClipping.Apply(CornerPoints)
     mCornerPointList = CornerPoints
     CornerPoints = CornerPointsCopyForNegativeAdditionalClipping
   End Sub
@@ -634,7 +642,7 @@ Public MustInherit Class RegisterBase
   End Sub
 
   Private Sub ConvertPhysicalCornersToPixelCoordinates(ByVal PhysicalCorners As Drawing.PointF(), ByVal m As MeasurementBase)
-    mCornerPointList = New Regularization(m).ConvertPhysicalCornersToPixelCorners(PhysicalCorners)
+    mCornerPointList = PhysicalCorners.Select(Function(p) m.PhysicalToPixel(p)).ToList()
 
   End Sub
 

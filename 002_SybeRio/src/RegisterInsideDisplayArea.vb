@@ -47,7 +47,7 @@ Public Class RegisterInsideDisplayArea
 
     ''' <summary>
     ''' PerformRegistrationAgain crops to this same rectangle, so it also defines the result of
-    ''' every repeat registration.
+    ''' every repeat registration that corrects no distortion.
     ''' </summary>
     Public ReadOnly Property CropRect As Rectangle
         Get
@@ -80,10 +80,10 @@ Public Class RegisterInsideDisplayArea
         MyBase.New(1)
     End Sub
     Public Sub New(ByVal ClipThreshold As Single)
-        MyBase.New(1)
+        MyBase.New(ClipThreshold)
     End Sub
     Public Sub New(ByVal ClipThreshold As Single, ByVal AdditionalClipping As AdditionalClipping)
-        MyBase.New(1)
+        MyBase.New(ClipThreshold, AdditionalClipping)
     End Sub
     Public Sub New(ByVal ClipThreshold As Single, ByVal AdditionalClipping As String, ByVal DisplaySizeMM As SizeF, _
                    ByVal DetectorSizeMM As Single, ByVal DistanceFromCenter As Single, ByVal Margin As Integer)
@@ -95,17 +95,38 @@ Public Class RegisterInsideDisplayArea
 
 
     End Sub
+    ''' <summary>
+    ''' Corners are given upper left, upper right, lower right, lower left. With CorrectDistortion a
+    ''' Measurement is warped so that the four corners become the corners of the image, by
+    ''' RegisterActiveDisplayArea's distortion correction; otherwise m itself (the caller passes a
+    ''' copy) is cropped to the rectangle inside the corners, the innermost edge of each pair.
+    ''' </summary>
     Public Overrides Function PerformRegistration(ByVal m As MeasurementBase, ByVal CornerPoints As System.Collections.Generic.List(Of System.Drawing.Point)) As MeasurementBase
-
+        If CorrectDistortion AndAlso TypeOf m Is Measurement Then
+            mDistortionCorrection = New RegisterActiveDisplayArea(ClipThreshold, AdditionalClipping)
+            Return mDistortionCorrection.Execute(DirectCast(m, Measurement), CornerPoints.ConvertAll(Function(p) New PointF(p.X, p.Y)))
+        End If
+        mDistortionCorrection = Nothing
+        mCropRect = Rectangle.FromLTRB(Math.Max(CornerPoints(0).X, CornerPoints(3).X), Math.Max(CornerPoints(0).Y, CornerPoints(1).Y),
+                                       Math.Min(CornerPoints(1).X, CornerPoints(2).X), Math.Min(CornerPoints(2).Y, CornerPoints(3).Y))
+        m.Crop(mCropRect)
+        Return m
     End Function
+    ''' <summary>
+    ''' The distortion correction of the last registration, which is repeated with its corners.
+    ''' </summary>
+    Private mDistortionCorrection As RegisterActiveDisplayArea
     ''' <summary>
     ''' Goes through ApplyRegistration, so no corner points are supplied on this path.
     ''' </summary>
     Public Overrides Function Execute(ByVal m As MeasurementBase) As MeasurementBase
         Return ApplyRegistration(m)
     End Function
+    ''' <summary>
+    ''' Finds the corners of the lit display area on m and registers a copy of m to them.
+    ''' </summary>
     Public Overrides Function ApplyRegistration(ByVal m As MeasurementBase) As MeasurementBase
-
+        Return PerformRegistration(CloneMeasurementBase(m), FindCorners(m))
     End Function
 
     Private Function FindEdge(ByVal m As MeasurementBase, ByVal StartPoint As Point, ByVal Direction As Direction, ByVal Grad As MeasurementBase) As Point
@@ -141,7 +162,11 @@ Public Class RegisterInsideDisplayArea
     ''' Uses only the stored rectangle; no new edge search is made.
     ''' </summary>
     Protected Overrides Function PerformRegistrationAgain(ByVal m As MeasurementBase) As MeasurementBase
-        Return m.Crop(mCropRect)
+        If mDistortionCorrection IsNot Nothing AndAlso TypeOf m Is Measurement Then
+            Return mDistortionCorrection.Execute(DirectCast(m, Measurement), mDistortionCorrection.CornerPointList)
+        End If
+        m.Crop(mCropRect)
+        Return m
     End Function
 End Class
 ''' <summary>

@@ -59,7 +59,6 @@ Partial Class ShowTCSForm
         'NumericColumn1
         '
         Me.NumericColumn1.HeaderText = "CRI"
-        Me.NumericColumn1.MaxInputLength = 3
         Me.NumericColumn1.Name = "NumericColumn1"
         Me.NumericColumn1.Width = 200
         '
@@ -91,7 +90,6 @@ Partial Class ShowTCSForm
         'TCSValueColumn
         '
         Me.TCSValueColumn.HeaderText = "CRI"
-        Me.TCSValueColumn.MaxInputLength = 3
         Me.TCSValueColumn.Name = "TCSValueColumn"
         Me.TCSValueColumn.Width = 200
         '

@@ -5,7 +5,7 @@ Public Class ShowTCSForm
 
         Me.ShowTCSFormGridView.Rows.Clear()
 
-        For i As Integer = 0 To NUM_TCS - 1
+        For i As Integer = 0 To New CRI_TestColorSample().Count - 1
             'Make and load the row.
 
             row = GetTCSRow(i, CRIs)
@@ -15,5 +15,17 @@ Public Class ShowTCSForm
             Me.ShowTCSFormGridView.Rows(i).Cells(0).ReadOnly = True
         Next
     End Sub
+
+    ''' <summary>
+    ''' A row of the grid for test colour sample Index (0 is TCS01): its name and its special colour
+    ''' rendering index CRIs(Index).
+    ''' </summary>
+    Private Function GetTCSRow(ByVal Index As Integer, ByVal CRIs() As Single) As DataGridViewRow
+        Dim row As New DataGridViewRow
+        row.CreateCells(Me.ShowTCSFormGridView)
+        row.Cells(0).Value = "TCS" & (Index + 1).ToString("00")
+        row.Cells(1).Value = CRIs(Index)
+        Return row
+    End Function
 
 End Class

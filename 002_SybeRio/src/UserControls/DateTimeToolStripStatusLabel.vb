@@ -35,6 +35,18 @@ Public Class DateTimeToolStripStatusLabel
 #End Region
 
   ''' <summary>
+  ''' The format the label shows: the culture's short date and long time, e.g. "5/3/2024 2:07:09 PM".
+  ''' </summary>
+  Private Const DefaultDateTimeFormat As String = "G"
+
+  ''' <summary>
+  ''' Time as local time in the given format; a Provider of Nothing formats with the current culture.
+  ''' </summary>
+  Private Shared Function GetLocalDateTimeString(ByVal Format As String, ByVal Time As DateTime, ByVal Provider As IFormatProvider) As String
+    Return Time.ToLocalTime().ToString(Format, Provider)
+  End Function
+
+  ''' <summary>
   ''' The timer has expired.
   ''' </summary>
   Private Sub Timer_Tick(ByVal state As Object)
