@@ -299,10 +299,9 @@ Partial Class UserLevelsForm
         '
         'NbrLevelsRiInt
         '
-        Me.NbrLevelsRiInt.EmptyOK = False
         Me.NbrLevelsRiInt.Location = New System.Drawing.Point(202, 9)
-        Me.NbrLevelsRiInt.MaxValue = 1000
-        Me.NbrLevelsRiInt.MinValue = 5
+        Me.NbrLevelsRiInt.Maximum = 1000
+        Me.NbrLevelsRiInt.Minimum = 5
         Me.NbrLevelsRiInt.Name = "NbrLevelsRiInt"
         Me.NbrLevelsRiInt.Size = New System.Drawing.Size(100, 20)
         Me.NbrLevelsRiInt.TabIndex = 1
@@ -318,10 +317,9 @@ Partial Class UserLevelsForm
         '
         'MinRiDouble
         '
-        Me.MinRiDouble.EmptyOK = False
         Me.MinRiDouble.Location = New System.Drawing.Point(67, 47)
-        Me.MinRiDouble.MaxValue = 1000000
-        Me.MinRiDouble.MinValue = 0
+        Me.MinRiDouble.Maximum = 1000000
+        Me.MinRiDouble.Minimum = 0
         Me.MinRiDouble.Name = "MinRiDouble"
         Me.MinRiDouble.Size = New System.Drawing.Size(100, 20)
         Me.MinRiDouble.TabIndex = 3
@@ -337,10 +335,9 @@ Partial Class UserLevelsForm
         '
         'MaxRiDouble
         '
-        Me.MaxRiDouble.EmptyOK = False
         Me.MaxRiDouble.Location = New System.Drawing.Point(232, 47)
-        Me.MaxRiDouble.MaxValue = 1000000
-        Me.MaxRiDouble.MinValue = 0
+        Me.MaxRiDouble.Maximum = 1000000
+        Me.MaxRiDouble.Minimum = 0
         Me.MaxRiDouble.Name = "MaxRiDouble"
         Me.MaxRiDouble.Size = New System.Drawing.Size(100, 20)
         Me.MaxRiDouble.TabIndex = 5

@@ -16,26 +16,24 @@ Class UserLevelsForm
     Private LoadingSet As Boolean
     Private ColorArray() As Color
 
+    ''' <summary>
+    ''' Offers the quantities the measurement holds (luminance, and the colour quantities of a
+    ''' tristimulus measurement) and the stored level sets.
+    ''' </summary>
     Private Sub UserLevelsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim MeasNames As List(Of String)
-        Dim i As Integer
-        Dim field As String
+        Dim MeasNames As New List(Of QuantityEnum) From {QuantityEnum.Luminance}
+
+        If mMeasurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
+            MeasNames.AddRange(New QuantityEnum() {QuantityEnum.Cx, QuantityEnum.Cy, QuantityEnum.u, QuantityEnum.v, QuantityEnum.CCT})
+        End If
 
         QuantityComboBox.Items.Clear()
-        For i = 0 To MeasNames.Count - 1
-
-            For k As Integer = 0 To PollutantMeasurementList.GetPollutantMeasurementList.Count - 1
-
-                If field = PollutantMeasurementList.Item(i).miTableName Then
-                    QuantityComboBox.Items.Add(PollutantMeasurementList.Item(i).miDescription)
-                    Exit For
-                End If
-
-            Next
+        For Each field As QuantityEnum In MeasNames
+            QuantityComboBox.Items.Add(New Quantity(field, field.ToString))
         Next
-        If QuantityComboBox.Items.Count > 0 Then
-            ColorChooserDataGridView_RowsAdded(New Object, New DataGridViewRowsAddedEventArgs(0, 0))
-        End If
+        UserLevelSet.LoadUserLevelComboBox(UserLevelsComboBox)
+        ' Rows added from now on are the user's, and get generated colours.
+        LoadingSet = False
     End Sub
 
     ''' <summary>
@@ -48,22 +46,55 @@ Class UserLevelsForm
     End Sub
 
 
-    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
-
+    ''' <summary>
+    ''' The Color button of a row picks its colour; the Delete button removes the row.
+    ''' </summary>
+    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ColorChooserDataGridView.CellContentClick
+        If e.RowIndex < 0 Then Exit Sub
+        If e.ColumnIndex = ChooseColorColumn.Index Then
+            ColorDialog1.Color = ColorChooserDataGridView.Rows(e.RowIndex).Cells(ColorColumn.Index).Style.BackColor
+            If ColorDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                SetTheColorForRow(e.RowIndex, ColorDialog1.Color)
+                mChangesMade = True
+            End If
+        ElseIf e.ColumnIndex = DeleteColumn.Index Then
+            ColorChooserDataGridView.Rows.RemoveAt(e.RowIndex)
+            mChangesMade = True
+        End If
     End Sub
 
+    ''' <summary>
+    ''' Removes the set shown, with its levels, from the stored sets.
+    ''' </summary>
+    Private Sub DeleteToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripButton.Click
+        If mUserLevelSet Is Nothing OrElse mUserLevelSet.SetID = 0 Then Exit Sub
+        UserLevelSet.DeleteUserLevelSet(mUserLevelSet.SetID)
+        mUserLevelSet = Nothing
+        mChangesMade = False
+        ColorChooserDataGridView.Rows.Clear()
+        UserLevelSet.LoadUserLevelComboBox(UserLevelsComboBox)
+    End Sub
+
+    ''' <summary>
+    ''' Stores the set shown under the name in the set box: its quantity, whether its levels are
+    ''' discrete, and one level a row, lowest value first.
+    ''' </summary>
     Private Sub SaveToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripButton.Click
         If mUserLevelSet Is Nothing Then
         Else
             Dim i As Integer
             Dim ValueToCheck As Single
+            Dim NonLoggedMin, NonLoggedMax As Single
+            If mMeasurement IsNot Nothing AndAlso QuantityComboBox.SelectedItem IsNot Nothing Then
+                mMeasurement.BuildQuantityArray(CType(QuantityComboBox.SelectedItem, Quantity).ID, NonLoggedMin, NonLoggedMax)
+            End If
 
             For i = 0 To ColorChooserDataGridView.Rows.Count - 1
                 If IsNumeric(ColorChooserDataGridView.Rows(i).Cells(ValueColumn.Name).Value) Then
                     If Not mMeasurement Is Nothing Then
                         ValueToCheck = ColorChooserDataGridView.Rows(i).Cells(ValueColumn.Name).Value
                         If Not mUserLevelSet Is Nothing Then
-                            If mUserLevelSet.PercentOf Then
+                            If mUserLevelSet.ColorLevelType = ColorLevelTypeEnum.PercentOfMax Then
                                 ' Percentage sets accept -100 to 100, and other sets accept the
                                 ' measurement's non-logged range. The first value out of range
                                 ' stops the save before anything is written to the set.
@@ -72,7 +103,7 @@ Class UserLevelsForm
                                     Exit Sub
                                 End If
                             Else
-                                If ValueToCheck < mMeasurement.NonLoggedMin Or ValueToCheck > mMeasurement.NonLoggedMax Then
+                                If QuantityComboBox.SelectedItem IsNot Nothing AndAlso (ValueToCheck < NonLoggedMin Or ValueToCheck > NonLoggedMax) Then
                                     MsgBox("Value is out of range")
                                     Exit Sub
                                 End If
@@ -86,21 +117,38 @@ Class UserLevelsForm
                     ColorChooserDataGridView.Rows(i).Cells(0).Value = 0
                 End If
             Next
-            ' The set receives its values in the grid's descending order.
+            ' The grid is sorted descending, so the set, which needs its levels in ascending
+            ' order, takes the rows from the bottom up.
             SortButton_Click(Me, New EventArgs)
             mChangesMade = False
 
-            For i = 0 To ColorChooserDataGridView.Rows.Count - 1
-                mUserLevelSet.SetNewValue(ColorChooserDataGridView.Rows(i).Cells(ValueColumn.Name).Value, Color.FromArgb(ColorChooserDataGridView.Rows(i).Cells(ARGBColumn.Name).Value))
+            mUserLevelSet.ColorLevels.Clear()
+            For i = ColorChooserDataGridView.Rows.Count - 1 To 0 Step -1
+                mUserLevelSet.ColorLevels.Add(New ColorLevel With {.Value = ColorChooserDataGridView.Rows(i).Cells(ValueColumn.Name).Value, .Color = Color.FromArgb(ColorChooserDataGridView.Rows(i).Cells(ARGBColumn.Name).Value)})
             Next
+            ' The table built from the levels is made again when next asked for.
+            mUserLevelSet.mFalseColorTable = Nothing
 
-            ' This only ever turns PercentOf on and never clears it.
+            ' This only ever turns the percentage type on and never clears it; sets of quantity
+            ' values are false colour scales.
             If PercentageRadioButton.Checked Then
-                mUserLevelSet.PercentOf = True
+                mUserLevelSet.ColorLevelType = ColorLevelTypeEnum.PercentOfMax
+            ElseIf mUserLevelSet.ColorLevelType <> ColorLevelTypeEnum.PercentOfMax Then
+                mUserLevelSet.ColorLevelType = ColorLevelTypeEnum.FalseColor
             End If
+            mUserLevelSet.Description = UserLevelsComboBox.Text
+            mUserLevelSet.DiscreteLevels = DiscreteCheckBox.Checked
+            If QuantityComboBox.SelectedItem IsNot Nothing Then mUserLevelSet.QuantityType = CType(QuantityComboBox.SelectedItem, Quantity).ID
 
-            mUserLevelSet.Save()
+            UserLevelSet.SaveUserLevelSet(mUserLevelSet)
             mChangesMade = False
+
+            ' The list is read again so that a new set appears in it, shown as the current one.
+            Dim SavedID As Integer = mUserLevelSet.SetID
+            UserLevelSet.LoadUserLevelComboBox(UserLevelsComboBox)
+            For Each Item As ListItem In UserLevelsComboBox.Items
+                If Item.ID = SavedID Then UserLevelsComboBox.SelectedItem = Item
+            Next
         End If
     End Sub
 
@@ -147,21 +195,29 @@ Class UserLevelsForm
                 End If
             End If
 
-            mUserLevelSet = New UserLevelSet(MCUserDefinedList.GetMCUserDefinedList.Item(UserLevelsComboBox.SelectedItem))
-            DiscreteCheckBox.Checked = mUserLevelSet.Discrete
+            If UserLevelsComboBox.SelectedItem Is Nothing Then Exit Sub
+            mUserLevelSet = UserLevelSet.ReadUserLevelSet(CType(UserLevelsComboBox.SelectedItem, ListItem).ID)
+            If mUserLevelSet Is Nothing Then Exit Sub
+            DiscreteCheckBox.Checked = mUserLevelSet.DiscreteLevels
+            For Each Item As Quantity In QuantityComboBox.Items
+                If Item.ID = mUserLevelSet.QuantityType Then QuantityComboBox.SelectedItem = Item
+            Next
 
             ' While LoadingSet is True, a Nothing ColorArray makes RowsAdded leave each new row
             ' alone. Otherwise it would blank the Value cell of every row added below.
+            LoadingSet = True
             ColorArray = Nothing
             ColorChooserDataGridView.Rows.Clear()
 
-            For i As Integer = 0 To mUserLevelSet.ValuesAsFloat.Count - 1
+            For i As Integer = 0 To mUserLevelSet.ColorLevels.Count - 1
                 ColorChooserDataGridView.Rows.Add(1)
-                ColorChooserDataGridView.Rows(ColorChooserDataGridView.Rows.Count - 1).Cells(ValueColumn.Name).Value = mUserLevelSet.ValuesAsString(i)
-                ColorChooserDataGridView.Rows(ColorChooserDataGridView.Rows.Count - 1).Cells(ARGBColumn.Name).Value = mUserLevelSet.Colors(i).ToArgb
+                ColorChooserDataGridView.Rows(ColorChooserDataGridView.Rows.Count - 1).Cells(ValueColumn.Name).Value = mUserLevelSet.ColorLevels(i).Value.ToString
+                ColorChooserDataGridView.Rows(ColorChooserDataGridView.Rows.Count - 1).Cells(ARGBColumn.Name).Value = mUserLevelSet.ColorLevels(i).Color.ToArgb
                 ColorChooserDataGridView.NotifyCurrentCellDirty(True)
-                SetTheColorForRow((ColorChooserDataGridView.Rows.Count - 1), mUserLevelSet.Colors(i))
+                SetTheColorForRow((ColorChooserDataGridView.Rows.Count - 1), mUserLevelSet.ColorLevels(i).Color)
             Next
+            LoadingSet = False
+            mChangesMade = False
 
         End If
 
@@ -206,9 +262,15 @@ Class UserLevelsForm
 
     End Sub
 
+    ''' <summary>
+    ''' A new, empty set, stored under the name in the set box when saved.
+    ''' </summary>
     Private Sub StartWithSet()
 
         ColorArray = Nothing
+        mUserLevelSet = New UserLevelSet()
+        ColorChooserDataGridView.Rows.Clear()
+        mChangesMade = False
 
     End Sub
 
@@ -221,8 +283,8 @@ Class UserLevelsForm
 
         mMeasurement = Measurement
         ' Measurement must not be Nothing because its DisplayName is read here.
-        PctLabel1.Text = Measurement.DisplayName
-        PctLabel2.Text = Measurement.DisplayName
+        PctLabel1.Text = Measurement.PhotometricTermName()
+        PctLabel2.Text = Measurement.PhotometricTermName()
     End Sub
 
 
@@ -241,16 +303,15 @@ Class UserLevelsForm
 
         Else
 
+            ' Rows are often added several at once (Generate adds them all in one call), and each
+            ' new row gets a colour for its position.
             If ColorArray Is Nothing Then
                 CreateStandardColors()
-                If mUserLevelSet Is Nothing Then
-                    AssignaColor(e.RowIndex)
-                End If
-            Else
-                ReDim Preserve ColorArray(e.RowIndex)
-                AssignaColor(e.RowIndex)
-
             End If
+            ReDim Preserve ColorArray(Math.Max(ColorArray.GetUpperBound(0), e.RowIndex + e.RowCount - 1))
+            For RowIndex As Integer = e.RowIndex To e.RowIndex + e.RowCount - 1
+                AssignaColor(RowIndex)
+            Next
 
 
         End If
@@ -260,19 +321,20 @@ Class UserLevelsForm
     Private Sub AssignaColor(ByVal RowIndex As Integer)
         Dim newColor As Color
 
-        ' Spreads colours by row position. Row 2 of 5 rows gives 2 / 4 = 0.5.
-        newColor = CreateAutoGenColor(RowIndex / (ColorChooserDataGridView.Rows.Count - 1))
+        ' Spreads colours by row position. Row 2 of 5 rows gives 2 / 4 = 0.5; a single row gets 0.
+        newColor = CreateAutoGenColor(RowIndex / Math.Max(1, ColorChooserDataGridView.Rows.Count - 1))
         ColorArray(RowIndex) = newColor
         ColorChooserDataGridView.NotifyCurrentCellDirty(True)
         SetTheColorForRow(RowIndex, newColor)
     End Sub
 
     Private Sub CreateStandardColors()
-        ReDim ColorArray(UserDefinedLevels.GetUserDefinedLevels.Count - 1)
-        ' Only the last Rows.Count entries are filled from the level list, and earlier entries
-        ' stay Color.Empty. With 10 levels and 3 rows, entries 7 to 9 are filled.
-        For i As Integer = UserDefinedLevels.GetUserDefinedLevels.Count - ColorChooserDataGridView.Rows.Count To UserDefinedLevels.GetUserDefinedLevels.Count - 1
-            ColorArray(i) = UserDefinedLevels.GetUserDefinedLevels.Item(i).Color
+        ReDim ColorArray(FalseColorMap.FalseColorTable.Length - 1)
+        ' Only the last Rows.Count entries are filled from the standard false colour table, and
+        ' earlier entries stay Color.Empty. With 256 colours and 3 rows, entries 253 to 255 are
+        ' filled.
+        For i As Integer = Math.Max(0, FalseColorMap.FalseColorTable.Length - ColorChooserDataGridView.Rows.Count) To FalseColorMap.FalseColorTable.Length - 1
+            ColorArray(i) = FalseColorMap.FalseColorTable(i)
         Next
 
     End Sub
@@ -293,58 +355,24 @@ Class UserLevelsForm
         dialog.ShowDialog()
     End Sub
 
+    ''' <summary>
+    ''' Puts the range of the chosen quantity over the measurement into Minimum and Maximum and into
+    ''' the level generator's fields, e.g. luminance from 12.5 to 480 gives levels from 12.5 to 480.
+    ''' </summary>
     Private Sub SetMinMax()
-        Dim ErrorStage As Integer
-        Dim i As Integer
-        Dim minValueFound As Boolean
-        Dim minValue, maxValue As Single
-        Dim Value As Single
-        Dim Color As System.Drawing.Color
+        If mMeasurement Is Nothing OrElse QuantityComboBox.SelectedItem Is Nothing Then Exit Sub
 
         Try
+            mMeasurement.BuildQuantityArray(CType(QuantityComboBox.SelectedItem, Quantity).ID, Minimum, Maximum)
+            MinRiDouble.Value = Minimum
+            MaxRiDouble.Value = Maximum
 
-            Dim frm As UserLevels
-            ErrorStage = 0
-
-            frm = New UserLevels(, Minimum, Maximum)
-
-            ErrorStage = 10
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ErrorStage = 15
-                ColorChooserDataGridView.Rows.Clear()
-                For i = 0 To MCUserDefinedList.GetMCUserDefinedList.Item(frm.UserLevelsComboBox.SelectedIndex).Values.Count - 1
-                    minValueFound = True
-                    Value = MCUserDefinedList.GetMCUserDefinedList.Item(frm.UserLevelsComboBox.SelectedIndex).Values.Item(i)
-                    Color = MCUserDefinedList.GetMCUserDefinedList.Item(frm.UserLevelsComboBox.SelectedIndex).Colors.Item(i)
-                    ColorChooserDataGridView.Rows.Add(1)
-                    ColorChooserDataGridView.Rows(ColorChooserDataGridView.Rows.Count - 1).Cells(0).Value = Value
-                    ColorChooserDataGridView.Rows(ColorChooserDataGridView.Rows.Count - 1).Cells(2).Value = Color.ToArgb
-                    SetTheColorForRow((ColorChooserDataGridView.Rows.Count - 1), Color)
-                    If minValueFound Then
-                        If i = 0 Then
-                            minValue = Value
-                        End If
-
-                        maxValue = Value
-                    End If
-
-                Next i
-                ErrorStage = 20
-                QuantityTypeSelected()
-                If PercentageRadioButton.Checked Then
-                    PercentageTypeSelected()
-                End If
-
-                mChangesMade = True
-
-
+            QuantityTypeSelected()
+            If PercentageRadioButton.Checked Then
+                PercentageTypeSelected()
             End If
-
-
         Catch ex As Exception
-            ' ErrorStage shows which step failed: 0 is creating the dialog, 10 is showing it, 15
-            ' is copying levels and 20 is updating the labels.
-            MsgBox(ErrorStage & " " + ex.Message)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -385,16 +413,16 @@ Class UserLevelsForm
         Dim Interval As Single
 
         ' Nothing is generated unless the count, minimum and maximum are all filled in.
-        If NbrLevelsRiInt.EditText <> "" And MinRiDouble.EditText <> "" And MaxRiDouble.EditText <> "" Then
+        If NbrLevelsRiInt.Text <> "" And MinRiDouble.Text <> "" And MaxRiDouble.Text <> "" Then
 
             ' Setting RowCount to 0 removes every existing row before the new levels are added.
             ColorChooserDataGridView.RowCount = 0
-            LevelCt = NbrLevelsRiInt.NumberValue
+            LevelCt = NbrLevelsRiInt.Value
             ' Evenly spaced steps with both ends included. For example, 5 levels from 0 to 100
             ' give an interval of 25, so the values are 0, 25, 50, 75, 100.
-            Interval = (MaxRiDouble.NumberValue - MinRiDouble.NumberValue) / (LevelCt - 1)
+            Interval = (MaxRiDouble.Value - MinRiDouble.Value) / (LevelCt - 1)
 
-            NewValue = MinRiDouble.NumberValue
+            NewValue = MinRiDouble.Value
             ColorChooserDataGridView.Rows.Add(LevelCt)
             ' The sort runs on the still-empty rows, so the loop below leaves values ascending
             ' from the minimum.
