@@ -109,36 +109,21 @@ Partial Class Histogram
         '
         Me.HistogramRiBitmapCtl.BackColor = System.Drawing.Color.RoyalBlue
         Me.HistogramRiBitmapCtl.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.HistogramRiBitmapCtl.EnablePanning = True
-        Me.HistogramRiBitmapCtl.EnableROI = False
-        Me.HistogramRiBitmapCtl.EnableZooming = True
-        Me.HistogramRiBitmapCtl.GatedRoiEnable = False
-        Me.HistogramRiBitmapCtl.GatedRoiRegions = Nothing
-        Me.HistogramRiBitmapCtl.HideChildTitleFromUser = False
-        Me.HistogramRiBitmapCtl.IncludeRegion = Nothing
-        Me.HistogramRiBitmapCtl.IsAreaMaxBackGround = True
-        Me.HistogramRiBitmapCtl.IsSelectROIBtnTriggered = False
-        Me.HistogramRiBitmapCtl.IsShowColorBar = True
-        Me.HistogramRiBitmapCtl.IsZoomed = False
+        Me.HistogramRiBitmapCtl.DisplayLegend = True
         Me.HistogramRiBitmapCtl.Location = New System.Drawing.Point(0, 0)
         Me.HistogramRiBitmapCtl.Name = "HistogramRiBitmapCtl"
-        Me.HistogramRiBitmapCtl.ROI = Nothing
-        Me.HistogramRiBitmapCtl.ROIColor = System.Drawing.Color.Yellow
-        Me.HistogramRiBitmapCtl.ROIs = Nothing
+        Me.HistogramRiBitmapCtl.RegionOfInterest = Nothing
+        Me.HistogramRiBitmapCtl.ROIArray = Nothing
         Me.HistogramRiBitmapCtl.Size = New System.Drawing.Size(368, 358)
         Me.HistogramRiBitmapCtl.TabIndex = 0
         '
         'HistogramChartControl
         '
-        Me.HistogramChartControl.DataSourceEx = CType(resources.GetObject("HistogramChartControl.DataSourceEx"), Xceed.Chart.UIControls.XSectionDataSourceEx)
         Me.HistogramChartControl.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.HistogramChartControl.GraphicDataType = SybeRio.XceedXSectionControl.GraphicalDataType.Uknown
         Me.HistogramChartControl.Location = New System.Drawing.Point(0, 0)
         Me.HistogramChartControl.Name = "HistogramChartControl"
         Me.HistogramChartControl.Size = New System.Drawing.Size(368, 297)
         Me.HistogramChartControl.TabIndex = 1
-        Me.HistogramChartControl.UnitlabelContent = Nothing
-        Me.HistogramChartControl.VirtualDetectorRegion = Nothing
         '
         'ToolStrip1
         '
@@ -151,7 +136,6 @@ Partial Class Histogram
         '
         'QuantityToolStripComboBox
         '
-        Me.QuantityToolStripComboBox.AlignmentWidth = 10
         Me.QuantityToolStripComboBox.Name = "QuantityToolStripComboBox"
         Me.QuantityToolStripComboBox.Size = New System.Drawing.Size(121, 25)
         '
@@ -238,18 +222,12 @@ Partial Class Histogram
         '
         'YMaxRiDouble
         '
-        Me.YMaxRiDouble.DefaultValueFormatted = CType(0, Short)
-        Me.YMaxRiDouble.Digits = 5
+        Me.YMaxRiDouble.DecimalPlaces = 5
         Me.YMaxRiDouble.Location = New System.Drawing.Point(25, 34)
         Me.YMaxRiDouble.Name = "YMaxRiDouble"
-        Me.YMaxRiDouble.PerformSignificantFiguresAdjustments = False
-        Me.YMaxRiDouble.RadiantValue = "0"
-        Me.YMaxRiDouble.SignificantFigures = 20
+        Me.YMaxRiDouble.Text = "0"
         Me.YMaxRiDouble.Size = New System.Drawing.Size(87, 23)
         Me.YMaxRiDouble.TabIndex = 0
-        Me.YMaxRiDouble.TextFormatted = ""
-        Me.YMaxRiDouble.UseRounding = False
-        Me.YMaxRiDouble.ValueFormatted = CType(0, Short)
         '
         'lblYmax
         '
@@ -271,33 +249,21 @@ Partial Class Histogram
         '
         'XMinRiDouble
         '
-        Me.XMinRiDouble.DefaultValueFormatted = CType(0, Short)
-        Me.XMinRiDouble.Digits = 5
+        Me.XMinRiDouble.DecimalPlaces = 5
         Me.XMinRiDouble.Location = New System.Drawing.Point(25, 12)
         Me.XMinRiDouble.Name = "XMinRiDouble"
-        Me.XMinRiDouble.PerformSignificantFiguresAdjustments = False
-        Me.XMinRiDouble.RadiantValue = "0"
-        Me.XMinRiDouble.SignificantFigures = 20
+        Me.XMinRiDouble.Text = "0"
         Me.XMinRiDouble.Size = New System.Drawing.Size(86, 23)
         Me.XMinRiDouble.TabIndex = 1
-        Me.XMinRiDouble.TextFormatted = ""
-        Me.XMinRiDouble.UseRounding = False
-        Me.XMinRiDouble.ValueFormatted = CType(0, Short)
         '
         'XMaxRiDouble
         '
-        Me.XMaxRiDouble.DefaultValueFormatted = CType(0, Short)
-        Me.XMaxRiDouble.Digits = 5
+        Me.XMaxRiDouble.DecimalPlaces = 5
         Me.XMaxRiDouble.Location = New System.Drawing.Point(117, 12)
         Me.XMaxRiDouble.Name = "XMaxRiDouble"
-        Me.XMaxRiDouble.PerformSignificantFiguresAdjustments = False
-        Me.XMaxRiDouble.RadiantValue = "0"
-        Me.XMaxRiDouble.SignificantFigures = 20
+        Me.XMaxRiDouble.Text = "0"
         Me.XMaxRiDouble.Size = New System.Drawing.Size(116, 23)
         Me.XMaxRiDouble.TabIndex = 2
-        Me.XMaxRiDouble.TextFormatted = ""
-        Me.XMaxRiDouble.UseRounding = False
-        Me.XMaxRiDouble.ValueFormatted = CType(0, Short)
         '
         'lblXMax
         '
@@ -337,18 +303,12 @@ Partial Class Histogram
         '
         'BinSizeRiDouble
         '
-        Me.BinSizeRiDouble.DefaultValueFormatted = CType(0, Short)
-        Me.BinSizeRiDouble.Digits = 5
+        Me.BinSizeRiDouble.DecimalPlaces = 5
         Me.BinSizeRiDouble.Location = New System.Drawing.Point(77, 23)
         Me.BinSizeRiDouble.Name = "BinSizeRiDouble"
-        Me.BinSizeRiDouble.PerformSignificantFiguresAdjustments = False
-        Me.BinSizeRiDouble.RadiantValue = "0"
-        Me.BinSizeRiDouble.SignificantFigures = 20
+        Me.BinSizeRiDouble.Text = "0"
         Me.BinSizeRiDouble.Size = New System.Drawing.Size(69, 23)
         Me.BinSizeRiDouble.TabIndex = 5
-        Me.BinSizeRiDouble.TextFormatted = ""
-        Me.BinSizeRiDouble.UseRounding = False
-        Me.BinSizeRiDouble.ValueFormatted = CType(0, Short)
         '
         'Panel1
         '
@@ -509,6 +469,7 @@ Partial Class Histogram
         Me.XAxisAutoMinMaxRadioButton.AutoSize = True
         Me.XAxisAutoMinMaxRadioButton.Location = New System.Drawing.Point(6, 14)
         Me.XAxisAutoMinMaxRadioButton.Name = "XAxisAutoMinMaxRadioButton"
+        Me.XAxisAutoMinMaxRadioButton.Tag = "MinToMax"
         Me.XAxisAutoMinMaxRadioButton.Size = New System.Drawing.Size(63, 17)
         Me.XAxisAutoMinMaxRadioButton.TabIndex = 0
         Me.XAxisAutoMinMaxRadioButton.TabStop = True
@@ -520,6 +481,7 @@ Partial Class Histogram
         Me.XAxisFixedRadioButton.AutoSize = True
         Me.XAxisFixedRadioButton.Location = New System.Drawing.Point(122, 14)
         Me.XAxisFixedRadioButton.Name = "XAxisFixedRadioButton"
+        Me.XAxisFixedRadioButton.Tag = "Fixed"
         Me.XAxisFixedRadioButton.Size = New System.Drawing.Size(46, 17)
         Me.XAxisFixedRadioButton.TabIndex = 2
         Me.XAxisFixedRadioButton.TabStop = True
@@ -531,6 +493,7 @@ Partial Class Histogram
         Me.XAxisAuto0MaxRadioButton.AutoSize = True
         Me.XAxisAuto0MaxRadioButton.Location = New System.Drawing.Point(67, 14)
         Me.XAxisAuto0MaxRadioButton.Name = "XAxisAuto0MaxRadioButton"
+        Me.XAxisAuto0MaxRadioButton.Tag = "ZeroToMax"
         Me.XAxisAuto0MaxRadioButton.Size = New System.Drawing.Size(53, 17)
         Me.XAxisAuto0MaxRadioButton.TabIndex = 1
         Me.XAxisAuto0MaxRadioButton.TabStop = True
@@ -542,6 +505,7 @@ Partial Class Histogram
         Me.YAxis0MaxRadioButton.AutoSize = True
         Me.YAxis0MaxRadioButton.Location = New System.Drawing.Point(5, 14)
         Me.YAxis0MaxRadioButton.Name = "YAxis0MaxRadioButton"
+        Me.YAxis0MaxRadioButton.Tag = "ZeroToMax"
         Me.YAxis0MaxRadioButton.Size = New System.Drawing.Size(49, 17)
         Me.YAxis0MaxRadioButton.TabIndex = 0
         Me.YAxis0MaxRadioButton.Text = "0&Max"
@@ -552,6 +516,7 @@ Partial Class Histogram
         Me.YAxisFixedRadioButton.AutoSize = True
         Me.YAxisFixedRadioButton.Location = New System.Drawing.Point(121, 14)
         Me.YAxisFixedRadioButton.Name = "YAxisFixedRadioButton"
+        Me.YAxisFixedRadioButton.Tag = "Fixed"
         Me.YAxisFixedRadioButton.Size = New System.Drawing.Size(46, 17)
         Me.YAxisFixedRadioButton.TabIndex = 2
         Me.YAxisFixedRadioButton.TabStop = True
@@ -563,6 +528,7 @@ Partial Class Histogram
         Me.YAxisLogRadioButton.AutoSize = True
         Me.YAxisLogRadioButton.Location = New System.Drawing.Point(61, 14)
         Me.YAxisLogRadioButton.Name = "YAxisLogRadioButton"
+        Me.YAxisLogRadioButton.Tag = "LogScale"
         Me.YAxisLogRadioButton.Size = New System.Drawing.Size(41, 17)
         Me.YAxisLogRadioButton.TabIndex = 1
         Me.YAxisLogRadioButton.TabStop = True

@@ -88,9 +88,15 @@ Public Class Histogram
         End Get
         Set(ByVal value As MeasurementBase)
             mMeasurement = value
-            ' A value that is not a SpectralBase throws InvalidCastException here. Nothing passes
-            ' through unchanged.
-            Me.HistogramRiBitmapCtl.Measurement = DirectCast(mMeasurement, SpectralBase)
+            ' Nothing passes through unchanged. A new measurement is shown whole, histogram and
+            ' image, until a region is drawn on the image.
+            Me.HistogramRiBitmapCtl.Measurement = mMeasurement
+            mVirtualDetector = Nothing
+            If mMeasurement IsNot Nothing Then
+                SetupQuantityComboBox()
+                mInitialized = True
+                CreateHistogram()
+            End If
         End Set
     End Property
 
@@ -101,16 +107,48 @@ Public Class Histogram
         End Get
     End Property
 
+    ''' <summary>
+    ''' Hides or shows the histogram chart below the image.
+    ''' </summary>
     Public Sub HideLowerPanel(ByVal Hide As Boolean)
+        VerticalSplitContainer.Panel2Collapsed = Hide
     End Sub
 
+    ''' <summary>
+    ''' Offers the quantities a histogram can be made of: luminance, and for a tristimulus
+    ''' measurement also the CIE 1931 and 1976 chromaticities, CCT and the tristimulus values.
+    ''' </summary>
     Private Sub SetupQuantityComboBox()
+        mInHere = True
+        QuantityToolStripComboBox.Items.Clear()
+        QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Luminance, mMeasurement.PhotometricTermName()))
+        If mMeasurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CxCy, "CIE 1931 x, y"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.uv, "CIE 1976 u', v'"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CCT, "CCT"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.XYZ, "Tristimulus X, Y, Z"))
+        End If
+        mInHere = False
+        SetToInitialQuantity()
     End Sub
 
+    ''' <summary>
+    ''' Selects the quantity last asked for with SetQuantity, or the first one offered when the
+    ''' measurement has no histogram of it.
+    ''' </summary>
     Private Sub SetToInitialQuantity()
+        mInHere = True
+        QuantityToolStripComboBox.SelectedIndex = If(QuantityToolStripComboBox.Items.Count > 0, 0, -1)
+        For Each Item As Quantity In QuantityToolStripComboBox.Items
+            If Item.ID = mInitialQuantity Then QuantityToolStripComboBox.SelectedItem = Item
+        Next
+        mInHere = False
     End Sub
 
     Public Sub SetQuantity(ByVal Quantity As QuantityEnum)
+        mInitialQuantity = Quantity
+        SetToInitialQuantity()
+        CreateHistogram()
     End Sub
 
 #Region "Setup Graph"
@@ -144,26 +182,150 @@ Public Class Histogram
     'Setup the Graphic control
     Private Sub GenerateGraph()
         ' Clearing first keeps repeated timer ticks from stacking duplicate labels.
-        HistogramChartControl.Primitives.Clear()
+        HistogramChartControl.Labels.Clear()
 
         Dim topTitle As Xceed.Chart.Standard.ChartLabel = CreateHeader(mTopTitle)
-        Me.HistogramChartControl.Primitives.Add(topTitle)
+        Me.HistogramChartControl.Labels.Add(topTitle)
 
         Dim rightTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mBottomTitle)
-        Me.HistogramChartControl.Primitives.Add(rightTitle)
+        Me.HistogramChartControl.Labels.Add(rightTitle)
 
         Dim leftTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mLeftTitle)
-        Me.HistogramChartControl.Primitives.Add(leftTitle)
+        Me.HistogramChartControl.Labels.Add(leftTitle)
 
-        Me.HistogramChartControl.Chart.Refresh()
+        ' The analysis' own labels (its statistics) follow below the header, 4 percent apart.
+        If analysisBase IsNot Nothing Then
+            Dim y As Single = 5
+            For Each label As HistogramLabel In analysisBase.ChartLabels
+                Me.HistogramChartControl.Labels.Add(CreateChartLabel(label.Text, label.Color, y))
+                y += 4
+            Next
+        End If
+
+        Me.HistogramChartControl.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Counts the chosen quantity in the region drawn on the image, or in the whole image, into the
+    ''' number of bins asked for, and draws the counts (percent of the counted pixels) as area
+    ''' series over the quantity's range. The X and Y ranges follow the scale options; in the
+    ''' automatic ones the range found is written back into the range fields.
+    ''' </summary>
+    Private Sub CreateHistogram()
+        If mMeasurement Is Nothing OrElse Not mInitialized OrElse mInHere Then Exit Sub
+        mInHere = True
+        Try
+            Dim Region As Rectangle
+            If TypeOf mVirtualDetector Is ROIRectangle Then
+                Region = DirectCast(mVirtualDetector, ROIRectangle).Rectangle(mMeasurement)
+            Else
+                Region = New Rectangle(0, 0, mMeasurement.NbrCols, mMeasurement.NbrRows)
+            End If
+            Dim Rect As New ROIRectangle(Region)
+            Dim RectCenter As New PointF(Region.X + Region.Width / 2.0F, Region.Y + Region.Height / 2.0F)
+
+            mNbrBins = Convert.ToDouble(NbrBinsNumericUpDown.Value)
+            ' -1 leaves a limit to the data.
+            Dim YMax As Double = If(mYScale = YScaleOption.Fixed, YMaxRiDouble.Value, -1)
+            Dim XMax As Double = -1
+            Dim XMin As Double = -1
+            If mXScale = XScaleOption.Fixed Then
+                XMax = XMaxRiDouble.Value
+                XMin = XMinRiDouble.Value
+            End If
+
+            Dim Quantity As QuantityEnum = QuantityEnum.Luminance
+            If QuantityToolStripComboBox.SelectedItem IsNot Nothing Then Quantity = CType(QuantityToolStripComboBox.SelectedItem, Quantity).ID
+            Select Case Quantity
+                Case QuantityEnum.CxCy
+                    analysisBase = New CIE1931Histogram(mMeasurement, Rect, RectCenter, mNbrBins, YMax, XMax, XMin)
+                Case QuantityEnum.uv
+                    analysisBase = New CIE1976Histogram(mMeasurement, Rect, RectCenter, mNbrBins, YMax, XMax, XMin)
+                Case QuantityEnum.CCT
+                    analysisBase = New CCTHistogram(mMeasurement, Rect, RectCenter, mNbrBins, YMax, XMax, XMin)
+                Case QuantityEnum.XYZ
+                    analysisBase = New TristimulusHistogram(mMeasurement, Rect, RectCenter, mNbrBins, YMax, XMax, XMin)
+                Case Else
+                    analysisBase = New LuminanceHistogram(mMeasurement, Rect, RectCenter, mNbrBins, YMax, XMax, XMin)
+            End Select
+            analysisBase.VirtualDetector = mVirtualDetector
+            analysisBase.Analyze()
+
+            HistogramChartControl.Charts.Clear()
+            Dim Chart As Chart = HistogramChartControl.Charts.Add()
+            Chart.Margins = New RectangleF(15, 12, 78, 72)
+            Dim XAxis As Axis = Chart.Axis(StandardAxis.PrimaryX)
+            Dim YAxis As Axis = Chart.Axis(StandardAxis.PrimaryY)
+            XAxis.SetMajorShowAtWall(ChartWallType.Back, True)
+            YAxis.SetMajorShowAtWall(ChartWallType.Back, True)
+            XAxis.MajorGridLine.Pattern = Xceed.Chart.GraphicsCore.LinePattern.WidePunctuated
+            YAxis.MajorGridLine.Pattern = Xceed.Chart.GraphicsCore.LinePattern.WidePunctuated
+
+            Select Case mYScale
+                Case YScaleOption.LogScale
+                    ' A logarithmic axis cannot show zero, so its lower end is a small positive count.
+                    YAxis.ScaleMode = AxisScaleMode.Logarithmic
+                    YAxis.LogarithmicScale.AutoMin = False
+                    YAxis.LogarithmicScale.Min = 0.01
+                    YMaxRiDouble.Value = analysisBase.YMaxValue
+                Case YScaleOption.Fixed
+                    YAxis.NumericScale.AutoMin = False
+                    YAxis.NumericScale.AutoMax = False
+                    YAxis.NumericScale.Min = 0
+                    YAxis.NumericScale.Max = YMaxRiDouble.Value
+                Case Else
+                    YAxis.NumericScale.AutoMin = False
+                    YAxis.NumericScale.Min = 0
+                    YMaxRiDouble.Value = analysisBase.YMaxValue
+            End Select
+
+            Select Case mXScale
+                Case XScaleOption.Fixed
+                    XAxis.NumericScale.AutoMin = False
+                    XAxis.NumericScale.AutoMax = False
+                    XAxis.NumericScale.Min = XMinRiDouble.Value
+                    XAxis.NumericScale.Max = XMaxRiDouble.Value
+                Case XScaleOption.ZeroToMax
+                    XAxis.NumericScale.AutoMin = False
+                    XAxis.NumericScale.Min = 0
+                    XMinRiDouble.Value = 0
+                    XMaxRiDouble.Value = analysisBase.MaxValue
+                Case Else
+                    XMinRiDouble.Value = analysisBase.MinValue
+                    XMaxRiDouble.Value = analysisBase.MaxValue
+            End Select
+            BinSizeRiDouble.Value = (analysisBase.MaxValue - analysisBase.MinValue) / mNbrBins
+
+            ' The titles typed in the options win over the analysis' own X title.
+            XAxis.Title = If(mUserXAxisTitle <> "", mUserXAxisTitle, analysisBase.XAxisTitle)
+            YAxis.Title = YAxisTextBox.Text
+
+            For Each DataSeries As HistogramDataSeries In analysisBase.ChartDataSeries
+                ' Each series is half transparent, so the series of x and y (or X, Y and Z) stay
+                ' visible where they overlap.
+                Dim Area As AreaSeries = CType(Chart.Series.Add(SeriesType.Area), AreaSeries)
+                Area.AreaFillEffect.Color = DataSeries.Color
+                Area.AreaFillEffect.SetTransparencyPercent(50)
+                Area.Values.FillFromEnumerable(DataSeries.Values)
+                Area.XValues.FillFromEnumerable(DataSeries.ValuesX)
+                Area.UseXValues = True
+            Next
+        Finally
+            mInHere = False
+        End Try
+        GenerateGraph()
     End Sub
 
 #End Region
 
 #Region "Setup Data"
 
-    Private Sub HistogramRiBitmapCtl_RegionDrawn(ByVal sender As Object, ByVal e As RegionDrawnEventArg)
-
+    ''' <summary>
+    ''' A region drawn on the image becomes the region the histogram is made of.
+    ''' </summary>
+    Private Sub HistogramRiBitmapCtl_RegionDrawn(ByVal sender As Object, ByVal e As RegionDrawnEventArg) Handles HistogramRiBitmapCtl.RegionDrawn
+        VirtualDetectorRegion = e.Region
+        RaiseEvent VDSizeChanged(e.Region)
     End Sub
 
 
@@ -174,15 +336,10 @@ Public Class Histogram
         ' from then on.
         mDataZoomTool = New DataZoomTool
         mDataPanTool = New DataPanTool
-        Me.HistogramChartControl.Chart.Tools.Add(mDataZoomTool)
-        Me.HistogramChartControl.Chart.Tools.Add(mDataPanTool)
+        Me.HistogramChartControl.InteractivityOperations.Add(mDataZoomTool)
+        Me.HistogramChartControl.InteractivityOperations.Add(mDataPanTool)
 
         SetUpDataCursorTool()
-
-        Me.HistogramChartControl.YAxis.FrameThickness = 1
-        Me.HistogramChartControl.YAxis.Stroke = Brushes.Transparent
-        Me.HistogramChartControl.XAxis.FrameThickness = 1
-        Me.HistogramChartControl.XAxis.Stroke = Brushes.Transparent
 
         ' No scale radio button is checked at design time, so this is the scale until settings or
         ' the user choose one.
@@ -220,7 +377,7 @@ Public Class Histogram
         Me.m_DataCursorTool.CanRectDrag = Xceed.Chart.Core.ToolState.Disabled
 
         ' Add the date cursor to the chart's tools
-        Me.HistogramChartControl.Chart.Tools.Add(Me.m_DataCursorTool)
+        Me.HistogramChartControl.InteractivityOperations.Add(Me.m_DataCursorTool)
     End Sub
 
     ' Method on the data cursor tool changed
@@ -242,10 +399,7 @@ Public Class Histogram
             ' determine the cartesian line endpoints from the data cursor tool
             virtDetReg = CType(CalculateCartesianLineEndPoints(), ROIRectangle)
 
-            myVirtualDetector = New RegionOfInterest()
-            myVirtualDetector.ROI = virtDetReg
-
-            myRegion = myVirtualDetector.RectF
+            myVirtualDetector = virtDetReg
 
             VirtualDetectorRegion = myVirtualDetector
 
@@ -278,14 +432,15 @@ Public Class Histogram
         y2 = System.Convert.ToInt32(heightAxis.ValueToPixels(0))
         y1 = System.Convert.ToInt32(heightAxis.ValueToPixels(mRectHeight(0)))
 
-        roiRect = New ROIRectangle(New System.Drawing.PointF(x1, y1), New System.Drawing.PointF(x2, y2))
+        roiRect = New ROIRectangle(Rectangle.FromLTRB(x1, y1, x2, y2))
 
         Return roiRect
     End Function
 
 #Region "ToolStrip, QuantityComboBox, Export, PrintImage, RefreshTimer, SizeToFit,ClipBoard"
-    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-
+    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuantityToolStripComboBox.SelectedIndexChanged
+        If QuantityToolStripComboBox.SelectedItem IsNot Nothing Then mInitialQuantity = CType(QuantityToolStripComboBox.SelectedItem, Quantity).ID
+        CreateHistogram()
     End Sub
 
     Private Sub HistogramRiBitmapCtl_CopyControlToClipBoard(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -295,7 +450,7 @@ Public Class Histogram
 
         UnitLabel.Visible = False
 
-        CopyToClipboardBase(Me)
+        PrintCopyFormClass.CopyControl(Me)
 
         ' Reset the UnitLabel
         UnitLabel.Visible = oldUnitLabel
@@ -328,14 +483,11 @@ Public Class Histogram
         ' mInHere is True only while PrintFormEvent is being raised, so a call that re-enters from
         ' one of its handlers is ignored. It always ends as False.
         If mInHere = False Then
-            Dim printItems As New PrintFormItems()
-            ' Size takes width first, so this renders the control Height wide and Width tall. At
-            ' the default 388x717 size that is 717x388.
-            printItems.FormImage = PrintImage(False, New Size(Me.Height, Me.Width))
+            Dim printItems As New FormPrinting(Me)
             'Show the print dialog
             Dim printDialog As New PrintDialog()
 
-            printDialog.Document = printItems.PrintDoc
+            printDialog.Document = printItems.PrintDocument
 
             mInHere = (printDialog.ShowDialog = DialogResult.OK)
 
@@ -360,15 +512,18 @@ Public Class Histogram
     End Sub
 
     Private Sub HistogramRiBitmapCtl_SizetoFit(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        HistogramRiBitmapCtl.SizeToFit()
+        HistogramRiBitmapCtl.BitmapImageScaleMode = RiBitmapCtl.ImageScaleMode.Fit
     End Sub
 
     Private Sub chkSetYAxis_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         '
     End Sub
 
-    Private Sub Changed(ByVal sender As Object, ByVal e As System.EventArgs)
-        '
+    ''' <summary>
+    ''' A new number of bins or a new fixed range makes the histogram again.
+    ''' </summary>
+    Private Sub Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles NbrBinsNumericUpDown.ValueChanged, XMinRiDouble.ValueChanged, XMaxRiDouble.ValueChanged, YMaxRiDouble.ValueChanged
+        CreateHistogram()
     End Sub
 
     Private Sub Changed1(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -435,16 +590,16 @@ Public Class Histogram
 
 
             ' remove the data pan and data zoom tool
-            Me.HistogramChartControl.Chart.Tools.Remove(mDataZoomTool)
-            Me.HistogramChartControl.Chart.Tools.Remove(mDataPanTool)
+            Me.HistogramChartControl.InteractivityOperations.Remove(mDataZoomTool)
+            Me.HistogramChartControl.InteractivityOperations.Remove(mDataPanTool)
         Else
             Me.m_DataCursorTool.Visibility = Xceed.Chart.Core.ToolVisibility.Collapsed
             Me.HistogramChartControl.Refresh()
             Cursor = Cursors.Arrow
 
             ' add the data pan and data zoom tools
-            Me.HistogramChartControl.Chart.Tools.Add(Me.mDataZoomTool)
-            Me.HistogramChartControl.Chart.Tools.Add(Me.mDataPanTool)
+            Me.HistogramChartControl.InteractivityOperations.Add(Me.mDataZoomTool)
+            Me.HistogramChartControl.InteractivityOperations.Add(Me.mDataPanTool)
         End If
     End Sub
 
@@ -455,6 +610,7 @@ Public Class Histogram
         ' The button's Tag must hold an XScaleOption name or value (case is ignored). A Tag of
         ' Nothing fails on ToString, and unknown text makes Enum.Parse throw.
         mXScale = CType([Enum].Parse(GetType(XScaleOption), CType(sender, RadioButton).Tag.ToString, True), XScaleOption)
+        If CType(sender, RadioButton).Checked Then CreateHistogram()
     End Sub
 
 
@@ -464,6 +620,7 @@ Public Class Histogram
 
         ' The same Tag rule applies here, with YScaleOption names.
         mYScale = CType([Enum].Parse(GetType(YScaleOption), CType(sender, RadioButton).Tag.ToString, True), YScaleOption)
+        If CType(sender, RadioButton).Checked Then CreateHistogram()
     End Sub
 
     Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
@@ -491,28 +648,28 @@ Public Class Histogram
     End Property
 
     Private Sub SetSettingsfromDBSettings()
-        Me.XAxisTextBox.Text = Me.mDBSettings.Settings("XAxisTextBox")
-        Me.YAxisTextBox.Text = Me.mDBSettings.Settings("YAxisTextBox")
-        Me.BinSizeRiDouble.RadiantValue = Me.mDBSettings.Settings("BinSizeRiDouble")
+        Me.XAxisTextBox.Text = Me.mDBSettings.GetSetting("Histogram", "XAxisTextBox")
+        Me.YAxisTextBox.Text = Me.mDBSettings.GetSetting("Histogram", "YAxisTextBox")
+        Me.BinSizeRiDouble.Text = Me.mDBSettings.GetSetting("Histogram", "BinSizeRiDouble")
         ' The stored text is converted to Decimal and must lie between the Minimum of 1 and the
         ' Maximum of 1000, or the assignment throws.
-        Me.NbrBinsNumericUpDown.Value = Me.mDBSettings.Settings("NbrBinsNumericUpDown")
+        Me.NbrBinsNumericUpDown.Value = Me.mDBSettings.GetSetting("Histogram", "NbrBinsNumericUpDown")
         ' Each Checked assignment raises CheckedChanged, which rewrites mXScale or mYScale.
         ' Boolean.Parse throws on anything other than "True" or "False", and every key must be
         ' present.
-        Me.XAxisAutoMinMaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("XAxisAutoMinMaxRadioButton"))
-        Me.XAxisAuto0MaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("XAxisAuto0MaxRadioButton"))
-        Me.XAxisFixedRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("XAxisFixedRadioButton"))
+        Me.XAxisAutoMinMaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "XAxisAutoMinMaxRadioButton"))
+        Me.XAxisAuto0MaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "XAxisAuto0MaxRadioButton"))
+        Me.XAxisFixedRadioButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "XAxisFixedRadioButton"))
 
-        Me.YAxis0MaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("YAxis0MaxRadioButton"))
-        Me.YAxisFixedRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("YAxisFixedRadioButton"))
-        Me.YAxisLogRadioButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("YAxisLogRadioButton"))
+        Me.YAxis0MaxRadioButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "YAxis0MaxRadioButton"))
+        Me.YAxisFixedRadioButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "YAxisFixedRadioButton"))
+        Me.YAxisLogRadioButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "YAxisLogRadioButton"))
         ' Setting Checked from code does not raise Click, so panel visibility is set on its own
         ' line below.
-        Me.OptionsToolStripButton.Checked = Boolean.Parse(Me.mDBSettings.Settings("OptionsButton"))
-        Me.DisplayOptionsPanel.Visible = Boolean.Parse(Me.mDBSettings.Settings("DisplayOptionsPanel"))
+        Me.OptionsToolStripButton.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "OptionsButton"))
+        Me.DisplayOptionsPanel.Visible = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "DisplayOptionsPanel"))
         ' This goes last because its CheckedChanged handler adds or removes chart tools.
-        Me.tsCrosshairs.Checked = Boolean.Parse(Me.mDBSettings.Settings("tsCrosshairs"))
+        Me.tsCrosshairs.Checked = Boolean.Parse(Me.mDBSettings.GetSetting("Histogram", "tsCrosshairs"))
 
     End Sub
 
@@ -521,8 +678,8 @@ Public Class Histogram
     ''' the current culture.
     ''' </summary>
     Public Sub SetXAxisMinMaxValues(ByVal MinValue As Single, ByVal MaxValue As Single)
-        Me.XMinRiDouble.RadiantValue = CStr(MinValue)
-        Me.XMaxRiDouble.RadiantValue = CStr(MaxValue)
+        Me.XMinRiDouble.Text = CStr(MinValue)
+        Me.XMaxRiDouble.Text = CStr(MaxValue)
 
         mXScale = XScaleOption.Fixed
     End Sub
@@ -530,7 +687,8 @@ Public Class Histogram
     Public Sub SetXAxisTitle(ByVal Title As String)
         ' Both the options box and the chart title change at once, so they stay in agreement.
         Me.XAxisTextBox.Text = Title
-        Me.HistogramChartControl.XAxis.Title.Text = Title
+        mUserXAxisTitle = Title
+        If HistogramChartControl.Charts.Count > 0 Then Me.HistogramChartControl.Charts(0).Axis(StandardAxis.PrimaryX).Title = Title
     End Sub
 
     Public Sub SetNumberOfBins(ByVal NumBins As Integer)
@@ -539,6 +697,7 @@ Public Class Histogram
     End Sub
 
     Public Sub SetTopTitle(ByVal Title As String)
+        mTopTitle = Title
     End Sub
 
     Private Sub Histogram_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)
@@ -585,7 +744,9 @@ Public Class Histogram
             Return mVirtualDetector
         End Get
         Set(ByVal myValue As RegionOfInterest)
-
+            ' Nothing goes back to the whole image.
+            mVirtualDetector = myValue
+            CreateHistogram()
         End Set
     End Property
 
