@@ -90,6 +90,7 @@ Partial Class SpectrometerGraph
         Me.tbLuminance = New System.Windows.Forms.TextBox()
         Me.ShowTCSButton = New System.Windows.Forms.Button()
         Me.LabelTotalWatts = New System.Windows.Forms.Label()
+        Me.RiDoubleTotalWatts = New SybeRio.RiDouble()
         Me.tsSpecDeltaEButton = New System.Windows.Forms.ToolStripButton()
         Me.tsSpecClear = New System.Windows.Forms.ToolStripButton()
         Me.ToolStrip1.SuspendLayout()
@@ -488,38 +489,22 @@ Partial Class SpectrometerGraph
         'ColorChart
         '
         Me.ColorChart.BackColor = System.Drawing.Color.White
-        Me.ColorChart.ColorSpace = SybeRio.ColorSpace.CIER_1976
-        Me.ColorChart.CropWhiteBorder = False
-        Me.ColorChart.DataZoomEnabled = True
-        Me.ColorChart.DisplayPointValues = False
-        Me.ColorChart.LayoutMargin = CType(2, Short)
+        Me.ColorChart.DisplayColorSpace = SybeRio.ColorSpace.CIE1976uv
         Me.ColorChart.Location = New System.Drawing.Point(0, 28)
-        Me.ColorChart.MarkSize = New System.Drawing.Size(20, 20)
         Me.ColorChart.Name = "ColorChart"
-        Me.ColorChart.PixelsPerLP = 5.0!
-        Me.ColorChart.ReflectHorz = False
-        Me.ColorChart.ShowCrosshairs = False
-        Me.ColorChart.ShowLP = False
+        Me.ColorChart.ImageScale = 5.0!
+        Me.ColorChart.ShowCursor = False
         Me.ColorChart.Size = New System.Drawing.Size(435, 186)
-        Me.ColorChart.SizeToFit = False
-        Me.ColorChart.SpectralLocus = True
+        Me.ColorChart.ScaleMode = SybeRio.CIEImage.ImageScaleMode.Fixed
+        Me.ColorChart.DrawColorChartEdges = True
         Me.ColorChart.TabIndex = 0
         '
         'SpectraChartControl
         '
         Me.SpectraChartControl.BackColor = System.Drawing.Color.White
-        Me.SpectraChartControl.DataZoomEnabled = True
         Me.SpectraChartControl.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SpectraChartControl.LegendEnabled = False
         Me.SpectraChartControl.Location = New System.Drawing.Point(0, 0)
         Me.SpectraChartControl.Name = "SpectraChartControl"
-        Me.SpectraChartControl.PrimaryXSection.Title = Nothing
-        Me.SpectraChartControl.Selectable = True
-        Me.SpectraChartControl.SelectedCount = 0
-        Me.SpectraChartControl.SelectableP.Titles.Add("Title1")
-        Me.SpectraChartControl.SelectablePIsPrimary = False
-        Me.SpectraChartControl.SelectionBorderColor = System.Drawing.Color.Black
-        Me.SpectraChartControl.SelectionBorderWidth = 4
         Me.SpectraChartControl.Size = New System.Drawing.Size(1041, 216)
         Me.SpectraChartControl.TabIndex = 1
         '
@@ -554,14 +539,13 @@ Partial Class SpectrometerGraph
         '
         Me.YMaxRiDouble.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.YMaxRiDouble.Location = New System.Drawing.Point(61, 56)
-        Me.YMaxRiDouble.MaxValue = 132999.9R
-        Me.YMaxRiDouble.MinValue = 0R
+        Me.YMaxRiDouble.Maximum = 132999.9R
+        Me.YMaxRiDouble.Minimum = 0R
         Me.YMaxRiDouble.Name = "YMaxRiDouble"
-        Me.YMaxRiDouble.NumDecimalDigits = 2
+        Me.YMaxRiDouble.DecimalPlaces = 2
         Me.YMaxRiDouble.Size = New System.Drawing.Size(90, 20)
         Me.YMaxRiDouble.TabIndex = 7
         Me.YMaxRiDouble.Value = 35000.0R
-        Me.YMaxRiDouble.ValueType = SybeRio.RiDouble.RiDoubleType.Flux
         '
         'YAxisLogRadioButton
         '
@@ -627,10 +611,10 @@ Partial Class SpectrometerGraph
         '
         Me.XMaxRiDouble.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XMaxRiDouble.Location = New System.Drawing.Point(61, 57)
-        Me.XMaxRiDouble.MaxValue = 1200.0R
-        Me.XMaxRiDouble.MinValue = 300.0R
+        Me.XMaxRiDouble.Maximum = 1200.0R
+        Me.XMaxRiDouble.Minimum = 300.0R
         Me.XMaxRiDouble.Name = "XMaxRiDouble"
-        Me.XMaxRiDouble.NumDecimalDigits = 0
+        Me.XMaxRiDouble.DecimalPlaces = 0
         Me.XMaxRiDouble.Size = New System.Drawing.Size(86, 20)
         Me.XMaxRiDouble.TabIndex = 1
         Me.XMaxRiDouble.Value = 800.0R
@@ -669,23 +653,22 @@ Partial Class SpectrometerGraph
         '
         Me.XMinRiDouble.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XMinRiDouble.Location = New System.Drawing.Point(61, 34)
-        Me.XMinRiDouble.MaxValue = 1199.0R
-        Me.XMinRiDouble.MinValue = 0.0R
+        Me.XMinRiDouble.Maximum = 1199.0R
+        Me.XMinRiDouble.Minimum = 0.0R
         Me.XMinRiDouble.Name = "XMinRiDouble"
-        Me.XMinRiDouble.NumDecimalDigits = 0
+        Me.XMinRiDouble.DecimalPlaces = 0
         Me.XMinRiDouble.Size = New System.Drawing.Size(86, 20)
         Me.XMinRiDouble.TabIndex = 1
         Me.XMinRiDouble.Value = 380.0R
         '
         'StepRiDouble
         '
-        Me.StepRiDouble.AllowArbitraryStep = False
         Me.StepRiDouble.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.StepRiDouble.Location = New System.Drawing.Point(61, 11)
-        Me.StepRiDouble.MaxValue = 100.0R
-        Me.StepRiDouble.MinValue = 5.0R
+        Me.StepRiDouble.Maximum = 100.0R
+        Me.StepRiDouble.Minimum = 5.0R
         Me.StepRiDouble.Name = "StepRiDouble"
-        Me.StepRiDouble.NumDecimalDigits = 0
+        Me.StepRiDouble.DecimalPlaces = 0
         Me.StepRiDouble.Size = New System.Drawing.Size(86, 20)
         Me.StepRiDouble.TabIndex = 1
         Me.StepRiDouble.Value = 5.0R
@@ -830,6 +813,15 @@ Partial Class SpectrometerGraph
         Me.LabelTotalWatts.TabIndex = 8
         Me.LabelTotalWatts.Text = "Total Power (uW/cm²)"
         '
+        'RiDoubleTotalWatts
+        '
+        Me.RiDoubleTotalWatts.DecimalPlaces = 4
+        Me.RiDoubleTotalWatts.Location = New System.Drawing.Point(120, 98)
+        Me.RiDoubleTotalWatts.Name = "RiDoubleTotalWatts"
+        Me.RiDoubleTotalWatts.ReadOnly = True
+        Me.RiDoubleTotalWatts.Size = New System.Drawing.Size(90, 20)
+        Me.RiDoubleTotalWatts.TabIndex = 9
+        '
         'tsSpecDeltaEButton
         '
         Me.tsSpecDeltaEButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
@@ -856,6 +848,7 @@ Partial Class SpectrometerGraph
         Me.Controls.Add(Me.GroupBox4)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.LabelTotalWatts)
+        Me.Controls.Add(Me.RiDoubleTotalWatts)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox3)
         Me.Controls.Add(Me.Panel1)

@@ -74,9 +74,12 @@ Public Class SpectrometerGraph
 #Region " Public Properties "
     Public Property ShowTotalWatts() As Boolean
         Get
-            Return True
+            Return mShowTotalWatts
         End Get
         Set(ByVal value As Boolean)
+            mShowTotalWatts = value
+            LabelTotalWatts.Visible = value
+            RiDoubleTotalWatts.Visible = value
         End Set
     End Property
 
@@ -126,9 +129,9 @@ Public Class SpectrometerGraph
     Private Sub DisplayColorData()
 
 
-        ' Only Intensity is checked here, so Measurement itself must already be set.
+        ' Only Irradiance is checked here, so Measurement itself must already be set.
         ' SpectraColorCalculate checks both before calling.
-        If Measurement.Intensity Is Nothing Then
+        If Measurement.Irradiance Is Nothing Then
             Exit Sub
         End If
 
@@ -147,42 +150,39 @@ Public Class SpectrometerGraph
 
         Else
             ' The "s" is output as a literal suffix, e.g. 0.0025 gives "2.5e-03s".
-            ExposureTime.Text = Format(Measurement.Exposure, "0.0e+00" & "s")
+            ExposureTime.Text = Format(Measurement.ExposureTime, "0.0e+00" & "s")
         End If
 
-        tbCx.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1931x)
-        tbCy.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1931y)
+        tbCx.Text = System.String.Format("{0:F4}", Measurement.CIEColor.Cx)
+        tbCy.Text = System.String.Format("{0:F4}", Measurement.CIEColor.Cy)
 
-        tbU.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1976u)
+        tbU.Text = System.String.Format("{0:F4}", Measurement.CIEColor.u)
 
-        tbV.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1976v)
+        tbV.Text = System.String.Format("{0:F4}", Measurement.CIEColor.v)
 
         ' Three-digit scientific form, e.g. 1234 gives "1.234e+03".
-        tbX1X2.Text = Format(Measurement.X1X2.Value, "0.000e+00")
+        tbX1X2.Text = Format(Measurement.RatioX1X2(), "0.000e+00")
 
         Saturation.Text = ""
 
-        tbCRI.Text = System.String.Format("{0:F4}", Measurement.CRI.Value)
-        If Measurement IsNot Nothing AndAlso Measurement.CCT_10Deg IsNot Nothing Then
+        tbCRI.Text = System.String.Format("{0:F4}", Measurement.CRI)
+        If Measurement IsNot Nothing AndAlso Measurement.CCTemp <> 0 Then
             ' Two decimals, e.g. 6504.123 gives "6504.12". The field keeps its old text when
-            ' CCT_10Deg is Nothing.
-            CCTTextBox.Text = System.String.Format("{0:0.00}", Measurement.CCT_10Deg.Value)
+            ' no CCT can be found (CCTemp 0).
+            CCTTextBox.Text = System.String.Format("{0:0.00}", Measurement.CCTemp)
         End If
-        CommonCalculations.CalculateTotalWattsFromIntensity(Measurement)
-        LabelTotalWatts.Text = "Total Power (" & Measurement.Conversion.Intensity_Unit & ")"
-        ' The total is converted into the current intensity unit, which the label above names.
-        Dim total = Measurement.Conversion.Intensity(CommonCalculations.CalculateTotalWattsFromIntensity(Measurement))
+        ' The total of the spectrum's values, in the spectrum's own (radiometric) unit.
+        LabelTotalWatts.Text = "Total Power (W)"
+        Dim total = Measurement.TotalWatts()
         RiDoubleTotalWatts.Value = total
 
         ' Double.Equals treats NaN as equal to NaN, so this catches NaN where = would not.
         ' Comparing a Double with Nothing tests for 0, so NaN, infinite or zero luminance shows
-        ' "No Conversion" and clears IsConversionAvailable.
-        If (Double.NaN.Equals(Measurement.Luminance) Or Double.IsInfinity(Measurement.Luminance) Or Measurement.Luminance = Nothing) = False Then
-            tbLuminance.Text = Format(Measurement.Conversion.Luminance(Measurement.Luminance), "0.000e+00")
-            Measurement.Conversion.IsConversionAvailable = True
+        ' "No Conversion". The luminance is given in the measurement's photometric unit.
+        If (Double.NaN.Equals(Measurement.CIEColor.Lv) Or Double.IsInfinity(Measurement.CIEColor.Lv) Or Measurement.CIEColor.Lv = Nothing) = False Then
+            tbLuminance.Text = Format(Measurement.CIEColor.Lv * UOM.GetPhotometricConversionFactor(SpectralResponseType.Photometric, Measurement.UOMQuantity, Measurement.UOM), "0.000e+00")
         Else
             tbLuminance.Text = "No Conversion"
-            Measurement.Conversion.IsConversionAvailable = False
         End If
 
         mloading = False
@@ -191,26 +191,24 @@ Public Class SpectrometerGraph
         tbCx.SelectionStart = 1
 
 
-        tbCx.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1931x)
-        tbCy.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1931y)
-        tbU.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1976u)
-        tbV.Text = System.String.Format("{0:F4}", Measurement.Chromaticity_10_Degree.CIE1976v)
-        tbX1X2.Text = Format(Measurement.X1X2.Value, "0.000e+00")
-        tbCRI.Text = System.String.Format("{0:F4}", Measurement.CRI.Value)
-        If Measurement IsNot Nothing AndAlso Measurement.CCT_10Deg IsNot Nothing Then
-            CCTTextBox.Text = System.String.Format("{0:0.00}", Measurement.CCT_10Deg.Value)
+        tbCx.Text = System.String.Format("{0:F4}", Measurement.CIEColor.Cx)
+        tbCy.Text = System.String.Format("{0:F4}", Measurement.CIEColor.Cy)
+        tbU.Text = System.String.Format("{0:F4}", Measurement.CIEColor.u)
+        tbV.Text = System.String.Format("{0:F4}", Measurement.CIEColor.v)
+        tbX1X2.Text = Format(Measurement.RatioX1X2(), "0.000e+00")
+        tbCRI.Text = System.String.Format("{0:F4}", Measurement.CRI)
+        If Measurement IsNot Nothing AndAlso Measurement.CCTemp <> 0 Then
+            CCTTextBox.Text = System.String.Format("{0:0.00}", Measurement.CCTemp)
         End If
 
         ' Unlike the first pass, a zero luminance passes this test. This second pass sets the text
-        ' and the flag that remain afterwards.
-        If (Double.NaN.Equals(Measurement.Luminance) Or Double.IsInfinity(Measurement.Luminance)) = False Then
-            tbLuminance.Text = Format(Measurement.Conversion.Luminance(Measurement.Luminance), "0.000e+00")
-            Measurement.Conversion.IsConversionAvailable = True
+        ' that remains afterwards.
+        If (Double.NaN.Equals(Measurement.CIEColor.Lv) Or Double.IsInfinity(Measurement.CIEColor.Lv)) = False Then
+            tbLuminance.Text = Format(Measurement.CIEColor.Lv * UOM.GetPhotometricConversionFactor(SpectralResponseType.Photometric, Measurement.UOMQuantity, Measurement.UOM), "0.000e+00")
 
 
         Else
             tbLuminance.Text = "No Conversion"
-            Measurement.Conversion.IsConversionAvailable = False
 
         End If
 
@@ -219,27 +217,46 @@ Public Class SpectrometerGraph
     End Sub
 
 
+    ''' <summary>
+    ''' Puts the chromaticity of the measurement, after those of the listed measurements, on the
+    ''' colour chart; the measurement's own point is the last, drawn larger.
+    ''' </summary>
     Private Sub PlotSpectraPoint()
-
+        Dim Points As New List(Of GoniCIEColor)
+        If mSpecMeasurementList IsNot Nothing Then
+            For Each m As SpectrometerMeasurement In mSpecMeasurementList
+                If m IsNot Measurement AndAlso m.Irradiance IsNot Nothing AndAlso m.Irradiance.Length > 0 Then Points.Add(New GoniCIEColor(m.CIEColor))
+            Next
+        End If
+        Points.Add(New GoniCIEColor(Measurement.CIEColor))
+        ColorChart.ReplaceColorPointList(Points)
     End Sub
 
+    ''' <summary>
+    ''' The caption of the luminance field.
+    ''' </summary>
     Public WriteOnly Property LvLabel() As String
         Set(ByVal Value As String)
-
+            Label8.Text = Value
         End Set
     End Property
 
+    ''' <summary>
+    ''' The title of the spectrum's value axis.
+    ''' </summary>
     Public WriteOnly Property YLabel() As String
         Set(ByVal Value As String)
+            mYLabel = Value
+            If chart IsNot Nothing Then chart.Axis(StandardAxis.PrimaryY).Title = Value
         End Set
     End Property
 
     Public Property ShowIntensityAsDefault() As Boolean
         Get
-
+            Return mShowIntensityAsDefault
         End Get
         Set(ByVal Value As Boolean)
-
+            mShowIntensityAsDefault = Value
         End Set
     End Property
 
@@ -273,9 +290,9 @@ Public Class SpectrometerGraph
         Set(ByVal value As SpectrometerMeasurement)
             mSpecMeasurement = value
 
-            ' The value and its Intensity must not be Nothing, since Length is read straight away.
-            ' An empty Intensity array marks it as not an intensity measurement.
-            mIntensityMeasurement = (Measurement.Intensity.Length > 0)
+            ' Nothing (as a designer sets it) or an empty Irradiance array marks it as not an
+            ' intensity measurement.
+            mIntensityMeasurement = value IsNot Nothing AndAlso value.Irradiance IsNot Nothing AndAlso value.Irradiance.Length > 0
         End Set
     End Property
 
@@ -320,7 +337,7 @@ Public Class SpectrometerGraph
     End Property
 
     Private Sub SpectraColorCalculate()
-        If Measurement Is Nothing OrElse Measurement.Intensity Is Nothing Then
+        If Measurement Is Nothing OrElse Measurement.Irradiance Is Nothing Then
             Exit Sub
         End If
         DisplayColorData()
@@ -347,23 +364,47 @@ Public Class SpectrometerGraph
     End Sub
 
     Private Sub tsCIESizeToFit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIESizeToFit.Click
-        ColorChart.SizeToFit = True
+        ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fit
     End Sub
 
     Private Sub tsCIEZoomIn_Click1(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIEZoomIn.Click
-        ColorChart.SizeToFit = False
+        ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fixed
         ' Each zoom step is a factor of 1.5, so in then out returns to the same scale up to
         ' rounding: 5 → 7.5 → 5.
-        ColorChart.PixelsPerLP *= 1.5
+        ColorChart.ImageScale *= 1.5
     End Sub
 
     Private Sub tsCIEZoomOut_Click1(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIEZoomOut.Click
-        ColorChart.SizeToFit = False
-        ColorChart.PixelsPerLP /= 1.5
+        ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fixed
+        ColorChart.ImageScale /= 1.5
     End Sub
 
+    ''' <summary>
+    ''' Draws the spectra of the listed measurements and of the measurement, value against
+    ''' wavelength, negative values at 0 unless Display Negative is checked; the axis ranges follow
+    ''' the options (SetMinMaxValues).
+    ''' </summary>
     Private Sub AnnotateChart()
+        SpectraChartControl.Charts.Clear()
+        chart = SpectraChartControl.Charts.Add()
+        chart.Margins = New RectangleF(7, 6, 90, 78)
+        chart.Axis(StandardAxis.PrimaryX).Title = "Wavelength (nm)"
+        chart.Axis(StandardAxis.PrimaryY).Title = If(String.IsNullOrEmpty(mYLabel), "Intensity", mYLabel)
+        chart.Axis(StandardAxis.PrimaryX).SetMajorShowAtWall(ChartWallType.Back, True)
+        chart.Axis(StandardAxis.PrimaryY).SetMajorShowAtWall(ChartWallType.Back, True)
 
+        Dim Spectra As New List(Of SpectrometerMeasurement)
+        If mSpecMeasurementList IsNot Nothing Then Spectra.AddRange(mSpecMeasurementList)
+        If Not Spectra.Contains(Measurement) Then Spectra.Add(Measurement)
+        For Each m As SpectrometerMeasurement In Spectra
+            If m.Irradiance Is Nothing OrElse m.Irradiance.Length = 0 Then Continue For
+            Dim Line As LineSeries = CType(chart.Series.Add(SeriesType.Line), LineSeries)
+            Line.UseXValues = True
+            Line.XValues.FillFromEnumerable(m.Irradiance.Select(Function(p) p.X))
+            Line.Values.FillFromEnumerable(m.Irradiance.Select(Function(p) If(DisplayNegativeCheckBox.Checked, p.Y, Math.Max(0, p.Y))))
+        Next
+        resetLineColors()
+        SetMinMaxValues()
     End Sub
 
     Private Function ColorCoordinateToPixel(ByVal ColorCoordinate As CIEColor) As Point
@@ -381,8 +422,8 @@ Public Class SpectrometerGraph
         SplitContainer1.SplitterDistance = Math.Max(splitterDist, SplitContainer1.Panel1MinSize)
     End Sub
 
-    Private Sub tsCIECrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
-        ColorChart.ShowCrosshairs = tsCIECrosshairs.Checked
+    Private Sub tsCIECrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIECrosshairs.CheckedChanged
+        ColorChart.ShowCursor = tsCIECrosshairs.Checked
     End Sub
 
     Private Sub tsCIECrosshairs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIECrosshairs.Click
@@ -391,12 +432,13 @@ Public Class SpectrometerGraph
     End Sub
 
     Private Sub tsCIE1To1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIE1To1.Click
-        ColorChart.SizeToFit = False
+        ColorChart.ScaleMode = CIEImage.ImageScaleMode.FullResolution
 
     End Sub
 
     Private Sub SpectrometerGraph_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        ColorChart.SizeToFit = False
+        ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fixed
+        UpdateFormLayout()
 
     End Sub
 
@@ -418,20 +460,20 @@ Public Class SpectrometerGraph
 
     End Sub
 
-    Private Sub StepRiDouble_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub StepRiDouble_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StepRiDouble.ValueChanged
         SetMinMaxValues()
     End Sub
 
     Private Sub XMinRiDouble_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles XMinRiDouble.ValueChanged
         ' This keeps at least 5 nm between the bounds, e.g. a minimum of 380 lets the maximum go
         ' no lower than 385.
-        XMaxRiDouble.MinValue = XMinRiDouble.Value + 5
+        XMaxRiDouble.Minimum = XMinRiDouble.Value + 5
         SetMinMaxValues()
     End Sub
 
     Private Sub XMaxRiDouble_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles XMaxRiDouble.ValueChanged
         ' Mirror of the rule above, e.g. a maximum of 800 caps the minimum at 795.
-        XMinRiDouble.MaxValue = XMaxRiDouble.Value - 5
+        XMinRiDouble.Maximum = XMaxRiDouble.Value - 5
         SetMinMaxValues()
     End Sub
 
@@ -452,8 +494,24 @@ Public Class SpectrometerGraph
         ExportData(SaveFileDialog1.FilterIndex, SaveFileDialog1.FileName)
     End Sub
 
+    ''' <summary>
+    ''' Writes a "Wavelength TAB value" line for each point of the measurement's spectrum after a
+    ''' title line; Excel saves to filename and is shown.
+    ''' </summary>
     Private Sub ExportData(ByVal type As ExportType, ByVal filename As String, Optional ByVal StartColumn As Integer = -1, Optional ByVal StartRow As Integer = -1, Optional ByVal SelectedColumns As String = "11111111111")
-
+        If Measurement Is Nothing OrElse Measurement.Irradiance Is Nothing OrElse filename = "" Then Exit Sub
+        Dim Export As IDataExport = DataExportManager.CreateExportObj(type)
+        Export.Open(filename)
+        Export.AddLine("Wavelength (nm)" & vbTab & If(String.IsNullOrEmpty(mYLabel), "Intensity", mYLabel))
+        For Each p As PointF In Measurement.Irradiance
+            Export.AddLine(p.X.ToString & vbTab & p.Y.ToString)
+        Next
+        If type = ExportType.Excel OrElse type = ExportType.Excel12 Then
+            Export.Save()
+            Export.Show()
+        Else
+            Export.Close()
+        End If
     End Sub
 
     Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
@@ -464,11 +522,38 @@ Public Class SpectrometerGraph
         RaiseEvent CopyControlToClipBoard(Me)
     End Sub
 
+    ''' <summary>
+    ''' The control as it is drawn, at its own size or at PrintSize.
+    ''' </summary>
     Public Function PrintImage(ByVal UseControlSize As Boolean, ByVal PrintSize As Size) As Image
+        Dim CacheSize As Size = Me.Size
+        If Not UseControlSize Then Me.Size = PrintSize
+        Dim Result As Image = Utility.DrawToBitmap(Me, Me.BackColor, Me.Size)
+        If Not UseControlSize Then Me.Size = CacheSize
+        Return Result
     End Function
 
+    ''' <summary>
+    ''' Applies the axis options to the spectrum chart: X from the data or fixed from XMin to XMax
+    ''' with a label every Step nm; Y from 0 up to the data, fixed up to YMax, or logarithmic.
+    ''' </summary>
     Private Sub SetMinMaxValues()
-        SpectraChartControl.PrimaryXSection.Customize()
+        If chart Is Nothing Then Exit Sub
+        Dim XScale As NumericAxisScale = chart.Axis(StandardAxis.PrimaryX).NumericScale
+        XScale.AutoMin = Not XAxisFixedRadioButton.Checked
+        XScale.AutoMax = Not XAxisFixedRadioButton.Checked
+        If XAxisFixedRadioButton.Checked Then
+            XScale.Min = XMinRiDouble.Value
+            XScale.Max = XMaxRiDouble.Value
+            XScale.MaxTickCount = Math.Max(1, CInt((XMaxRiDouble.Value - XMinRiDouble.Value) / Math.Max(1, StepRiDouble.Value)))
+        End If
+        Dim YAxis As Axis = chart.Axis(StandardAxis.PrimaryY)
+        YAxis.ScaleMode = If(YAxisLogRadioButton.Checked, AxisScaleMode.Logarithmic, AxisScaleMode.Numeric)
+        YAxis.NumericScale.AutoMin = DisplayNegativeCheckBox.Checked
+        YAxis.NumericScale.Min = 0
+        YAxis.NumericScale.AutoMax = Not YAxisFixedRadioButton.Checked
+        YAxis.NumericScale.Max = YMaxRiDouble.Value
+        SpectraChartControl.Refresh()
 
     End Sub
 
@@ -477,22 +562,27 @@ Public Class SpectrometerGraph
         If chart Is Nothing Then Exit Sub
         Dim s As Object, i As Integer
         i = 0
-        For Each s In SpectraChartControl.Series
+        For Each s In chart.Series
             ' Series beyond the list reuse the first colour, e.g. 3 colours over 5 series give 0,
             ' 1, 2, 0, 0. LineColor must hold at least one colour.
             If i < LineColor.Count Then
-                ' s is Object, so Color is resolved at run time; each series must expose a
-                ' settable Color.
-                s.Color = LineColor(i)
+                ' s is Object, so its line is resolved at run time; each series must be a line
+                ' series.
+                s.LineBorder.Color = LineColor(i)
             Else
-                s.Color = LineColor(0)
+                s.LineBorder.Color = LineColor(0)
             End If
             i = i + 1
         Next
     End Sub
 
+    ''' <summary>
+    ''' The colours of the spectra in the order drawn, unless a host has given LineColor.
+    ''' </summary>
     Private Sub LoadLineColors()
-
+        If LineColor Is Nothing OrElse LineColor.Count = 0 Then
+            LineColor = New List(Of Color) From {Color.Blue, Color.Red, Color.Green, Color.DarkOrange, Color.Purple, Color.Brown}
+        End If
     End Sub
 
     ''' <summary>
@@ -509,8 +599,24 @@ Public Class SpectrometerGraph
     Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles QuantityToolStripComboBox.SelectedIndexChanged
     End Sub
 
+    ''' <summary>
+    ''' The tool strip at the top, the measurement and axis groups in a row along the bottom with
+    ''' the total power after them, and the chart panel filling the space between.
+    ''' </summary>
     Private Sub UpdateFormLayout()
+        Dim Bottom As Integer = Math.Max(ToolStrip1.Bottom + 40, ClientSize.Height - GroupBox1.Height)
+        Dim x As Integer = 0
+        For Each Box As GroupBox In New GroupBox() {GroupBox1, GroupBox2, GroupBox3, GroupBox4}
+            Box.Location = New Point(x, Bottom)
+            x += Box.Width + 3
+        Next
+        LabelTotalWatts.Location = New Point(x + 3, Bottom + 12)
+        RiDoubleTotalWatts.Location = New Point(x + 3, Bottom + 30)
+        Panel1.SetBounds(0, ToolStrip1.Bottom, ClientSize.Width, Bottom - ToolStrip1.Bottom - 2)
+    End Sub
 
+    Private Sub SpectrometerGraph_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
+        UpdateFormLayout()
     End Sub
 
     Private Sub ResizeMeasurementGroupBox()
@@ -520,11 +626,13 @@ Public Class SpectrometerGraph
     Private Sub LoadQuantityComboBox()
         Dim qtys As New List(Of String)
 
-        qtys.Add(SpectrometerMeasurement.RadiantMeasurementModeToString(SpectrometerMeasurementMode.EnergyQuanta))
-        qtys.Add(SpectrometerMeasurement.RadiantMeasurementModeToString(SpectrometerMeasurementMode.Intensity))
-        qtys.Add(SpectrometerMeasurement.RadiantMeasurementModeToString(SpectrometerMeasurementMode.Luminance))
+        ' The quantities a spectrum can be shown as.
+        qtys.Add("Energy Quanta")
+        qtys.Add("Intensity")
+        qtys.Add("Luminance")
 
-        SpectrometerMeasurement.QuantityComboBoxItems(qtys, QuantityToolStripComboBox)
+        QuantityToolStripComboBox.Items.Clear()
+        QuantityToolStripComboBox.Items.AddRange(qtys.ToArray())
 
 
         UpdateComboBox()
@@ -538,14 +646,14 @@ Public Class SpectrometerGraph
 
     End Sub
 
+    ''' <summary>
+    ''' "Show D50/A": shows the spectrum of the incandescent CIE illuminant A.
+    ''' </summary>
     Private Sub ShowTCSButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShowTCSButton.Click
 
-        ' Wavelengths run 380 + 5·i for i = 0 to 145 (730 / 5 = 146 entries), i.e. 380 to 1105 nm,
-        ' keyed as Decimal. Each value is the mean of basis terms 0 to 23.
-        Dim spdA = Enumerable.Range(0, 730 / 5).Select(Function(i) i * 5D + 380).ToDictionary(Function(wl) wl, Function(wl) Enumerable.Range(0, 24).Select(Function(i) CalculationEngine.IncandescentSPDFactorialBasis.CalculateNormalizedValue(i, 0, wl)).Average())
         ' This goes through the property, so mIntensityMeasurement is recomputed. Nothing here
         ' redraws the graph.
-        Measurement = New SpectrometerMeasurement(spdA, 0, 0, 0)
+        Measurement = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.IllumA)
     End Sub
 
 
@@ -554,8 +662,15 @@ Public Class SpectrometerGraph
 
     End Sub
 
+    ''' <summary>
+    ''' Empties the spectrum chart, the colour chart and the list of measurements.
+    ''' </summary>
     Public Sub Reset()
-
+        If mSpecMeasurementList IsNot Nothing Then mSpecMeasurementList.Clear()
+        SpectraChartControl.Charts.Clear()
+        chart = Nothing
+        SpectraChartControl.Refresh()
+        ColorChart.ColorPointClearAll()
     End Sub
 
 
