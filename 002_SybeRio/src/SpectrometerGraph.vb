@@ -365,6 +365,7 @@ Public Class SpectrometerGraph
 
     Private Sub tsCIESizeToFit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIESizeToFit.Click
         ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fit
+        ResizePanels()
     End Sub
 
     Private Sub tsCIEZoomIn_Click1(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIEZoomIn.Click
@@ -372,11 +373,13 @@ Public Class SpectrometerGraph
         ' Each zoom step is a factor of 1.5, so in then out returns to the same scale up to
         ' rounding: 5 → 7.5 → 5.
         ColorChart.ImageScale *= 1.5
+        ResizePanels()
     End Sub
 
     Private Sub tsCIEZoomOut_Click1(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIEZoomOut.Click
         ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fixed
         ColorChart.ImageScale /= 1.5
+        ResizePanels()
     End Sub
 
     ''' <summary>
@@ -416,10 +419,17 @@ Public Class SpectrometerGraph
         Dim splitterDist As Integer
 
         ' ColorChart sits at y = 28 below the 27-pixel ToolBar; the 30 leaves room for it. For a
-        ' height of 186 this gives 216. A very small chart is held at Panel1MinSize (39).
+        ' height of 186 this gives 216. A very small chart is held at Panel1MinSize (39), a large
+        ' one at what leaves the spectrum its Panel2MinSize. The chart takes the size its scale
+        ' needs, or the panel's room when it fits the panel.
+        If ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fit Then
+            ColorChart.Size = New Size(Panel2.ClientSize.Width, Math.Max(1, Panel2.ClientSize.Height - ColorChart.Top))
+        Else
+            ColorChart.Size = ColorChart.ChartSize
+        End If
         splitterDist = ColorChart.ChartSize.Height + 30
 
-        SplitContainer1.SplitterDistance = Math.Max(splitterDist, SplitContainer1.Panel1MinSize)
+        SplitContainer1.SplitterDistance = Math.Max(Math.Min(splitterDist, SplitContainer1.Height - SplitContainer1.Panel2MinSize - SplitContainer1.SplitterWidth), SplitContainer1.Panel1MinSize)
     End Sub
 
     Private Sub tsCIECrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIECrosshairs.CheckedChanged
@@ -433,12 +443,14 @@ Public Class SpectrometerGraph
 
     Private Sub tsCIE1To1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIE1To1.Click
         ColorChart.ScaleMode = CIEImage.ImageScaleMode.FullResolution
+        ResizePanels()
 
     End Sub
 
     Private Sub SpectrometerGraph_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ColorChart.ScaleMode = CIEImage.ImageScaleMode.Fixed
         UpdateFormLayout()
+        ResizePanels()
 
     End Sub
 

@@ -21,15 +21,15 @@ Class UserLevelsForm
     ''' tristimulus measurement) and the stored level sets.
     ''' </summary>
     Private Sub UserLevelsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim MeasNames As New List(Of QuantityEnum) From {QuantityEnum.Luminance}
+        Dim MeasNames As New List(Of Quantity) From {New Quantity(QuantityEnum.Luminance, mMeasurement.PhotometricTermName())}
 
         If mMeasurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-            MeasNames.AddRange(New QuantityEnum() {QuantityEnum.Cx, QuantityEnum.Cy, QuantityEnum.u, QuantityEnum.v, QuantityEnum.CCT})
+            MeasNames.AddRange(New Quantity() {New Quantity(QuantityEnum.Cx, "CIE x"), New Quantity(QuantityEnum.Cy, "CIE y"), New Quantity(QuantityEnum.u, "CIE u'"), New Quantity(QuantityEnum.v, "CIE v'"), New Quantity(QuantityEnum.CCT, "CCT")})
         End If
 
         QuantityComboBox.Items.Clear()
-        For Each field As QuantityEnum In MeasNames
-            QuantityComboBox.Items.Add(New Quantity(field, field.ToString))
+        For Each field As Quantity In MeasNames
+            QuantityComboBox.Items.Add(field)
         Next
         UserLevelSet.LoadUserLevelComboBox(UserLevelsComboBox)
         ' Rows added from now on are the user's, and get generated colours.
@@ -103,7 +103,10 @@ Class UserLevelsForm
                                     Exit Sub
                                 End If
                             Else
-                                If QuantityComboBox.SelectedItem IsNot Nothing AndAlso (ValueToCheck < NonLoggedMin Or ValueToCheck > NonLoggedMax) Then
+                                ' The range is widened by half a unit of the generator's last
+                                ' decimal, so levels generated from its rounded ends pass.
+                                Dim Tolerance As Single = CSng(0.5 * 10 ^ -MaxRiDouble.DecimalPlaces)
+                                If QuantityComboBox.SelectedItem IsNot Nothing AndAlso (ValueToCheck < NonLoggedMin - Tolerance Or ValueToCheck > NonLoggedMax + Tolerance) Then
                                     MsgBox("Value is out of range")
                                     Exit Sub
                                 End If
@@ -269,6 +272,7 @@ Class UserLevelsForm
 
         ColorArray = Nothing
         mUserLevelSet = New UserLevelSet()
+        mUserLevelSet.ColorLevelType = If(PercentageRadioButton.Checked, ColorLevelTypeEnum.PercentOfMax, ColorLevelTypeEnum.FalseColor)
         ColorChooserDataGridView.Rows.Clear()
         mChangesMade = False
 
