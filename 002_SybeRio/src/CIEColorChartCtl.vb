@@ -855,30 +855,49 @@ Imports System.ComponentModel
     ''' PassFailColumn.
     ''' </summary>
     ''' <summary>
-    ''' Writes the header and one line a listed colour, tab separated, keeping the columns whose
-    ''' character in SelectedColumns is "1". A starting cell other than the first (column and row
-    ''' from 1) is reached with empty lines and cells before the data.
+    ''' Writes the header and one row a listed colour, keeping the columns whose character in
+    ''' SelectedColumns is "1" (columns past its end are kept). Excel gets one cell a value from the
+    ''' starting cell on (column and row from 1, e.g. 2 and 3 start at B3) and is saved to filename
+    ''' and shown; other targets get tab separated lines, led by empty lines and cells up to the
+    ''' starting cell.
     ''' </summary>
     Private Sub ExportData(ByVal type As DataExport.ExportType, ByVal filename As String, Optional ByVal StartColumn As Integer = -1, Optional ByVal StartRow As Integer = -1, Optional ByVal SelectedColumns As String = "11111111111")
+        Dim ToExcel As Boolean = (type = DataExport.ExportType.Excel OrElse type = DataExport.ExportType.Excel12)
         mExportObj = DataExport.DataExportManager.CreateExportObj(type)
         mExportObj.Open(filename)
-        For i As Integer = 2 To StartRow
-            mExportObj.AddLine("")
-        Next
-        Dim Lead As String = New String(ControlChars.Tab, Math.Max(0, StartColumn - 1))
+        Dim Row As Integer = Math.Max(1, StartRow)
+        Dim FirstColumn As Integer = Math.Max(1, StartColumn)
+        If Not ToExcel Then
+            For i As Integer = 2 To Row
+                mExportObj.AddLine("")
+            Next
+        End If
+
+        Dim Lines As New List(Of List(Of String))
         Dim Header As New List(Of String)
         For c As Integer = 0 To CIEColorListDataGridView.Columns.Count - 1
             If c >= SelectedColumns.Length OrElse SelectedColumns(c) = "1"c Then Header.Add(CIEColorListDataGridView.Columns(c).HeaderText)
         Next
-        mExportObj.AddLine(Lead & String.Join(ControlChars.Tab, Header))
-        For Each Row As DataGridViewRow In CIEColorListDataGridView.Rows
+        Lines.Add(Header)
+        For Each GridRow As DataGridViewRow In CIEColorListDataGridView.Rows
             Dim Cells As New List(Of String)
             For c As Integer = 0 To CIEColorListDataGridView.Columns.Count - 1
-                If c >= SelectedColumns.Length OrElse SelectedColumns(c) = "1"c Then Cells.Add(CStr(Row.Cells(c).Value))
+                If c >= SelectedColumns.Length OrElse SelectedColumns(c) = "1"c Then Cells.Add(CStr(GridRow.Cells(c).Value))
             Next
-            mExportObj.AddLine(Lead & String.Join(ControlChars.Tab, Cells))
+            Lines.Add(Cells)
         Next
-        If type = DataExport.ExportType.Excel OrElse type = DataExport.ExportType.Excel12 Then
+
+        For Each Line As List(Of String) In Lines
+            If ToExcel Then
+                For k As Integer = 0 To Line.Count - 1
+                    CObj(mExportObj).CellData(Row, FirstColumn + k) = Line(k)
+                Next
+                Row += 1
+            Else
+                mExportObj.AddLine(New String(ControlChars.Tab, FirstColumn - 1) & String.Join(ControlChars.Tab, Line))
+            End If
+        Next
+        If ToExcel Then
             mExportObj.Save()
             mExportObj.Show()
         Else

@@ -703,11 +703,34 @@ Public Class Histogram
     Private Sub Histogram_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)
     End Sub
 
+    ''' <summary>
+    ''' Writes the histogram: a line with the X and Y titles, then for each series its label and
+    ''' one "bin start TAB percent" line a bin. Excel saves to filename and is shown; a text file is
+    ''' written to filename.
+    ''' </summary>
     Private Sub ExportData(ByVal type As DataExport.ExportType, ByVal filename As String)
+        If analysisBase Is Nothing Then Exit Sub
+        mExportObj = DataExport.DataExportManager.CreateExportObj(type)
+        mExportObj.Open(filename)
+        mExportObj.AddLine(analysisBase.XAxisTitle & vbTab & YAxisTextBox.Text)
+        For Each DataSeries As HistogramDataSeries In analysisBase.ChartDataSeries
+            mExportObj.AddLine(DataSeries.Label)
+            For i As Integer = 0 To Math.Min(DataSeries.Values.Count, DataSeries.ValuesX.Count) - 1
+                mExportObj.AddLine(DataSeries.ValuesX(i).ToString & vbTab & DataSeries.Values(i).ToString)
+            Next
+        Next
+        If type = DataExport.ExportType.Excel OrElse type = DataExport.ExportType.Excel12 Then
+            mExportObj.Save()
+            mExportObj.Show()
+        Else
+            mExportObj.Close()
+        End If
     End Sub
 
     Private Sub ExcelFileToolStripMenuItem_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExcelFileToolStripMenuItem.Click
-
+        Using Dialog As New SaveFileDialog With {.Filter = "Excel files (*.xls)|*.xls", .FileName = "Histogram.xls"}
+            If Dialog.ShowDialog(Me) = DialogResult.OK Then ExportData(DataExport.ExportType.Excel, Dialog.FileName)
+        End Using
     End Sub
 
     'Set the Positions Labels Pointer on move
