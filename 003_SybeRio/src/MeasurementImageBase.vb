@@ -248,9 +248,16 @@ Friend MustInherit Class MeasurementImageBase
         DrawExtraRegions(g, view, scale)
 
         If ShowCursor AndAlso mCursorPixel.X >= 0 Then
-            If VirtualDetector IsNot Nothing AndAlso VirtualDetector.LocationDistanceScale = DistanceScaleType.Pixels Then
-                VirtualDetector.Location = New PointF(mCursorPixel.X, mCursorPixel.Y)
-                VirtualDetector.Draw(g, Pens.White, view, scale, m)
+            If VirtualDetector IsNot Nothing Then
+                ' The detector is centred on the pixel under the mouse; one placed in other units
+                ' is drawn as a copy placed in pixels.
+                Dim detector As RegionOfInterest = VirtualDetector
+                If detector.LocationDistanceScale <> DistanceScaleType.Pixels Then
+                    detector = detector.Clone()
+                    detector.ChangeLocationDistanceScaleType(DistanceScaleType.Pixels, m)
+                End If
+                detector.Center(m) = New PointF(mCursorPixel.X, mCursorPixel.Y)
+                detector.Draw(g, Pens.White, view, scale, m)
             End If
             If ShowCursorBox Then
                 Dim physical As PointF = m.PixelToPhysical(mCursorPixel)
