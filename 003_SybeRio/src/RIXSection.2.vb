@@ -311,7 +311,7 @@ Partial Public Class RIXSection
     ''' <summary>
     ''' Only LineDraw mode is handled. The drawn line replaces the slot of the selected grid row.
     ''' </summary>
-    Private Sub XSectionRiBitmapCtl_RegionDrawn(ByVal sender As Object, ByVal e As RegionDrawnEventArg)
+    Private Sub XSectionRiBitmapCtl_RegionDrawn(ByVal sender As Object, ByVal e As RegionDrawnEventArg) Handles XSectionRiBitmapCtl.RegionDrawn
         Dim EndPointInPhysical As System.Drawing.PointF
         Dim LocationInPhysical As System.Drawing.PointF
         If XSectionRiBitmapCtl.DragMode = RiBitmapDragModeType.LineDraw Then

@@ -180,17 +180,17 @@ Partial Public Class RIXSection
     ''' Turning the timer off and on restarts its interval, so typing regenerates the graph only
     ''' once keys stop for a full interval.
     ''' </summary>
-    Private Sub YMaxRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub YMaxRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles YMaxRiDouble.KeyPress
         RefreshGraphTimer.Enabled = False
         RefreshGraphTimer.Enabled = True
     End Sub
 
-    Private Sub YMinRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub YMinRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles YMinRiDouble.KeyPress
         RefreshGraphTimer.Enabled = False
         RefreshGraphTimer.Enabled = True
     End Sub
 
-    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuantityToolStripComboBox.SelectedIndexChanged
         ' The graph is regenerated before the choice is saved, and the quantity is stored by its
         ' ID.
         GenerateGraph()
@@ -201,7 +201,7 @@ Partial Public Class RIXSection
     End Sub
 
 
-    Private Sub XSectionRiBitmapCtl_CopyControlToClipBoard(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub XSectionRiBitmapCtl_CopyControlToClipBoard(ByVal sender As Object, ByVal e As System.EventArgs) Handles XSectionRiBitmapCtl.CopyControlToClipBoard
         'Repost the event as if it came from this control.
         Clipboard.SetImage(PrintImage(True, New Size(0, 0)))
         RaiseEvent CopyControlToClipBoard(sender, e)
@@ -262,7 +262,7 @@ Partial Public Class RIXSection
     ''' kept and VDSizeChanged is not raised back. The bitmap control and graph are updated either
     ''' way. A user change builds a square detector in millimetres, placed in pixels.
     ''' </summary>
-    Private Sub VDSizeToolStripRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub VDSizeToolStripRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VDSizeToolStripRiDouble.ValueChanged
         If Not mVDExternalChange Then
             mVirtualDetector = New ROIRectangle(DistanceUnitType.Millimeters, CSng(VDSizeToolStripRiDouble.Value), CSng(VDSizeToolStripRiDouble.Value))
             mVirtualDetector.LocationDistanceScale = DistanceScaleType.Pixels
@@ -271,7 +271,7 @@ Partial Public Class RIXSection
         XSectionRiBitmapCtl.VirtualDetectorRegion = mVirtualDetector
         GenerateGraph()
     End Sub
-    Private Sub OptionsToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OptionsToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripButton.Click
         If OptionsToolStripButton.Checked = True Then
             Me.DisplayOptionsPanel.Visible = True
             Me.BottomPanel.AutoSize = False
@@ -281,7 +281,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub FixedRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FixedRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FixedRadioButton.CheckedChanged
         If FixedRadioButton.Checked Then
             mYScale = YScaleOption.Fixed
             YMinRiDouble.Enabled = True
@@ -293,7 +293,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub Auto0MaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Auto0MaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Auto0MaxRadioButton.CheckedChanged
         If Auto0MaxRadioButton.Checked Then
             mYScale = YScaleOption.ZeroToMax
             YMinRiDouble.Enabled = False
@@ -305,7 +305,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub AutoMinMaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AutoMinMaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles AutoMinMaxRadioButton.CheckedChanged
         If AutoMinMaxRadioButton.Checked Then
             mYScale = YScaleOption.MinToMax
             YMinRiDouble.Enabled = False
@@ -322,7 +322,7 @@ Partial Public Class RIXSection
     ''' The timer turns itself off after one tick, so each restart gives a single refresh. A pending
     ''' line move is applied before the graph is rebuilt.
     ''' </summary>
-    Private Sub RefreshGraphTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshGraphTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshGraphTimer.Tick
         If mLinePositionChanged Then
             LinePositionChanged()
         End If
@@ -333,7 +333,7 @@ Partial Public Class RIXSection
     ''' Unchecking a radio button also raises CheckedChanged. The Checked test makes only the newly
     ''' selected button update, redraw and save.
     ''' </summary>
-    Private Sub Marker1CenterRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker1CenterRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker1CenterRadioButton.CheckedChanged
         If Marker1CenterRadioButton.Checked Then
             mMarker(1).TypeOption = MarkerOption.Center
             GenerateGraph()
@@ -343,7 +343,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub Marker1OffRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker1OffRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker1OffRadioButton.CheckedChanged
         If Marker1OffRadioButton.Checked Then
             mMarker(1).TypeOption = MarkerOption.Off
             GenerateGraph()
@@ -352,7 +352,7 @@ Partial Public Class RIXSection
             End If
         End If
     End Sub
-    Private Sub Marker1LevelNumericUpDown_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker1LevelNumericUpDown_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker1LevelNumericUpDown.ValueChanged
         ' The Decimal value is converted to Integer by VB rounding, which sends halves to the even
         ' number.
         mMarker(1).Level = Marker1LevelNumericUpDown.Value
@@ -361,7 +361,7 @@ Partial Public Class RIXSection
             mDBSettings.SaveSetting("RIXSection", "Marker1Level", CStr(CInt(Marker1LevelNumericUpDown.Value)))
         End If
     End Sub
-    Private Sub Marker1MaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker1MaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker1MaxRadioButton.CheckedChanged
         If Marker1MaxRadioButton.Checked Then
             mMarker(1).TypeOption = MarkerOption.Maximum
             GenerateGraph()
@@ -371,7 +371,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub Marker2OffRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker2OffRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker2OffRadioButton.CheckedChanged
         If Marker2OffRadioButton.Checked Then
             mMarker(2).TypeOption = MarkerOption.Off
             GenerateGraph()
@@ -380,7 +380,7 @@ Partial Public Class RIXSection
             End If
         End If
     End Sub
-    Private Sub Marker2CenterRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker2CenterRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker2CenterRadioButton.CheckedChanged
         If Marker2CenterRadioButton.Checked Then
             mMarker(2).TypeOption = MarkerOption.Center
             GenerateGraph()
@@ -390,7 +390,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub Marker2MaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker2MaxRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker2MaxRadioButton.CheckedChanged
         If Marker2MaxRadioButton.Checked Then
             mMarker(2).TypeOption = MarkerOption.Maximum
             GenerateGraph()
@@ -400,7 +400,7 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub Marker2LevelNumericUpDown_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Marker2LevelNumericUpDown_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Marker2LevelNumericUpDown.ValueChanged
         mMarker(2).Level = Marker2LevelNumericUpDown.Value
         GenerateGraph()
         If Not mDBSettings Is Nothing Then
@@ -408,18 +408,21 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub LinesDataGridView_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub LinesDataGridView_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles LinesDataGridView.CellClick
         LinePositionChanged()
         GenerateGraph()
     End Sub
-    Private Sub LinesDataGridView_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub LinesDataGridView_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles LinesDataGridView.CellValueChanged
+        ' The location columns are written by LinePositionChanged itself (Mono reports every such
+        ' write, changed or not).
+        If e.ColumnIndex = LocationHoriz.Index OrElse e.ColumnIndex = LocationVert.Index Then Exit Sub
         ' The selection handler runs first so the drag mode reflects the new Show or Type value
         ' before the line is moved.
         LinesDataGridView_SelectionChanged(sender, e)
         LinePositionChanged()
         GenerateGraph()
     End Sub
-    Private Sub LinesDataGridView_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LinesDataGridView_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinesDataGridView.SelectionChanged
         If LinesDataGridView.RowCount = 0 Then
             Exit Sub
         End If
@@ -448,7 +451,7 @@ Partial Public Class RIXSection
     ''' Check box and combo cells are committed at once, so CellValueChanged fires without leaving
     ''' the cell. Edits to the Show box on row 0 are cancelled.
     ''' </summary>
-    Private Sub LinesDataGridView_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LinesDataGridView_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinesDataGridView.CurrentCellDirtyStateChanged
         If LinesDataGridView.CurrentCell.ColumnIndex = ShowColumn.Index Or LinesDataGridView.CurrentCell.ColumnIndex = TypeColumn.Index Then
             If LinesDataGridView.CurrentRow.Index = 0 And LinesDataGridView.CurrentCell.ColumnIndex = ShowColumn.Index Then
                 LinesDataGridView.CancelEdit()
@@ -466,7 +469,7 @@ Partial Public Class RIXSection
             LinesDataGridView.BeginEdit(False)
         End If
     End Sub
-    Private Sub btnTitleEditor_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnTitleEditor_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTitleEditor.Click
         Dim ChartTitle As New TitleForm
         ChartTitle.txtLeftTitle.Text = mYTitle
         ChartTitle.txtBottomTitle.Text = mXTitle
@@ -493,11 +496,11 @@ Partial Public Class RIXSection
         End Get
     End Property
 
-    Private Sub MicrosoftExcelFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MicrosoftExcelFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExcelFileToolStripMenuItem.Click
         ExportData(DataExport.ExportType.Excel, "\XsectionExport.xls")
     End Sub
 
-    Private Sub TextFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextFileToolStripMenuItem.Click
         ' Cancelling the dialog exports nothing.
         If (SaveFileDialog1.ShowDialog() = DialogResult.Cancel) Then
             Exit Sub
@@ -505,11 +508,11 @@ Partial Public Class RIXSection
         ExportData(DataExport.ExportType.Text, SaveFileDialog1.FileName)
     End Sub
 
-    Private Sub ClipboardToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClipboardToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClipboardToolStripMenuItem.Click
         ExportData(DataExport.ExportType.Clipboard, "")
     End Sub
 
-    Private Sub tsCrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsCrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsCrosshairs.CheckedChanged
         GenerateGraph()
         If Not mDBSettings Is Nothing Then
             mDBSettings.SaveSetting("RIXSection", "ShowCrosshairs", tsCrosshairs.Checked.ToString)
@@ -517,7 +520,7 @@ Partial Public Class RIXSection
     End Sub
 
 
-    Private Sub dataZoomTool_EndDrag(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dataZoomTool_EndDrag(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mDataZoomTool.EndDrag
         Dim ZoomChart As Chart = XSectionChartControl.Charts(0)
         ' FitAxis paging means the axis shows its full range. The tick update itself runs on the
         ' next EndDragTimer tick.
@@ -528,7 +531,7 @@ Partial Public Class RIXSection
         End If
         EndDragTimer.Enabled = True
     End Sub
-    Private Sub tsSizeToFit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsSizeToFit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSizeToFit.Click
         tsSizeToFit.Checked = True
         GenerateGraph()
 
@@ -557,14 +560,14 @@ Partial Public Class RIXSection
         mExportObj = Nothing
     End Sub
 
-    Private Sub CosineCurveCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CosineCurveCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CosineCurveCheckBox.CheckedChanged
         GenerateGraph()
         If Not mDBSettings Is Nothing Then
             mDBSettings.SaveSetting("RIXSection", "ShowCosineCurve", CosineCurveCheckBox.Checked.ToString)
         End If
     End Sub
 
-    Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
         Help.ShowHelp(Me, CommonFunctions.HelpPath(), HelpNavigator.Topic, CommonFunctions.HelpTopicPrefix & "Cross-Section Tool.htm")
     End Sub
 
@@ -583,7 +586,7 @@ Partial Public Class RIXSection
     ''' current size of 500 gives 10 * 500 / 200 = 25. Until a reference exists, the zoomed limit is
     ''' left alone.
     ''' </summary>
-    Private Sub EndDragTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EndDragTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndDragTimer.Tick
         EndDragTimer.Enabled = False
 
         If tsSizeToFit.Checked Then
@@ -679,13 +682,13 @@ Partial Public Class RIXSection
         End If
     End Sub
 
-    Private Sub YMaxRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub YMaxRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles YMaxRiDouble.ValueChanged
         If Not mDBSettings Is Nothing Then
             mDBSettings.SaveSetting("RIXSection", "MaxValue", CStr(YMaxRiDouble.Value))
         End If
     End Sub
 
-    Private Sub YMinRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub YMinRiDouble_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles YMinRiDouble.ValueChanged
         If Not mDBSettings Is Nothing Then
             mDBSettings.SaveSetting("RIXSection", "MinValue", CStr(YMinRiDouble.Value))
         End If
@@ -705,7 +708,7 @@ Partial Public Class RIXSection
         YAxisTextBox.Text = ""
     End Sub
 
-    Private Sub PolarChartToolStripButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PolarChartToolStripButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PolarChartToolStripButton.CheckedChanged
         SetForPolar(PolarChartToolStripButton.Checked)
         GenerateGraph()
         If Not mDBSettings Is Nothing Then
