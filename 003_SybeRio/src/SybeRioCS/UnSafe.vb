@@ -512,25 +512,31 @@ Namespace Global.SybeRioCS
         End Function
 
         ''' <summary>
-        ''' Histogram of a Short image with one bin per count 0 to 32767 (negative values go to bin
-        ''' 0). TotalGray returns the sum of all values.
+        ''' Histogram of a Short image with one bin per count 0 to its highest value, as RiImageStats
+        ''' keeps it (negative values go to bin 0). TotalGray returns the sum of all values.
         ''' </summary>
         Public Shared Function CreateHistogramShort(ByVal ImgArr As Short(,), ByRef TotalGray As Double) As Integer()
             Dim Histogram(Short.MaxValue) As Integer
+            Dim MaxGray As Short = 0
             TotalGray = 0
             For Each v As Short In ImgArr
                 Histogram(Math.Max(0S, v)) += 1
                 TotalGray += v
+                If v > MaxGray Then MaxGray = v
             Next
+            ReDim Preserve Histogram(MaxGray)
             Return Histogram
         End Function
 
-        ''' <summary>Histogram of an unsigned image with one bin per count 0 to 65535.</summary>
+        ''' <summary>Histogram of an unsigned image with one bin per count 0 to its highest value.</summary>
         Public Shared Function CreateHistogramUShort(ByVal ImgArr As UShort(,)) As Integer()
             Dim Histogram(UShort.MaxValue) As Integer
+            Dim MaxGray As UShort = 0
             For Each v As UShort In ImgArr
                 Histogram(v) += 1
+                If v > MaxGray Then MaxGray = v
             Next
+            ReDim Preserve Histogram(MaxGray)
             Return Histogram
         End Function
 
