@@ -319,6 +319,8 @@ Public Class DefinePOIFormTests
                                     dialog.DiameterRiDouble.Value = 25
                                     dialog.XLocationRiDouble.Value = 30
                                     dialog.OK_Button.PerformClick()
+                                    ' A dialog that OK leaves open is closed, so the test fails instead of hanging.
+                                    If dialog.Visible Then dialog.Close()
                                 End Sub
         Try
             typist.Start()
