@@ -60,7 +60,17 @@ Friend MustInherit Class MeasurementImageBase
     Public Property FalseColorCustomMaxValue As Single
     ''' <summary>When set, its levels and colours replace the false colour table.</summary>
     Public Property UserLevelSet As UserLevelSet
-    Public Property ROIArray As RegionOfInterest()
+    Private mROIArray As RegionOfInterest()
+    ''' <summary>The regions drawn over the image; setting them redraws it.</summary>
+    Public Property ROIArray() As RegionOfInterest()
+        Get
+            Return mROIArray
+        End Get
+        Set(ByVal value As RegionOfInterest())
+            mROIArray = value
+            Invalidate()
+        End Set
+    End Property
     Public Property VirtualDetector As RegionOfInterest
     Public Property DragMode As RiBitmapDragModeType = RiBitmapDragModeType.Normal
     Public Property GridDisplay As Boolean

@@ -161,11 +161,11 @@ Public MustInherit Class POIGeom
     '    XcorrOffset = (Correlation_Centroid_X - correlated_POI_Center_X_Shift)
     '    YcorrOffset = (Correlation_Centroid_Y - correlated_POI_Center_Y_Shift)
     <System.Xml.Serialization.XmlIgnore()> _
-    Public Property Xcorr As Single
+    Public Property Xcorr As Single = 1
     <System.Xml.Serialization.XmlIgnore()> _
-    Public Property Ycorr As Single
+    Public Property Ycorr As Single = 1
     <System.Xml.Serialization.XmlIgnore()> _
-    Public Property Zcorr As Single
+    Public Property Zcorr As Single = 1
     'these may be required if the shifting of the POI's geometries to center on the correlation centroid 
     ' is done dynamically via code. 
     <System.Xml.Serialization.XmlIgnore()> _
