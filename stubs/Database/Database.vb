@@ -1,6 +1,10 @@
 ' Stand-in for the Database library of the multi-point calibration (namespace Database), written
-' for this project: there is no multi-point calibration database, so a query returns no rows, and
-' without its background model an image's background precalibration leaves the image as it is.
+' for this project. The calibration database server cannot be had, so Select runs the query on a
+' local SQLite file with the tables the queries name (MultiPointCalibration.sql; the file shipped
+' beside the assembly holds no calibration yet). The background model of the precalibration
+' algorithm is not known here, so it leaves the image as it is.
+
+Imports Mono.Data.Sqlite
 
 Namespace Database
 
@@ -10,10 +14,21 @@ Namespace Database
         End Sub
 
         ''' <summary>
-        ''' The rows the query returns: none, as there is no multi-point calibration database.
+        ''' The SQLite file the queries run on; by default MultiPointCalibration.db beside this assembly.
+        ''' </summary>
+        Public Shared Property DataSource As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Database).Assembly.Location), "MultiPointCalibration.db")
+
+        ''' <summary>
+        ''' The rows the query returns from the calibration database.
         ''' </summary>
         Public Shared Function [Select](ByVal Sql As String) As DataTable
-            Return New DataTable
+            Dim Result As New DataTable
+            Using Connection As New SqliteConnection("Data Source=" & DataSource & ";FailIfMissing=True")
+                Using Adapter As New SqliteDataAdapter(Sql, Connection)
+                    Adapter.Fill(Result)
+                End Using
+            End Using
+            Return Result
         End Function
 
     End Class
