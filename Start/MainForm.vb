@@ -327,7 +327,8 @@ Public Class MainForm
                                           view.ROIArray = corners.Select(Function(p) CType(New ROIMarker(DistanceScaleType.Pixels, 10) With {.Location = p}, RegionOfInterest)).ToArray()
                                           Report("Corners", corners.Count & " corners found in " & Title() & ".")
                                       End Sub)),
-            Menu("Points of interest", ' Define points of interest (DefinePOIForm through POISets.ShowDefinePOIForm): the helper "poi" adds that entry first here.
+            Menu("Points of interest",
+                Entry("Define points of interest...", Sub() Points().ShowDefinePOIForm(CurrentMeasurement())),
                 Entry("Open POI database...", Sub() Points().SetPOIDatabase(OpenFile("POI database (*.sdf)|*.sdf"))),
                 Entry("POI import and export...", Sub()
                                                       Using form As New POIImportExportForm(Points().POIDBName)

@@ -60,7 +60,17 @@ Friend MustInherit Class MeasurementImageBase
     Public Property FalseColorCustomMaxValue As Single
     ''' <summary>When set, its levels and colours replace the false colour table.</summary>
     Public Property UserLevelSet As UserLevelSet
-    Public Property ROIArray As RegionOfInterest()
+    Private mROIArray As RegionOfInterest()
+    ''' <summary>The regions drawn over the image; setting them redraws it.</summary>
+    Public Property ROIArray() As RegionOfInterest()
+        Get
+            Return mROIArray
+        End Get
+        Set(ByVal value As RegionOfInterest())
+            mROIArray = value
+            Invalidate()
+        End Set
+    End Property
     Public Property VirtualDetector As RegionOfInterest
     Public Property DragMode As RiBitmapDragModeType = RiBitmapDragModeType.Normal
     Public Property GridDisplay As Boolean
@@ -248,9 +258,16 @@ Friend MustInherit Class MeasurementImageBase
         DrawExtraRegions(g, view, scale)
 
         If ShowCursor AndAlso mCursorPixel.X >= 0 Then
-            If VirtualDetector IsNot Nothing AndAlso VirtualDetector.LocationDistanceScale = DistanceScaleType.Pixels Then
-                VirtualDetector.Location = New PointF(mCursorPixel.X, mCursorPixel.Y)
-                VirtualDetector.Draw(g, Pens.White, view, scale, m)
+            If VirtualDetector IsNot Nothing Then
+                ' The detector is centred on the pixel under the mouse; one placed in other units
+                ' is drawn as a copy placed in pixels.
+                Dim detector As RegionOfInterest = VirtualDetector
+                If detector.LocationDistanceScale <> DistanceScaleType.Pixels Then
+                    detector = detector.Clone()
+                    detector.ChangeLocationDistanceScaleType(DistanceScaleType.Pixels, m)
+                End If
+                detector.Center(m) = New PointF(mCursorPixel.X, mCursorPixel.Y)
+                detector.Draw(g, Pens.White, view, scale, m)
             End If
             If ShowCursorBox Then
                 Dim physical As PointF = m.PixelToPhysical(mCursorPixel)

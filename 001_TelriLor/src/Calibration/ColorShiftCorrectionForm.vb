@@ -69,11 +69,13 @@ Friend Class ColorShiftCorrectionForm
 
     ''' <summary>
     ''' Builds one RiImage per ImageList entry and shows the entry at mSelectedRefImage, which no
-    ''' shown code assigns, so it stays 0 and the first image is shown. An empty ImageList gives an
-    ''' empty array and the final index throws.
+    ''' shown code assigns, so it stays 0 and the first image is shown. Before the setup is given
+    ''' (the designer checks ImageCheckBox1 during InitializeComponent) or while ImageList is empty
+    ''' there is nothing to show.
     ''' </summary>
     Private Sub DisplayUnAnalyzedMeasurement()
         'Displays one of the images from the camera if analysis did not take place
+        If mMeasurementSetup Is Nothing OrElse mMeasurementSetup.ImageList.Count = 0 Then Exit Sub
 
         Dim GrayScale As Integer
         If ColorCheckBox.Checked Then
@@ -207,8 +209,7 @@ Friend Class ColorShiftCorrectionForm
     End Property
 
     ''' <summary>
-    ''' One ROI per defect in the bitmap control; CInt rounds half to even, so a bound of 2.5
-    ''' becomes 2 and 3.5 becomes 4.
+    ''' One ROI per defect in the bitmap control: the defect's bounding box.
     ''' </summary>
     Private ReadOnly Property BitmapROIArray As RegionOfInterest()
         Get
@@ -216,11 +217,7 @@ Friend Class ColorShiftCorrectionForm
             Dim i As Integer = 0
 
             For i = 0 To ROIarray.Length - 1
-                ROIarray(i).x0 = CInt(RiBitmapCtl1.DefectList(i).Xmin)
-                ROIarray(i).x1 = CInt(RiBitmapCtl1.DefectList(i).Xmax)
-
-                ROIarray(i).y0 = CInt(RiBitmapCtl1.DefectList(i).Ymin)
-                ROIarray(i).y1 = CInt(RiBitmapCtl1.DefectList(i).Ymax)
+                ROIarray(i) = New ROIRectangle(RiBitmapCtl1.DefectList(i).BoundingBox)
             Next
 
             Return ROIarray
@@ -241,9 +238,9 @@ Friend Class ColorShiftCorrectionForm
             Exit Sub
         End If
 
-        ImageArraySenv(0) = RiImageFToVBRiImage(RiImageF.CreateCopy(ColorShiftCorrectionObj.CorrectedCapturedImagesF(0)), 0)
+        ImageArraySenv(0) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(0).Clone, 0)
 
-        ImageArraySenv(1) = RiImageFToVBRiImage(RiImageF.CreateCopy(ColorShiftCorrectionObj.CorrectedCapturedImagesF(1)), 0)
+        ImageArraySenv(1) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(1).Clone, 0)
 
         If RadioButton1.Checked = True Then
             RiBitmapCtl1.RiDisplay(ColorShiftCorrectionObj.DisplayedCorrectedImage)
