@@ -259,6 +259,12 @@ Public Class MainForm
                                            section.Measurement = m
                                        End Sub),
                 Entry("Histogram", Sub()
+                                       Dim histogram As New Histogram With {.DBSettings = Settings()}
+                                       Dim m As MeasurementBase = Current()
+                                       ShowChild(histogram, "Histogram of " & Title())
+                                       histogram.Measurement = m
+                                   End Sub),
+                Entry("Histogram of the filter images", Sub()
                                        Dim histogram As New ImageHistogramCtl
                                        Dim m As MeasurementBase = Current()
                                        ShowChild(histogram, "Histogram of " & Title())
@@ -269,7 +275,13 @@ Public Class MainForm
                                               Dim m As Measurement = CurrentMeasurement()
                                               ShowChild(chart, "CIE chart of " & Title())
                                               chart.Measurement = m
-                                          End Sub)),
+                                          End Sub),
+                Entry("Spectral graph of a white LED", Sub()
+                                                           Dim graph As New SpectrometerGraph With {.DBSettings = Settings()}
+                                                           ShowChild(graph, "Spectrum of a white LED")
+                                                           graph.Measurement = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.WhiteLED)
+                                                           graph.GenerateGraph()
+                                                       End Sub)),
             Menu("Process",
                 Entry("Smooth (5 x 5, 2 passes)", Sub() ShowMeasurement(ImageProcess.Smooth(CurrentMeasurement(), TristimType.All, New Size(5, 5), 2, Rectangle.Empty, 0), "Smoothed " & Title())),
                 Entry("Median filter (3 x 3)", Sub() ShowMeasurement(ImageProcess.MedianFilter(CurrentMeasurement(), TristimType.All, New Size(3, 3), 1, Rectangle.Empty, 0), "Median of " & Title())),
@@ -541,6 +553,16 @@ Public Class MainForm
                                              Dim form As New TelriLor.ImageHistogramForm With {.Measurement = CurrentMeasurement(), .MdiParent = Me}
                                              form.Show()
                                          End Sub),
+                Entry("Moiré analysis", Sub()
+                                            Dim form As New TelriLor.MoireAnalysisForm(CurrentMeasurementF(), Settings()) With {.MdiParent = Me}
+                                            form.Show()
+                                        End Sub),
+                Entry("ECE R20 passing-beam points", Sub()
+                                                         Dim eceSet As SybeRio.POISet = New TelriLor.ECERegPassingBeam().getECERegPOISet(Current(), TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
+                                                             TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow)
+                                                         Points().WritePOISet(eceSet)
+                                                         Report("ECE R20", eceSet.POIs.Count & " test points written as the POI set '" & eceSet.POISetDescription & "'.")
+                                                     End Sub),
                 Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(CurrentPMMeasurement(), 0).ToString("G5"))),
                 Entry("Write an IES file", Sub()
                                                Dim parameters As New TelriLor.IESParams With {.TestReportNbr = "1", .Manufacturer = "Start", .LuminaireCatNbr = "L1",
@@ -570,6 +592,18 @@ Public Class MainForm
                                             End Sub),
             Entry("Generate 10000 rays", Sub() GenerateRays(10000)),
             writers,
+            Entry("Spectrum of the source model", Sub()
+                                                      Dim spectrum As SpectrometerMeasurement = SourceEngine().GetIntegratedSPD()
+                                                      If spectrum Is Nothing Then Throw New InvalidOperationException("The source model gave no spectrum.")
+                                                      Dim graph As New SpectrometerGraph With {.DBSettings = Settings()}
+                                                      ShowChild(graph, "Spectrum of " & Path.GetFileName(SourceEngine().RSM_FileName))
+                                                      graph.Measurement = spectrum
+                                                      graph.GenerateGraph()
+                                                  End Sub),
+            Entry("Spectrometer window", Sub()
+                                             Dim form As New RayGenerator.SpectrometerForm With {.MdiParent = Me}
+                                             form.Show()
+                                         End Sub),
             Entry("Illuminance on a plane", Sub()
                                                 Dim generator As New RayGenerator.IllumOnAPlaneGenerator With {.ShowStatusForm = True, .DistanceToPlane = 25, .PlaneWidth = 20, .PlaneHeight = 20,
                                                                                                              .PlaneResolutionX = 200, .PlaneResolutionY = 200, .IlluminanceUnit = PhotometricUnitType.Illuminance_Lux}
