@@ -291,6 +291,7 @@ Public Class MainForm
                 Entry("Threshold at 50 % of maximum", Sub() ShowMeasurement(ImageProcess.Threshold(CurrentMeasurementF(), TristimType.All, ImageProcess.ThresholdMethod.PercentOfMax, 50, True, Rectangle.Empty), "Threshold of " & Title())),
                 Entry("Sobel edges", Sub() ShowMeasurement(ImageProcess.Sobel(CurrentMeasurement(), TristimType.Y, ImageProcessUnSafe.SobelMask.Horizontal), "Edges of " & Title())),
                 Entry("Interpolate to double size (cubic spline)", Sub() ShowMeasurement(ImageProcess.Interpolate(CurrentMeasurement(), TristimType.All, 2.0F, ImageProcess.InterpolationMethod.CubicSpline), "Interpolated " & Title())),
+                Entry("Fit a polynomial surface (degree 4)", Sub() ShowMeasurement(ImageProcess.FitMeasurement(CurrentMeasurementF(), 4), "Surface fit of " & Title())),
                 Entry("Fourier transform (magnitude)", Sub() ShowMeasurement(CurrentMeasurementF().FourierTransform(Fourier.PaddingMethod.ZeroPadding).Magnitude(), "Spectrum of " & Title())),
                 Entry("Low-pass frequency filter (Butterworth)", Sub()
                                                                      Dim m As MeasurementF = CurrentMeasurementF()
@@ -359,6 +360,7 @@ Public Class MainForm
                                                                 printing.PrintPreview()
                                                             End Sub)),
             Menu("Settings and users",
+                Entry("Open settings database...", Sub() DBSettings.SharedSettings = New DBSettings With {.Database = OpenFile("Settings database (*.sdf)|*.sdf")}),
                 Entry("Colour gamuts...", Sub()
                                               Using form As New ColorGamutMaintForm
                                                   form.ShowDialog(Me)
