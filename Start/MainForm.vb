@@ -73,6 +73,7 @@ Public Class MainForm
         Dim view As New RiBitmapCtl
         view.DBSettings = Settings()
         AddHandler view.PrintForm, Sub(s, e) PrintWindow(view.FindForm())
+        AddHandler view.DefinePOIButtonClicked, Sub(s, e) Points().ShowDefinePOIForm(CurrentMeasurement())
         ShowChild(view, title)
         view.Measurement = m
         Return view
