@@ -7,11 +7,13 @@ Partial Public Class Measurement
 
     ''' <summary>
     ''' Loads a tristimulus measurement from a file holding its X, Y and Z arrays compressed as
-    ''' GetCompressedTristimulusArrays writes them.
+    ''' GetCompressedTristimulusArrays writes them; the arrays hold the values themselves, so the
+    ''' scale factor is 1.
     ''' </summary>
     Public Sub New(ByVal xyzPath As String)
         Me.New()
         SetTristimulusArrayAll(CompressedFormat.JPG, IO.File.ReadAllBytes(xyzPath), 0, 0)
+        mTrisScaleFactor = 1
         mContent = MeasurementContentType.TriStimulus
     End Sub
 
