@@ -259,6 +259,13 @@ Public Class MainForm
                                            ShowChild(section, "Cross-section of " & Title())
                                            section.Measurement = m
                                        End Sub),
+                Entry("Iso plot", Sub()
+                                      Dim plot As New IsoPlot2dCtl With {.DBSettings = Settings()}
+                                      AddHandler plot.PrintForm, Sub(s, e) PrintWindow(plot.FindForm())
+                                      Dim m As MeasurementBase = Current()
+                                      ShowChild(plot, "Iso plot of " & Title())
+                                      plot.Measurement = m
+                                  End Sub),
                 Entry("Histogram", Sub()
                                        Dim histogram As New Histogram With {.DBSettings = Settings()}
                                        Dim m As MeasurementBase = Current()
@@ -278,10 +285,9 @@ Public Class MainForm
                                               chart.Measurement = m
                                           End Sub),
                 Entry("Spectral graph of a white LED", Sub()
-                                                           Dim graph As New SpectrometerGraph With {.DBSettings = Settings()}
-                                                           ShowChild(graph, "Spectrum of a white LED")
-                                                           graph.Measurement = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.WhiteLED)
-                                                           graph.GenerateGraph()
+                                                           Dim form As New SpectralGraph With {.MdiParent = Me, .Text = "Spectrum of a white LED"}
+                                                           form.Show()
+                                                           form.Measurement = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.WhiteLED)
                                                        End Sub)),
             Menu("Process",
                 Entry("Smooth (5 x 5, 2 passes)", Sub() ShowMeasurement(ImageProcess.Smooth(CurrentMeasurement(), TristimType.All, New Size(5, 5), 2, Rectangle.Empty, 0), "Smoothed " & Title())),
@@ -604,8 +610,15 @@ Public Class MainForm
                                                       graph.GenerateGraph()
                                                   End Sub),
             Entry("Spectrometer window", Sub()
+                                             ' The open source model's spectrum; without one, the library's incandescent lamp.
+                                             Dim spectrum As SpectrometerMeasurement = If(mRayEngine Is Nothing, Nothing, mRayEngine.GetIntegratedSPD())
                                              Dim form As New RayGenerator.SpectrometerForm With {.MdiParent = Me}
+                                             If spectrum Is Nothing Then
+                                                 spectrum = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.Incandescent)
+                                                 form.Text &= " - incandescent lamp"
+                                             End If
                                              form.Show()
+                                             form.Measurement = spectrum
                                          End Sub),
             Entry("Illuminance on a plane", Sub()
                                                 Dim generator As New RayGenerator.IllumOnAPlaneGenerator With {.ShowStatusForm = True, .DistanceToPlane = 25, .PlaneWidth = 20, .PlaneHeight = 20,

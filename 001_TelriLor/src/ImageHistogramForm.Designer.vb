@@ -5,6 +5,10 @@ Partial Class ImageHistogramForm
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     'Required by the Windows Form Designer
@@ -15,6 +19,21 @@ Partial Class ImageHistogramForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.ImageHistogramCtl1 = New SybeRio.ImageHistogramCtl()
+        Me.SuspendLayout()
+        '
+        'ImageHistogramCtl1
+        '
+        Me.ImageHistogramCtl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ImageHistogramCtl1.Name = "ImageHistogramCtl1"
+        '
+        'ImageHistogramForm
+        '
+        Me.ClientSize = New System.Drawing.Size(800, 560)
+        Me.Controls.Add(Me.ImageHistogramCtl1)
+        Me.Name = "ImageHistogramForm"
+        Me.Text = "Image Histogram"
+        Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents ImageHistogramCtl1 As SybeRio.ImageHistogramCtl

@@ -7,7 +7,7 @@ Public Class ImageHistogramForm
 #End Region
 
     ''' <summary>
-    ''' The setter only stores the value; nothing in this class reacts to it.
+    ''' The measurement whose images the histogram control shows.
     ''' </summary>
     Public Property Measurement() As Measurement
         Get
@@ -15,6 +15,7 @@ Public Class ImageHistogramForm
         End Get
         Set(ByVal value As Measurement)
             mMeasurement = value
+            ImageHistogramCtl1.Measurement = value
         End Set
     End Property
 

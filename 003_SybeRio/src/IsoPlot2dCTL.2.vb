@@ -46,7 +46,7 @@ Partial Public Class IsoPlot2dCtl
     ''' Copies one line per low-res pixel to the clipboard, rows outer and columns inner. An empty
     ''' or missing measurement exits quietly, and any exception is swallowed.
     ''' </summary>
-    Private Sub DataListToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DataListToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DataListToolStripMenuItem.Click
 
         Try
             If mMeasurementLowRes Is Nothing OrElse mMeasurementLowRes.NbrCols = 0 OrElse mMeasurementLowRes.NbrRows = 0 Then Exit Sub
@@ -233,7 +233,7 @@ Partial Public Class IsoPlot2dCtl
         ImageCtl.RoadLines = mRoadLinesType
     End Sub
 
-    Private Sub ResolutionXToolStripRiNumericUpDown_ValueChanged_1(sender As Object, e As System.EventArgs)
+    Private Sub ResolutionXToolStripRiNumericUpDown_ValueChanged_1(sender As Object, e As System.EventArgs) Handles ResolutionXToolStripRiNumericUpDown.ValueChanged
         ' Changes are saved only while a settings store is attached. Without one, the new value
         ' applies to this session only.
         If mDBSettings Is Nothing = False Then
@@ -241,13 +241,13 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub ResolutionYToolStripRiNumericUpDown_ValueChanged(sender As Object, e As System.EventArgs)
+    Private Sub ResolutionYToolStripRiNumericUpDown_ValueChanged(sender As Object, e As System.EventArgs) Handles ResolutionYToolStripRiNumericUpDown.ValueChanged
         If mDBSettings Is Nothing = False Then
             mDBSettings.SaveSetting("IsoPlot2D", "YResolution", ResolutionYToolStripRiNumericUpDown.Value)
         End If
     End Sub
 
-    Private Sub DrawArrayCirclesCheckBox_CheckedChanged(sender As Object, e As System.EventArgs)
+    Private Sub DrawArrayCirclesCheckBox_CheckedChanged(sender As Object, e As System.EventArgs) Handles DrawArrayCirclesCheckBox.CheckedChanged
         UpdateColorDifference()
     End Sub
 
@@ -289,7 +289,7 @@ Partial Public Class IsoPlot2dCtl
     ''' Requires DBSettings to be set. Starting values come from the store, not from
     ''' ImageCtl.RoadLines.
     ''' </summary>
-    Private Sub EditRoadButton_Click(sender As Object, e As System.EventArgs)
+    Private Sub EditRoadButton_Click(sender As Object, e As System.EventArgs) Handles EditRoadButton.Click
         Dim mLeftRoadLine As Single = mDBSettings.GetSingleSetting("RiBitmapCTL", "LeftRoadLine", -5)
         Dim mCenterRoadLine As Single = mDBSettings.GetSingleSetting("RiBitmapCTL", "CenterRoadLine", 0)
         Dim mRightRoadLine As Single = mDBSettings.GetSingleSetting("RiBitmapCTL", "RightRoadLine", 5)
@@ -307,7 +307,7 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub RoadDisplayCheckBox_CheckedChanged(sender As Object, e As System.EventArgs)
+    Private Sub RoadDisplayCheckBox_CheckedChanged(sender As Object, e As System.EventArgs) Handles RoadDisplayCheckBox.CheckedChanged
         ' The road is drawn only while the option is visible. The checked state is saved
         ' regardless, so the preference survives measurements that hide the option.
         ImageCtl.RoadDisplay = RoadDisplayCheckBox.Checked And RoadDisplayCheckBox.Visible
@@ -342,7 +342,7 @@ Partial Public Class IsoPlot2dCtl
     ''' The setting is saved before PerformIsometricAnalysis is applied, so the store holds the new
     ''' value even if applying it throws.
     ''' </summary>
-    Private Sub PerformIsometricAnalysisCheckBox_CheckedChanged(sender As Object, e As System.EventArgs)
+    Private Sub PerformIsometricAnalysisCheckBox_CheckedChanged(sender As Object, e As System.EventArgs) Handles PerformIsometricAnalysisCheckBox.CheckedChanged
         If mDBSettings Is Nothing = False Then
             mDBSettings.SaveSetting("IsoPlot2D", "PerformIsometricAnalysis", PerformIsometricAnalysisCheckBox.Checked.ToString)
         End If

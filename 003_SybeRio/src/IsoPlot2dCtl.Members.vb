@@ -46,6 +46,66 @@ Partial Public Class IsoPlot2dCtl
     End Property
 
     ''' <summary>
+    ''' The measurement plotted. Setting one offers its quantities, shows the road options of a
+    ''' road measurement and builds the plot: the low-resolution copy, the limits, the legend and
+    ''' the image.
+    ''' </summary>
+    Public Property Measurement() As MeasurementBase
+        Get
+            Return mMeasurement
+        End Get
+        Set(ByVal value As MeasurementBase)
+            mMeasurement = value
+            mInitialized = False
+            mRefreshCIEArray = True
+            SetShowRoadOption()
+            If value Is Nothing Then
+                ImageCtl.Measurement = Nothing
+                Legend.Clear()
+                Exit Property
+            End If
+            LoadQuantityComboBox()
+            mInitialized = True
+            UpdateColorDifference()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Fills the quantity list: the measurement's photometric quantity (e.g. luminance) and, for a
+    ''' measurement with colour, the chromaticities x, y, u', v' and the CCT. The quantity kept in
+    ''' the settings is chosen when it is offered, else the first.
+    ''' </summary>
+    Private Sub LoadQuantityComboBox()
+        QuantityToolStripComboBox.Items.Clear()
+        QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Luminance, mMeasurement.PhotometricTermName()))
+        If mMeasurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Cx, "Cx"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Cy, "Cy"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.u, "u'"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.v, "v'"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CCT, "CCT"))
+        End If
+        Dim Index As Integer = 0
+        For i As Integer = 0 To QuantityToolStripComboBox.Items.Count - 1
+            If CInt(CType(QuantityToolStripComboBox.Items(i), Quantity).ID) = mInitialQuantity Then Index = i
+        Next
+        QuantityToolStripComboBox.SelectedIndex = Index
+    End Sub
+
+    ''' <summary>
+    ''' Plots the chosen quantity with the user level sets made for it offered, and keeps the
+    ''' choice in the settings.
+    ''' </summary>
+    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles QuantityToolStripComboBox.SelectedIndexChanged
+        mSelectedQuantity = CType(QuantityToolStripComboBox.SelectedItem, Quantity)
+        If mSelectedQuantity Is Nothing Then Exit Sub
+        ImageCtl.Quantity = mSelectedQuantity.ID
+        LoadCustomLevels()
+        If mDBSettings IsNot Nothing Then mDBSettings.SaveSetting("IsoPlot2D", "Quantity", CInt(mSelectedQuantity.ID).ToString)
+        UpdateColorDifference()
+    End Sub
+
+    ''' <summary>
     ''' Makes the plotted copy: the measurement binned down to at most the X and Y resolution of the
     ''' tool bar (the measurement itself when it is already that small), its colour at every pixel,
     ''' the reference pixel at its centre, and the range of the selected quantity.

@@ -84,7 +84,7 @@ Partial Public Class IsoPlot2dCtl
 
     End Sub
 
-    Private Sub LogScaleToolStripButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LogScaleToolStripButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogScaleCheckBox.CheckedChanged
         ' The legend is rebuilt before the bitmap so both use the same scale.
         SetUpLegend()
         ImageCtl.LogScale = LogScaleCheckBox.Checked
@@ -95,7 +95,7 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub WhiteBackgroundToolStripButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WhiteBackgroundToolStripButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles WhiteBackgroundCheckBox.CheckedChanged
         ImageCtl.WhiteBackground = WhiteBackgroundCheckBox.Checked
         ImageCtl.RefreshBitmap()
         If Not mDBSettings Is Nothing Then
@@ -126,14 +126,14 @@ Partial Public Class IsoPlot2dCtl
 
     End Sub
 
-    Private Sub ContourToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContourToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContourLinesCheckBox.CheckedChanged
         ImageCtl.ShowContourLines = ContourLinesCheckBox.Checked
         If Not mDBSettings Is Nothing Then
             mDBSettings.SaveSetting("IsoPlot2D", "ShowContourLines", ContourLinesCheckBox.Checked.ToString)
         End If
     End Sub
 
-    Private Sub RefreshTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         ' The timer is turned off at once so each tick runs only once. Handlers restart it to
         ' delay work until input settles.
         RefreshTimer.Enabled = False
@@ -195,7 +195,7 @@ Partial Public Class IsoPlot2dCtl
         MinValueRiDouble.Value() = (Me.MinTrackBar.Value * (ImageCtl.FalseColorFullMaxValue - ImageCtl.FalseColorFullMinValue) / 100) + ImageCtl.FalseColorFullMinValue
     End Sub
 
-    Private Sub MinTrackBar_Scroll(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MinTrackBar_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles MinTrackBar.Scroll
         ' Min is capped at 99 so that Max can still be set to Min + 1 without passing 100.
         If MinTrackBar.Value >= 100 Then
             MinTrackBar.Value = 99
@@ -206,7 +206,7 @@ Partial Public Class IsoPlot2dCtl
         ScrollBarsAdjusted()
     End Sub
 
-    Private Sub MaxTrackBar_Scroll(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaxTrackBar_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaxTrackBar.Scroll
         ' This keeps the minimum strictly below the maximum.
         If MinTrackBar.Value >= MaxTrackBar.Value Then
             MinTrackBar.Value = MaxTrackBar.Value - 1
@@ -214,7 +214,7 @@ Partial Public Class IsoPlot2dCtl
         ScrollBarsAdjusted()
     End Sub
 
-    Private Sub ResolutionXToolStripRiNumericUpDown_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ResolutionXToolStripRiNumericUpDown_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResolutionXToolStripRiNumericUpDown.TextChanged
         RefreshTimer.Interval = 1000
         RefreshTimer.Enabled = False
         RefreshTimer.Enabled = True
@@ -223,18 +223,18 @@ Partial Public Class IsoPlot2dCtl
         mRefreshCIEArray = True
     End Sub
 
-    Private Sub ResolutionYToolStripRiNumericUpDown_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ResolutionYToolStripRiNumericUpDown_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResolutionYToolStripRiNumericUpDown.TextChanged
         RefreshTimer.Enabled = False
         RefreshTimer.Interval = 1000
         RefreshTimer.Enabled = True
         mRefreshCIEArray = True
     End Sub
 
-    Private Sub ApplyButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ApplyButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         UpdateColorDifference()
     End Sub
 
-    Private Sub CopyToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageToolStripMenuItem.Click
         ' The cursor is hidden so that it does not appear in the copied picture.
         ImageCtl.ShowCursor = False
         Clipboard.SetImage(Me.PrintImage(True, New Size(0, 0)))
@@ -243,7 +243,7 @@ Partial Public Class IsoPlot2dCtl
 
     Public Event PrintForm As PrintFormEventHandler
 
-    Private Sub PrintToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrintToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintToolStripButton1.Click
         RaiseEvent PrintForm(sender, e)
     End Sub
 
@@ -268,11 +268,11 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Function
 
-    Private Sub OptionsToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OptionsToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripButton.Click
         OptionsPanel.Visible = OptionsToolStripButton.Checked
     End Sub
 
-    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveToolStripButton.Click
         Dim SaveFileDialog1 As New SaveFileDialog()
         Dim ImageFormat As System.Drawing.Imaging.ImageFormat
 
@@ -307,7 +307,7 @@ Partial Public Class IsoPlot2dCtl
         tsSizeToFit.Checked = False
     End Sub
 
-    Private Sub UserLevelButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UserLevelButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UserLevelButton.Click
         Dim UserLevelForm As New UserLevelsForm(mMeasurement)
         UserLevelForm.ShowDialog()
         ' The dialog may have added or removed level sets, so the list is reloaded before
@@ -316,7 +316,7 @@ Partial Public Class IsoPlot2dCtl
         RefreshesImageControlBitmap()
     End Sub
 
-    Private Sub UserScaleToolStripDropDownButton_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub UserScaleToolStripDropDownButton_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles UserScaleToolStripDropDownButton.DropDownItemClicked
         Dim NewItem As ToolStripMenuItem = DirectCast(e.ClickedItem, ToolStripMenuItem)
         For Each Item As ToolStripMenuItem In UserScaleToolStripDropDownButton.DropDownItems
             If NewItem Is Item Then
@@ -355,15 +355,15 @@ Partial Public Class IsoPlot2dCtl
         SetUpLegend()
     End Sub
 
-    Private Sub SetToMaxValueToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetToMaxValueToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetToMaxValueToolStripMenuItem1.Click
         ResolutionYToolStripRiNumericUpDown.Value = ResolutionYToolStripRiNumericUpDown.Maximum
     End Sub
 
-    Private Sub SetToMaxValueToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetToMaxValueToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetToMaxValueToolStripMenuItem.Click
         ResolutionXToolStripRiNumericUpDown.Value = ResolutionXToolStripRiNumericUpDown.Maximum
     End Sub
 
-    Private Sub AverageColorRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AverageColorRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AverageColorRadioButton.CheckedChanged
         If mInitialized = False Then
             Exit Sub
         End If
@@ -376,7 +376,7 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub SpecifiedColorRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SpecifiedColorRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpecifiedColorRadioButton.CheckedChanged
         If mInitialized = False Then
             Exit Sub
         End If
@@ -390,18 +390,18 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub IsoPlot2dCtl_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub IsoPlot2dCtl_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         HelpToolStripButton.Visible = HelpButtonVisible
         ToolStripSeparator4.Visible = HelpButtonVisible
         PerformIsometricAnalysisCheckBox.Visible = EnableIsometricAnalysis
     End Sub
 
-    Private Sub HelpToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HelpToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
         Help.ShowHelp(Me, CommonFunctions.HelpPath, HelpNavigator.Topic, CommonFunctions.HelpTopicPrefix() & "2D Iso-Plot.htm")
 
     End Sub
 
-    Private Sub CustomRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CustomRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CustomRadioButton.CheckedChanged
         If CustomRadioButton.Checked = True Then
             ImageCtl.FalseColorCustomMaxValue = MaxValueRiDouble.Value
             ImageCtl.FalseColorCustomMinValue = MinValueRiDouble.Value
@@ -414,7 +414,7 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub ZeroToMaxRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ZeroToMaxRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZeroToMaxRadioButton.CheckedChanged
         If ZeroToMaxRadioButton.Checked = True Then
             mFalseColorOption = MeasurementBase.FalseColorOptions.ZeroToMax
             UpdateMinMaxSettings()
@@ -429,7 +429,7 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub MinToMaxRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MinToMaxRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinToMaxRadioButton.CheckedChanged
         If MinToMaxRadioButton.Checked = True Then
             mFalseColorOption = MeasurementBase.FalseColorOptions.MinToMax
             UpdateMinMaxSettings()
@@ -442,7 +442,7 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
-    Private Sub StdDeviationRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StdDeviationRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StdDeviationRadioButton.CheckedChanged
         If StdDeviationRadioButton.Checked = True Then
             mFalseColorOption = MeasurementBase.FalseColorOptions.StdDeviation
             UpdateMinMaxSettings()
@@ -541,7 +541,7 @@ Partial Public Class IsoPlot2dCtl
         End Set
     End Property
 
-    Private Sub MaxValueRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MaxValueRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MaxValueRiDouble.KeyPress
         CustomRadioButton.Checked = True
         ' Typing into a limit switches to custom scaling and waits 1 s after the last key before
         ' redrawing.
@@ -550,18 +550,18 @@ Partial Public Class IsoPlot2dCtl
         RefreshTimer.Enabled = True
     End Sub
 
-    Private Sub MinValueRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MinValueRiDouble_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MinValueRiDouble.KeyPress
         CustomRadioButton.Checked = True
         RefreshTimer.Interval = 1000
         RefreshTimer.Enabled = False
         RefreshTimer.Enabled = True
     End Sub
 
-    Private Sub IsoPlot2dCtl_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)
+    Private Sub IsoPlot2dCtl_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
         Help.ShowHelp(Me, CommonFunctions.HelpPath, HelpNavigator.Topic, CommonFunctions.HelpTopicPrefix() & "2D Iso-Plot.htm")
     End Sub
 
-    Private Sub GlobalRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GlobalRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GlobalRadioButton.CheckedChanged
         ' SetCLDFrame reads mSelectedQuantity.ID, so it is skipped until a quantity is selected.
         ' The colour difference is still recomputed.
         If Not mSelectedQuantity Is Nothing Then
@@ -599,7 +599,7 @@ Partial Public Class IsoPlot2dCtl
         End Select
     End Sub
 
-    Private Sub DataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataToolStripMenuItem.Click
         Try
             ' An empty grid has nothing to copy.
             If mMeasurementLowRes Is Nothing OrElse mMeasurementLowRes.NbrCols = 0 OrElse _
