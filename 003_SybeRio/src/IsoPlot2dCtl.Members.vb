@@ -101,6 +101,7 @@ Partial Public Class IsoPlot2dCtl
         If mSelectedQuantity Is Nothing Then Exit Sub
         ImageCtl.Quantity = mSelectedQuantity.ID
         LoadCustomLevels()
+        RefreshesImageControlBitmap()
         If mDBSettings IsNot Nothing Then mDBSettings.SaveSetting("IsoPlot2D", "Quantity", CInt(mSelectedQuantity.ID).ToString)
         UpdateColorDifference()
     End Sub
