@@ -579,18 +579,19 @@ Partial Public Class RegisterActiveDisplayArea
 #Region "Private Function"
 
     ''' <summary>
-    ''' Where the four measured corners (top-left, top-right, bottom-right, bottom-left, as offsets
-    ''' from the image centre in full-resolution pixels) go after correction: the corners of the
-    ''' output image, whose pixel (0, 0) lies at minus the centre, so the display fills the image.
-    ''' Example: a 2048 x 1536 image, 2 x 2 binned, centre (512, 384), gives (-1024, -768),
-    ''' (1022, -768), (1022, 766), (-1024, 766). Nothing when no measurement has been given.
+    ''' Where the four measured corners (top-left, top-right, bottom-right, bottom-left) go after
+    ''' correction: the centres of the corner pixels of the output image, in full-resolution pixels
+    ''' from its pixel (0, 0), as ImageProcessUnSafe.CorrectDistortion places output pixel (c, r) at
+    ''' (c * BinLevelCol, r * BinLevelRow), so the display fills the image. Example: a 2048 x 1536
+    ''' image, 2 x 2 binned (1024 x 768 pixels), gives (0, 0), (2046, 0), (2046, 1534), (0, 1534).
+    ''' Nothing when no measurement has been given.
     ''' </summary>
     Private Function GetCornerListExpected(ByVal CornerListMeasured As List(Of PointF)) As List(Of PointF)
         If mMeasurement Is Nothing Then Return Nothing
         Dim BinCol As Single = mMeasurement.BinLevelCol
         Dim BinRow As Single = mMeasurement.BinLevelRow
-        Dim Left As Single = -mMeasurement.CenterCol * BinCol
-        Dim Top As Single = -mMeasurement.CenterRow * BinRow
+        Dim Left As Single = 0.0F
+        Dim Top As Single = 0.0F
         Dim Right As Single = Left + (mMeasurement.NbrCols - 1) * BinCol
         Dim Bottom As Single = Top + (mMeasurement.NbrRows - 1) * BinRow
         Dim CornerList As New List(Of PointF)
