@@ -730,6 +730,7 @@ Partial Public Class RegisterActiveDisplayArea
                     m = m.CropOut(CropRect)
                     mCropRect = CropRect
                 Case ModeEnum.CorrectDistortion
+                    mImageSize = New Size(CInt(m.NbrCols * m.BinLevelCol), CInt(m.NbrRows * m.BinLevelRow))
                     ' Unlike the Measurement overload, this overwrites the caller's CornerPoints
                     ' with the centred values.
                     For i As Integer = 0 To 3
