@@ -96,4 +96,30 @@ Public Class ViewTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' Contours of 50.5 through the 3 x 3 grid (rows 46 43 10 / 77 35 64 / 65 94 2) reach the
+    ''' border; each point lies on a cell edge where the level falls between its two pixels, e.g.
+    ''' (0, 4.5 / 31) between 46 and 77, (26.5 / 42, 1) between 77 and 35, (2, 40.5 / 54) between 10
+    ''' and 64.
+    ''' </summary>
+    <Fact>
+    Public Sub ContoursReachingTheBorderEndThere()
+        Dim rows()() As Byte = {New Byte() {46, 43, 10}, New Byte() {77, 35, 64}, New Byte() {65, 94, 2}}
+        Dim grid(2, 2) As Byte
+        For y As Integer = 0 To 2
+            For x As Integer = 0 To 2
+                grid(x, y) = rows(y)(x)
+            Next
+        Next
+        Dim contour As New ContourLines With {.DataArray = grid, .Level = 50.5F}
+        Dim points As New List(Of PointF)
+        contour.GetContourPoints(points)
+        Dim marker As New PointF(-99, -99)
+        Assert.Equal(3, points.Where(Function(p) p = marker).Count())
+        Assert.Contains(points, Function(p) p.X = 0 AndAlso Math.Abs(p.Y - 4.5F / 31) < 0.0001)
+        Assert.Contains(points, Function(p) Math.Abs(p.X - 26.5F / 42) < 0.0001 AndAlso p.Y = 1)
+        Assert.Contains(points, Function(p) p.X = 2 AndAlso Math.Abs(p.Y - 40.5F / 54) < 0.0001)
+        Assert.All(points.Where(Function(p) p <> marker), Sub(p) Assert.InRange(p.X, 0, 2))
+    End Sub
+
 End Class

@@ -203,7 +203,8 @@ Public Class ContourLines
         End If
 
         ' Stop when the step leaves the grid, because there is no cell starting at the last
-        ' index.
+        ' index. The recursion moves the shared cell reference, so the same test follows each
+        ' recursive call before the next edge of the cell is read.
         If tmpX < 0 Or tmpY < 0 Or tmpX = mDataArray.GetUpperBound(0) Or tmpY = mDataArray.GetUpperBound(1) Then Exit Sub
 
         ' These checks cover the cell's other three edges and skip the one just entered. A set
@@ -213,6 +214,7 @@ Public Class ContourLines
             If (mLevel < mDataArray(tmpX, tmpY) Xor mLevel < mDataArray(tmpX + 1, tmpY)) And tmpY > 0 Then
                 tmpDirection_ = Direction.Up
                 AddLineSegment(1)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
 
@@ -220,6 +222,7 @@ Public Class ContourLines
             If (mLevel < mDataArray(tmpX, tmpY) Xor mLevel < mDataArray(tmpX, tmpY + 1)) And tmpX > 0 Then
                 tmpDirection_ = Direction.Left
                 AddLineSegment(3)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
 
@@ -230,6 +233,7 @@ Public Class ContourLines
                 tmpDirection_ = Direction.Down
                 tmpY = tmpY + 1
                 AddLineSegment(1)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
 
@@ -239,6 +243,7 @@ Public Class ContourLines
                 tmpDirection_ = Direction.Right
                 tmpX = tmpX + 1
                 AddLineSegment(3)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
     End Sub
@@ -434,6 +439,7 @@ Public Class ContourLinesF
             If mLevel < mDataArray(tmpX, tmpY) Xor mLevel < mDataArray(tmpX + 1, tmpY) Then
                 tmpDirection_ = Direction.Up
                 AddLineSegment(1)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
 
@@ -441,6 +447,7 @@ Public Class ContourLinesF
             If mLevel < mDataArray(tmpX, tmpY) Xor mLevel < mDataArray(tmpX, tmpY + 1) Then
                 tmpDirection_ = Direction.Left
                 AddLineSegment(3)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
 
@@ -449,6 +456,7 @@ Public Class ContourLinesF
                 tmpDirection_ = Direction.Down
                 tmpY = tmpY + 1
                 AddLineSegment(1)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
 
@@ -457,6 +465,7 @@ Public Class ContourLinesF
                 tmpDirection_ = Direction.Right
                 tmpX = tmpX + 1
                 AddLineSegment(3)
+                If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
             End If
         End If
     End Sub
