@@ -344,6 +344,27 @@ Partial Public Class CommonFunctions
         Next
     End Sub
 
+    Public Shared Sub PadArrayAndMirror(ByRef ImgArr(,) As Single, ByVal nLeft As Integer, ByVal nRight As Integer, ByVal nTop As Integer, ByVal nBottom As Integer)
+        ' 1. Pads the array with the specified padding on each edge.
+        ' 2. Fills the vacated pels with the image reflected at its edges (... b a | a b ...).
+        If ImgArr Is Nothing Then Exit Sub
+        Dim nWidth As Integer = ImgArr.GetUpperBound(0) + 1
+        Dim nHeight As Integer = ImgArr.GetUpperBound(1) + 1
+        FriendFunctions.PadArray(ImgArr, nLeft, nRight, nTop, nBottom)
+
+        For c As Integer = 0 To ImgArr.GetUpperBound(0)
+            For r As Integer = 0 To ImgArr.GetUpperBound(1)
+                ImgArr(c, r) = ImgArr(nLeft + MirrorIndex(c - nLeft, nWidth), nTop + MirrorIndex(r - nTop, nHeight))
+            Next
+        Next
+    End Sub
+
+    ' The index into 0 .. n - 1 that i falls on when the line is reflected at both of its ends.
+    Private Shared Function MirrorIndex(ByVal i As Integer, ByVal n As Integer) As Integer
+        i = ((i Mod (2 * n)) + 2 * n) Mod (2 * n)
+        Return If(i < n, i, 2 * n - 1 - i)
+    End Function
+
     Public Shared Sub PadArrayAndCopy(ByRef ImageArray(,) As Single)
         Dim c, r, arrayWidth, arrayHeight As Integer
 

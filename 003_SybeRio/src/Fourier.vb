@@ -26,10 +26,18 @@ Public Class FourierTransform
                 Me.mNewSize = CalculateFFTSize(ImageSize)
 
                 If Me.mNewSize <> ImageSize Then
+                    w = Me.mNewSize.Width - ImageSize.Width
+                    h = Me.mNewSize.Height - ImageSize.Height
                     Select Case Me.mPaddingMethod
                         Case PaddingMethod.None
-                            FriendFunctions.PadArray(Me.mImgArr, 0, Me.mNewSize.Width - ImageSize.Width, 0, Me.mNewSize.Height - ImageSize.Height)
-                        Case PaddingMethod.LinearInterpolation
+                            FriendFunctions.PadArray(Me.mImgArr, 0, w, 0, h)
+                        Case PaddingMethod.Replication
+                            CommonFunctions.PadArrayAndCopy(Me.mImgArr, w \ 2, w - w \ 2, h \ 2, h - h \ 2)
+                        Case PaddingMethod.Mirror
+                            CommonFunctions.PadArrayAndMirror(Me.mImgArr, w \ 2, w - w \ 2, h \ 2, h - h \ 2)
+                        Case PaddingMethod.EndAndMirror
+                            CommonFunctions.PadArrayAndMirror(Me.mImgArr, 0, w, 0, h)
+                        Case PaddingMethod.LinearInterpolation, PaddingMethod.Zoom
                             Dim Interp As New Interpolation.Linear
                             Me.mImgArr = Interp.Interpolate(Me.mImgArr, New Size(Me.mNewSize.Width - 1, Me.mNewSize.Height - 1))
                         Case PaddingMethod.CubicSpline
@@ -104,9 +112,11 @@ Public Class InverseFourierTransform
                 Dim CurSize As New Size(Me.mNbrCols, Me.mNbrRows)
                 If CurSize <> Me.mOriginalSize Then
                     Select Case Me.mPaddingMethod
-                        Case PaddingMethod.None
+                        Case PaddingMethod.None, PaddingMethod.EndAndMirror
                             FriendFunctions.CropArraySingle(Me.mImgArr, New Rectangle(0, 0, Me.mOriginalSize.Width - 1, Me.mOriginalSize.Height - 1))
-                        Case PaddingMethod.LinearInterpolation
+                        Case PaddingMethod.Replication, PaddingMethod.Mirror
+                            FriendFunctions.CropArraySingle(Me.mImgArr, New Rectangle((Me.mNbrCols - Me.mOriginalSize.Width) \ 2, (Me.mNbrRows - Me.mOriginalSize.Height) \ 2, Me.mOriginalSize.Width - 1, Me.mOriginalSize.Height - 1))
+                        Case PaddingMethod.LinearInterpolation, PaddingMethod.Zoom
                             Dim Interp As New Interpolation.Linear
                             Me.mImgArr = Interp.Interpolate(Me.mImgArr, New Size(Me.mOriginalSize.Width - 1, Me.mOriginalSize.Height - 1))
                         Case PaddingMethod.CubicSpline

@@ -1198,6 +1198,9 @@ Public Class MeasurementComplexF
     Public Overrides Function RemoveMoire() As FrequencyFilter
         Return RemoveMoirePoly(New MoireParameters())
     End Function
+    Public Overrides Function RemoveMoire(ByVal MoireParameters As MoireParameters) As FrequencyFilter
+        Return RemoveMoirePoly(MoireParameters)
+    End Function
     ''' <summary>
     ''' Changes this measurement in place. It returns the combined mask as a FrequencyFilter, and
     ''' sets mMoireRemoved.

@@ -383,11 +383,12 @@ Public Class MeasurementF
 
         'Scale Factor:
         If NewSize <> os Then
-            ' For padded transforms the pitch is first divided by the padding ratio, so the
-            ' frequency step below stays based on the original width. Example: pitch 0.01 with 500
-            ' columns padded to 512 gives 0.01 / 1.024 = 0.009766.
+            ' For zero-padded and zoomed transforms the pitch is first divided by the size ratio, so
+            ' the frequency step below stays based on the original width, as
+            ' MeasurementComplexF.FourierTransform undoes it. Example: pitch 0.01 with 500 columns
+            ' padded to 512 gives 0.01 / 1.024 = 0.009766.
             Select Case PaddingMethod
-                Case Fourier.PaddingMethod.Replication, Fourier.PaddingMethod.ZeroPadding
+                Case Fourier.PaddingMethod.Zoom, Fourier.PaddingMethod.ZeroPadding
                     m.ScaleFactorCol = m.ScaleFactorCol / (NewSize.Width / os.Width)
                     m.ScaleFactorRow = m.ScaleFactorRow / (NewSize.Height / os.Height)
             End Select

@@ -1431,8 +1431,9 @@ Public Module MoireFunctions
         FromPos = 0
         ' With xCenter = 256, CoreOffset is 256 - CInt(30.72) = 225 and StartPos is 256 -
         ' CInt(5.12) = 251. The walk runs from column 251 down to 0 with i = 251 - j. Columns
-        ' within 2% of the centre are never repaired, and only columns at or below 225 give the
-        ' regression non-zero data.
+        ' within 2% of the centre are never repaired, and only the first 226 steps (columns 251
+        ' down to 26) give the regression data; the columns nearest the highest frequency are
+        ' only repaired.
         CoreOffset = xCenter - CInt(xCenter * Threshold / 100.0F)
         StartPos = xCenter - CInt(xCenter * 0.02)
 
@@ -1446,11 +1447,11 @@ Public Module MoireFunctions
             interpolatePoints(i).X = i + 1
             ' The modulus is always sampled from the Y channel, while the phase comes from
             ' trisType, so the repaired magnitude of every channel follows the Y spectrum. A point
-            ' enters the regression only at j <= CoreOffset, and it is multiplied by the mask, so
-            ' masked frequencies and frequencies nearer the centre enter as Y = 0.
+            ' enters the regression only at i <= CoreOffset, and it is multiplied by the mask, so
+            ' masked frequencies and the frequencies nearest the edge enter as Y = 0.
             SupposeMod = mcf.GetModulus(j, yCenter, MeasurementBase.TristimlusType.TrisY)
             ' beyond the coreoffset
-            If j <= CoreOffset Then
+            If i <= CoreOffset Then
                 interpolatePoints(i).Y = SupposeMod * FilterArray(j, yCenter)
             End If
             phase(i) = mcf.GetPhase(j, yCenter, trisType)
@@ -1541,7 +1542,7 @@ Public Module MoireFunctions
             interpolatePoints2(i).X = i + 1
             SupposeMod = mcf.GetModulus(xCenter, j, MeasurementBase.TristimlusType.TrisY)
             ' beyond the coreoffset
-            If j <= CoreOffset Then
+            If i <= CoreOffset Then
                 interpolatePoints2(i).Y = SupposeMod * FilterArray(xCenter, j)
             End If
             phase2(i) = mcf.GetPhase(xCenter, j, trisType)
@@ -1609,8 +1610,8 @@ Public Module MoireFunctions
 
     ''' <summary>
     ''' Overwrites PhaseArr from PreviousZeroIndex down to CurrentNonZeroIndex with a straight line.
-    ''' The line runs between the mean of up to 12 entries above PreviousZeroIndex (capped at half
-    ''' the array length) and the mean of up to 12 entries from CurrentNonZeroIndex downwards.
+    ''' The line runs between the mean of up to 12 entries above PreviousZeroIndex (capped at the
+    ''' array's end) and the mean of up to 12 entries from CurrentNonZeroIndex downwards.
     ''' PreviousZeroIndex must be above CurrentNonZeroIndex, since the slope divides by their
     ''' difference and the fill loop steps down.
     ''' </summary>
@@ -1626,7 +1627,7 @@ Public Module MoireFunctions
         Dim StartPhase As Integer
         Dim pa As Single
 
-        EndPhase = Math.Min(PreviousZeroIndex + 12, (PhaseArr.GetUpperBound(0) + 1) \ 2)
+        EndPhase = Math.Min(PreviousZeroIndex + 12, PhaseArr.GetUpperBound(0))
         StartPhase = Math.Max(CurrentNonZeroIndex - 12, 0)
         PrePhase = 0.0
         For i = EndPhase To PreviousZeroIndex + 1 Step -1
