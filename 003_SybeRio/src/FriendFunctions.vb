@@ -206,27 +206,7 @@ Friend Module FriendFunctions
     ''' Mirror reverses the columns, Flip the rows, and Transpose then swaps columns and rows.
     ''' </summary>
     Friend Function ModifyArrayOrientation(Of T)(ByVal Arr(,) As T, ByVal Mirror As Boolean, ByVal Flip As Boolean, ByVal Transpose As Boolean) As T(,)
-        If Arr Is Nothing Then Return Nothing
-        Dim ub0 As Integer = Arr.GetUpperBound(0)
-        Dim ub1 As Integer = Arr.GetUpperBound(1)
-        Dim Result(,) As T
-        If Transpose Then
-            ReDim Result(ub1, ub0)
-        Else
-            ReDim Result(ub0, ub1)
-        End If
-        For x As Integer = 0 To ub0
-            Dim sx As Integer = If(Mirror, ub0 - x, x)
-            For y As Integer = 0 To ub1
-                Dim sy As Integer = If(Flip, ub1 - y, y)
-                If Transpose Then
-                    Result(y, x) = Arr(sx, sy)
-                Else
-                    Result(x, y) = Arr(sx, sy)
-                End If
-            Next
-        Next
-        Return Result
+        Return ImageProcessUnSafe.Remap(Arr, Transpose, Mirror, Flip)
     End Function
 
 #End Region
@@ -314,12 +294,8 @@ Friend Module FriendFunctions
     End Function
 
     Friend Function ScaleArray(ByVal Arr(,) As Single, ByVal Scalar As Double) As Single(,)
-        Dim Result(Arr.GetUpperBound(0), Arr.GetUpperBound(1)) As Single
-        For x As Integer = 0 To Arr.GetUpperBound(0)
-            For y As Integer = 0 To Arr.GetUpperBound(1)
-                Result(x, y) = CSng(Arr(x, y) * Scalar)
-            Next
-        Next
+        Dim Result(,) As Single = CType(Arr.Clone, Single(,))
+        UnSafe.ScaleArray(Result, Scalar)
         Return Result
     End Function
 

@@ -215,7 +215,10 @@ Namespace Global.SybeRioCS
             Return Remap(Of Short)(ImgArr, True, False, False)
         End Function
 
-        Private Shared Function Remap(Of T)(ByVal ImgArr As T(,), ByVal Swap As Boolean, ByVal MirrorX As Boolean, ByVal MirrorY As Boolean) As T(,)
+        ''' <summary>
+        ''' Mirror reverses the columns, MirrorY the rows, and Swap then exchanges columns and rows.
+        ''' </summary>
+        Friend Shared Function Remap(Of T)(ByVal ImgArr As T(,), ByVal Swap As Boolean, ByVal MirrorX As Boolean, ByVal MirrorY As Boolean) As T(,)
             If ImgArr Is Nothing Then Return Nothing
             Dim W As Integer = ImgArr.GetUpperBound(0) + 1
             Dim H As Integer = ImgArr.GetUpperBound(1) + 1
