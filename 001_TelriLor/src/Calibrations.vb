@@ -699,7 +699,13 @@ Public Class Calibrations
     ''' </summary>
     Friend Shared Function GetInstance() As TelriLor.Calibrations
 
-        Return Nothing
+        mMu.WaitOne()
+        Try
+            If mSingleton Is Nothing Then mSingleton = New TelriLor.Calibrations
+            Return mSingleton
+        Finally
+            mMu.ReleaseMutex()
+        End Try
 
     End Function
 

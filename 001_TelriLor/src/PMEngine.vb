@@ -409,6 +409,8 @@ Public Class PMEngine
     Private mCalibration As Calibrations
     Public ReadOnly Property Calibration() As Calibrations
         Get
+            If mCalibration Is Nothing Then mCalibration = Calibrations.GetInstance()
+            Return mCalibration
         End Get
     End Property
 
