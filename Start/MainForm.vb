@@ -543,20 +543,7 @@ Public Class MainForm
                                                         Engine().ShowExportMeasurementDataForm(If(list, {}).Select(Function(item) CInt(item.Item)).ToList())
                                                     End Sub),
                 Entry("Compact the measurement database", Sub() Engine().CompactAndRepairMeasurementDatabase())),
-            Menu("Calibrate",
-                Entry("Flat field wizard...", Sub() Calibrations().ShowFlatFieldCalibrationWizard(mSetup)),
-                Entry("Flat field calibrations...", Sub() Calibrations().ShowFlatFieldCalibrationList()),
-                Entry("One colour calibration...", Sub() Calibrations().ShowOneColorCalibration(mSetup)),
-                Entry("Four colour calibration...", Sub() Calibrations().ShowFourColorCalibration(mSetup)),
-                Entry("Multi colour calibration...", Sub() Calibrations().ShowMultiColorCalibration(mSetup)),
-                Entry("Adaptive colour calibration...", Sub() Calibrations().ShowAdaptiveSelectColorCalibration(mSetup)),
-                Entry("Luminance scaling...", Sub() Calibrations().ShowLuminanceScalingDialog(mSetup)),
-                Entry("Lens distortion calibration...", Sub() Calibrations().ShowLensDistortionCalibrationForm(mSetup)),
-                Entry("Image scaling calibration...", Sub() Calibrations().ShowImageScalingCalibrationForm(mSetup, True)),
-                Entry("Image scaling calibrations...", Sub() Calibrations().ShowImageScalingCalibrationList()),
-                Entry("Colour shift corrections...", Sub() Calibrations().ShowColorShiftCorrectionList()),
-                Entry("Multi-point calibration...", Sub() Calibrations().ShowMultiPointCalibration(mSetup)),
-                Entry("Stray light calibration...", Sub() Calibrations().ShowStraylightCalibration(mSetup))),
+            CalibrationMenu(),
             Menu("Analyse",
                 Entry("Image histogram", Sub()
                                              Dim form As New TelriLor.ImageHistogramForm With {.Measurement = CurrentMeasurement(), .MdiParent = Me}
@@ -579,6 +566,34 @@ Public Class MainForm
                                                TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(CurrentPMMeasurement(), parameters)
                                                Report("IES file", "Written: RI-L1_B1.ies in " & Environment.CurrentDirectory)
                                            End Sub)))
+    End Function
+
+    ''' <summary>
+    ''' The calibrations: each makes its calibration with the current measurement setup on the engine's camera, saves it
+    ''' and says under which ID; each list shows the calibrations saved.
+    ''' </summary>
+    Private Function CalibrationMenu() As ToolStripMenuItem
+        Dim saved As Action(Of String, Integer) = Sub(kind, id) Report(kind, If(id = 0, "No calibration was made.", "Saved as calibration " & id & "."))
+        Return Menu("Calibrate",
+            Entry("Flat field wizard...", Sub() saved("Flat field calibration", Calibrations().ShowFlatFieldCalibrationWizard(mSetup))),
+            Entry("Flat field calibrations...", Sub() Calibrations().ShowFlatFieldCalibrationList()),
+            Entry("One colour calibration...", Sub() saved("One colour calibration", Calibrations().ShowOneColorCalibration(mSetup))),
+            Entry("Four colour calibration...", Sub() saved("Four colour calibration", Calibrations().ShowFourColorCalibration(mSetup))),
+            Entry("Multi colour calibration...", Sub() saved("Multi colour calibration", Calibrations().ShowMultiColorCalibration(mSetup))),
+            Entry("Adaptive colour calibration...", Sub() saved("Adaptive colour calibration", Calibrations().ShowAdaptiveSelectColorCalibration(mSetup))),
+            Entry("Multi-area colour calibration...", Sub() saved("Multi-area colour calibration", Calibrations().ShowMultiAreaColorCalibration(CurrentMeasurement()))),
+            Entry("Luminance scaling...", Sub() saved("Luminance scaling", Calibrations().ShowLuminanceScalingDialog(mSetup))),
+            Entry("Colour calibrations...", Sub() Calibrations().ShowLuminanceScalingCalibrationList()),
+            Entry("Lens distortion calibration...", Sub() saved("Lens distortion calibration", Calibrations().ShowLensDistortionCalibrationForm(mSetup))),
+            Entry("Lens distortion calibrations...", Sub() Calibrations().ShowLensDistortionCalibrationList()),
+            Entry("Image scaling calibration...", Sub() saved("Image scaling calibration", Calibrations().ShowImageScalingCalibrationForm(mSetup, True))),
+            Entry("Image scaling calibrations...", Sub() Calibrations().ShowImageScalingCalibrationList()),
+            Entry("Colour shift correction...", Sub() saved("Colour shift correction", Calibrations().ShowColorShiftCorrectionForm(mSetup))),
+            Entry("Colour shift corrections...", Sub() Calibrations().ShowColorShiftCorrectionList()),
+            Entry("Multi-point calibration...", Sub() saved("Multi-point calibration", Calibrations().ShowMultiPointCalibration(mSetup))),
+            Entry("Multi-point calibrations...", Sub() Calibrations().ShowMultiPointCalibrationList(mSetup)),
+            Entry("Stray light calibration...", Sub() saved("Stray light calibration", Calibrations().ShowStraylightCalibration(mSetup))),
+            Entry("Stray light calibrations...", Sub() Calibrations().ShowStraylightCalibrationList(mSetup)))
     End Function
 
 #End Region

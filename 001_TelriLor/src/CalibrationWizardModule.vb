@@ -31,9 +31,46 @@ Module CalibrationWizardModule
     '
     '#######################################################################
     Friend Function CreateCalibrationImages(ByVal PMMeasurementSetup As MeasurementSetup, ByVal PauseBetweenNDs As Boolean) As List(Of RiImageF)
-        ' This always returns Nothing, not an empty list, so callers must check for Nothing before
-        ' use.
-        Return Nothing
+        ' Each filter the setup takes (the camera's green, red and blue filters when it takes none)
+        ' is exposed with its ND filter so its brightest pixel reaches 90% of saturation; the images
+        ' come in ND filter order, and with PauseBetweenNDs the user is asked to put in each new ND.
+        Dim filters() As Boolean = PMMeasurementSetup.Filters
+        For filter As Integer = PMMeasurementSetup.NumFilters To filters.Length - 1
+            filters(filter) = False
+        Next
+        If Not filters.Contains(True) Then
+            Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
+            For Each position As Integer In {camera.GreenFilterPosition, camera.RedFilterPosition, camera.BlueFilterPosition}
+                If position >= 0 AndAlso position < filters.Length Then filters(position) = True
+            Next
+        End If
+        Dim images As New List(Of RiImageF)
+        Dim lastND As Integer = -1
+        For Each filter As Integer In Enumerable.Range(0, filters.Length).Where(Function(i) filters(i)).OrderBy(Function(i) PMMeasurementSetup.NDFilterPosition(i))
+            Dim one As MeasurementSetup = PMMeasurementSetup.Clone
+            one.NumFilters = filter + 1
+            one.CaptureFilter(filter) = True
+            one.NDFilterPosition(filter) = PMMeasurementSetup.NDFilterPosition(filter)
+            If PauseBetweenNDs AndAlso lastND <> -1 AndAlso one.NDFilterPosition(filter) <> lastND Then
+                MessageBox.Show("Put in ND filter " & CStr(one.NDFilterPosition(filter)) & ", then press OK.", My.Resources.CalibrationWizardTitle)
+            End If
+            lastND = one.NDFilterPosition(filter)
+            one.SetOptimumExposureSettings(False)
+            Dim only(filters.Length - 1) As Boolean
+            only(filter) = True
+            Dim saturated() As Boolean = Nothing
+            Dim frames As Integer = Math.Max(1, PMMeasurementSetup.NbrFramesToAverage)
+            Dim image As RiImageF = one.CaptureImages(only, filter, saturated)(filter)
+            For frame As Integer = 2 To frames
+                image = image + one.CaptureImages(only, filter, saturated)(filter)
+            Next
+            If frames > 1 Then image = image * (1.0F / frames)
+            image.FilterPosition = CShort(filter + 1)
+            image.FilterPositionND = CShort(one.NDFilterPosition(filter))
+            image.Exposure = one.Exposure(filter)
+            images.Add(image)
+        Next
+        Return images
     End Function
 
     '#######################################################################
@@ -46,8 +83,9 @@ Module CalibrationWizardModule
     '
     '#######################################################################
     Public Function CreateNoSourceCalibrationImages(ByVal PMMeasurementSetup As MeasurementSetup, ByVal CameraDistance As Single) As List(Of RiImageF)
-        ' This always returns Nothing, not an empty list.
-        Return Nothing
+        ' Without a calibration source the device itself lights the camera at CameraDistance; its
+        ' images are taken the same way, without pausing between ND filters.
+        Return CreateCalibrationImages(PMMeasurementSetup, False)
     End Function
     '#######################################################################
     '
@@ -61,15 +99,21 @@ Module CalibrationWizardModule
     '
     '#######################################################################
     Public Function CreateMeasurementFromImageList(ByVal FilterPosition As Integer, ByVal FilterPositionND As Integer, ByRef CalibrationList As List(Of RiImageF), ByVal mMeasurementSetup As MeasurementSetup) As Measurement
-        ' CalibrationList is ByRef, so this function may replace the caller's list variable. It
-        ' always returns Nothing.
-        Return Nothing
+        Dim image As RiImageF = CalibrationList.FirstOrDefault(Function(taken) taken.FilterPosition = FilterPosition AndAlso taken.FilterPositionND = FilterPositionND)
+        If image Is Nothing Then Return Nothing
+        Dim images(6) As RiImageF
+        images(Math.Max(1, Math.Min(6, FilterPosition))) = image
+        Dim result As New Measurement
+        result.CreateMeasurement(images, New ColorMatrix().Matrix)
+        Return result
     End Function
 
     ''' <summary>
     ''' This overload has no PictureBox argument. Neither overload changes tb or pb.
     ''' </summary>
     Friend Sub GetStepFieldImage(ByVal StepID As CalibrationStepType, ByVal StepFieldName As String, ByVal tb As RichTextBox)
+        Dim record As RiCalibrationDataSet.StepFieldRow = GetCalibrationHelpRecord(StepID, StepFieldName)
+        If record IsNot Nothing AndAlso Not IsDBNull(record("HelpText")) Then tb.Text = CStr(record("HelpText"))
     End Sub
     '================================================================================================
     '   Name:       GetStepFieldImage()
@@ -80,7 +124,10 @@ Module CalibrationWizardModule
     '   Calls:      None
     '================================================================================================
     Friend Sub GetStepFieldImage(ByVal StepID As CalibrationStepType, ByVal StepFieldName As String, ByVal tb As RichTextBox, ByVal pb As PictureBox)
-
+        GetStepFieldImage(StepID, StepFieldName, tb)
+        StepFieldImageDataTable = StepFieldImageTableAdapter.GetData()
+        Dim record As DataRow = StepFieldImageDataTable.Rows.Find(New Object() {CInt(StepID), StepFieldName})
+        If record IsNot Nothing AndAlso Not IsDBNull(record("Image")) Then SetImage(CType(record("Image"), Byte()), pb)
     End Sub
 
     '================================================================================================
@@ -93,12 +140,14 @@ Module CalibrationWizardModule
     '   Calls:      None
     '================================================================================================
     Private Function GetCalibrationHelpRecord(ByVal StepID As CalibrationStepType, ByVal StepFieldName As String) As RiCalibrationDataSet.StepFieldRow
-        ' This returns Nothing for every StepID and StepFieldName, so callers must handle a
-        ' missing record.
-        Return Nothing
+        StepFieldDataTable = StepFieldTableAdapter.GetData()
+        Return CType(StepFieldDataTable.Rows.Find(New Object() {CInt(StepID), StepFieldName}), RiCalibrationDataSet.StepFieldRow)
     End Function
 
     Private Sub SetImage(ByVal Buffer() As Byte, ByVal pb As PictureBox)
+        Using stream As New IO.MemoryStream(Buffer)
+            pb.Image = New Bitmap(Image.FromStream(stream))
+        End Using
     End Sub
 
     '================================================================================================

@@ -103,8 +103,7 @@ Public Class Calibrations
 
 
     Public Function ShowOneColorCalibration(ByVal MeasurementSetup As MeasurementSetup, Optional ByVal UsePixelSum As Boolean = False) As Integer
-        Dim retVal As Integer
-        Return retVal
+        Return RunOneColorCalibration(MeasurementSetup, UsePixelSum, False, True, False, 0)
     End Function
 
     ''' <summary>
@@ -113,9 +112,7 @@ Public Class Calibrations
     ''' </summary>
     Public Function ShowOneColorCalibrationScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
 
-        Dim dlgResult As Integer
-
-        Return dlgResult
+        Return RunOneColorCalibration(MeasurementSetup, False, False, True, True, PhotometerDistance)
 
     End Function
     ''' <summary>
@@ -126,8 +123,8 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function ShowSingleFilterBrightnessCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        ' The luminance scaling works on the luminance (green, CIE Y) filter alone.
+        Return ShowLuminanceScalingDialog(MeasurementSetup)
 
     End Function
 
@@ -136,8 +133,7 @@ Public Class Calibrations
     ''' reaches the caller.
     ''' </summary>
     Public Function ShowSingleFilterBrightnessCalibrationScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
-        Dim retVal As Integer
-        Return retVal
+        Return ShowLuminanceScalingDialogScaleLumWithIllum(MeasurementSetup, PhotometerDistance)
     End Function
 
 
@@ -153,9 +149,7 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function ShowFourColorCalibration(ByVal MeasurementSetup As MeasurementSetup, Optional ByVal UsePixelSum As Boolean = False) As Integer
 
-        Dim retval As Integer
-
-        Return retval
+        Return RunOneColorCalibration(MeasurementSetup, UsePixelSum, True, True, False, 0)
 
     End Function
 
@@ -167,7 +161,7 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function ShowFourColorCalibrationWithDisplayEvent(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Return 0
+        Return ShowFourColorCalibration(MeasurementSetup, True, False)
 
     End Function
     ''' <summary>
@@ -185,8 +179,9 @@ Public Class Calibrations
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function ShowFourColorCalibration(ByVal MeasurementSetup As MeasurementSetup, ByVal ShowChangeDisplay As Boolean, ByVal ShowAdjustND As Boolean) As Integer
-        Dim retVal As Integer
-        Return retVal
+        ' The display is asked to show the (first) reference color before the form measures it.
+        If ShowChangeDisplay Then RaiseEvent ChangeDisplay(Me, EventArgs.Empty, 0)
+        Return RunOneColorCalibration(MeasurementSetup, False, True, ShowAdjustND, False, 0)
     End Function
 
     ''' <summary>
@@ -195,8 +190,14 @@ Public Class Calibrations
     ''' </summary>
     Public Function ShowFourColorCalibrationSetExposure(ByVal MeasurementSetup As MeasurementSetup, ByVal ShowChangeDisplay As Boolean, ByVal ExposureTimes As Single()()) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        ' Each filter is exposed for the time given for it (its first entry, without ND filter).
+        Dim times() As Single = MeasurementSetup.Exposure
+        For filter As Integer = 0 To Math.Min(ExposureTimes.Length, times.Length) - 1
+            If ExposureTimes(filter) IsNot Nothing AndAlso ExposureTimes(filter).Length > 0 Then times(filter) = ExposureTimes(filter)(0)
+        Next
+        MeasurementSetup.Exposure = times
+        MeasurementSetup.AutoAdjustExposure = False
+        Return ShowFourColorCalibration(MeasurementSetup, ShowChangeDisplay, False)
     End Function
     ''' <summary>
     ''' This routine takes the measurementsetup from a measurement or recipe profile and creates and displays
@@ -210,8 +211,7 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function ShowFourColorCalibrationScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
 
-        Dim retval As Integer
-        Return retval
+        Return RunOneColorCalibration(MeasurementSetup, False, True, True, True, PhotometerDistance)
     End Function
     ''' <summary>
     ''' This takes only the setup, with no UsePixelSum or display options, unlike the matrix
@@ -219,8 +219,12 @@ Public Class Calibrations
     ''' </summary>
     Public Function ShowAdaptiveSelectColorCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        ' The form works on the engine's setup.
+        Globals.PMEngine.MeasurementSetup = MeasurementSetup
+        Using form As New AdaptiveSelectColorCalibrationForm(MeasurementSetup)
+            form.ShowDialog()
+            Return form.NewColorCalID
+        End Using
 
     End Function
 
@@ -268,16 +272,21 @@ Public Class Calibrations
 #Region "Lens Distortion and Image Scaling Calibrations"
 
     Public Sub ShowImageScalingCalibrationList()
-
+        Using form As New ImageScalingCalibrationListForm
+            form.ShowDialog()
+        End Using
     End Sub
     Public Sub ShowLensDistortionCalibrationList()
-
+        CalibrationListForm.ShowTable("Lens distortion calibrations", "SELECT [LensDistortionID], [Description], [CalibrationDate], [CameraDistance], [fNumber], [Notes] FROM [LensDistortion] ORDER BY [LensDistortionID]", Nothing)
     End Sub
 
     Public Function ShowLensDistortionCalibrationForm(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        Using form As New Calibration.LensDistortion.LensDistortionCalibrationForm(MeasurementSetup)
+            form.ShowDialog()
+            If form.NewLensDistortionID <> 0 Then MeasurementSetup.LensDistortionID = form.NewLensDistortionID
+            Return form.NewLensDistortionID
+        End Using
 
     End Function
 #End Region
@@ -285,7 +294,7 @@ Public Class Calibrations
 #Region "ColorShift Corrections"
 
     Public Sub ShowColorShiftCorrectionList()
-
+        CalibrationListForm.ShowTable("Color shift corrections", "SELECT [ID], [Description], [CalibrationDate], [ReferenceFilter], [NbrPoints] FROM [ColorShiftCorrection] ORDER BY [ID]", Nothing)
     End Sub
 
 #End Region
@@ -294,9 +303,15 @@ Public Class Calibrations
 
     Public Function ShowImageScalingCalibrationForm(ByVal MeasurementSetup As MeasurementSetup, ByVal AllowFocalLength As Boolean) As Integer
 
-        Dim retVal As Integer
-
-        Return retVal
+        ' The form enters the size of a known object and the pixels it covers (no focal length).
+        Dim before As Integer = GetImageScalingIDs().DefaultIfEmpty(0).Max
+        Using form As New ImageScalingCalibrationForm
+            form.ShowDialog()
+        End Using
+        Dim newest As Integer = GetImageScalingIDs().DefaultIfEmpty(0).Max
+        If newest <= before Then Return 0
+        MeasurementSetup.ImageScalingCalibrationID = newest
+        Return newest
 
     End Function
 
@@ -310,17 +325,31 @@ Public Class Calibrations
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub SaveFlatFieldCalibrationToDatabase(ByVal MeasurementSetup As MeasurementSetup)
-
+        If FlatFieldCalibrationobj Is Nothing Then Return
+        Dim id As Integer
+        FlatFieldCalibrationobj.SaveCalibrationDB(id)
+        MeasurementSetup.FlatFieldID = id
+        RefreshFFList()
     End Sub
 
 
     Public Sub ShowFlatFieldCalibrationList()
-
+        Using form As New FlatFieldCalibrationListForm
+            form.ShowDialog()
+        End Using
     End Sub
     Public Function ShowFlatFieldCalibrationWizard(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        ResetRiCalibrationDatabase()
+        Using dialog As New CalibrationWizardDialog(MeasurementSetup)
+            cwGlobal.MainDialog = dialog
+            dialog.ShowDialog()
+            cwGlobal.MainDialog = Nothing
+            If dialog.Calibration Is Nothing Then Return 0
+            FlatFieldCalibrationobj = dialog.Calibration
+            SaveFlatFieldCalibrationToDatabase(MeasurementSetup)
+            Return FlatFieldCalibrationobj.CalibrationID
+        End Using
 
     End Function
 
@@ -329,13 +358,12 @@ Public Class Calibrations
 #Region "MultiPointLightCalibration"
 
     Public Sub ShowMultiPointCalibrationList(ByVal MeasurementSetup As MeasurementSetup)
-
+        CalibrationListForm.ShowTable("Multi-point calibrations", MultiPointListSql(False), Nothing)
     End Sub
 
     Public Function ShowMultiPointCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        Return MakeMultiPointCalibration(MeasurementSetup, Calibration.MultiPointCalibration.MPCCalType.MultiPoint)
 
     End Function
 
@@ -345,13 +373,11 @@ Public Class Calibrations
 
     Public Function ShowStraylightCalibration(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-
-        Return retVal
+        Return MakeMultiPointCalibration(MeasurementSetup, Calibration.MultiPointCalibration.MPCCalType.StrayLight)
     End Function
 
     Public Sub ShowStraylightCalibrationList(ByVal MeasurementSetup As MeasurementSetup)
-
+        CalibrationListForm.ShowTable("Stray light calibrations", MultiPointListSql(True), Nothing)
     End Sub
 
 #End Region
@@ -359,18 +385,24 @@ Public Class Calibrations
 #Region "Luminance Scaling"
 
     Public Sub ShowLuminanceScalingCalibrationList()
-
+        ' The luminance is scaled by the color calibrations; a row opens the calibration's matrix.
+        CalibrationListForm.ShowTable("Color calibrations", "SELECT [ID], [Description], [CalibrationType], [CalibrationDate], [Notes] FROM [ColorCalibrations] ORDER BY [ID]",
+                                      Sub(id As Integer)
+                                          Dim colorCal As SybeRio.ColorCalibration = TryCast(ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
+                                          If colorCal Is Nothing Then Return
+                                          Using viewer As New ColorMatrixViewerForm(colorCal)
+                                              viewer.ShowDialog()
+                                          End Using
+                                      End Sub)
     End Sub
 
     Public Function ShowLuminanceScalingDialog(ByVal MeasurementSetup As MeasurementSetup) As Integer
 
-        Dim retVal As Integer
-
-        Return retVal
+        Dim distance As Single = MeasurementSetup.PhotometerDistance
+        Return RunLuminanceScaling(MeasurementSetup, False, distance)
     End Function
     Public Function ShowLuminanceScalingDialogScaleLumWithIllum(ByVal MeasurementSetup As MeasurementSetup, ByRef PhotometerDistance As Single) As Integer
-        Dim retval As Integer
-        Return retval
+        Return RunLuminanceScaling(MeasurementSetup, True, PhotometerDistance)
     End Function
 #End Region
 
@@ -378,8 +410,10 @@ Public Class Calibrations
 
     Public Function ShowMultiColorCalibration(ByVal MeasurementSetup As MeasurementSetup, Optional ByVal UsePixelSum As Boolean = False) As Integer
 
-        Dim retVal As Integer
-        Return retVal
+        Using form As New MultiColorCalibrationForm(MeasurementSetup) With {.UsePixelSum = UsePixelSum}
+            form.ShowDialog()
+            Return SaveNewColorCalibration(form.ColorCalibration, MeasurementSetup)
+        End Using
 
     End Function
 
@@ -400,7 +434,15 @@ Public Class Calibrations
     ''' <param name="NDFirst"></param>
     ''' <remarks></remarks>
     Friend Sub GetColorCalibrationImages(ByVal OriginalMeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef GreenImages() As SybeRio.RiImageF, ByRef RedImages() As SybeRio.RiImageF, ByRef BlueImages() As SybeRio.RiImageF, ByVal NDFirst As Integer, ByVal GreenPosition As Integer, ByVal RedPosition As Integer, ByVal BluePosition As Integer)
-
+        Dim filters(OriginalMeasurementSetup.Filters.Length - 1) As Boolean
+        For Each position As Integer In {GreenPosition, RedPosition, BluePosition}
+            If position >= 0 AndAlso position < filters.Length Then filters(position) = True
+        Next
+        Dim images()() As RiImageF = TakeFilterImages(OriginalMeasurementSetup, filters, Nothing)
+        GreenImages = If(GreenPosition >= 0, images(GreenPosition), Nothing)
+        RedImages = If(RedPosition >= 0, images(RedPosition), Nothing)
+        BlueImages = If(BluePosition >= 0, images(BluePosition), Nothing)
+        NDFilterArray = NDPositionsTaken(images)
     End Sub
 
     ''' <summary>
@@ -408,7 +450,8 @@ Public Class Calibrations
     ''' the caller then sees the new one. AdjustBetweenNDs is optional and False when omitted.
     ''' </summary>
     Friend Sub GetColorCalibrationImages(ByVal OriginalMeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef ColorImages()() As SybeRio.RiImageF, ByVal NDFirst As Integer, Optional ByVal AdjustBetweenNDs As Boolean = False)
-
+        ColorImages = TakeFilterImages(OriginalMeasurementSetup, UsedFilters(OriginalMeasurementSetup), Nothing)
+        NDFilterArray = NDPositionsTaken(ColorImages)
     End Sub
 
     ''' <summary>
@@ -416,7 +459,8 @@ Public Class Calibrations
     ''' NDFirst form, and a Single()() binds to this exposure-time form.
     ''' </summary>
     Friend Sub GetColorCalibrationImages(ByVal OriginalMeasurementSetup As MeasurementSetup, ByRef NDFilterArray() As Boolean, ByRef ColorImages()() As SybeRio.RiImageF, ByVal ExposureTimes()() As Single)
-
+        ColorImages = TakeFilterImages(OriginalMeasurementSetup, UsedFilters(OriginalMeasurementSetup), ExposureTimes)
+        NDFilterArray = NDPositionsTaken(ColorImages)
     End Sub
 
     ''' <summary>
@@ -459,8 +503,11 @@ Public Class Calibrations
     ''' <param name="BlueBrightness">The output blue array of brightness values, where each value correlates with the NDFilterArray</param>
     ''' <remarks></remarks>
     Friend Sub GetColorBrightnessArrays(ByRef MeasurementSetup As MeasurementSetup, ByVal ReferencePoint As System.Drawing.Point, ByVal DetectorDiameter As Single, ByVal DetectorWidth As Single, ByVal DetectorHeight As Single, ByVal DetectorType As Integer, ByRef GreenImages() As SybeRio.RiImageF, ByRef RedImages() As SybeRio.RiImageF, ByRef BlueImages() As SybeRio.RiImageF, ByRef GreenBrightness() As Single, ByRef RedBrightness() As Single, ByRef BlueBrightness() As Single, Optional ByVal UsePixelSums As Boolean = False)
-
-
+        Dim brightness()() As Single = Nothing
+        GetColorBrightnessArrays(MeasurementSetup, ReferencePoint, DetectorDiameter, DetectorWidth, DetectorHeight, DetectorType, New RiImageF()() {GreenImages, RedImages, BlueImages}, brightness, UsePixelSums)
+        GreenBrightness = brightness(0)
+        RedBrightness = brightness(1)
+        BlueBrightness = brightness(2)
     End Sub
 
     ''' <summary>
@@ -468,7 +515,15 @@ Public Class Calibrations
     ''' the routine may replace the caller's outer arrays. UsePixelSums is False when omitted.
     ''' </summary>
     Friend Sub GetColorBrightnessArrays(ByRef MeasurementSetup As MeasurementSetup, ByVal ReferencePoint As System.Drawing.Point, ByVal DetectorDiameter As Single, ByVal DetectorWidth As Single, ByVal DetectorHeight As Single, ByVal DetectorType As Integer, ByRef ColorImages()() As SybeRio.RiImageF, ByRef ColorBrightness()() As Single, Optional ByVal UsePixelSums As Boolean = False)
-
+        ' DetectorType 0 is a rectangle, any other a circle.
+        ReDim ColorBrightness(ColorImages.Length - 1)
+        For filter As Integer = 0 To ColorImages.Length - 1
+            If ColorImages(filter) Is Nothing Then Continue For
+            ReDim ColorBrightness(filter)(ColorImages(filter).Length - 1)
+            For nd As Integer = 0 To ColorImages(filter).Length - 1
+                ColorBrightness(filter)(nd) = DetectorReading(ColorImages(filter)(nd), ReferencePoint, DetectorDiameter, DetectorWidth, DetectorHeight, DetectorType <> 0, UsePixelSums)
+            Next
+        Next
     End Sub
 
 #End Region  'Color Calibration Routines
@@ -482,11 +537,12 @@ Public Class Calibrations
     ''' overload below takes both.
     ''' </summary>
     Public Sub GetColorCalibrationList(ByRef ColorCalibrations() As SybeRio.ListItem)
-
+        RefreshColorCalList()
+        ColorCalibrations = mColorCalibrationList
     End Sub
 
     Friend Sub RefreshColorCalList()
-
+        mColorCalibrationList = ReadList("SELECT [ID], [Description] FROM [ColorCalibrations] ORDER BY [ID]")
     End Sub
 
 
@@ -495,13 +551,15 @@ Public Class Calibrations
     ''' one-argument overload.
     ''' </summary>
     Public Sub GetColorCalibrationList(ByRef ColorCalibrations() As SybeRio.ListItem, ByVal ColorCalType As ColorCalibrationType, ByVal IncludeNone As Boolean)
-
+        Dim items As New List(Of SybeRio.ListItem)
+        If IncludeNone Then items.Add(New SybeRio.ListItem)
+        items.AddRange(ReadList("SELECT [ID], [Description] FROM [ColorCalibrations] WHERE [CalibrationType] = @p0 ORDER BY [ID]", CInt(ColorCalType)))
+        ColorCalibrations = items.ToArray
     End Sub
 
     Public Function GetColorCalibrationName(ByVal ColorCalibrationID As Integer) As String
-
-        Return Nothing
-
+        RefreshColorCalList()
+        Return NameInList(mColorCalibrationList, ColorCalibrationID)
     End Function
 
     ''' <summary>
@@ -509,8 +567,8 @@ Public Class Calibrations
     ''' not only fill its items.
     ''' </summary>
     Public Sub LoadColorCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
-
-
+        RefreshColorCalList()
+        LoadList(ComboBox, mColorCalibrationList)
     End Sub
 
     ''' <summary>
@@ -518,142 +576,152 @@ Public Class Calibrations
     ''' alongside it.
     ''' </summary>
     Public Function CheckColorCalibrationsforExisting(ByVal ColorCalibrationDescription As String, ByRef ColorCalibrationID As Integer) As Boolean
-
-
-        Return True
+        RefreshColorCalList()
+        Return FindInList(mColorCalibrationList, ColorCalibrationDescription, ColorCalibrationID)
     End Function
 
     Public Sub GetFlatFieldCalibrationList(ByRef FlatFieldCalibrations() As SybeRio.ListItem)
-
+        RefreshFFList()
+        FlatFieldCalibrations = mFlatFieldCalibrationList
     End Sub
 
     Private Sub RefreshFFList()
-
+        mFlatFieldCalibrationList = ReadList("SELECT [ID], [CalibrationDesc] FROM [FlatFieldCalibration] WHERE [WillDeleteSw] = 'n' ORDER BY [ID]")
     End Sub
 
     Private Sub ResetRiCalibrationDatabase()
-
+        ' The wizard's help is read from the user's calibration database: the program's own one
+        ' until the user has one.
+        If String.IsNullOrEmpty(My.Settings.UserCalibrationConnectionString) Then My.Settings.UserCalibrationConnectionString = My.Settings.CERiCalibrationConnectionString
     End Sub
 
     Public Function GetFlatFieldCalibrationName(ByVal FlatFieldCalibrationID As Integer) As String
-
-        Return Nothing
-
+        RefreshFFList()
+        Return NameInList(mFlatFieldCalibrationList, FlatFieldCalibrationID)
     End Function
 
     Public Sub LoadFlatFieldCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
-
+        RefreshFFList()
+        LoadList(ComboBox, mFlatFieldCalibrationList)
     End Sub
 
     ''' <summary>
     ''' As with the colour check, the ID is ByRef and the Boolean is the result.
     ''' </summary>
     Public Function CheckFlatFieldCalibrationsforExisting(ByVal FlatFieldCalibrationDescription As String, ByRef FlatFieldCalibrationID As Integer) As Boolean
-
-        Return True
-
+        RefreshFFList()
+        Return FindInList(mFlatFieldCalibrationList, FlatFieldCalibrationDescription, FlatFieldCalibrationID)
     End Function
 
     Public Sub GetStrayLightCalibrationList(ByRef StrayLightCalibrations() As SybeRio.ListItem)
-
+        RefreshStrayLightList()
+        StrayLightCalibrations = mStrayLightCalibrationList
     End Sub
 
     Private Sub RefreshStrayLightList()
-
+        mStrayLightCalibrationList = ReadList(MultiPointListSql(True))
     End Sub
 
 
     Public Function GetStrayLightCalibrationName(ByVal StrayLightCalibrationID As Integer) As String
-        Return Nothing
+        RefreshStrayLightList()
+        Return NameInList(mStrayLightCalibrationList, StrayLightCalibrationID)
     End Function
 
     Public Sub LoadStrayLightCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
+        RefreshStrayLightList()
+        LoadList(ComboBox, mStrayLightCalibrationList)
     End Sub
 
     Public Function CheckStrayLightCalibrationsforExisting(ByVal StrayLightCalibrationDescription As String, ByRef StrayLightCalibrationID As Integer) As Boolean
-        Return True
+        RefreshStrayLightList()
+        Return FindInList(mStrayLightCalibrationList, StrayLightCalibrationDescription, StrayLightCalibrationID)
     End Function
 
     Public Sub GetMultiPointCalibrationList(ByRef MultiPointCalibrations() As SybeRio.ListItem)
-
+        RefreshMultiPointList()
+        MultiPointCalibrations = mMultiPointCalibrationList
     End Sub
 
     Private Sub RefreshMultiPointList()
-
+        mMultiPointCalibrationList = ReadList(MultiPointListSql(False))
     End Sub
 
     Public Function GetMultiPointCalibrationName(ByVal MultiPointCalibrationID As Integer) As String
-
-        Return Nothing
+        RefreshMultiPointList()
+        Return NameInList(mMultiPointCalibrationList, MultiPointCalibrationID)
     End Function
 
     Public Sub LoadMultiPointCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
-
+        RefreshMultiPointList()
+        LoadList(ComboBox, mMultiPointCalibrationList)
     End Sub
 
     Public Function CheckMultiPointCalibrationsforExisting(ByVal MultiPointCalibrationDescription As String, ByRef MultiPointCalibrationID As Integer) As Boolean
-
-        Return True
-
+        RefreshMultiPointList()
+        Return FindInList(mMultiPointCalibrationList, MultiPointCalibrationDescription, MultiPointCalibrationID)
     End Function
 
     Public Sub GetLensDistortionCalibrationList(ByRef LensDistortionCalibrations() As SybeRio.ListItem)
-
+        RefreshLensDistortionList()
+        LensDistortionCalibrations = mLensDistortionCalibrations
     End Sub
 
     Private Sub RefreshLensDistortionList()
-
+        mLensDistortionCalibrations = ReadList("SELECT [LensDistortionID], [Description] FROM [LensDistortion] ORDER BY [LensDistortionID]")
     End Sub
 
     Public Function GetLensDistortionCalibrationName(ByVal LensDistortionCalibrationID As Integer) As String
-
-        Return Nothing
+        RefreshLensDistortionList()
+        Return NameInList(mLensDistortionCalibrations, LensDistortionCalibrationID)
     End Function
 
     Public Sub LoadLensDistortionCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
-
+        RefreshLensDistortionList()
+        LoadList(ComboBox, mLensDistortionCalibrations)
     End Sub
 
     Public Sub GetColorShiftCorrectionList(ByRef ColorShiftCorrections() As SybeRio.ListItem)
-
+        RefreshColorShiftList()
+        ColorShiftCorrections = mColorShiftCorrectionList
     End Sub
 
     Private Sub RefreshColorShiftList()
-
+        mColorShiftCorrectionList = ReadList("SELECT [ID], [Description] FROM [ColorShiftCorrection] ORDER BY [ID]")
     End Sub
 
     Public Function GetColorShiftCorrectionName(ByVal ColorShiftCorrectionID As Integer) As String
-
-        Return Nothing
-
+        RefreshColorShiftList()
+        Return NameInList(mColorShiftCorrectionList, ColorShiftCorrectionID)
     End Function
 
     Public Sub LoadColorShiftCorrectionComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
-
+        RefreshColorShiftList()
+        LoadList(ComboBox, mColorShiftCorrectionList)
     End Sub
 
     Public Function CheckLensDistortionCalibrationsforExisting(ByVal LensDistortionDescription As String, ByRef LensDistortionID As Integer) As Boolean
-
-        Return True
+        RefreshLensDistortionList()
+        Return FindInList(mLensDistortionCalibrations, LensDistortionDescription, LensDistortionID)
     End Function
 
     Public Sub GetImageScalingCalibrationList(ByRef ImageScalingCalibrations() As SybeRio.ListItem)
-
+        RefreshImageScalingList()
+        ImageScalingCalibrations = mImageScalingCalibrationList
     End Sub
 
     Private Sub RefreshImageScalingList()
-
-
+        mImageScalingCalibrationList = ReadList("SELECT [ID], [Description] FROM [ImageScalingCalibration] ORDER BY [ID]")
     End Sub
 
     Public Sub LoadImageScalingCalibrationComboBox(ByRef ComboBox As System.Windows.Forms.ComboBox)
-
+        RefreshImageScalingList()
+        LoadList(ComboBox, mImageScalingCalibrationList)
     End Sub
 
     Public Function GetImageScalingCalibrationName(ByVal ImageScalingCalibrationID As Integer) As String
-
-        Return Nothing
-
+        RefreshImageScalingList()
+        Return NameInList(mImageScalingCalibrationList, ImageScalingCalibrationID)
     End Function
 
 #End Region   'MeasurementSetup List Methods
@@ -661,20 +729,76 @@ Public Class Calibrations
 #Region "DataBase Read/Write Methods"
 
     Friend Sub WriteColorCalibrationToDatabase(ByRef ColorCalibration As SybeRio.ColorCalibration)
+        Using calibrations As New PMSystem_MasterDataSetTableAdapters.ColorCalibrationsTableAdapter,
+              matrices As New PMSystem_MasterDataSetTableAdapters.ColorMatricesTableAdapter
+            Dim table As PMSystem_MasterDataSet.ColorCalibrationsDataTable = calibrations.GetData()
+            Dim row As DataRow = table.NewRow
+            row("Description") = If(String.IsNullOrEmpty(ColorCalibration.Name), ColorCalibration.Description, ColorCalibration.Name)
+            row("CalibrationType") = ColorCalibrationType.ColorMatrix
+            row("CameraID") = CameraInformationCls.GetInstance.CameraID
+            row("CalibrationDate") = Now
+            row("Notes") = ColorCalibration.Description
+            table.Rows.Add(row)
+            calibrations.Update(table)
+            ColorCalibration.ID = CInt(calibrations.GetData().Compute("MAX(ID)", ""))
 
+            Dim rows As New PMSystem_MasterDataSet.ColorMatricesDataTable
+            For Each matrix As ColorMatrix In ColorCalibration.ColorMatrices
+                Dim values(,) As Single = matrix.Matrix
+                Dim matrixRow As DataRow = rows.NewRow
+                matrixRow("colorMatrixName") = matrix.Key
+                matrixRow("pmccID") = ColorCalibration.ID
+                For tristimulus As Integer = 1 To MatrixRows
+                    For filter As Integer = 1 To MatrixColumns
+                        matrixRow("a" & CStr(tristimulus) & CStr(filter)) = If(filter <= values.GetUpperBound(1), values(tristimulus, filter), 0.0F)
+                    Next
+                Next
+                rows.Rows.Add(matrixRow)
+            Next
+            matrices.Update(rows)
+        End Using
+        RefreshColorCalList()
     End Sub
 
     Private Sub ReadColorCalibrationMatrices(ByRef colorcal As SybeRio.ColorCalibration)
-
-
+        Using matrices As New PMSystem_MasterDataSetTableAdapters.ColorMatricesTableAdapter
+            For Each row As DataRow In matrices.GetColorMatricesByColorCalID(colorcal.ID).Rows
+                Dim key As String = CStr(row("colorMatrixName"))
+                Dim values(MatrixRows, Math.Max(key.Length, MatrixColumns)) As Single
+                For tristimulus As Integer = 1 To MatrixRows
+                    For filter As Integer = 1 To MatrixColumns
+                        values(tristimulus, filter) = If(IsDBNull(row("a" & CStr(tristimulus) & CStr(filter))), 0.0F, CSng(row("a" & CStr(tristimulus) & CStr(filter))))
+                        If values(tristimulus, filter) <> 0 AndAlso filter <= colorcal.ColorFilters.GetUpperBound(0) Then colorcal.ColorFilters(filter) = True
+                    Next
+                Next
+                colorcal.Add(New ColorMatrix(values, key))
+            Next
+        End Using
     End Sub
 
     Private Sub ReadColorCalibrationAdaptive(ByRef colorcal As SybeRio.AdaptiveColorCalibration)
-
+        ' The colors are stored by the description of their color calibration.
+        Dim ids As New List(Of Integer)
+        For Each color As SybeRio.ListItem In ReadList("SELECT [ColorIndex], [ColorName] FROM [AdaptiveColorCalibration] WHERE [ColorCalibrationID] = @p0 ORDER BY [ColorIndex]", colorcal.ID)
+            Dim id As Integer
+            If Not CheckColorCalibrationsforExisting(color.Description, id) Then Continue For
+            ids.Add(id)
+            Dim member As SybeRio.ColorCalibration = TryCast(ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
+            If member IsNot Nothing Then colorcal.Add(member)
+        Next
+        colorcal.ColorCalibrationIDs = ids.ToArray
     End Sub
 
     Private Sub ReadColorCalibrationMultiArea(ByRef colorcal As SybeRio.MultiAreaColorCalibration)
-
+        Using points As New PMSystem_MasterDataSetTableAdapters.MultiAreaColorCalPointsTableAdapter
+            For Each area As DataRow In points.GetDataByColorCalID(colorcal.ID).Rows
+                Dim id As Integer = CInt(area("Value"))
+                colorcal.ColorCalibrationIDs.Add(id)
+                colorcal.ColorCalPointDescriptions.Add("Area at " & CStr(area("X")) & ", " & CStr(area("Y")))
+                Dim member As SybeRio.ColorCalibration = TryCast(ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
+                If member IsNot Nothing Then colorcal.Add(member)
+            Next
+        End Using
     End Sub
 
     ''' <summary>
@@ -684,12 +808,44 @@ Public Class Calibrations
     ''' </summary>
     Friend Function ReadColorCalibrationFromDatabase(ByVal ColorCalibrationID As Long) As SybeRio.ColorCalBase
 
-        Return Nothing
+        Dim row As DataRow = ColorCalibrationRow(ColorCalibrationID)
+        If row Is Nothing Then Return Nothing
+        Dim result As ColorCalBase
+        Select Case CInt(row("CalibrationType"))
+            Case ColorCalibrationType.MultiArea
+                result = New MultiAreaColorCalibration
+            Case ColorCalibrationType.AdaptiveSelect
+                result = New AdaptiveColorCalibration
+            Case Else
+                result = New SybeRio.ColorCalibration
+        End Select
+        result.ID = CInt(ColorCalibrationID)
+        result.Description = If(IsDBNull(row("Description")), "", CStr(row("Description")))
+        If TypeOf result Is MultiAreaColorCalibration Then
+            ReadColorCalibrationMultiArea(DirectCast(result, MultiAreaColorCalibration))
+        ElseIf TypeOf result Is AdaptiveColorCalibration Then
+            ReadColorCalibrationAdaptive(DirectCast(result, AdaptiveColorCalibration))
+        Else
+            ReadColorCalibrationMatrices(DirectCast(result, SybeRio.ColorCalibration))
+        End If
+        Return result
 
     End Function
 
     Friend Function ReadImageScalingCalibrationfromDatabase(ByVal ImageScalingID As Integer) As TelriLor.Calibration.ImageScalingCalibrationClass
-        Return Nothing
+        Using adapter As New PMSystem_MasterDataSetTableAdapters.ImageScalingCalibrationTableAdapter
+            Dim row As DataRow = adapter.GetData().Rows.Cast(Of DataRow).FirstOrDefault(Function(saved) CInt(saved("ID")) = ImageScalingID)
+            If row Is Nothing Then Return Nothing
+            Dim result As New TelriLor.Calibration.ImageScalingCalibrationClass
+            result.ImageScalingCalibrationID = ImageScalingID
+            result.ImageScalingCalibrationDesc = If(IsDBNull(row("Description")), "", CStr(row("Description")))
+            If Not IsDBNull(row("LensSetID")) Then result.LensSetID = CInt(row("LensSetID"))
+            If Not IsDBNull(row("LensDistortionID")) Then result.LensDistortionID = CInt(row("LensDistortionID"))
+            If Not IsDBNull(row("CameraDistance")) Then result.CameraDistance = CSng(row("CameraDistance"))
+            If Not IsDBNull(row("ScaleFactorCol")) Then result.ScaleFactorCol = CSng(row("ScaleFactorCol"))
+            If Not IsDBNull(row("ScaleFactorRow")) Then result.ScaleFactorRow = CSng(row("ScaleFactorRow"))
+            Return result
+        End Using
     End Function
 
 #End Region 'DataBase Read/Write Methods
@@ -710,11 +866,25 @@ Public Class Calibrations
     End Function
 
     Public Sub DeleteColorCalibrationFromDatabase(ByVal ColorCalibrationID As Integer)
-
+        Using calibrations As New PMSystem_MasterDataSetTableAdapters.ColorCalibrationsTableAdapter,
+              matrices As New PMSystem_MasterDataSetTableAdapters.ColorMatricesTableAdapter
+            Dim table As PMSystem_MasterDataSet.ColorCalibrationsDataTable = calibrations.GetData()
+            Dim row As DataRow = table.Rows.Find(ColorCalibrationID)
+            If row Is Nothing Then Return
+            matrices.DeleteColorMatricesByColorCalID(ColorCalibrationID)
+            row.Delete()
+            calibrations.Update(table)
+        End Using
+        RefreshColorCalList()
     End Sub
 
     Public Sub DeleteFlatFieldCalibrationFromDatabase(ByVal FlatFieldCalibrationID As Integer)
-
+        Using calibrations As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationTableAdapter,
+              images As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationImageTableAdapter
+            images.DeleteFlatFieldCalibrationID(FlatFieldCalibrationID)
+            calibrations.DeleteFlatFieldCalibrationID(FlatFieldCalibrationID)
+        End Using
+        RefreshFFList()
     End Sub
 
 #Region "MultiAreaColorCalibrations"
@@ -738,7 +908,10 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function ShowMultiAreaColorCalibration(ByVal Measurement As SybeRio.Measurement) As Integer
 
-        Return Nothing
+        Using form As New MultiAreaColorCalibrationForm(Measurement)
+            form.ShowDialog()
+            Return form.NewColorCalID
+        End Using
 
     End Function
 
@@ -786,7 +959,18 @@ Public Class Calibrations
     ''' <remarks>Takes the color calibration profile in the MeasurementSetup, and converts the PixelArrays in the Measurement to the calibrated values in
     ''' PhotometricDataArrays in the Measurement.</remarks>
     Friend Shadows Sub ApplyColorCalibration(ByRef PMMeasurement As PMMeasurement, ByVal MeasurementSetup As MeasurementSetup, ByVal Imagesf() As SybeRio.RiImageF)
-
+        Dim colorCal As ColorCalBase = If(MeasurementSetup.ColorCalID = 0, Nothing, ReadColorCalibrationFromDatabase(MeasurementSetup.ColorCalID))
+        If TypeOf colorCal Is SybeRio.ColorCalibration Then
+            PMMeasurement.CreateMeasurement(Imagesf, DirectCast(colorCal, SybeRio.ColorCalibration))
+        ElseIf TypeOf colorCal Is AdaptiveColorCalibration Then
+            PMMeasurement.CreateMeasurement(Imagesf, DirectCast(colorCal, AdaptiveColorCalibration))
+        ElseIf TypeOf colorCal Is MultiAreaColorCalibration Then
+            PMMeasurement.CreateMeasurement(Imagesf, DirectCast(colorCal, MultiAreaColorCalibration))
+        Else
+            ' No color calibration: the standard matrix (X from filter 2, Y from 1, Z from 3).
+            PMMeasurement.CreateMeasurement(Imagesf, New ColorMatrix().Matrix)
+        End If
+        ColorCalibrationObj = colorCal
     End Sub
 
 #End Region ' Color Calibration
@@ -840,9 +1024,9 @@ Public Class Calibrations
     ''' </summary>
     Default Public ReadOnly Property ScaleFactorCol(ByVal MeasurementSetup As MeasurementSetup) As Single
         Get
-            Return Nothing
+            Dim scaling As TelriLor.Calibration.ImageScalingCalibrationClass = ReadImageScalingCalibrationfromDatabase(MeasurementSetup.ImageScalingCalibrationID)
+            Return If(scaling Is Nothing, 0.0F, scaling.ScaleFactorCol)
         End Get
-
     End Property
 
     ''' <summary>
@@ -850,10 +1034,9 @@ Public Class Calibrations
     ''' </summary>
     Public ReadOnly Property ScaleFactorRow(ByVal MeasurementSetup As MeasurementSetup) As Single
         Get
-
-            Return Nothing
+            Dim scaling As TelriLor.Calibration.ImageScalingCalibrationClass = ReadImageScalingCalibrationfromDatabase(MeasurementSetup.ImageScalingCalibrationID)
+            Return If(scaling Is Nothing, 0.0F, scaling.ScaleFactorRow)
         End Get
-
     End Property
 
     ''' <summary>
@@ -882,12 +1065,11 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function ShowColorShiftCorrectionForm(ByVal MeasurementSetupObj As MeasurementSetup) As Integer
 
-
-        Dim retval As Integer
-
-
-        Return retval
-
+        Using form As New Calibration.ColorShiftCorrectionForm(MeasurementSetupObj)
+            form.ShowDialog()
+            If form.NewCalibrationID <> 0 Then MeasurementSetupObj.ColorShiftCorrectionID = form.NewCalibrationID
+            Return form.NewCalibrationID
+        End Using
 
     End Function
 

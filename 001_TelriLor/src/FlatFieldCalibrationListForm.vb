@@ -121,6 +121,16 @@ Friend Class FlatFieldCalibrationListForm
 
     End Sub
 
+    ''' <summary>
+    ''' Double-clicking a calibration shows its details.
+    ''' </summary>
+    Private Sub FlatFieldCalibrationDataGridView_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles FlatFieldCalibrationDataGridView.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
+        Using info As New FFInfoForm(New TelriLor.Calibration.FlatFieldCalibrationClass(CInt(FlatFieldCalibrationDataGridView.Rows(e.RowIndex).Cells(0).Value)))
+            info.ShowDialog(Me)
+        End Using
+    End Sub
+
     Private Sub BindingNavigatorEditItem_Click(sender As Object, e As EventArgs) Handles BindingNavigatorEditItem.Click
         Dim CurrentRow As DataGridViewRow
         CurrentRow = Me.FlatFieldCalibrationDataGridView.CurrentRow

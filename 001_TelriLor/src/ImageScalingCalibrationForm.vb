@@ -5,11 +5,11 @@
 Public Class ImageScalingCalibrationForm
     Inherits Form
 
-    Private ReadOnly mDescription As New TextBox With {.Width = 180}
-    Private ReadOnly mMicrons As New NumericUpDown With {.DecimalPlaces = 2, .Maximum = 1000000, .Width = 180}
-    Private ReadOnly mPixels As New NumericUpDown With {.DecimalPlaces = 1, .Maximum = 100000, .Width = 180}
-    Private ReadOnly mDistance As New NumericUpDown With {.DecimalPlaces = 1, .Maximum = 100000, .Width = 180, .Value = 100}
-    Private WithEvents mSave As New Button With {.Text = "Save"}
+    Private ReadOnly mDescription As New TextBox With {.Width = 180, .Name = "DescriptionTextBox"}
+    Private ReadOnly mMicrons As New NumericUpDown With {.Name = "MicronsNumericUpDown", .DecimalPlaces = 2, .Maximum = 1000000, .Width = 180}
+    Private ReadOnly mPixels As New NumericUpDown With {.Name = "PixelsNumericUpDown", .DecimalPlaces = 1, .Maximum = 100000, .Width = 180}
+    Private ReadOnly mDistance As New NumericUpDown With {.Name = "DistanceNumericUpDown", .DecimalPlaces = 1, .Maximum = 100000, .Width = 180, .Value = 100}
+    Private WithEvents mSave As New Button With {.Text = "Save", .Name = "SaveButton"}
 
     Public Sub New()
         Text = My.Resources.ImageScalingCalString

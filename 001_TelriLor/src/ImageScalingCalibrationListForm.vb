@@ -5,6 +5,7 @@ Friend Class ImageScalingCalibrationListForm
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        ImageScalingCalibrationDataGridView.AutoGenerateColumns = False
 
     End Sub
 
@@ -18,7 +19,7 @@ Friend Class ImageScalingCalibrationListForm
     End Sub
     Private Sub CheckNumberofCalibrations()
         'Check to see if there exists at least one ImageScalingCalibrationData
-        If gPMSystem_MasterDataSet.ImageScalingCalibration.Count = 0 Then
+        If PMSystem_MasterDataSet.ImageScalingCalibration.Count = 0 Then
             Dim thisform As New ImageScalingCalibrationForm
             thisform.MdiParent = MdiParent
             thisform.Show()
@@ -26,7 +27,7 @@ Friend Class ImageScalingCalibrationListForm
         End If
         ' Show does not wait for the new form to close, so this check usually still sees zero
         ' rows.
-        If gPMSystem_MasterDataSet.ImageScalingCalibration.Count = 0 Then DialogResult = DialogResult.Cancel
+        If PMSystem_MasterDataSet.ImageScalingCalibration.Count = 0 Then DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub ImageScalingCalibrationListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -47,6 +48,8 @@ Friend Class ImageScalingCalibrationListForm
         ' SetPriorityToPrevious can restore it.
         ImageScalingCalibrationTableAdapter.Fill(PMSystem_MasterDataSet.ImageScalingCalibration)
         SetPriorityToPrevious()
+        ' The grid shows the calibrations once they are read.
+        ImageScalingCalibrationDataGridView.DataSource = ImageScalingCalibrationBindingSource
         CheckNumberofCalibrations()
     End Sub
     Private Sub RefreshGrid()

@@ -200,7 +200,7 @@ Class MultiAreaColorCalibrationForm
 #Region "Save Configuration"
     Public ReadOnly Property NewColorCalID As Integer
         Get
-
+            Return ColorCalID
         End Get
     End Property
 

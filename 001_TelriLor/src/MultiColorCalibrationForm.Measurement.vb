@@ -127,6 +127,15 @@ Partial Friend Class MultiColorCalibrationForm
     End Property
 
     ''' <summary>
+    ''' The calibration made (without matrices until Calibrate is clicked).
+    ''' </summary>
+    Friend ReadOnly Property ColorCalibration As ColorCalibration
+        Get
+            Return NewColorCalibration
+        End Get
+    End Property
+
+    ''' <summary>
     ''' The images through the setup's green, red or blue filter, one for each ND filter position
     ''' the camera's wheel has (indexed by ND position; Nothing where there is no ND filter).
     ''' </summary>

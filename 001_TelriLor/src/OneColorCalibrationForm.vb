@@ -625,7 +625,8 @@ Partial Class OneColorCalibrationForm
             Dim XBBrightness(mMeasurementSetup.NumFilters - 1) As Single
 
             ' The four brightness arrays are sized from NumFilters, which SetCaptureFilters set to
-            ' 6, so each has indexes 0 to 5, all zero.
+            ' 6, so each has indexes 0 to 5; the readings of the reference fill them.
+            Call ReadReferenceBrightness(RedBrightness, GreenBrightness, BlueBrightness, XBBrightness)
             If DoFourFilterCal Then
 
                 ' Create the Red, Green, Blue, and XB Filter One Color Calibration

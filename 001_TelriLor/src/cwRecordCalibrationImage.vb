@@ -41,6 +41,10 @@ Friend Class cwRecordCalibrationImage
     End Function
 
     Private Sub cwRecordCalibrationImage_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        butRecordImage.Text = "Record image"
+        PauseCheckBox.Text = "Pause between ND filters"
+        PauseCheckBox.Checked = cwUserSettings.PauseBetweenNDs
+        Panel1.Visible = True
     End Sub
 
     Private Sub cwRecordCalibrationImage_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize

@@ -25,6 +25,16 @@ Public Class ColorCalibration
     End Sub
 
     ''' <summary>
+    ''' The matrices of the calibration, as stored (Calibrations.WriteColorCalibrationToDatabase in
+    ''' TelriLor writes them).
+    ''' </summary>
+    Public ReadOnly Property ColorMatrices As IEnumerable(Of ColorMatrix)
+        Get
+            Return mMatrices.Values
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Returns a copy of the matrix stored under Key, so a caller may normalize it without changing
     ''' the calibration. A key with no matrix raises KeyNotFoundException naming the key.
     ''' </summary>

@@ -81,6 +81,9 @@ Namespace System.Data.SqlServerCe
                         Return DbType.Guid
                     Case SqlDbType.Image, SqlDbType.VarBinary, SqlDbType.Binary, SqlDbType.Timestamp
                         Return DbType.Binary
+                    Case SqlDbType.Variant
+                        ' A variant is stored as the type of its value.
+                        Return DbType.Object
                     Case Else
                         Return DbType.String
                 End Select

@@ -253,11 +253,49 @@ Namespace Calibration
         End Property
         Private Sub ReadCalibrationDB()
 
-            SQL_DBClass.RaiseError("code to Read flat Field Cal from database not yet written")
+            Using calibrations As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationTableAdapter,
+                  images As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationImageTableAdapter
+                Dim table As PMSystem_MasterDataSet.FlatFieldCalibrationDataTable = calibrations.GetDataByFlatFieldID(mCalibrationID)
+                If table.Rows.Count = 0 Then
+                    SQL_DBClass.RaiseError("Flat field calibration " & CStr(mCalibrationID) & " is not in the database")
+                    Return
+                End If
+                Dim row As DataRow = table.Rows(0)
+                Dim value As Func(Of String, Single) = Function(column) If(IsDBNull(row(column)), 0.0F, CSng(row(column)))
+                mCalibrationDesc = If(IsDBNull(row("CalibrationDesc")), "", CStr(row("CalibrationDesc")))
+                mCalibrationNotes = If(IsDBNull(row("CalibrationNotes")), "", CStr(row("CalibrationNotes")))
+                mLensSetID = CInt(value("LensSetID"))
+                mCamOffsetHoriz = value("CamOffsetHoriz")
+                mCamOffsetVert = value("CamOffsetVert")
+                mScreenRadius = value("ScreenRadius")
+                mCameraDist = value("CameraDistance")
+                mfNumber = value("fNumber")
+                mHorzBinLevel = CInt(value("HorzBinLevel"))
+                mVertBinLevel = CInt(value("VertBinLevel"))
+                mSourceDist = value("SourceDist")
+                mSourceDia = value("SourceDia")
+                mCalOffsetHorz = value("CalOffsetHorz")
+                mCalOffsetVert = value("CalOffsetVert")
+                mDUTDistance = value("DUTDistance")
+                mDistanceUnit = CType(CInt(value("DistanceUnit")), DistanceUnitType)
+                mCameraID = CInt(value("CameraID"))
+                mNbrAveraged = CInt(value("NbrAveraged"))
+                mScaleFactorCol = value("ScaleFactorCol")
+                mScaleFactorRow = value("ScaleFactorRow")
+                mSpectralResponse = CType(CInt(value("SpectralResponse")), SpectralResponseType)
+                mPhotometricUnit = CType(CInt(value("PhotometricUnit")), PhotometricUnitType)
+                FlatFieldCalImages.Clear()
+                For Each image As DataRow In images.GetFlatFieldCalibrationImages(mCalibrationID).Rows
+                    If IsDBNull(image("Bitmap")) Then Continue For
+                    FlatFieldCalImages(ImageKey(CInt(image("pmtcfID")), CInt(image("pmndfID")))) = ImageFromBytes(CType(image("Bitmap"), Byte()), CShort(image("pmtcfID")), CShort(image("pmndfID")))
+                Next
+            End Using
 
         End Sub
         Friend Function GetCalibrationImage(ByVal ColorFilterPosition As Integer, ByVal NDFilterPosition As Integer) As RiImageF
 
+            Dim image As RiImageF = Nothing
+            If FlatFieldCalImages.TryGetValue(ImageKey(ColorFilterPosition, NDFilterPosition), image) Then Return image
             Return New RiImageF
 
         End Function
@@ -268,14 +306,49 @@ Namespace Calibration
             changeTables(0) = "CalibrationSets"
             changeTables(1) = "CalibrationImage"
 
+            Using calibrations As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationTableAdapter
+                calibrations.Insert(mCalibrationDesc, mLensSetID, mCamOffsetHoriz, mCamOffsetVert, mScreenRadius, mCameraDist, mfNumber, 1.0F, CShort(mHorzBinLevel), CShort(mVertBinLevel),
+                                    mSourceDist, mSourceDia, mCalOffsetHorz, mCalOffsetVert, mDUTDistance, CShort(mDistanceUnit), mCameraID, 0S, Now, mCalibrationNotes, mNbrAveraged, 0S,
+                                    mScaleFactorCol, mScaleFactorRow, 1.0, CShort(mSpectralResponse), CShort(mPhotometricUnit))
+                mCalibrationID = CInt(calibrations.GetLastCalibrationID)
+            End Using
+            CalibrationID = mCalibrationID
+
             SaveCalibrationImagesDB(mCalibrationID)
 
         End Sub
         Friend Sub LoadCalibrationList(ByVal CalibrationImageList As List(Of RiImageF))
-
+            ' Each image becomes its filter's and ND filter's flat field: the image relative to the
+            ' mean of its central tenth, so dividing an image by it evens out the fall-off.
+            FlatFieldCalImages.Clear()
+            For Each image As RiImageF In CalibrationImageList
+                Dim center As New Rectangle(CInt(image.NbrCols * 0.45), CInt(image.NbrRows * 0.45), Math.Max(1, image.NbrCols \ 10), Math.Max(1, image.NbrRows \ 10))
+                Dim mean As Single = image.GetBlockAverage(center)
+                Dim flat As RiImageF = image * If(mean = 0, 1.0F, 1.0F / mean)
+                flat.FilterPosition = image.FilterPosition
+                flat.FilterPositionND = image.FilterPositionND
+                flat.Exposure = image.Exposure
+                FlatFieldCalImages(ImageKey(image.FilterPosition, image.FilterPositionND)) = flat
+            Next
         End Sub
         Private Sub SaveCalibrationImagesDB(ByVal CalibrationID As Integer)
-
+            Using images As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationImageTableAdapter
+                Dim table As New PMSystem_MasterDataSet.FlatFieldCalibrationImageDataTable
+                For Each image As RiImageF In FlatFieldCalImages.Values
+                    Dim row As DataRow = table.NewRow
+                    row("pmttffID") = CalibrationID
+                    row("pmtcfID") = image.FilterPosition
+                    row("pmndfID") = image.FilterPositionND
+                    row("BitmapID") = CalibrationID * 1000 + table.Rows.Count
+                    row("BackgroundCalibrationID") = 0
+                    row("pmrtID") = 0
+                    row("FocusScore") = 0.0
+                    row("Bitmap") = ImageToBytes(image)
+                    row("datetimeUTC") = Date.UtcNow
+                    table.Rows.Add(row)
+                Next
+                images.Update(table)
+            End Using
         End Sub
         ''' <summary>
         ''' Called only from New. Re-running it resets every setting, including ID and description,
@@ -324,6 +397,45 @@ Namespace Calibration
             Initialize()
 
         End Sub
+
+        ''' <summary>
+        ''' The flat field calibration with the ID, read from the system master database.
+        ''' </summary>
+        Friend Sub New(ByVal CalibrationID As Integer)
+            Initialize()
+            mCalibrationID = CalibrationID
+            ReadCalibrationDB()
+        End Sub
+
+        Private Shared Function ImageKey(ByVal ColorFilterPosition As Integer, ByVal NDFilterPosition As Integer) As String
+            Return CStr(ColorFilterPosition) & "," & CStr(NDFilterPosition)
+        End Function
+
+        ''' <summary>
+        ''' An image as stored: its number of columns and rows, then its pixels row by row.
+        ''' </summary>
+        Private Shared Function ImageToBytes(ByVal Image As RiImageF) As Byte()
+            Dim pixels(,) As Single = Image.GetImageArray
+            Dim bytes((pixels.Length + 2) * 4 - 1) As Byte
+            BitConverter.GetBytes(pixels.GetLength(0)).CopyTo(bytes, 0)
+            BitConverter.GetBytes(pixels.GetLength(1)).CopyTo(bytes, 4)
+            For row As Integer = 0 To pixels.GetUpperBound(1)
+                For col As Integer = 0 To pixels.GetUpperBound(0)
+                    BitConverter.GetBytes(pixels(col, row)).CopyTo(bytes, 8 + (row * pixels.GetLength(0) + col) * 4)
+                Next
+            Next
+            Return bytes
+        End Function
+
+        Private Shared Function ImageFromBytes(ByVal Bytes() As Byte, ByVal ColorFilterPosition As Short, ByVal NDFilterPosition As Short) As RiImageF
+            Dim cols As Integer = BitConverter.ToInt32(Bytes, 0)
+            Dim rows As Integer = BitConverter.ToInt32(Bytes, 4)
+            Dim image As New RiImageF(cols, rows)
+            image.ReadRows(0, rows - 1, Bytes.Skip(8).ToArray)
+            image.FilterPosition = ColorFilterPosition
+            image.FilterPositionND = NDFilterPosition
+            Return image
+        End Function
     End Class
 
 

@@ -95,16 +95,26 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
+            Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+            SetUpAdapter(Me._adapter, Me.Connection, "MultiPointCal", "MultiPointCalID", True, New String() {"MultiPointCalID", "Description", "CalibrationDate", "StrayLight", "CameraID", "XScale", "YScale", "XOffset", "YOffset", "BinningX", "BinningY", "NbrPoints", "LensDistortionID", "Active", "InterpolateX", "InterpolateY"})
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
+            Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
+            Me._connection.ConnectionString = Global.TelriLor.My.MySettings.Default.PMSystem_MasterConnectionString
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            ' Param1 of the first query is the StrayLight flag: stray light or multi-point calibrations.
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                NewCommand(Me.Connection, "SELECT * FROM [MultiPointCal] WHERE [StrayLight] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "SELECT * FROM [MultiPointCal] WHERE [MultiPointCalID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "DELETE FROM [MultiPointCal] WHERE [MultiPointCalID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "SELECT MAX([MultiPointCalID]) FROM [MultiPointCal]")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -112,6 +122,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, true)>  _
         Public Overloads Overridable Function Fill(ByVal dataTable As PMSystem_MasterDataSet.MultiPointCalDataTable, ByVal Param1 As Global.System.Nullable(Of Boolean)) As Integer
+            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            Me.Adapter.SelectCommand.Parameters(0).Value = If(Param1.HasValue, CObj(Param1.Value), Global.System.DBNull.Value)
+            If Me.ClearBeforeFill Then dataTable.Clear
+            Return Me.Adapter.Fill(dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -119,6 +133,11 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], true)>  _
         Public Overloads Overridable Function GetMultiPointCalData(ByVal Param1 As Global.System.Nullable(Of Boolean)) As PMSystem_MasterDataSet.MultiPointCalDataTable
+            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            Me.Adapter.SelectCommand.Parameters(0).Value = If(Param1.HasValue, CObj(Param1.Value), Global.System.DBNull.Value)
+            Dim dataTable As New PMSystem_MasterDataSet.MultiPointCalDataTable()
+            Me.Adapter.Fill(dataTable)
+            Return dataTable
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -126,6 +145,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overloads Overridable Function FillByMultiPointCalID(ByVal dataTable As PMSystem_MasterDataSet.MultiPointCalDataTable, ByVal Param1 As Integer) As Integer
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
+            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
+            If Me.ClearBeforeFill Then dataTable.Clear
+            Return Me.Adapter.Fill(dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -133,30 +156,39 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetDataByMultiPointCalID(ByVal Param1 As Integer) As PMSystem_MasterDataSet.MultiPointCalDataTable
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
+            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
+            Dim dataTable As New PMSystem_MasterDataSet.MultiPointCalDataTable()
+            Me.Adapter.Fill(dataTable)
+            Return dataTable
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataTable As PMSystem_MasterDataSet.MultiPointCalDataTable) As Integer
+            Return Me.Adapter.Update(dataTable)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataSet As PMSystem_MasterDataSet) As Integer
+            Return Me.Adapter.Update(dataSet, "MultiPointCal")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRow As Global.System.Data.DataRow) As Integer
+            Return Me.Adapter.Update(New Global.System.Data.DataRow() {dataRow})
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRows() As Global.System.Data.DataRow) As Integer
+            Return Me.Adapter.Update(dataRows)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -164,6 +196,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, true)>  _
         Public Overloads Overridable Function Delete(ByVal p1 As Integer) As Integer
+            Me.Adapter.DeleteCommand.Parameters(0).Value = p1
+            Return Execute(Me.Adapter.DeleteCommand)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -171,6 +205,22 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Insert, true)>  _
         Public Overloads Overridable Function Insert(ByVal p1 As String, ByVal p2 As Global.System.Nullable(Of Date), ByVal p3 As Global.System.Nullable(Of Boolean), ByVal p4 As Global.System.Nullable(Of Integer), ByVal p5 As Global.System.Nullable(Of Single), ByVal p6 As Global.System.Nullable(Of Single), ByVal p7 As Global.System.Nullable(Of Single), ByVal p8 As Global.System.Nullable(Of Single), ByVal p9 As Global.System.Nullable(Of Integer), ByVal p10 As Global.System.Nullable(Of Integer), ByVal p11 As Short, ByVal p12 As Global.System.Nullable(Of Integer), ByVal p13 As Global.System.Nullable(Of Boolean), ByVal p14 As Global.System.Nullable(Of Boolean), ByVal p15 As Global.System.Nullable(Of Boolean)) As Integer
+            Me.Adapter.InsertCommand.Parameters(0).Value = If(CObj(p1), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(1).Value = If(CObj(p2), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(2).Value = If(CObj(p3), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(3).Value = If(CObj(p4), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(4).Value = If(CObj(p5), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(5).Value = If(CObj(p6), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(6).Value = If(CObj(p7), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(7).Value = If(CObj(p8), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(8).Value = If(CObj(p9), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(9).Value = If(CObj(p10), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(10).Value = If(CObj(p11), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(11).Value = If(CObj(p12), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(12).Value = If(CObj(p13), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(13).Value = If(CObj(p14), Global.System.DBNull.Value)
+            Me.Adapter.InsertCommand.Parameters(14).Value = If(CObj(p15), Global.System.DBNull.Value)
+            Return Execute(Me.Adapter.InsertCommand)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -178,6 +228,23 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, true)>  _
         Public Overloads Overridable Function Update(ByVal p1 As String, ByVal p2 As Global.System.Nullable(Of Date), ByVal p3 As Global.System.Nullable(Of Boolean), ByVal p4 As Global.System.Nullable(Of Integer), ByVal p5 As Global.System.Nullable(Of Single), ByVal p6 As Global.System.Nullable(Of Single), ByVal p7 As Global.System.Nullable(Of Single), ByVal p8 As Global.System.Nullable(Of Single), ByVal p9 As Global.System.Nullable(Of Integer), ByVal p10 As Global.System.Nullable(Of Integer), ByVal p11 As Short, ByVal p12 As Global.System.Nullable(Of Integer), ByVal p13 As Global.System.Nullable(Of Boolean), ByVal p14 As Global.System.Nullable(Of Boolean), ByVal p15 As Global.System.Nullable(Of Boolean), ByVal p16 As Integer) As Integer
+            Me.Adapter.UpdateCommand.Parameters(0).Value = If(CObj(p1), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(1).Value = If(CObj(p2), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(2).Value = If(CObj(p3), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(3).Value = If(CObj(p4), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(4).Value = If(CObj(p5), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(5).Value = If(CObj(p6), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(6).Value = If(CObj(p7), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(7).Value = If(CObj(p8), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(8).Value = If(CObj(p9), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(9).Value = If(CObj(p10), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(10).Value = If(CObj(p11), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(11).Value = If(CObj(p12), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(12).Value = If(CObj(p13), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(13).Value = If(CObj(p14), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(14).Value = If(CObj(p15), Global.System.DBNull.Value)
+            Me.Adapter.UpdateCommand.Parameters(15).Value = If(CObj(p16), Global.System.DBNull.Value)
+            Return Execute(Me.Adapter.UpdateCommand)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -185,12 +252,15 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMultiPointCalID(ByVal Param1 As Integer) As Integer
+            Me.CommandCollection(2).Parameters(0).Value = Param1
+            Return Execute(Me.CommandCollection(2))
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function GetLastMultiPointCalID() As Object
+            Return Scalar(Me.CommandCollection(3))
         End Function
     End Class
     
@@ -286,16 +356,27 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
+            Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+            SetUpAdapter(Me._adapter, Me.Connection, "MeasurementSetup", "MeasurementSetupID", True, New String() {"MeasurementSetupID", "Description", "ModelNumber", "Notes", "LastChangedDate", "BinningX", "BinningY", "DigitizingSpeed", "DarkImageOptions", "ExposureLimitMethod", "SubFrameX", "SubFrameY", "SubFrameWidth", "SubFrameHeight", "CaptureFilters", "ExposureTimes", "FixedExposureTimes", "NDFilterPositions", "ThresholdFilters", "UseFixedExposureTimes", "AutoAdjustExposure", "NbrFramesToAverage", "NbrDarkFramesToAverage", "ColorCalID", "FlatFieldID", "ImageScalingCalibrationID", "LensDistortionID", "MultiPointID", "StrayLightID", "ColorShiftCorrectionID", "DistanceUnit", "DUTDistance", "GoniometerType", "PhotometricUnit", "SpectralResponse", "FluxScalingFactor", "SourceRatedFlux", "MakeIntensity", "Mirror", "Flip", "Transpose", "CropThreshhold", "CropThresholdType", "RequestDescription", "SaveinDatabase", "CanCancelCapture", "ShowBitmap", "ShowAnalysisForm", "Show3dPlot", "ShowCIEColorChart", "ShowCrossSectionGraph", "ShowHistogram", "ShowIsometricPlot", "ShowStatusForm", "WaitForExternalTrigger", "TriggerOut", "ExposureDelay", "TriggerOutDelay", "ExposureShowOverLimitMessage", "ApplyRADA", "RemoveMoire", "ShutterDoubleSweep", "WashMeasurement"})
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
+            Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
+            Me._connection.ConnectionString = Global.TelriLor.My.MySettings.Default.PMSystem_MasterConnectionString
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                NewCommand(Me.Connection, "SELECT * FROM [MeasurementSetup]"),
+                NewCommand(Me.Connection, "SELECT * FROM [MeasurementSetup] WHERE [MeasurementSetupID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "SELECT COUNT(*) FROM [MeasurementSetup] WHERE [MeasurementSetupID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "DELETE FROM [MeasurementSetup] WHERE [Description] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "DELETE FROM [MeasurementSetup] WHERE [MeasurementSetupID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "SELECT MAX([MeasurementSetupID]) FROM [MeasurementSetup]")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -303,6 +384,9 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, true)>  _
         Public Overloads Overridable Function Fill(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable) As Integer
+            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            If Me.ClearBeforeFill Then dataTable.Clear
+            Return Me.Adapter.Fill(dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -310,6 +394,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], true)>  _
         Public Overloads Overridable Function GetMeasurementSetupData() As PMSystem_MasterDataSet.MeasurementSetupDataTable
+            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            Dim dataTable As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
+            Me.Adapter.Fill(dataTable)
+            Return dataTable
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -317,6 +405,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overloads Overridable Function FillMeasurementSetupByID(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable, ByVal Param1 As Integer) As Integer
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
+            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
+            If Me.ClearBeforeFill Then dataTable.Clear
+            Return Me.Adapter.Fill(dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -324,30 +416,39 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetMeasurementSetupDataByID(ByVal Param1 As Integer) As PMSystem_MasterDataSet.MeasurementSetupDataTable
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
+            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
+            Dim dataTable As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
+            Me.Adapter.Fill(dataTable)
+            Return dataTable
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable) As Integer
+            Return Me.Adapter.Update(dataTable)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataSet As PMSystem_MasterDataSet) As Integer
+            Return Me.Adapter.Update(dataSet, "MeasurementSetup")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRow As Global.System.Data.DataRow) As Integer
+            Return Me.Adapter.Update(New Global.System.Data.DataRow() {dataRow})
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRows() As Global.System.Data.DataRow) As Integer
+            Return Me.Adapter.Update(dataRows)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -355,6 +456,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, true)>  _
         Public Overloads Overridable Function Delete(ByVal p1 As Integer) As Integer
+            Me.Adapter.DeleteCommand.Parameters(0).Value = p1
+            Return Execute(Me.Adapter.DeleteCommand)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -375,6 +478,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function CountMSforMSID(ByVal Param1 As Integer) As Object
+            Me.CommandCollection(2).Parameters(0).Value = Param1
+            Return Scalar(Me.CommandCollection(2))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -382,6 +487,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementSetupDescription(ByVal Param1 As String) As Integer
+            Me.CommandCollection(3).Parameters(0).Value = Param1
+            Return Execute(Me.CommandCollection(3))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -389,12 +496,15 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementSetupID(ByVal Param1 As Integer) As Integer
+            Me.CommandCollection(4).Parameters(0).Value = Param1
+            Return Execute(Me.CommandCollection(4))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function GetMeasurementSetupID() As Object
+            Return Scalar(Me.CommandCollection(5))
         End Function
     End Class
     

@@ -126,6 +126,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
             tableMapping.ColumnMappings.Add("a55", "a55")
             tableMapping.ColumnMappings.Add("pmccID", "pmccID")
             Me._adapter.TableMappings.Add(tableMapping)
+            SetUpAdapter(Me._adapter, Me.Connection, "ColorMatrices", "pmcmID", True, New String() {"pmcmID", "colorMatrixName", "a11", "a12", "a13", "a14", "a15", "a21", "a22", "a23", "a24", "a25", "a31", "a32", "a33", "a34", "a35", "a41", "a42", "a43", "a44", "a45", "a51", "a52", "a53", "a54", "a55", "pmccID"})
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -138,7 +139,9 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
-            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(-1) {}
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                NewCommand(Me.Connection, "SELECT * FROM [ColorMatrices]"),
+                NewCommand(Me.Connection, "SELECT * FROM [ColorMatrices] WHERE [pmccID] = @Param1", "Param1")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -728,6 +731,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
             tableMapping.ColumnMappings.Add("Bitmap", "Bitmap")
             tableMapping.ColumnMappings.Add("datetimeUTC", "datetimeUTC")
             Me._adapter.TableMappings.Add(tableMapping)
+            ' An image is identified by its BitmapID.
+            SetUpAdapter(Me._adapter, Me.Connection, "FlatFieldCalibrationImage", "BitmapID", False, New String() {"pmttffID", "pmtcfID", "pmndfID", "BitmapID", "BackgroundCalibrationID", "pmrtID", "FocusScore", "Bitmap", "datetimeUTC"})
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -740,7 +745,9 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
-            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(-1) {}
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                NewCommand(Me.Connection, "SELECT * FROM [FlatFieldCalibrationImage] WHERE [pmttffID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "SELECT * FROM [FlatFieldCalibrationImage] WHERE [pmttffID] = @Param1 AND [pmtcfID] = @Param2 AND [pmndfID] = @Param3", "Param1", "Param2", "Param3")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

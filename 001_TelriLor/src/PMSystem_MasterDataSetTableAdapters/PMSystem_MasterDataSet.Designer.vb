@@ -96,16 +96,31 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
+            Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+            ' WillDeleteSw is left to the table's default ('n') when a calibration is inserted.
+            SetUpAdapter(Me._adapter, Me.Connection, "FlatFieldCalibration", "ID", True, New String() {"ID", "CalibrationDesc", "LensSetID", "CamOffsetHoriz", "CamOffsetVert", "ScreenRadius", "CameraDistance", "fNumber", "ExposureFactor", "HorzBinLevel", "VertBinLevel", "SourceDist", "SourceDia", "CalOffsetHorz", "CalOffsetVert", "DUTDistance", "DistanceUnit", "CameraID", "MeasurementType", "CalibrationDate", "CalibrationNotes", "NbrAveraged", "FFImageType", "ScaleFactorCol", "ScaleFactorRow", "LuminanceScaleFactor", "SpectralResponse", "PhotometricUnit"})
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
+            Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
+            Me._connection.ConnectionString = Global.TelriLor.My.MySettings.Default.PMSystem_MasterConnectionString
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Const AllColumns As String = "SELECT * FROM [FlatFieldCalibration]"
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                NewCommand(Me.Connection, AllColumns), NewCommand(Me.Connection, AllColumns),
+                NewCommand(Me.Connection, AllColumns & " WHERE [CalibrationDesc] = @Param1", "Param1"),
+                NewCommand(Me.Connection, AllColumns & " WHERE [ID] = @Param1", "Param1"), NewCommand(Me.Connection, AllColumns & " WHERE [ID] = @Param1", "Param1"),
+                NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @FFImageType AND [LensSetID] = @LensSetID", "FFImageType", "LensSetID"),
+                NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @FFImageType AND [LensSetID] = @LensSetID", "FFImageType", "LensSetID"),
+                NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @Param1", "Param1"), NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @Param1", "Param1"),
+                NewCommand(Me.Connection, "SELECT MAX([ID]) FROM [FlatFieldCalibration]"),
+                NewCommand(Me.Connection, "UPDATE [FlatFieldCalibration] SET [CalibrationDesc] = @CalibrationDesc, [CalibrationNotes] = @CalibrationNotes WHERE [ID] = @CalibrationID", "CalibrationDesc", "CalibrationNotes", "CalibrationID")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -625,15 +640,15 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, false)>  _
         Public Overloads Overridable Function UpdateFFCalibrationEditableFields(ByVal CalibrationDesc As String, ByVal CalibrationNotes As String, ByVal CalibrationID As Integer) As Integer
-            Me.Adapter.UpdateCommand.Parameters(0).Value = CType(CalibrationDesc,String)
-            Me.Adapter.UpdateCommand.Parameters(1).Value = CType(CalibrationNotes,String)
-            Me.Adapter.UpdateCommand.Parameters(2).Value = CType(CalibrationID,Integer)
-            Me.Adapter.UpdateCommand.Connection.Open
+            Me.CommandCollection(10).Parameters(0).Value = CType(CalibrationDesc,String)
+            Me.CommandCollection(10).Parameters(1).Value = CType(CalibrationNotes,String)
+            Me.CommandCollection(10).Parameters(2).Value = CType(CalibrationID,Integer)
+            Me.CommandCollection(10).Connection.Open
             Try 
-                Dim returnValue As Integer = Me.Adapter.UpdateCommand.ExecuteNonQuery
+                Dim returnValue As Integer = Me.CommandCollection(10).ExecuteNonQuery
                 Return returnValue
             Finally
-                Me.Adapter.UpdateCommand.Connection.Close
+                Me.CommandCollection(10).Connection.Close
             End Try
         End Function
     End Class
