@@ -21,6 +21,7 @@ Partial Class AdaptiveSelectColorCalibrationForm
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AdaptiveSelectColorCalibrationForm))
+        Me.RiBitmapCtl1 = New SybeRio.RiBitmapCtl()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.DescriptionTextBox = New System.Windows.Forms.TextBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
@@ -377,6 +378,13 @@ Partial Class AdaptiveSelectColorCalibrationForm
         'AdaptiveSelectColorCalibrationForm
         '
         resources.ApplyResources(Me, "$this")
+        '
+        'RiBitmapCtl1
+        '
+        Me.RiBitmapCtl1.Dock = System.Windows.Forms.DockStyle.Right
+        Me.RiBitmapCtl1.Name = "RiBitmapCtl1"
+        Me.RiBitmapCtl1.Size = New System.Drawing.Size(400, 400)
+        Me.Controls.Add(Me.RiBitmapCtl1)
         Me.Controls.Add(Me.Help_Button)
         Me.Controls.Add(Me.GroupBox7)
         Me.Controls.Add(Me.GroupBox6)

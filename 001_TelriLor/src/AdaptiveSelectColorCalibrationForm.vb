@@ -60,6 +60,12 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
     'Create Color Objects
     'read the number of colors from the UserProperties
     mNumberColors = Globals.LicenseMgr.UserProperties.NumColors
+    ' The form starts with three colors; a licence granting fewer stops it here.
+    If mNumberColors < 3 Then
+      MessageBox.Show(Me, "The licence grants " & CStr(mNumberColors) & " colors; the adaptive color calibration needs at least 3.", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+      BeginInvoke(New MethodInvoker(AddressOf Close))
+      Return
+    End If
     ' Value is set to 3 just below, and NumericUpDown throws when a value falls outside Minimum to
     ' Maximum, so a licensed NumColors below 3 fails here.
     NumberColorNumericUpDown.Maximum = CDec(mNumberColors)

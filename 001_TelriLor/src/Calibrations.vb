@@ -1080,7 +1080,71 @@ Public Class Calibrations
     ''' </summary>
     Friend Function PutDotsintoOrderedArray(ByVal RiImageFObj As SybeRio.RiImageF, ByVal ClusterSize As Integer, ByVal MinSize As Integer, ByVal ThresholdValue As Single, ByRef DefectListReturned As List(Of SybeRioCS.Defect), Optional ByVal WhiteDots As Boolean = False) As System.Drawing.PointF(,)
 
-        Return Nothing
+        ' The dots: groups of pixels darker (brighter for white dots) than ThresholdValue on a scale
+        ' of 0 to 255 of the brightest pixel, pixels within ClusterSize of each other belonging to
+        ' one group, of at least MinSize pixels.
+        Dim pixels(,) As Single = RiImageFObj.GetImageArray
+        Dim cols As Integer = pixels.GetLength(0)
+        Dim rows As Integer = pixels.GetLength(1)
+        Dim brightest As Single = Single.MinValue
+        For Each value As Single In pixels
+            brightest = Math.Max(brightest, value)
+        Next
+        Dim limit As Single = brightest * ThresholdValue / 255
+        Dim inDot(cols - 1, rows - 1) As Boolean
+        For col As Integer = 0 To cols - 1
+            For row As Integer = 0 To rows - 1
+                inDot(col, row) = If(WhiteDots, pixels(col, row) > limit, pixels(col, row) < limit)
+            Next
+        Next
+        Dim reach As Integer = Math.Max(1, ClusterSize)
+        DefectListReturned = New List(Of SybeRioCS.Defect)
+        Dim seen(cols - 1, rows - 1) As Boolean
+        For col As Integer = 0 To cols - 1
+            For row As Integer = 0 To rows - 1
+                If Not inDot(col, row) OrElse seen(col, row) Then Continue For
+                Dim members As New List(Of Point)
+                Dim pending As New Stack(Of Point)
+                pending.Push(New Point(col, row))
+                seen(col, row) = True
+                While pending.Count > 0
+                    Dim pixel As Point = pending.Pop
+                    members.Add(pixel)
+                    For x As Integer = Math.Max(0, pixel.X - reach) To Math.Min(cols - 1, pixel.X + reach)
+                        For y As Integer = Math.Max(0, pixel.Y - reach) To Math.Min(rows - 1, pixel.Y + reach)
+                            If inDot(x, y) AndAlso Not seen(x, y) Then
+                                seen(x, y) = True
+                                pending.Push(New Point(x, y))
+                            End If
+                        Next
+                    Next
+                End While
+                If members.Count < MinSize Then Continue For
+                Dim dot As New SybeRioCS.Defect
+                dot.PixelList = members
+                dot.Centroid = New PointF(CSng(members.Average(Function(member) member.X)), CSng(members.Average(Function(member) member.Y)))
+                dot.BoundingBox = Rectangle.FromLTRB(members.Min(Function(member) member.X), members.Min(Function(member) member.Y), members.Max(Function(member) member.X) + 1, members.Max(Function(member) member.Y) + 1)
+                DefectListReturned.Add(dot)
+            Next
+        Next
+        If DefectListReturned.Count = 0 Then Return New PointF(-1, -1) {}
+
+        ' Ordered into rows: a dot further down than half the dots' spacing starts a new row.
+        Dim centroids As List(Of PointF) = DefectListReturned.Select(Function(dot) dot.Centroid).OrderBy(Function(centroid) centroid.Y).ToList
+        Dim spacing As Double = If(centroids.Count < 2, 1, centroids.Select(Function(a) centroids.Where(Function(b) b <> a).Min(Function(b) Math.Sqrt((a.X - b.X) ^ 2 + (a.Y - b.Y) ^ 2))).OrderBy(Function(d) d).ElementAt(centroids.Count \ 2))
+        Dim gridRows As New List(Of List(Of PointF))
+        For Each centroid As PointF In centroids
+            If gridRows.Count = 0 OrElse centroid.Y - gridRows.Last.First.Y > spacing / 2 Then gridRows.Add(New List(Of PointF))
+            gridRows.Last.Add(centroid)
+        Next
+        Dim ordered(gridRows.Max(Function(gridRow) gridRow.Count) - 1, gridRows.Count - 1) As PointF
+        For j As Integer = 0 To gridRows.Count - 1
+            Dim sorted As List(Of PointF) = gridRows(j).OrderBy(Function(centroid) centroid.X).ToList
+            For i As Integer = 0 To sorted.Count - 1
+                ordered(i, j) = sorted(i)
+            Next
+        Next
+        Return ordered
 
     End Function
 

@@ -462,6 +462,10 @@ Class LuminanceScalingForm
         Return rc
     End Function
 
+    Private Sub CreateCalibrationButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateCalibrationButton.Click
+        CreateCalibrationButton_ClickExtracted(True)
+    End Sub
+
     'OBJ:  To give the option to add color filters, color cal, and color profiles in the
     '       Color Calibration Group Box of the Luminance Dialog Setup
     Private Sub CreateCalibrationButton_ClickExtracted(ByVal NewCal As Boolean)

@@ -134,6 +134,26 @@ Partial Public Class MeasurementSetup
     End Sub
 
     ''' <summary>
+    ''' The setup a calibration takes its images with: this one or, when it takes no filter, a copy
+    ''' taking the camera's green, red and blue filters; exposures that bring the brightest pixels
+    ''' near saturation are set when the setup adjusts them itself or has none for a filter taken.
+    ''' </summary>
+    Friend Function CalibrationCaptureSetup() As MeasurementSetup
+        Dim setup As MeasurementSetup = Me
+        If Not Enumerable.Range(0, mCaptureFilter.Length).Any(AddressOf FilterUsed) Then
+            setup = Clone()
+            Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
+            For Each position As Integer In {camera.GreenFilterPosition, camera.RedFilterPosition, camera.BlueFilterPosition}
+                If position < 0 OrElse position >= mCaptureFilter.Length Then Continue For
+                setup.mCaptureFilter(position) = True
+                setup.mNumFilters = Math.Max(setup.mNumFilters, position + 1)
+            Next
+        End If
+        If setup.AutoAdjustExposure OrElse Enumerable.Range(0, mCaptureFilter.Length).Any(Function(i) setup.FilterUsed(i) AndAlso setup.mExposureTime(i) <= 0) Then setup.SetOptimumExposureSettings(False)
+        Return setup
+    End Function
+
+    ''' <summary>
     ''' The filters taken, numbered from 1 as color calibrations number them.
     ''' </summary>
     Private Function ColorFilterArray() As Boolean() Implements IColorFilterSetup.ColorFilterArray

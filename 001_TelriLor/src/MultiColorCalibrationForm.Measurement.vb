@@ -127,6 +127,37 @@ Partial Friend Class MultiColorCalibrationForm
     End Property
 
     ''' <summary>
+    ''' The colors (by number in the Color column) whose reference and readings the form keeps.
+    ''' </summary>
+    Private Const MeasCompletedSlots As Integer = 17
+
+    ''' <summary>
+    ''' Measures the color numbered Primary at the centre of the image, on a detector of the form's
+    ''' size: its reference (x, y and luminance, a check measurement of the setup) and its readings
+    ''' through the green, red and blue filters at each ND filter position.
+    ''' </summary>
+    Private Sub MeasureReference(ByVal Primary As Integer)
+        Dim check As New PMMeasurement(mMeasurementSetup.Clone)
+        check.DoMeasurement()
+        Dim center As New Point(check.NbrCols \ 2, check.NbrRows \ 2)
+        Dim color As CIEColor = check.GetColor(New ROIRectangle(New Rectangle(center.X - CInt(mDetectorWidth / 2), center.Y - CInt(mDetectorHeight / 2), CInt(mDetectorWidth), CInt(mDetectorHeight))))
+        NewColorCalibration.GridRef(Primary) = New ColorXYY With {.XBar = color.Cx, .YBar = color.Cy, .ZBar = color.Y}
+
+        Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
+        Dim ndTaken() As Boolean = Nothing
+        Dim green(), red(), blue() As Single
+        With Calibrations.GetInstance
+            .GetColorCalibrationImages(mMeasurementSetup, ndTaken, GreenImages, RedImages, BlueImages, 0, camera.GreenFilterPosition, camera.RedFilterPosition, camera.BlueFilterPosition)
+            .GetColorBrightnessArrays(mMeasurementSetup, center, mDetectorSize, mDetectorWidth, mDetectorHeight, If(CircleRadioButton.Checked, 1, 0), GreenImages, RedImages, BlueImages, green, red, blue, UsePixelSum)
+        End With
+        For nd As Integer = 0 To Math.Min(green.Length, MaxNDPositions) - 1
+            PGreenBrightness(Primary, nd) = green(nd)
+            PRedBrightness(Primary, nd) = red(nd)
+            PBlueBrightness(Primary, nd) = blue(nd)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The calibration made (without matrices until Calibrate is clicked).
     ''' </summary>
     Friend ReadOnly Property ColorCalibration As ColorCalibration

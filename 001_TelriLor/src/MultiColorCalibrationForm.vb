@@ -114,12 +114,38 @@ Friend Class MultiColorCalibrationForm
     End Sub
 
 
-    Private Sub MultiColorCalibrationForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub MultiColorCalibrationForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+
+        RiBitmapCtl1.Cleanup()
 
     End Sub
 
 
-    Private Sub MultiColorCalibrationForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MultiColorCalibrationForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        ' Three colors to start with, numbered from 0 in the Color column.
+        SetupGrid()
+        mNumberColors = 3
+        NumberColorNumericUpDown.Value = mNumberColors
+        For i As Integer = 0 To mNumberColors - 1
+            ColorDataGridView.Rows.Add()
+            ColorDataGridView.Item(PrimaryColumn.Index, i).Value = i
+        Next
+        ReDim PGreenBrightness(MeasCompletedSlots - 1, MaxNDPositions - 1)
+        ReDim PRedBrightness(MeasCompletedSlots - 1, MaxNDPositions - 1)
+        ReDim PBlueBrightness(MeasCompletedSlots - 1, MaxNDPositions - 1)
+        SetupControlsForFilters()
+
+        ' The detector's size as the setup has it; changing it applies the detector.
+        WidthRiDouble.Value = mDetectorWidth
+        HeightRiDouble.Value = mDetectorHeight
+        SizeRiDouble.Value = mDetectorSize
+        AddHandler WidthRiDouble.ValueChanged, AddressOf Widthdetector_ValueChanged
+        AddHandler HeightRiDouble.ValueChanged, AddressOf Heightdetector_ValueChanged
+        AddHandler SizeRiDouble.ValueChanged, AddressOf Sizedetector_ValueChanged
+        AddHandler XLocationRiDouble.ValueChanged, AddressOf Locationdetector_ValueChanged
+        AddHandler YLocationRiDouble.ValueChanged, AddressOf Locationdetector_ValueChanged
+        ApplyDetector()
 
     End Sub
 
@@ -322,7 +348,7 @@ Friend Class MultiColorCalibrationForm
             If Not mMeasuredColor Is Nothing Then
                 mRefreshedSinceSpectro = False
             Else
-                mMeasuredColor = New RiImageF
+                MeasureCheck(mMeasurementSetup)
             End If
         End If
 
@@ -562,7 +588,34 @@ Friend Class MultiColorCalibrationForm
     End Function
 
 
-    Private Sub CreateCalibrationButton4Filter_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CreateCalibrationButton4Filter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Calibrate4FilterButton.Click
+
+        ' The matrix from the colors of the grid and their readings through the green, red and blue
+        ' filters (without ND filter), scaled to the luminance of the color ticked for it.
+        Dim description As String = DescriptionTextBox.Text
+        Dim luminancePrimary As Integer
+        Dim reference(2, Math.Max(0, MaxColorSteps - 1)) As Double
+        If Not ReadDataFromGrid(description, luminancePrimary, reference) Then luminancePrimary = -1
+        Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
+        Dim readings(Math.Max(0, MaxColorSteps - 1), MaxColorFilterPositions) As Single
+        Dim references(MaxColorSteps - 1) As ColorXYY
+        Dim luminanceColor As Integer = -1
+        For i As Integer = 0 To MaxColorSteps - 1
+            Dim primary As Integer = CInt(ColorDataGridView.Item(PrimaryColumn.Index, i).Value)
+            readings(i, camera.GreenFilterPosition + 1) = PGreenBrightness(primary, 0)
+            readings(i, camera.RedFilterPosition + 1) = PRedBrightness(primary, 0)
+            readings(i, camera.BlueFilterPosition + 1) = PBlueBrightness(primary, 0)
+            references(i) = New ColorXYY With {.XBar = CSng(reference(CxyYMeasurement.Cx, i)), .YBar = CSng(reference(CxyYMeasurement.Cy, i)), .ZBar = CSng(reference(CxyYMeasurement.Lum, i))}
+            If primary = luminancePrimary Then luminanceColor = i
+        Next
+        Dim filters As MeasurementSetup = mMeasurementSetup.Clone
+        For Each position As Integer In {camera.GreenFilterPosition, camera.RedFilterPosition, camera.BlueFilterPosition}
+            filters.CaptureFilter(position) = True
+            filters.NDFilterPosition(position) = 0
+        Next
+        NewColorCalibration.Name = DescriptionTextBox.Text
+        NewColorCalibration.Description = "Multi Color Calibration"
+        NewColorCalibration.AddMultiColorCalibration(readings, references, luminanceColor, filters)
 
     End Sub
 
@@ -740,6 +793,8 @@ Friend Class MultiColorCalibrationForm
             DrawReferencePoint()
 
         End With
+
+        MeasureReference(Primary)
 
     End Sub
 

@@ -27,30 +27,17 @@ Partial Public Class PMMeasurement
     End Property
 
     ''' <summary>
-    ''' Takes one image through each filter of the setup, with its ND filter and exposure time (set
-    ''' first by SetOptimumExposureSettings when the setup adjusts exposures itself or has none set),
-    ''' and makes the measurement from them with the standard color matrix (X from filter 2, Y from
-    ''' 1, Z from 3). A setup that takes no filter (a calibration's copy of a setup, which keeps no
-    ''' filters) is read through the camera's green, red and blue filters.
+    ''' Takes one image through each filter of the setup (as a calibration takes its images: see
+    ''' MeasurementSetup.CalibrationCaptureSetup), with its ND filter and exposure time, and makes
+    ''' the measurement from them with the standard color matrix (X from filter 2, Y from 1, Z from
+    ''' 3).
     ''' </summary>
     Public Sub DoMeasurement()
-        Dim setup As MeasurementSetup = mApplyMeasurementSetup
+        Dim setup As MeasurementSetup = mApplyMeasurementSetup.CalibrationCaptureSetup
         Dim used(Math.Min(setup.NumFilters, 6) - 1) As Boolean
         For i As Integer = 0 To used.Length - 1
             used(i) = setup.FilterState(i) = EnumRiResourceState.rs_enabled
         Next
-        If Not used.Contains(True) Then
-            Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
-            ReDim used(5)
-            For Each position As Integer In {camera.GreenFilterPosition, camera.RedFilterPosition, camera.BlueFilterPosition}
-                If position < 0 OrElse position >= used.Length Then Continue For
-                used(position) = True
-                setup.CaptureFilter(position) = True
-                setup.NumFilters = Math.Max(setup.NumFilters, position + 1)
-            Next
-        End If
-        Dim times() As Single = setup.Exposure
-        If setup.AutoAdjustExposure OrElse Enumerable.Range(0, used.Length).Any(Function(i) used(i) AndAlso times(i) <= 0) Then setup.SetOptimumExposureSettings(False)
         Dim taken() As RiImageF = setup.CaptureImages(used, 0, mFilterSaturated)
         Dim images(6) As RiImageF
         Array.Copy(taken, 0, images, 1, taken.Length)

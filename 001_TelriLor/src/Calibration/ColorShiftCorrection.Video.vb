@@ -62,12 +62,13 @@ Namespace Calibration
         End Sub
 
         ''' <summary>
-        ''' Takes a frame through each filter of the setup; the setup's image list then holds them,
-        ''' named after their filters.
+        ''' Takes a frame through each filter of the setup (as a calibration takes its images); the
+        ''' setup's image list then holds them, named after their filters.
         ''' </summary>
         Public Sub UpdateLiveVideo(ByVal MeasurementSetup As MeasurementSetup)
             Dim saturated() As Boolean = Nothing
-            _OriginalCapturedImagesF = MeasurementSetup.CaptureImages(MeasurementSetup.Filters, 0, saturated)
+            Dim capture As MeasurementSetup = MeasurementSetup.CalibrationCaptureSetup
+            _OriginalCapturedImagesF = capture.CaptureImages(capture.Filters, 0, saturated)
             MeasurementSetup.ImageList.Clear()
             Dim captured As New List(Of RiImage)
             For i As Integer = 0 To _OriginalCapturedImagesF.Length - 1

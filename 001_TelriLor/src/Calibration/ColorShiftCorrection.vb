@@ -30,6 +30,23 @@ Namespace Calibration
 
         Public Sub WritetoDatabase()
 
+            ' A new correction is first recorded in the ColorShiftCorrection table.
+            If mID = 0 Then
+                Using connection As SqlCeConnection = SQL_DBClass.OpenConnection(),
+                      command As SqlCeCommand = SQL_DBClass.NewCommand(connection, "INSERT INTO [ColorShiftCorrection] ([Description], [CameraID], [CalibrationDate], [ReferenceFilter], [NbrPoints]) VALUES (@Description, @CameraID, @CalibrationDate, @ReferenceFilter, @NbrPoints)")
+                    command.Parameters.AddWithValue("@Description", If(mDescription, ""))
+                    command.Parameters.AddWithValue("@CameraID", CameraInformationCls.GetInstance.CameraID)
+                    command.Parameters.AddWithValue("@CalibrationDate", Now)
+                    command.Parameters.AddWithValue("@ReferenceFilter", mReferenceFilter)
+                    command.Parameters.AddWithValue("@NbrPoints", DotPositions(ReferenceFilter).Length)
+                    command.ExecuteNonQuery()
+                    command.CommandText = "SELECT MAX([ID]) FROM [ColorShiftCorrection]"
+                    command.Parameters.Clear()
+                    mID = CInt(command.ExecuteScalar)
+                End Using
+                mLastChangedDate = Now
+            End If
+
             ' The Boolean picks which pair is stored: False with the X curves, True with the Y
             ' curves. Each pair is row 10 of filters 1 and 2 measured against the reference
             ' filter.
@@ -191,13 +208,18 @@ Namespace Calibration
         End Function
 
         Private Function GetXCrv(ByVal Dots1 As PointF(,), ByVal Dots2 As PointF(,), ByVal RowIndex As Integer) As PointF()
-
+            Return GAImageFileDBClass.GetXCrv(Dots1, Dots2, RowIndex)
         End Function
         Private Function GetYCrvMeas(ByVal Dots1 As PointF(,), ByVal Dots2 As PointF(,), ByVal RowIndex As Integer) As PointF()
-
+            Return GAImageFileDBClass.GetYCrvMeas(Dots1, Dots2, RowIndex)
         End Function
         Private Function GetYCrvExp(ByVal Dots1 As PointF(,), ByVal RowIndex As Integer) As PointF()
-
+            ' The expected curve: no shift along Y at any dot of the row.
+            Dim curve(Dots1.GetLength(0) - 1) As PointF
+            For j As Integer = 0 To curve.Length - 1
+                curve(j) = New PointF(Dots1(j, RowIndex).X, 0)
+            Next
+            Return curve
         End Function
 
         Public Sub New()
@@ -205,6 +227,66 @@ Namespace Calibration
             Initialize()
 
         End Sub
+
+        ''' <summary>
+        ''' The dots of each filter's frame (Frames indexed by filter): a grid of 16 columns by 20
+        ''' rows spread over the frame, each dot where the reference filter's frame around it matches
+        ''' the filter's frame best (its brightness relative to the mean, searched over 2 pixels
+        ''' each way).
+        ''' </summary>
+        Friend Sub MeasureDots(ByVal Frames() As RiImageF)
+            Dim reference(,) As Single = Frames(mReferenceFilter).GetImageArray
+            Dim cols As Integer = reference.GetLength(0)
+            Dim rows As Integer = reference.GetLength(1)
+            Const Half As Integer = 6
+            Const Search As Integer = 2
+            For filter As Integer = 0 To Math.Min(Frames.Length, mDotPositions.Length) - 1
+                If Frames(filter) Is Nothing Then Continue For
+                Dim pixels(,) As Single = Frames(filter).GetImageArray
+                Dim dots(15, 19) As PointF
+                For column As Integer = 0 To 15
+                    For row As Integer = 0 To 19
+                        Dim x As Integer = Half + Search + CInt((cols - 2 * (Half + Search) - 1) * column / 15)
+                        Dim y As Integer = Half + Search + CInt((rows - 2 * (Half + Search) - 1) * row / 19)
+                        Dim best As New Point(0, 0)
+                        Dim bestDifference As Double = Double.MaxValue
+                        For dx As Integer = -Search To Search
+                            For dy As Integer = -Search To Search
+                                Dim difference As Double = BlockDifference(reference, pixels, x, y, dx, dy, Half)
+                                If difference < bestDifference Then
+                                    bestDifference = difference
+                                    best = New Point(dx, dy)
+                                End If
+                            Next
+                        Next
+                        dots(column, row) = New PointF(x + best.X, y + best.Y)
+                    Next
+                Next
+                DotPositions(filter) = dots
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' How much the block around (X, Y) of Reference differs from the block around (X + DX,
+        ''' Y + DY) of Pixels, each relative to its mean.
+        ''' </summary>
+        Private Shared Function BlockDifference(ByVal Reference(,) As Single, ByVal Pixels(,) As Single, ByVal X As Integer, ByVal Y As Integer, ByVal DX As Integer, ByVal DY As Integer, ByVal Half As Integer) As Double
+            Dim referenceSum, pixelSum As Double
+            For i As Integer = -Half To Half
+                For j As Integer = -Half To Half
+                    referenceSum += Reference(X + i, Y + j)
+                    pixelSum += Pixels(X + DX + i, Y + DY + j)
+                Next
+            Next
+            If referenceSum = 0 OrElse pixelSum = 0 Then Return Math.Abs(referenceSum - pixelSum)
+            Dim difference As Double
+            For i As Integer = -Half To Half
+                For j As Integer = -Half To Half
+                    difference += Math.Abs(Reference(X + i, Y + j) / referenceSum - Pixels(X + DX + i, Y + DY + j) / pixelSum)
+                Next
+            Next
+            Return difference
+        End Function
 
     End Class
 

@@ -55,12 +55,12 @@ Friend Class ColorShiftCorrectionForm
     'this is used to control access between video threads and adjust exposure thread
     Private ColorShiftCorrectionObj As New ColorShiftCorrection
 
-    Private Sub AdjustExposureButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AdjustExposureButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustExposureButton.Click
         ColorShiftCorrectionObj.FindExposure(mMeasurementSetup)
     End Sub
 
 
-    Private Sub RefreshColorButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshColorButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshColorButton.Click
         ColorShiftCorrectionObj.RefreshColor(mMeasurementSetup)
     End Sub
 
@@ -160,13 +160,21 @@ Friend Class ColorShiftCorrectionForm
 #End Region
 
     ''' <summary>
-    ''' Stops refreshes so no tick runs against the closed form's controls.
+    ''' Stops refreshes so no tick runs against the closed form's controls, and saves the
+    ''' correction.
     ''' </summary>
     Private Sub ColorShiftCorrectionForm_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
 
         UpdateBitmapTimer.Stop()
 
+        ' Leaving the form saves the correction measured on the frames last taken.
+        Dim frames() As RiImageF = ColorShiftCorrectionObj.OriginalCapturedImagesF
+        If frames IsNot Nothing AndAlso frames.Count(Function(frame) frame IsNot Nothing) >= 3 Then
+            ColorShiftCorrectionObj.Description = DescriptionTextBox.Text
+            ColorShiftCorrectionObj.MeasureDots(frames)
+            ColorShiftCorrectionObj.WritetoDatabase()
+        End If
 
     End Sub
 
@@ -256,7 +264,7 @@ Friend Class ColorShiftCorrectionForm
     ''' <summary>
     ''' Resets the correction, then shows the original captures again.
     ''' </summary>
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
 
         ColorShiftCorrectionObj.ResetColorShiftCorrection()
         DisplayMeasurement()
@@ -346,7 +354,7 @@ Friend Class ColorShiftCorrectionForm
     ''' <summary>
     ''' The new exposure only reaches the running video after UpdateMSetup.
     ''' </summary>
-    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
 
         ColorShiftCorrectionObj.FindExposure(mMeasurementSetup)
 
@@ -362,11 +370,11 @@ Friend Class ColorShiftCorrectionForm
     End Sub
 
     ''' <summary>
-    ''' Always 0.
+    ''' The ID of the correction saved when the form closed, or 0.
     ''' </summary>
     Public ReadOnly Property NewCalibrationID As Integer
         Get
-            Return 0
+            Return ColorShiftCorrectionObj.ID
         End Get
     End Property
 

@@ -146,7 +146,22 @@ Partial Class LensDistortionCalibrationForm
     Private Sub GetImage()
 
         Try
-
+            ' An image through the setup's first filter (the camera's green filter when it takes
+            ' none), exposed as the setup says or, without an exposure, to 90% of saturation.
+            Dim first As Integer = If(FirstFilter >= 0, FirstFilter, CameraInformationCls.GetInstance.GreenFilterPosition)
+            Dim one As MeasurementSetup = mMeasurementSetup.Clone
+            one.NumFilters = first + 1
+            one.CaptureFilter(first) = True
+            one.NDFilterPosition(first) = mMeasurementSetup.NDFilterPosition(first)
+            If mMeasurementSetup.Exposure(first) > 0 Then
+                one.Exposure = mMeasurementSetup.Exposure
+            Else
+                one.SetOptimumExposureSettings(False)
+            End If
+            riImagesF = one.Sensor.Camera.GetImagesAsRiImageFs(one.Filters, first, one.Sensor.Filters)
+            FirstFilter = first
+            mMeasurement = MeasurementFromImage(riImagesF(first))
+            Me.RiBitmapCtl1.Measurement = mMeasurement
         Catch
 
             ReportProgramErrorCode("L28")
@@ -155,11 +170,11 @@ Partial Class LensDistortionCalibrationForm
 
     End Sub
 
-    Private Sub AlignCameraButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AlignCameraButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FocusModeButton.Click
 
         Try
-
-
+            ' A fresh image to align the camera on the dot grid by.
+            Call GetImage()
         Catch
 
             ReportProgramErrorCode("L29")
@@ -168,10 +183,10 @@ Partial Class LensDistortionCalibrationForm
 
     End Sub
 
-    Private Sub CaptureRawImageButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CaptureRawImageButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshColorButton.Click
 
         Try
-
+            Call GetImage()
         Catch
 
             ReportProgramErrorCode("L30")
@@ -369,11 +384,11 @@ Partial Class LensDistortionCalibrationForm
                     Dim DistPoint As New PointF
                     Dim UnDistPoint As New PointF
 
-                    DistPoint.X = DistortedDots(j, i).X 'note: the coordinates start at zero so don't include 0 in the array
-                    DistPoint.Y = DistortedDots(j, i).Y
+                    DistPoint.X = DistortedDots(i, j).X 'note: the coordinates start at zero so don't include 0 in the array
+                    DistPoint.Y = DistortedDots(i, j).Y
 
-                    UnDistPoint.X = UndistortedDots(j, i).X
-                    UnDistPoint.Y = UndistortedDots(j, i).Y
+                    UnDistPoint.X = UndistortedDots(i, j).X
+                    UnDistPoint.Y = UndistortedDots(i, j).Y
 
                     ' determine the distortion correction at each location
                     DistPointCoef = CalculateDistortionCoefficientsAtPoint(UnDistPoint.X, UnDistPoint.Y, DistPoint.X, DistPoint.Y)
@@ -438,8 +453,8 @@ Partial Class LensDistortionCalibrationForm
     Private Sub AdjustExposureButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdjustExposureButton.Click
 
         Try
-
-
+            mMeasurementSetup.SetOptimumExposureSettings(True)
+            Call GetImage()
         Catch
 
             ReportProgramErrorCode("L32")
@@ -455,8 +470,23 @@ Partial Class LensDistortionCalibrationForm
     Private Sub DotsAnalyzeButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DotsAnalyzeButton.Click
 
         Try
-
-
+            If riImagesF Is Nothing Then Call GetImage()
+            Dim image As RiImageF = riImagesF(FirstFilter)
+            Dim distorted(,) As PointF = Calibrations.GetInstance.PutDotsintoOrderedArray(image, CInt(ClusterRiInt.Value), CInt(MinSizeRiInt.Value), CSng(ThresholdNumericUpDown.Value), mDefectArray, WhiteDotsCheckBox.Checked)
+            If distorted.Length = 0 Then
+                mDistCoefs = Nothing
+                MessageBox.Show(Me, "No dots were found on the image.", Text)
+                Return
+            End If
+            mNumberDots = New Point(distorted.GetLength(0), distorted.GetLength(1))
+            Dim dots As IEnumerable(Of PointF) = distorted.Cast(Of PointF)()
+            mXmin = dots.Min(Function(dot) dot.X)
+            mXmax = dots.Max(Function(dot) dot.X)
+            mYmin = dots.Min(Function(dot) dot.Y)
+            mYmax = dots.Max(Function(dot) dot.Y)
+            mExtrapolated = ExtrapolatedCheckBox.Checked
+            Dim undistorted(,) As PointF = CalcUndistortedDotPositions(image, mNumberDots, AspectRatioRiDouble.Value, FitToWindowCheckBox.Checked, mXmin, mYmin, mXmax, mYmax, distorted, mExtrapolated)
+            mDistCoefs = CalcDistortionCoefficients(mNumberDots, distorted, undistorted)
         Catch
 
             ReportProgramErrorCode("L33")
@@ -514,7 +544,11 @@ Partial Class LensDistortionCalibrationForm
     Private Sub SavetoDatabaseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SavetoDatabaseButton.Click
 
         Try
-
+            If mDistCoefs Is Nothing Then
+                MessageBox.Show(Me, "Find the dots first.", Text)
+                Return
+            End If
+            mLensDistortionID = LensDistortionManager.SaveLensDistortionCalibrationtoDatabase(DescriptionTextBox.Text, mDistCoefs, mNumberDots, mXmin, mXmax, mYmin, mYmax, mExtrapolated)
         Catch
 
             ReportProgramErrorCode("L37")

@@ -245,7 +245,38 @@ Namespace Calibration.LensDistortion
         Friend Shared Function SaveLensDistortionCalibrationtoDatabase(ByVal Description As String,
            ByVal distCoef(,) As LensDistortionManager.DistortionCoefficients, ByVal nbrOfRegions As Point, ByVal Xmin As Single, ByVal Xmax As Single,
            ByVal Ymin As Single, ByVal Ymax As Single, ByVal Extrapolate As Boolean) As Integer
-
+            ' The calibration's row (the grid and its extent in its notes), then one row of
+            ' coefficients per dot: TempNum its index (row by row), P1 to P5 the dot's x09, x07,
+            ' y09, y07 and w, P6 and P7 its column and row in the grid.
+            Using connection As New SqlCeConnection(My.MySettings.Default.PMSystem_MasterConnectionString)
+                connection.Open()
+                Dim command As New SqlCeCommand With {.Connection = connection, .CommandText = "INSERT INTO [LensDistortion] ([Description], [CalibrationDate], [CameraID], [LensSetID], [Notes]) VALUES (@Description, @CalibrationDate, @CameraID, @LensSetID, @Notes)"}
+                command.Parameters.AddWithValue("@Description", Description)
+                command.Parameters.AddWithValue("@CalibrationDate", Now)
+                command.Parameters.AddWithValue("@CameraID", CameraInformationCls.GetInstance.CameraID)
+                command.Parameters.AddWithValue("@LensSetID", 1)
+                command.Parameters.AddWithValue("@Notes", String.Format("{0} x {1} dots over x {2} to {3}, y {4} to {5}{6}", nbrOfRegions.X, nbrOfRegions.Y, Xmin, Xmax, Ymin, Ymax, If(Extrapolate, ", extrapolated", "")))
+                command.ExecuteNonQuery()
+                command = New SqlCeCommand With {.Connection = connection, .CommandText = "SELECT MAX([LensDistortionID]) FROM [LensDistortion]"}
+                Dim id As Integer = CInt(command.ExecuteScalar)
+                For j As Integer = 0 To distCoef.GetUpperBound(1)
+                    For i As Integer = 0 To distCoef.GetUpperBound(0)
+                        command = New SqlCeCommand With {.Connection = connection, .CommandText = "INSERT INTO [DistortionCoefficients] ([LensDistortionID], [TempNum], [P1], [P2], [P3], [P4], [P5], [P6], [P7], [DateTaken]) VALUES (@ID, @TempNum, @P1, @P2, @P3, @P4, @P5, @P6, @P7, @DateTaken)"}
+                        command.Parameters.AddWithValue("@ID", id)
+                        command.Parameters.AddWithValue("@TempNum", j * (distCoef.GetUpperBound(0) + 1) + i)
+                        command.Parameters.AddWithValue("@P1", distCoef(i, j).x09)
+                        command.Parameters.AddWithValue("@P2", distCoef(i, j).x07)
+                        command.Parameters.AddWithValue("@P3", distCoef(i, j).y09)
+                        command.Parameters.AddWithValue("@P4", distCoef(i, j).y07)
+                        command.Parameters.AddWithValue("@P5", distCoef(i, j).w)
+                        command.Parameters.AddWithValue("@P6", i)
+                        command.Parameters.AddWithValue("@P7", j)
+                        command.Parameters.AddWithValue("@DateTaken", Now)
+                        command.ExecuteNonQuery()
+                    Next
+                Next
+                Return id
+            End Using
         End Function
         ''' <summary>
         ''' Eight terms per table cell. HorizVertexPoints reads only c1 and c3.
