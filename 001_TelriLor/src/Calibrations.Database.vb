@@ -220,7 +220,8 @@ Partial Public Class Calibrations
 
     ''' <summary>
     ''' The reading of an image on the detector, per millisecond of exposure: the sum of the pixels
-    ''' in the detector's area (UsePixelSums) or their average.
+    ''' in the detector's area (UsePixelSums) or their average. The area is Width by Height pixels
+    ''' (a circle of Diameter) centred on Center.
     ''' </summary>
     Friend Shared Function DetectorReading(ByVal Image As RiImageF, ByVal Center As PointF, ByVal Diameter As Single, ByVal Width As Single, ByVal Height As Single, ByVal Circle As Boolean, ByVal UsePixelSums As Boolean) As Single
         If Image Is Nothing OrElse Image.Exposure <= 0 Then Return 0
@@ -229,8 +230,8 @@ Partial Public Class Calibrations
         Dim count As Integer = 0
         Dim halfWidth As Single = If(Circle, Diameter, Width) / 2
         Dim halfHeight As Single = If(Circle, Diameter, Height) / 2
-        For col As Integer = Math.Max(0, CInt(Math.Ceiling(Center.X - halfWidth))) To Math.Min(pixels.GetUpperBound(0), CInt(Math.Floor(Center.X + halfWidth)))
-            For row As Integer = Math.Max(0, CInt(Math.Ceiling(Center.Y - halfHeight))) To Math.Min(pixels.GetUpperBound(1), CInt(Math.Floor(Center.Y + halfHeight)))
+        For col As Integer = Math.Max(0, CInt(Math.Ceiling(Center.X - halfWidth))) To Math.Min(pixels.GetUpperBound(0), CInt(Math.Ceiling(Center.X + halfWidth)) - 1)
+            For row As Integer = Math.Max(0, CInt(Math.Ceiling(Center.Y - halfHeight))) To Math.Min(pixels.GetUpperBound(1), CInt(Math.Ceiling(Center.Y + halfHeight)) - 1)
                 If Circle AndAlso (col - Center.X) ^ 2 + (row - Center.Y) ^ 2 > halfWidth ^ 2 Then Continue For
                 sum += pixels(col, row)
                 count += 1

@@ -64,6 +64,10 @@ Class MultiAreaColorCalibrationForm
         Dim Property1 As Reflection.PropertyInfo = GetType(Windows.Forms.DataGridView).GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         Property1.SetValue(POIDataGridView, True, Nothing)
         LoadDescriptionToolStripComboBox()
+        ' An area is calibrated by one of the color matrix calibrations, chosen by its ID.
+        Dim colorCals() As SybeRio.ListItem = Nothing
+        Calibrations.GetInstance.GetColorCalibrationList(colorCals, Calibrations.ColorCalibrationType.ColorMatrix, False)
+        ColorCalColumn.Items.AddRange(colorCals.Select(Function(colorCal) CStr(colorCal.ID)).ToArray)
         mLookingtoMove = False
         Me.Text = "Multi-Area Color Calibration - " & mMeasurement.Description
         Me.KeyPreview = True

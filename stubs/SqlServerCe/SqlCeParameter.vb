@@ -41,6 +41,13 @@ Namespace System.Data.SqlServerCe
 
         Public Sub New(ByVal parameterName As String, ByVal dbType As SqlDbType, ByVal size As Integer, ByVal direction As ParameterDirection, _
                        ByVal precision As Byte, ByVal scale As Byte, ByVal sourceColumn As String, ByVal sourceVersion As DataRowVersion, _
+                       ByVal sourceColumnNullMapping As Boolean, ByVal value As Object)
+            Me.New(parameterName, dbType, size, direction, False, precision, scale, sourceColumn, sourceVersion, value)
+            mSourceColumnNullMapping = sourceColumnNullMapping
+        End Sub
+
+        Public Sub New(ByVal parameterName As String, ByVal dbType As SqlDbType, ByVal size As Integer, ByVal direction As ParameterDirection, _
+                       ByVal precision As Byte, ByVal scale As Byte, ByVal sourceColumn As String, ByVal sourceVersion As DataRowVersion, _
                        ByVal sourceColumnNullMapping As Boolean, ByVal value As Object, ByVal xmlSchemaCollectionDatabase As String, _
                        ByVal xmlSchemaCollectionOwningSchema As String, ByVal xmlSchemaCollectionName As String)
             Me.New(parameterName, dbType, size, direction, False, precision, scale, sourceColumn, sourceVersion, value)

@@ -106,6 +106,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
             tableMapping.ColumnMappings.Add("SerNo", "SerNo")
             tableMapping.ColumnMappings.Add("MultiAreaColorCalPointID", "MultiAreaColorCalPointID")
             Me._adapter.TableMappings.Add(tableMapping)
+            SetUpAdapter(Me._adapter, Me.Connection, "MultiAreaColorCalPoints", "MultiAreaColorCalPointID", True, New String() {"MultiAreaPointID", "ColorCalibrationID", "X", "Y", "Value", "InsertDate", "SerNo", "MultiAreaColorCalPointID"})
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -30,6 +30,7 @@ Partial Class LensDistortionCalibrationForm
         Me.DisplayUncorrectedButton = New System.Windows.Forms.Button()
         Me.DotParamsGroupBox = New System.Windows.Forms.GroupBox()
         Me.ScaleDistanceLabel = New System.Windows.Forms.Label()
+        Me.AspectRatioRiDouble = New SybeRio.RiDouble()
         Me.SaveGroupBox = New System.Windows.Forms.GroupBox()
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()
         Me.DescriptionTextBox = New System.Windows.Forms.TextBox()
@@ -105,6 +106,14 @@ Partial Class LensDistortionCalibrationForm
         'DotParamsGroupBox
         '
         Me.DotParamsGroupBox.Controls.Add(Me.ScaleDistanceLabel)
+        Me.DotParamsGroupBox.Controls.Add(Me.AspectRatioRiDouble)
+        '
+        'AspectRatioRiDouble
+        '
+        Me.AspectRatioRiDouble.Location = New System.Drawing.Point(80, 14)
+        Me.AspectRatioRiDouble.Name = "AspectRatioRiDouble"
+        Me.AspectRatioRiDouble.Size = New System.Drawing.Size(44, 20)
+        Me.AspectRatioRiDouble.Value = 1.0
         resources.ApplyResources(Me.DotParamsGroupBox, "DotParamsGroupBox")
         Me.DotParamsGroupBox.Name = "DotParamsGroupBox"
         Me.DotParamsGroupBox.TabStop = False

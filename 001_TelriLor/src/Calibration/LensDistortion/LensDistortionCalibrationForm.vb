@@ -472,6 +472,11 @@ Partial Class LensDistortionCalibrationForm
         Try
             If riImagesF Is Nothing Then Call GetImage()
             Dim image As RiImageF = riImagesF(FirstFilter)
+            ' The image analysed is shown (painted now: the dots are placed on the picture shown).
+            mMeasurement = MeasurementFromImage(image)
+            Me.RiBitmapCtl1.Measurement = mMeasurement
+            Me.RiBitmapCtl1.Refresh()
+            Application.DoEvents()
             Dim distorted(,) As PointF = Calibrations.GetInstance.PutDotsintoOrderedArray(image, CInt(ClusterRiInt.Value), CInt(MinSizeRiInt.Value), CSng(ThresholdNumericUpDown.Value), mDefectArray, WhiteDotsCheckBox.Checked)
             If distorted.Length = 0 Then
                 mDistCoefs = Nothing

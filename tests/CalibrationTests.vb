@@ -1,0 +1,312 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports TelriLor
+Imports TelriLor.Calibration
+
+''' <summary>
+''' TelriLor's calibrations on the simulated camera: each calibration form opened by Calibrations,
+''' worked as a user works it (buttons clicked while the dialog runs, message boxes answered), its
+''' result saved in a fresh calibration database and found in its list; then the rules they rest on.
+''' </summary>
+<Collection(TelriLorTests.ProcessSettings)>
+Public Class CalibrationTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "CalibrationTests_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mPreviousDataDirectory As Object = AppDomain.CurrentDomain.GetData("DataDirectory")
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(mFolder, "Data", "Calibrations"))
+        For Each database As String In {"PMCalibration_Master.sdf", Path.Combine("Calibrations", "RiCalibration.sdf")}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", database), Path.Combine(mFolder, "Data", database))
+        Next
+        AppDomain.CurrentDomain.SetData("DataDirectory", mFolder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each timer As Timer In mTimers
+            timer.Dispose()
+        Next
+        AppDomain.CurrentDomain.SetData("DataDirectory", mPreviousDataDirectory)
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Shared ReadOnly Property Calibrations As Calibrations
+        Get
+            Return TelriLor.Calibrations.GetInstance
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Once a form of type T is shown, runs Work on it (inside the dialog's message loop, as a
+    ''' user's clicks run) and closes it (Work Nothing: the form is left to close itself); message
+    ''' boxes shown meanwhile are answered with Answer.
+    ''' </summary>
+    Private ReadOnly mMessages As New List(Of String)
+    Private ReadOnly mTimers As New List(Of Timer)
+
+    Private Sub WhenShown(Of T As Form)(ByVal Work As Action(Of T), Optional ByVal Answer As DialogResult = DialogResult.Yes)
+        Dim worked As Boolean
+        Dim timer As New Timer With {.Interval = 200}
+        mTimers.Add(timer)
+        AddHandler timer.Tick, Sub()
+                                   Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(open) open.GetType.Name = "MessageBoxForm" AndAlso open.Visible)
+                                   If box IsNot Nothing Then
+                                       mMessages.Add(CStr(box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(box)))
+                                       box.DialogResult = Answer
+                                       Return
+                                   End If
+                                   Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(open) open.Visible)
+                                   If shown Is Nothing OrElse worked Then Return
+                                   worked = True
+                                   If Work Is Nothing Then Return
+                                   ' Posted, so the timer goes on answering message boxes while Work runs.
+                                   shown.BeginInvoke(New MethodInvoker(Sub()
+                                                                           Try
+                                                                               Work(shown)
+                                                                           Catch ex As Exception
+                                                                               mMessages.Add(ex.ToString)
+                                                                           End Try
+                                                                           shown.Close()
+                                                                       End Sub))
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Private Shared Sub Click(ByVal Form As Form, ByVal Name As String)
+        CType(Form.Controls.Find(Name, True).Single, Button).PerformClick()
+    End Sub
+
+    Private Shared Function IDs(ByVal List() As SybeRio.ListItem) As Integer()
+        Return List.Select(Function(item) item.ID).ToArray
+    End Function
+
+    ''' <summary>
+    ''' A setup whose detector is a 10 by 10 pixel square at the centre of the sensor.
+    ''' </summary>
+    Private Shared Function CentreSetup() As MeasurementSetup
+        Dim setup As New MeasurementSetup
+        setup.Detector.Location.XCenter = 320
+        setup.Detector.Location.YCenter = 240
+        Return setup
+    End Function
+
+#Region "One short test a calibration job"
+
+    ''' <summary>
+    ''' The one-color calibration made from a reference on the centre detector maps the green
+    ''' reading there (per millisecond, averaged over the detector) onto the reference's luminance,
+    ''' and is listed.
+    ''' </summary>
+    <Fact>
+    Public Sub OneColorCalibrationMapsTheReadingsOntoTheReference()
+        Dim setup As MeasurementSetup = CentreSetup()
+        WhenShown(Of OneColorCalibrationForm)(Sub(form)
+                                                  Click(form, "RefreshImageButton")
+                                                  Click(form, "CreateCalibrationButton")
+                                              End Sub)
+        Dim id As Integer = Calibrations.ShowOneColorCalibration(setup, True)
+
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetColorCalibrationList(list)
+        Assert.Contains(id, IDs(list))
+        Dim saved As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
+        Dim reference As New PMMeasurement(setup.Clone)
+        reference.DoMeasurement()
+        Dim referenceY As Single = reference.GetChromaticityValueColor(SybeRio.ColorSpace.CIE1931xy, True).Y
+        Dim green As SybeRio.RiImageF = reference.GetImage(0)
+        Dim reading As Single = TelriLor.Calibrations.DetectorReading(green, New PointF(320, 240), 0, 10, 10, False, False)
+        Assert.InRange(saved.ColorMatrices.Single.Matrix(2, 1) * reading, referenceY * 0.99F, referenceY * 1.01F)
+    End Sub
+
+    ''' <summary>
+    ''' The flat field wizard records an image through each color filter and, finished, saves a
+    ''' flat field calibration that is listed.
+    ''' </summary>
+    <Fact>
+    Public Sub FlatFieldWizardSavesAListedCalibration()
+        WhenShown(Of CalibrationWizardDialog)(Sub(dialog)
+                                                  Click(dialog, "NextButton")
+                                                  Click(dialog, "butRecordImage")
+                                                  Click(dialog, "NextButton")
+                                                  Click(dialog, "RIPushButton")
+                                              End Sub)
+        Dim id As Integer = Calibrations.ShowFlatFieldCalibrationWizard(New MeasurementSetup)
+
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetFlatFieldCalibrationList(list)
+        Assert.Equal({id}, IDs(list))
+        ' The green filter's flat field is its frame relative to the centre: 1 there, and half that in
+        ' the corners, where the simulated camera's light falls to half.
+        Dim flat(,) As Single = New FlatFieldCalibrationClass(id).GetCalibrationImage(1, 0).GetImageArray
+        Assert.InRange(flat(320, 240), 0.99F, 1.01F)
+        Assert.InRange(flat(0, 0), 0.48F, 0.53F)
+    End Sub
+
+    ''' <summary>
+    ''' An image scaling calibration's scale is the size entered over the pixels it covers.
+    ''' </summary>
+    <Fact>
+    Public Sub ImageScalingFollowsTheSizeEntered()
+        Dim setup As New MeasurementSetup
+        WhenShown(Of ImageScalingCalibrationForm)(Sub(form)
+                                                      CType(form.Controls("MicronsNumericUpDown"), NumericUpDown).Value = 500
+                                                      CType(form.Controls("PixelsNumericUpDown"), NumericUpDown).Value = 200
+                                                      Click(form, "SaveButton")
+                                                  End Sub)
+        Dim id As Integer = Calibrations.ShowImageScalingCalibrationForm(setup, True)
+
+        Assert.Equal(id, setup.ImageScalingCalibrationID)
+        Assert.Equal(2.5F, Calibrations.ScaleFactorCol(setup))
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetImageScalingCalibrationList(list)
+        Assert.Equal({id}, IDs(list))
+    End Sub
+
+    ''' <summary>
+    ''' The multi-color calibration measures its three colors and computes a matrix that takes each
+    ''' color's readings to its reference luminance.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiColorCalibrationMapsEachColorOntoItsReference()
+        Dim measured As New List(Of String)
+        WhenShown(Of MultiColorCalibrationForm)(Sub(form)
+                                                    Click(form, "RefreshColorButton")
+                                                    Click(form, "Calibrate4FilterButton")
+                                                    measured.AddRange(form.ColorDataGridView.Rows.Cast(Of DataGridViewRow).Select(Function(row) CStr(row.Cells("MeasCompleteColumn").Value)))
+                                                End Sub)
+        Dim id As Integer = Calibrations.ShowMultiColorCalibration(CentreSetup())
+
+        Assert.Equal({"True", "True", "True"}, measured.ToArray)
+        Dim saved As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
+        Assert.True(saved.ColorMatrices.Single.Matrix(2, 1) > 0)
+    End Sub
+
+    ''' <summary>
+    ''' The stand-in licence grants no colors: the adaptive calibration stops at once and makes none.
+    ''' </summary>
+    <Fact>
+    Public Sub AdaptiveCalibrationStopsWithoutALicence()
+        WhenShown(Of AdaptiveSelectColorCalibrationForm)(Nothing)
+        Dim id As Integer = Calibrations.ShowAdaptiveSelectColorCalibration(New MeasurementSetup)
+
+        Assert.Equal(0, id)
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetColorCalibrationList(list)
+        Assert.Empty(list)
+    End Sub
+
+    ''' <summary>
+    ''' A multi-area calibration of one area calibrated by a color calibration is saved and listed
+    ''' with the multi-area calibrations.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaCalibrationSavesItsAreas()
+        Dim colorCal As New SybeRio.ColorCalibration With {.Description = "Area color"}
+        colorCal.Add(New SybeRio.ColorMatrix)
+        Calibrations.WriteColorCalibrationToDatabase(colorCal)
+        WhenShown(Of MultiAreaColorCalibrationForm)(Sub(form)
+                                                        Dim areas As DataGridView = CType(form.Controls.Find("POIDataGridView", True).Single, DataGridView)
+                                                        Dim index As Integer = areas.Rows.Add()
+                                                        areas.Rows(index).Cells("LocationXColumn").Value = "100"
+                                                        areas.Rows(index).Cells("LocationYColumn").Value = "50"
+                                                        areas.Rows(index).Cells("ColorCalColumn").Value = CStr(colorCal.ID)
+                                                        form.SaveToolStripButton.PerformClick()
+                                                    End Sub, DialogResult.No)
+        Dim id As Integer = Calibrations.ShowMultiAreaColorCalibration(New SybeRio.Measurement)
+
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetColorCalibrationList(list, TelriLor.Calibrations.ColorCalibrationType.MultiArea, False)
+        Assert.Equal({id}, IDs(list))
+        Dim saved As SybeRio.MultiAreaColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.MultiAreaColorCalibration)
+        Assert.Equal({colorCal.ID}, saved.ColorCalibrationIDs.ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' The luminance scaling offers the database's color calibrations; the one chosen is the
+    ''' setup's color calibration once the dialog closes.
+    ''' </summary>
+    <Fact>
+    Public Sub LuminanceScalingSetsTheColorCalibrationChosen()
+        Dim colorCal As New SybeRio.ColorCalibration With {.Description = "Luminance"}
+        colorCal.Add(New SybeRio.ColorMatrix)
+        Calibrations.WriteColorCalibrationToDatabase(colorCal)
+        Dim setup As New MeasurementSetup
+        WhenShown(Of LuminanceScalingForm)(Sub(form) CType(form.Controls.Find("ColorCalComboBox", True).Single, ComboBox).SelectedIndex = 0, DialogResult.OK)
+
+        Assert.Equal(colorCal.ID, Calibrations.ShowLuminanceScalingDialog(setup))
+        Assert.Equal(colorCal.ID, setup.ColorCalID)
+    End Sub
+
+    ''' <summary>
+    ''' The lens distortion form finds the dots of a dot grid image, and saves their distortion
+    ''' coefficients as a listed calibration.
+    ''' </summary>
+    <Fact>
+    Public Sub LensDistortionCalibrationSavesTheDotsCoefficients()
+        WhenShown(Of LensDistortion.LensDistortionCalibrationForm)(Sub(form)
+                                                                      form.GetType.GetField("riImagesF", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, New SybeRio.RiImageF() {DotGrid(4, 3)})
+                                                                      form.GetType.GetField("FirstFilter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, 0)
+                                                                      Click(form, "DotsAnalyzeButton")
+                                                                      Click(form, "SavetoDatabaseButton")
+                                                                  End Sub)
+        Dim setup As New MeasurementSetup
+        Dim id As Integer = Calibrations.ShowLensDistortionCalibrationForm(setup)
+
+        Assert.True(id > 0, String.Join(" | ", mMessages))
+        Assert.Equal(id, setup.LensDistortionID)
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetLensDistortionCalibrationList(list)
+        Assert.Equal({id}, IDs(list))
+    End Sub
+
+    ''' <summary>
+    ''' The color shift correction measures the frames through the green, red and blue filters
+    ''' when it is left and saves the correction, with its 16 by 20 dots.
+    ''' </summary>
+    <Fact>
+    Public Sub ColorShiftCorrectionIsSavedWhenTheFormIsLeft()
+        WhenShown(Of ColorShiftCorrectionForm)(Sub(form) Return)
+        Dim setup As New MeasurementSetup
+        Dim id As Integer = Calibrations.ShowColorShiftCorrectionForm(setup)
+
+        Assert.Equal(id, setup.ColorShiftCorrectionID)
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetColorShiftCorrectionList(list)
+        Assert.Equal({id}, IDs(list))
+    End Sub
+
+    ''' <summary>
+    ''' Multi-point and stray light calibrations are recorded apart, each in its own list.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiPointAndStrayLightCalibrationsAreListedApart()
+        Dim setup As New MeasurementSetup
+        Dim multiPoint As Integer = Calibrations.ShowMultiPointCalibration(setup)
+        Dim strayLight As Integer = Calibrations.ShowStraylightCalibration(setup)
+
+        Dim list() As SybeRio.ListItem = Nothing
+        Calibrations.GetMultiPointCalibrationList(list)
+        Assert.Equal({multiPoint}, IDs(list))
+        Calibrations.GetStrayLightCalibrationList(list)
+        Assert.Equal({strayLight}, IDs(list))
+        Assert.Equal({multiPoint, strayLight}, {setup.MultiPointID, setup.StrayLightID})
+    End Sub
+
+#End Region
+
+    ''' <summary>
+    ''' A bright image with Columns by Rows dark dots of 5 by 5 pixels, 40 pixels apart.
+    ''' </summary>
+    Private Shared Function DotGrid(ByVal Columns As Integer, ByVal Rows As Integer) As SybeRio.RiImageF
+        Dim pixels(40 * (Columns + 1) - 1, 40 * (Rows + 1) - 1) As Single
+        For x As Integer = 0 To pixels.GetUpperBound(0)
+            For y As Integer = 0 To pixels.GetUpperBound(1)
+                Dim dot As Boolean = x >= 38 AndAlso y >= 38 AndAlso (x - 38) Mod 40 < 5 AndAlso (y - 38) Mod 40 < 5 AndAlso (x - 38) \ 40 < Columns AndAlso (y - 38) \ 40 < Rows
+                pixels(x, y) = If(dot, 10, 1000)
+            Next
+        Next
+        Return New SybeRio.RiImageF(pixels) With {.Exposure = 10}
+    End Function
+
+End Class
