@@ -74,6 +74,8 @@ Public Class MainForm
         view.DBSettings = Settings()
         AddHandler view.PrintForm, Sub(s, e) PrintWindow(view.FindForm())
         AddHandler view.DefinePOIButtonClicked, Sub(s, e) Points().ShowDefinePOIForm(CurrentMeasurement())
+        AddHandler view.CopyControlToClipBoard, Sub(s, e) PrintCopyFormClass.CopyControl(view)
+        AddHandler view.CustomButtonClicked, Sub(s, e) FindPixelDefects(view)
         ShowChild(view, title)
         view.Measurement = m
         Return view
@@ -229,8 +231,7 @@ Public Class MainForm
                                              End Sub),
                 Entry("Save measurement...", Sub()
                                                  Dim m As Measurement = CurrentMeasurement()
-                                                 Dim file As String = SaveFile("Measurement (*.xyz)|*.xyz")
-                                                 IO.File.WriteAllBytes(file, m.GetCompressedTristimulusArrays(CompressedFormat.JPG))
+                                                 m.Save(SaveFile("Measurement (*.xyz)|*.xyz"))
                                              End Sub),
                 Entry("Open picture as measurement...", Sub()
                                                             Dim file As String = OpenFile("Pictures (*.png;*.bmp;*.jpg)|*.png;*.bmp;*.jpg")
@@ -317,15 +318,7 @@ Public Class MainForm
                                         test.Measurement = m
                                         test.RefreshBitmaps()
                                     End Sub),
-                Entry("Find pixel defects", Sub()
-                                                Dim view As RiBitmapCtl = ActiveView()
-                                                Dim m As Measurement = CurrentMeasurement()
-                                                Dim found As New List(Of ROIDefect)
-                                                found.AddRange(ImageProcess.FindDarkNeighborDefects(m, 50, MeasurementBase.TristimlusType.TrisY))
-                                                found.AddRange(ImageProcess.FindBrightNeighborDefects(m, 50, MeasurementBase.TristimlusType.TrisY))
-                                                view.ROIArray = found.Select(Function(d) d.RegionOfInterest).ToArray()
-                                                Report("Defects", found.Count & " pixel defects found in " & Title() & ".")
-                                            End Sub),
+                Entry("Find pixel defects", Sub() FindPixelDefects(ActiveView())),
                 Entry("Register active display area", Sub()
                                                           Dim view As RiBitmapCtl = ActiveView()
                                                           Dim corners() As RegionOfInterest = Nothing
@@ -337,7 +330,7 @@ Public Class MainForm
                                                        Dim view As RiBitmapCtl = ActiveView()
                                                        Dim m As Measurement = CurrentMeasurement()
                                                        Dim registration As New DotRegistration With {.GridSize = New Size(5, 4), .Pitch = New SizeF(48 * m.ScaleFactorCol, 46 * m.ScaleFactorRow),
-                                                           .DotSize = New SizeF(7 * m.ScaleFactorCol, 7 * m.ScaleFactorRow), .CropThreshold = 20, .CentroidThreshold = 200, .DotFoundThreshold = 200}
+                                                           .DotSize = New SizeF(7 * m.ScaleFactorCol, 7 * m.ScaleFactorRow), .CropThreshold = 20, .CentroidThreshold = 250, .DotFoundThreshold = 250, .MinDotSize = 5}
                                                        view.ROIArray = registration.RegisterGrid(m)
                                                        Report("Dot grid", registration.NumberFoundDots & " dots found, " & registration.NumberMissingDots & " missing.")
                                                    End Sub),
@@ -360,9 +353,9 @@ Public Class MainForm
                 Entry("Copy POI results to the clipboard", Sub() Export(ExportType.Clipboard, POIResults())),
                 Entry("Export POI results to an Excel file...", Sub() Export(ExportType.Excel, POIResults(), SaveFile("Excel workbook (*.xls)|*.xls")))),
             Menu("Print",
-                Entry("Print the active window...", Sub() PrintWindow(ActiveMdiChild)),
+                Entry("Print the active window...", Sub() PrintWindow(ActiveWindow())),
                 Entry("Print preview of the active window", Sub()
-                                                                Dim printing As New FormPrinting(ActiveMdiChild)
+                                                                Dim printing As New FormPrinting(ActiveWindow())
                                                                 printing.GeneratePrintDocument()
                                                                 printing.PrintPreview()
                                                             End Sub)),
@@ -400,6 +393,25 @@ Public Class MainForm
                                                        f.ShowDialog(Me)
                                                    End Using
                                                End Sub)))
+    End Function
+
+    ''' <summary>
+    ''' The pixels of the view's measurement that differ from all their neighbours by more than 50 cd/m² in Y,
+    ''' drawn on the view.
+    ''' </summary>
+    Private Sub FindPixelDefects(ByVal view As RiBitmapCtl)
+        Dim m As Measurement = If(TryCast(view.Measurement, Measurement), New Measurement(DirectCast(view.Measurement, MeasurementF), 0))
+        Dim found As New List(Of ROIDefect)
+        found.AddRange(ImageProcess.FindDarkNeighborDefects(m, 50, MeasurementBase.TristimlusType.TrisY))
+        found.AddRange(ImageProcess.FindBrightNeighborDefects(m, 50, MeasurementBase.TristimlusType.TrisY))
+        view.ROIArray = found.Select(Function(d) d.RegionOfInterest).ToArray()
+        Report("Defects", found.Count & " pixel defects found in " & view.FindForm().Text & ".")
+    End Sub
+
+    ''' <summary>The active window, for printing.</summary>
+    Private Function ActiveWindow() As Form
+        If ActiveMdiChild Is Nothing Then Throw New InvalidOperationException("No window is active: open a window to print first.")
+        Return ActiveMdiChild
     End Function
 
     Private mUsers As UserMaintenance

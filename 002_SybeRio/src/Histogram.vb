@@ -443,7 +443,7 @@ Public Class Histogram
         CreateHistogram()
     End Sub
 
-    Private Sub HistogramRiBitmapCtl_CopyControlToClipBoard(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HistogramRiBitmapCtl_CopyControlToClipBoard(ByVal sender As Object, ByVal e As System.EventArgs) Handles HistogramRiBitmapCtl.CopyControlToClipBoard
         ' The unit label is left out of the copied image. Afterwards it goes back to its previous
         ' visibility rather than to True.
         Dim oldUnitLabel = UnitLabel.Visible
@@ -511,7 +511,7 @@ Public Class Histogram
         GenerateGraph()
     End Sub
 
-    Private Sub HistogramRiBitmapCtl_SizetoFit(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HistogramRiBitmapCtl_SizetoFit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HistogramRiBitmapCtl.SizetoFit
         HistogramRiBitmapCtl.BitmapImageScaleMode = RiBitmapCtl.ImageScaleMode.Fit
     End Sub
 
@@ -555,6 +555,7 @@ Public Class Histogram
     End Sub
 
     Private Sub Histogram_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If mDBSettings IsNot Nothing Then SaveSettingsToDBSettings()
         ' An export window still open when this control is disposed gets hidden.
         If Not mExportObj Is Nothing Then
             If mExportObj.Visible = True Then
@@ -609,8 +610,9 @@ Public Class Histogram
 
         ' The button's Tag must hold an XScaleOption name or value (case is ignored). A Tag of
         ' Nothing fails on ToString, and unknown text makes Enum.Parse throw.
+        If Not CType(sender, RadioButton).Checked Then Exit Sub
         mXScale = CType([Enum].Parse(GetType(XScaleOption), CType(sender, RadioButton).Tag.ToString, True), XScaleOption)
-        If CType(sender, RadioButton).Checked Then CreateHistogram()
+        CreateHistogram()
     End Sub
 
 
@@ -619,8 +621,9 @@ Public Class Histogram
        YAxisLogRadioButton.CheckedChanged
 
         ' The same Tag rule applies here, with YScaleOption names.
+        If Not CType(sender, RadioButton).Checked Then Exit Sub
         mYScale = CType([Enum].Parse(GetType(YScaleOption), CType(sender, RadioButton).Tag.ToString, True), YScaleOption)
-        If CType(sender, RadioButton).Checked Then CreateHistogram()
+        CreateHistogram()
     End Sub
 
     Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
@@ -644,8 +647,33 @@ Public Class Histogram
         End Get
         Set(ByVal value As SybeRio.DBSettings)
             mDBSettings = value
+            ' Settings never saved yet are first stored as the control shows them, then read back.
+            If mDBSettings Is Nothing Then Exit Property
+            If mDBSettings.GetSettings("Histogram").Length = 0 Then SaveSettingsToDBSettings()
+            SetSettingsfromDBSettings()
         End Set
     End Property
+
+    ''' <summary>
+    ''' Stores what SetSettingsfromDBSettings reads: the axis titles, bins, scale choices, options
+    ''' panel and crosshairs.
+    ''' </summary>
+    Private Sub SaveSettingsToDBSettings()
+        Me.mDBSettings.SaveSetting("Histogram", "XAxisTextBox", Me.XAxisTextBox.Text)
+        Me.mDBSettings.SaveSetting("Histogram", "YAxisTextBox", Me.YAxisTextBox.Text)
+        Me.mDBSettings.SaveSetting("Histogram", "BinSizeRiDouble", Me.BinSizeRiDouble.Text)
+        Me.mDBSettings.SaveSetting("Histogram", "NbrBinsNumericUpDown", Me.NbrBinsNumericUpDown.Value.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "XAxisAutoMinMaxRadioButton", Me.XAxisAutoMinMaxRadioButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "XAxisAuto0MaxRadioButton", Me.XAxisAuto0MaxRadioButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "XAxisFixedRadioButton", Me.XAxisFixedRadioButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "YAxis0MaxRadioButton", Me.YAxis0MaxRadioButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "YAxisFixedRadioButton", Me.YAxisFixedRadioButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "YAxisLogRadioButton", Me.YAxisLogRadioButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "OptionsButton", Me.OptionsToolStripButton.Checked.ToString)
+        ' The panel follows the options button (see OptionsToolStripButton_Click); its Visible reads False once the window is closing.
+        Me.mDBSettings.SaveSetting("Histogram", "DisplayOptionsPanel", Me.OptionsToolStripButton.Checked.ToString)
+        Me.mDBSettings.SaveSetting("Histogram", "tsCrosshairs", Me.tsCrosshairs.Checked.ToString)
+    End Sub
 
     Private Sub SetSettingsfromDBSettings()
         Me.XAxisTextBox.Text = Me.mDBSettings.GetSetting("Histogram", "XAxisTextBox")
@@ -725,6 +753,12 @@ Public Class Histogram
         Else
             mExportObj.Close()
         End If
+    End Sub
+
+    Private Sub TextFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextFileToolStripMenuItem.Click
+        Using Dialog As New SaveFileDialog With {.Filter = "Text files (*.txt)|*.txt", .FileName = "Histogram.txt"}
+            If Dialog.ShowDialog(Me) = DialogResult.OK Then ExportData(DataExport.ExportType.Text, Dialog.FileName)
+        End Using
     End Sub
 
     Private Sub ExcelFileToolStripMenuItem_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExcelFileToolStripMenuItem.Click

@@ -30,8 +30,6 @@ Partial Class ShowTCSForm
         Me.TCSNameColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.TCSValueColumn = New NumericColumn()
         CType(Me.ShowTCSFormGridView, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericColumn1, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.TCSValueColumn, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'ShowTCSFormGridView
@@ -106,8 +104,6 @@ Partial Class ShowTCSForm
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "TCS Color Range Index (TCS CRI)"
         CType(Me.ShowTCSFormGridView, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericColumn1, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.TCSValueColumn, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub

@@ -801,7 +801,7 @@ Partial Class SpectrometerGraph
         Me.ShowTCSButton.Name = "ShowTCSButton"
         Me.ShowTCSButton.Size = New System.Drawing.Size(59, 38)
         Me.ShowTCSButton.TabIndex = 0
-        Me.ShowTCSButton.Text = "Show D50/A"
+        Me.ShowTCSButton.Text = "Show TCS"
         Me.ShowTCSButton.UseVisualStyleBackColor = True
         '
         'LabelTotalWatts

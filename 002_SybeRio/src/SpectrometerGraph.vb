@@ -659,13 +659,12 @@ Public Class SpectrometerGraph
     End Sub
 
     ''' <summary>
-    ''' "Show D50/A": shows the spectrum of the incandescent CIE illuminant A.
+    ''' "Show TCS": the special colour rendering index of each test colour sample under the measured light.
     ''' </summary>
     Private Sub ShowTCSButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShowTCSButton.Click
-
-        ' This goes through the property, so mIntensityMeasurement is recomputed. Nothing here
-        ' redraws the graph.
-        Measurement = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.IllumA)
+        Dim form As New ShowTCSForm
+        form.FillForm(Measurement.SpecialCRI)
+        form.Show(Me)
     End Sub
 
 

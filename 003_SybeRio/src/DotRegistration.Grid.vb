@@ -8,11 +8,12 @@ Partial Public Class DotRegistration
     ''' location of each dot, (column, row), physical: as calculated by
     ''' CalculateExpectedGridLocations or given absolutely by the user, or, with
     ''' User_Provided_Relative_Locations, relative to the first dot (found as FindFirstDotLocation
-    ''' finds it). Around each expected location the detector's area is searched: a dot is found
-    ''' when the brightest pixel there exceeds DotFoundThreshold percent of the image average; its
-    ''' bounding box is found as SearchForBoundingBox finds it, and within the box the centroid (or
-    ''' geometric centre, per CentroidWeightingMethod) of the pixels above CentroidThreshold percent
-    ''' of the box maximum becomes the dot's location. Each entry of DotLocationData gets the
+    ''' finds it). CentroidThreshold and DotFoundThreshold are percents of the image's mean, as in
+    ''' FindFirstDotLocation. Around each expected location the detector's area is searched: the dot
+    ''' is the group of at least MinDotSize neighbouring pixels above CentroidThreshold nearest the
+    ''' expected location, found when its brightest pixel passes DotFoundThreshold; the centroid (or
+    ''' geometric centre, per CentroidWeightingMethod) of its pixels becomes the dot's location.
+    ''' Each entry of DotLocationData gets the
     ''' location, Found and the colour under the detector; a dot not found keeps its expected
     ''' location. NumberFoundDots and NumberMissingDots count them. The result, also kept in
     ''' ROIArray, holds the detectors of the dots drawn: every dot, or every n-th column and row so
@@ -42,6 +43,9 @@ Partial Public Class DotRegistration
             Sum += v
         Next
         Dim DotFoundLevel As Single = CSng(mDotFoundThreshold / 100.0 * Sum / Math.Max(PixelCount, 1))
+        Dim CentroidLevel As Single = CSng(mCentroidThreshold / 100.0 * Sum / Math.Max(PixelCount, 1))
+        Dim DotPixels As Single(,) = CType(ImgArr.Clone(), Single(,))
+        ImageProcessUnSafe.ThresholdImage(DotPixels, CentroidLevel, 0)
 
         Dim StepSize As Size = CalcROIStepSize()
         Dim ROIList As New List(Of RegionOfInterest)
@@ -56,18 +60,17 @@ Partial Public Class DotRegistration
 
                 mDetector.Center(M) = Expected
                 Dim SearchArea As Rectangle = Rectangle.Intersect(mDetector(M), Bounds)
-                Dim MinValue, MaxValue As Single
-                Dim MinLoc, MaxLoc As Point
                 Dim Found As Boolean = False
+                Dim Box As Rectangle
                 If SearchArea.Width > 0 AndAlso SearchArea.Height > 0 Then
-                    UnSafe.FindMinMaxInRegion(ImgArr, SearchArea, MinValue, MaxValue, MinLoc, MaxLoc)
-                    Found = MaxValue > DotFoundLevel
+                    Dim NbrGroups As Integer
+                    Dim ExpectedPixel As PointF = M.PhysicalToPixelF(Expected)
+                    Dim Nearest As Defect = ImageProcessUnSafe.GetDefectList(DotPixels, 1, Math.Max(1, mMinDotSize), TristimType.Y, NbrGroups, SearchArea).
+                        OrderBy(Function(d) (d.Location.X - ExpectedPixel.X) ^ 2 + (d.Location.Y - ExpectedPixel.Y) ^ 2).FirstOrDefault()
+                    Found = Nearest IsNot Nothing AndAlso Nearest.Value > DotFoundLevel
+                    If Found Then Box = Nearest.BoundingBox
                 End If
                 If Found Then
-                    Dim Box As Rectangle = Rectangle.Intersect(SearchForBoundingBox(ImgArr, Col, Row, SearchArea, mBoundaryThreshold, DotFoundLevel, Nothing), Bounds)
-                    If Box.Width <= 0 OrElse Box.Height <= 0 Then Box = SearchArea
-                    UnSafe.FindMinMaxInRegion(ImgArr, Box, MinValue, MaxValue, MinLoc, MaxLoc)
-                    Dim CentroidLevel As Single = CSng(mCentroidThreshold / 100.0 * MaxValue)
                     Select Case mCentroidWeightingMethod
                         Case CentroidWeightingMethods.GeometricCenter
                             Location = M.PixelFToPhysical(UnSafe.FindGeometricCenter(ImgArr, CentroidLevel, Box))

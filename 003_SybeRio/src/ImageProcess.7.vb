@@ -395,11 +395,9 @@ Partial Public Class ImageProcess
 
     Public Shared Function FindDarkNeighborDefects(ByVal Measurement As Measurement, ByVal LvThresholdValue As Single, ByVal TristimType As MeasurementBase.TristimlusType) As List(Of ROIDefect)
         Dim PhotometricConvFactor As Single = UOM.GetPhotometricConversionFactor(Measurement.SpectralResponse, Measurement.PhotometricTerm, Measurement.PhotometricUnit)
-        ' Converts the photometric threshold into raw plane counts, e.g. 50 / (0.01 * 1.0) = 5000.
-        ' The quotient must fit in a Short or CShort raises OverflowException. A zero scale or
-        ' conversion factor makes it infinite and raises the same. This runs before the plane
-        ' check below, so it can throw even when the plane is missing.
-        Dim ThresholdValue As Short = CShort(LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor))
+        ' Converts the photometric threshold into raw plane counts, e.g. 50 / (0.01 * 1.0) = 5000,
+        ' at most Short.MaxValue: a picture's small scale factor gives far more counts than a Short holds.
+        Dim ThresholdValue As Short = CShort(Math.Min(Short.MaxValue, LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor)))
 
         Dim ImageArray(,) As Short = Measurement.GetTristimulusArray(TristimType)
         ' Callers get Nothing, not an empty list, when the measurement has no such plane.
@@ -411,7 +409,7 @@ Partial Public Class ImageProcess
 
     Public Shared Function FindBrightNeighborDefects(ByVal Measurement As Measurement, ByVal LvThresholdValue As Single, ByVal TristimType As MeasurementBase.TristimlusType) As List(Of ROIDefect)
         Dim PhotometricConvFactor As Single = UOM.GetPhotometricConversionFactor(Measurement.SpectralResponse, Measurement.PhotometricTerm, Measurement.PhotometricUnit)
-        Dim ThresholdValue As Short = CShort(LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor))
+        Dim ThresholdValue As Short = CShort(Math.Min(Short.MaxValue, LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor)))
 
         Dim ImageArray(,) As Short = Measurement.GetTristimulusArray(TristimType)
         ' Callers get Nothing, not an empty list, when the measurement has no such plane.

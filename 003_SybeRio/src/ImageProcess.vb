@@ -61,6 +61,13 @@ Partial Public Class ImageProcess
                 End If
             End If
             If Measurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
+                If TristimType = SybeRioCS.TristimType.X Or TristimType = SybeRioCS.TristimType.All Then
+                    If Threshold <= 0 Then
+                        result(MeasurementBase.TristimlusType.TrisX) = ImageProcessUnSafe.JJJWSmooth(result(MeasurementBase.TristimlusType.TrisX), BlockSize, Rect)
+                    Else
+                        result(MeasurementBase.TristimlusType.TrisX) = ImageProcessUnSafe.JJJWSmooth(result(MeasurementBase.TristimlusType.TrisX), BlockSize, Rect, CSng(Threshold))
+                    End If
+                End If
                 If TristimType = SybeRioCS.TristimType.Z Or TristimType = SybeRioCS.TristimType.All Then
                     If Threshold <= 0 Then
                         result(MeasurementBase.TristimlusType.TrisZ) = ImageProcessUnSafe.JJJWSmooth(result(MeasurementBase.TristimlusType.TrisZ), BlockSize, Rect)

@@ -103,6 +103,22 @@ Partial Public Class IsoPlot2dCtl
         End If
     End Sub
 
+    Private Sub tsCrosshairs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsCrosshairs.CheckedChanged
+        ImageCtl.CrossHairDisplay = tsCrosshairs.Checked
+        ImageCtl.Invalidate()
+        If Not mDBSettings Is Nothing Then
+            mDBSettings.SaveSetting("IsoPlot2D", "CrossHairDisplay", tsCrosshairs.Checked.ToString)
+        End If
+    End Sub
+
+    Private Sub tsGridDisplay_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsGridDisplay.CheckedChanged
+        ImageCtl.GridDisplay = tsGridDisplay.Checked
+        ImageCtl.Invalidate()
+        If Not mDBSettings Is Nothing Then
+            mDBSettings.SaveSetting("IsoPlot2D", "GridDisplay", tsGridDisplay.Checked.ToString)
+        End If
+    End Sub
+
     Private Sub LoadCustomLevels()
         LevelList = New ListItem() {}
         Me.ImageCtl.UserLevelSet = Nothing

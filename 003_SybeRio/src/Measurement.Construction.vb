@@ -6,15 +6,44 @@ Imports System.Drawing
 Partial Public Class Measurement
 
     ''' <summary>
-    ''' Loads a tristimulus measurement from a file holding its X, Y and Z arrays compressed as
-    ''' GetCompressedTristimulusArrays writes them; the arrays hold the values themselves, so the
-    ''' scale factor is 1.
+    ''' Loads a measurement from a file Save wrote: its X, Y and Z arrays as they were and its
+    ''' scale factor. A file of another kind (a picture, say) is refused with InvalidDataException.
     ''' </summary>
     Public Sub New(ByVal xyzPath As String)
         Me.New()
-        SetTristimulusArrayAll(CompressedFormat.JPG, IO.File.ReadAllBytes(xyzPath), 0, 0)
-        mTrisScaleFactor = 1
-        mContent = MeasurementContentType.TriStimulus
+        Using reader As New IO.BinaryReader(IO.File.OpenRead(xyzPath))
+            If System.Text.Encoding.ASCII.GetString(reader.ReadBytes(XYZFileTag.Length)) <> XYZFileTag Then
+                Throw New IO.InvalidDataException(IO.Path.GetFileName(xyzPath) & " is no measurement file.")
+            End If
+            Dim cols As Integer = reader.ReadInt32()
+            Dim rows As Integer = reader.ReadInt32()
+            Dim scale As Single = reader.ReadSingle()
+            For Each index As TristimlusType In {TristimlusType.TrisX, TristimlusType.TrisY, TristimlusType.TrisZ}
+                Dim length As Integer = reader.ReadInt32()
+                If length > 0 Then SetTristimulusArray(index, CompressedFormat.ICSharpShort, reader.ReadBytes(length), cols, rows)
+            Next
+            SetTristimulusArrays(mTrisX, mTrisY, mTrisZ, scale)
+        End Using
+    End Sub
+
+    Private Const XYZFileTag As String = "XYZ1"
+
+    ''' <summary>
+    ''' Writes the measurement to a file New(xyzPath) reads: a tag, the size, the scale factor and
+    ''' each of X, Y and Z (none for a missing one) in the lossless compressed form.
+    ''' </summary>
+    Public Sub Save(ByVal xyzPath As String)
+        Using writer As New IO.BinaryWriter(IO.File.Create(xyzPath))
+            writer.Write(System.Text.Encoding.ASCII.GetBytes(XYZFileTag))
+            writer.Write(NbrCols)
+            writer.Write(NbrRows)
+            writer.Write(mTrisScaleFactor)
+            For Each index As TristimlusType In {TristimlusType.TrisX, TristimlusType.TrisY, TristimlusType.TrisZ}
+                Dim bytes() As Byte = GetCompressedTristimulusArray(index, CompressedFormat.ICSharpShort)
+                writer.Write(If(bytes Is Nothing, 0, bytes.Length))
+                If bytes IsNot Nothing Then writer.Write(bytes)
+            Next
+        End Using
     End Sub
 
     ''' <summary>

@@ -1250,12 +1250,12 @@ Public Class MeasurementComplexF
             'Set Magnitude values to 1 to exclude from the polynomial fit
             MagnitudeX = MeasurementMagPhase.GetTristimulusArrayF(TristimlusType.TrisX)
             MagnitudeX(FilterCenterCol, FilterCenterRow) = 1
-            PolyMagnitudeX = MoireFunctions.CreatePolynomialFit(MagnitudeY, MoireParameters)
+            PolyMagnitudeX = MoireFunctions.CreatePolynomialFit(MagnitudeX, MoireParameters)
             'Repeat the process for the Z image
             MagnitudeZ = MeasurementMagPhase.GetTristimulusArrayF(TristimlusType.TrisZ)
             'Set center values to 1 to exclude from the polynomial fit
             MagnitudeZ(FilterCenterCol, FilterCenterRow) = 1
-            PolyMagnitudeZ = MoireFunctions.CreatePolynomialFit(MagnitudeY, MoireParameters)
+            PolyMagnitudeZ = MoireFunctions.CreatePolynomialFit(MagnitudeZ, MoireParameters)
         End If
 
         ' Get a 2D spatial filter of the moire mask horizontal and vertical axes using the polynomial fit
@@ -1361,12 +1361,12 @@ Public Class MeasurementComplexF
                 'Set Magnitude values to 1 to exclude from the polynomial fit
                 MagnitudeX = MeasurementMagPhase.GetTristimulusArrayF(TristimlusType.TrisX)
                 MagnitudeX(FilterCenterCol, FilterCenterRow) = 1
-                PolyMagnitudeX = MoireFunctions.CreatePolynomialFit(MagnitudeY, MoireParameters)
+                PolyMagnitudeX = MoireFunctions.CreatePolynomialFit(MagnitudeX, MoireParameters)
                 'Repeat the process for the Z image
                 MagnitudeZ = MeasurementMagPhase.GetTristimulusArrayF(TristimlusType.TrisZ)
                 'Set center values to 1 to exclude from the polynomial fit
                 MagnitudeZ(FilterCenterCol, FilterCenterRow) = 1
-                PolyMagnitudeZ = MoireFunctions.CreatePolynomialFit(MagnitudeY, MoireParameters)
+                PolyMagnitudeZ = MoireFunctions.CreatePolynomialFit(MagnitudeZ, MoireParameters)
             End If
         Else
             ' New VB arrays are zero-filled, so with ReplaceAxesOnly every element with a zero

@@ -145,7 +145,9 @@ Friend MustInherit Class MeasurementImageBase
         If mMeasurement IsNot Nothing Then
             Dim userMin As Single = FalseColorCustomMinValue
             Dim userMax As Single = FalseColorCustomMaxValue
-            If UserLevelSet IsNot Nothing Then
+            If Quantity = QuantityEnum.TrueColor AndAlso UserLevelSet Is Nothing Then
+                mBitmap = mMeasurement.CreateBitmapTrueColor(MeasurementBase.TransformMethod.sRGB_D65, {1, 1, 1}, WhiteBackground, 1, True, mGrayLevels)
+            ElseIf UserLevelSet IsNot Nothing Then
                 mBitmap = mMeasurement.CreateBitmapFalseColor(UserLevelSet, WhiteBackground, mFullMinValue, mFullMaxValue, userMin, userMax, Quantity, True, mGrayLevels)
             Else
                 mBitmap = mMeasurement.CreateBitmapFalseColor(WhiteBackground, FalseColor, LogScale, FalseColorOption, mFullMinValue, mFullMaxValue, userMin, userMax, Quantity, True, mGrayLevels)
@@ -258,6 +260,7 @@ Friend MustInherit Class MeasurementImageBase
         DrawExtraRegions(g, view, scale)
 
         If ShowCursor AndAlso mCursorPixel.X >= 0 Then
+            Dim value As CIEColor = m.GetColor(mCursorPixel.X, mCursorPixel.Y)
             If VirtualDetector IsNot Nothing Then
                 ' The detector is centred on the pixel under the mouse; one placed in other units
                 ' is drawn as a copy placed in pixels.
@@ -268,10 +271,12 @@ Friend MustInherit Class MeasurementImageBase
                 End If
                 detector.Center(m) = New PointF(mCursorPixel.X, mCursorPixel.Y)
                 detector.Draw(g, Pens.White, view, scale, m)
+                value = m.GetColor(detector)
             End If
             If ShowCursorBox Then
                 Dim physical As PointF = m.PixelToPhysical(mCursorPixel)
-                Dim text As String = mPositionLabelX & " " & physical.X.ToString("G5") & "  " & mPositionLabelY & " " & physical.Y.ToString("G5")
+                Dim text As String = mPositionLabelX & " " & physical.X.ToString("G5") & "  " & mPositionLabelY & " " & physical.Y.ToString("G5") & "  Lv " & value.Lv.ToString("G5")
+                If m.Content = MeasurementBase.MeasurementContentType.TriStimulus Then text &= "  x " & value.Cx.ToString("F4") & "  y " & value.Cy.ToString("F4")
                 Dim size As SizeF = g.MeasureString(text, Font)
                 g.FillRectangle(Brushes.White, 2, 2, size.Width, size.Height)
                 g.DrawString(text, Font, Brushes.Black, 2, 2)

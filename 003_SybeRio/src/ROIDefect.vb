@@ -11,7 +11,7 @@ Public Class ROIDefect
         Line
     End Enum
     Public Sub New()
-        mROIEllipse = New ROIEllipse
+        mROIEllipse = New ROIEllipse(DistanceScaleType.Physical, 0, 0)
     End Sub
     ''' <summary>
     ''' A defect found by the SybeRioCS searches, whose pixels are (Col, Row) of m's arrays: the
@@ -33,6 +33,8 @@ Public Class ROIDefect
     ''' </summary>
     Public Sub New(ByVal PixelList As List(Of System.Drawing.Point), ByVal m As MeasurementBase)
         Me.New()
+        mROIEllipse.DistanceUnit = m.DistanceUnit
+        mROIEllipse.LocationDistanceUnit = m.DistanceUnit
         ContourList = New List(Of ContourLineF)
         BinLevel = New Size(CInt(m.BinLevelCol), CInt(m.BinLevelRow))
         ScaleFactorCol = m.ScaleFactorCol
@@ -477,7 +479,12 @@ Public Class ROIDefect
         GeometricCenter = m.PixelFToPhysical(CentroidF)
         GeometricCenterRelative = m.PixelFToRelative(CentroidF)
         ' The centre is set before the degenerate-size exit, so even 1- or 2-pixel defects get a
-        ' location.
+        ' location; they are drawn as a ring two pixels clear of their pixels.
+        If PointList.Count > 0 AndAlso PointList.Count < 3 Then
+            Dim Span As SizeF = m.PixelFToPhysical(New SizeF(PointList.Max(Function(p) p.X) - PointList.Min(Function(p) p.X) + 4, PointList.Max(Function(p) p.Y) - PointList.Min(Function(p) p.Y) + 4))
+            ROIEllipse.Width = Span.Width
+            ROIEllipse.Height = Span.Height
+        End If
         Me.ROIEllipse(m) = GeometricCenter
         If PointList.Count < 3 Then Exit Sub ' degenerate defect (less than 3 data points)
         ' Turns the raw sums into central moments, for example VarianceX = E[x²] - MeanX². Defects

@@ -555,7 +555,6 @@ Partial Public Class RiBitmapCtl
         '
         'ts1To1
         '
-        Me.ts1To1.CheckOnClick = True
         Me.ts1To1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.ts1To1.Image = My.Resources.Resources.oneto1
         resources.ApplyResources(Me.ts1To1, "ts1To1")

@@ -36,6 +36,7 @@ Partial Public Class RiBitmapCtl
         Set(ByVal Value As MeasurementBase)
             mMeasurement = Value
             ImageCtl.Measurement = Value
+            If Value IsNot Nothing Then LoadQuantityComboBox()
             RaiseEvent MeasurementChanged(Me, New MeasurementChangedEventArg(Value))
         End Set
     End Property
@@ -579,6 +580,95 @@ Partial Public Class RiBitmapCtl
 
     Private Sub tsCIEPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsCIEPrint.Click
         RaiseEvent PrintForm(Me, e)
+    End Sub
+
+    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveToolStripButton.Click
+        Using Dialog As New SaveFileDialog With {.Filter = "PNG picture (*.png)|*.png|JPEG picture (*.jpg)|*.jpg|Bitmap (*.bmp)|*.bmp"}
+            If Dialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Dim Format As Imaging.ImageFormat = Imaging.ImageFormat.Png
+            Select Case IO.Path.GetExtension(Dialog.FileName).ToLowerInvariant()
+                Case ".jpg", ".jpeg" : Format = Imaging.ImageFormat.Jpeg
+                Case ".bmp" : Format = Imaging.ImageFormat.Bmp
+            End Select
+            Using Picture As Image = PrintImage(True, Size.Empty)
+                Picture.Save(Dialog.FileName, Format)
+            End Using
+        End Using
+    End Sub
+
+    Private Sub HelpToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpToolStripButton.Click
+        Help.ShowHelp(Me, CommonFunctions.HelpPath(), HelpNavigator.Topic, CommonFunctions.HelpTopicPrefix() & "Image View.htm")
+    End Sub
+
+    ''' <summary>
+    ''' Cursor value: the position and the value under the cursor are written in the image's corner.
+    ''' </summary>
+    Private Sub CursorValueToolStripButton_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CursorValueToolStripButton.CheckedChanged
+        ImageCtl.HideCursorBox = Not CursorValueToolStripButton.Checked
+        ImageCtl.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Detector size: a round virtual detector of that diameter in millimeters follows the cursor,
+    ''' and the cursor value is its mean; 0 reads single pixels.
+    ''' </summary>
+    Private Sub VDSizeToolStripRiDouble_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles VDSizeToolStripRiDouble.ValueChanged
+        Dim Diameter As Single = CSng(VDSizeToolStripRiDouble.Value)
+        VirtualDetectorRegion = If(Diameter > 0, New ROICircle(DistanceUnitType.Millimeters, Diameter), Nothing)
+        RaiseEvent VDSizeChanged(Me, e)
+    End Sub
+
+    ''' <summary>
+    ''' Offers the quantities the measurement can be shown as: its photometric quantity and, with
+    ''' colour, the true colour image, x, y, u', v' and the CCT. The quantity shown stays selected.
+    ''' </summary>
+    Private Sub LoadQuantityComboBox()
+        mLoadingQuantityComboBox = True
+        QuantityToolStripComboBox.Items.Clear()
+        QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Luminance, mMeasurement.PhotometricTermName()))
+        If mMeasurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.TrueColor, mTrueColorString))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Cx, "Cx"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.Cy, "Cy"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.u, "u'"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.v, "v'"))
+            QuantityToolStripComboBox.Items.Add(New Quantity(QuantityEnum.CCT, "CCT"))
+        End If
+        QuantityToolStripComboBox.SelectedIndex = 0
+        For i As Integer = 0 To QuantityToolStripComboBox.Items.Count - 1
+            If CType(QuantityToolStripComboBox.Items(i), Quantity).ID = ImageCtl.Quantity Then QuantityToolStripComboBox.SelectedIndex = i
+        Next
+        mLoadingQuantityComboBox = False
+        LoadUserScales()
+    End Sub
+
+    Private Sub QuantityToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles QuantityToolStripComboBox.SelectedIndexChanged
+        If mLoadingQuantityComboBox OrElse QuantityToolStripComboBox.SelectedItem Is Nothing Then Exit Sub
+        ImageCtl.UserLevelSet = Nothing
+        QuantityDisplayed = CType(QuantityToolStripComboBox.SelectedItem, Quantity).ID
+        LoadUserScales()
+    End Sub
+
+    ''' <summary>
+    ''' Offers the standard false colour scale (first, checked) and the user level sets made for the
+    ''' quantity shown.
+    ''' </summary>
+    Private Sub LoadUserScales()
+        UserLevelSet.GetUserLevelListForQuantityWithStandard(LevelList, ImageCtl.Quantity)
+        UserScaleToolStripDropDownButton.DropDownItems.Clear()
+        For Each Level As ListItem In LevelList
+            UserScaleToolStripDropDownButton.DropDownItems.Add(Level.Description)
+        Next
+        DirectCast(UserScaleToolStripDropDownButton.DropDownItems(0), ToolStripMenuItem).Checked = True
+    End Sub
+
+    Private Sub UserScaleToolStripDropDownButton_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles UserScaleToolStripDropDownButton.DropDownItemClicked
+        Dim Index As Integer = UserScaleToolStripDropDownButton.DropDownItems.IndexOf(e.ClickedItem)
+        For Each Item As ToolStripMenuItem In UserScaleToolStripDropDownButton.DropDownItems
+            Item.Checked = Item Is e.ClickedItem
+        Next
+        ImageCtl.UserLevelSet = If(Index <= 0, Nothing, UserLevelSet.ReadUserLevelSet(LevelList(Index).ID))
+        ImageCtl.RefreshBitmap()
     End Sub
 
     Private Sub CustomButtonToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CustomButtonToolStripButton.Click

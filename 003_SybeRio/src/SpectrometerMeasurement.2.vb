@@ -318,6 +318,16 @@ Partial Public Class SpectrometerMeasurement
 			Return mCRI
 		End Get
 	End Property
+	''' <summary>
+	''' The special colour rendering index Ri of each test colour sample, R1 first, from the calculation of CRI
+	''' (their mean); Nothing when CRI cannot be worked out.
+	''' </summary>
+	Public ReadOnly Property SpecialCRI() As Single()
+		Get
+			If Me.mCRI < 0 Then Me.mCRI = Me.CalculateCRI
+			Return mSpecialCRI
+		End Get
+	End Property
 	Public ReadOnly Property Cx() As Single
 		Get
 			' The parameterless CalculateCIEColor must leave mCIEColor set, or the next line
@@ -359,6 +369,7 @@ Partial Public Class SpectrometerMeasurement
 			If StandardSamples Is Nothing Or StandardSamples.Count = 0 Then Return 0
 			'Create Me's ColorTriple
 			Dim DeltaE(StandardSamples.Count - 1) As Single
+			Dim Special(StandardSamples.Count - 1) As Single
 			' Work on a clone so that scaling to Y = 100 does not alter this measurement's cached
 			' color. For example, Y = 0.4 gives a scale factor of 250.
 			Dim tmpCCTemp As CIEColor = Me.CIEColor.Clone()
@@ -379,11 +390,13 @@ Partial Public Class SpectrometerMeasurement
                 ' Special rendering index Ri = 100 - 4.6 x deltaE. For example, deltaE = 2 gives
                 ' 90.8, and a deltaE above about 21.7 gives a negative Ri.
                 sum += (100 - (4.6 * DeltaE(deltaEIndex)))
+                Special(deltaEIndex) = 100 - (4.6 * DeltaE(deltaEIndex))
                 deltaEIndex += 1
             Next
             ' This is the mean of the special indices over the samples, the general index.
             ' deltaEIndex is at least 1 here, because an empty list returned earlier.
             CRi = sum / deltaEIndex
+            mSpecialCRI = Special
             Return CRi
         Catch ex As Exception
 			Return 0

@@ -65,17 +65,18 @@ Partial Public Class SpectrometerMeasurement
     End Sub
 
     ''' <summary>
-    ''' The spectrum scaled so that its largest value is 1; an all-zero spectrum is returned as it
-    ''' is.
+    ''' The spectrum scaled so that its Y, the sum of its values times the CIE 1931 ȳ, is 100: the
+    ''' scale of the source's colour in CalculateCRI, where the test colour samples are lit by it.
+    ''' An all-zero spectrum is returned as it is.
     ''' </summary>
     Private Function GetNormalizedSPD() As PointF()
-        Dim Peak As Single = 0
+        Dim Y As Double = 0
         For Each p As PointF In mIrradiance
-            Peak = Math.Max(Peak, p.Y)
+            Y += p.Y * CIE1931.YBar(p.X)
         Next
         Dim Result(mIrradiance.Length - 1) As PointF
         For i As Integer = 0 To mIrradiance.Length - 1
-            Result(i) = New PointF(mIrradiance(i).X, If(Peak > 0, mIrradiance(i).Y / Peak, mIrradiance(i).Y))
+            Result(i) = New PointF(mIrradiance(i).X, If(Y > 0, CSng(mIrradiance(i).Y * 100 / Y), mIrradiance(i).Y))
         Next
         Return Result
     End Function

@@ -19,6 +19,7 @@ Partial Public Class SpectrometerMeasurement
 	Private mIsColorGambit As Boolean = False
 	Private StandardSamples As List(Of PointF())
 	Private mCRI As Single
+	Private mSpecialCRI() As Single
 
 #Region "Initialization"
 
