@@ -464,6 +464,14 @@ Public Class MainForm
         Return calibration
     End Function
 
+    ''' <summary>The ID of the latest measurement of the engine's measurement database.</summary>
+    Private Function LatestMeasurementID() As Integer
+        Dim list(-1) As TelriLor.ListItem
+        Engine().GetMeasurementList(list, False)
+        If list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement.")
+        Return list.Max(Function(item) CInt(item.Item))
+    End Function
+
     Private Function CurrentPMMeasurement() As TelriLor.PMMeasurement
         Dim m As Measurement = CurrentMeasurement()
         If TypeOf m Is TelriLor.PMMeasurement Then Return DirectCast(m, TelriLor.PMMeasurement)
@@ -473,28 +481,41 @@ Public Class MainForm
     Private Function TelriLorMenu() As ToolStripMenuItem
         Return Menu("TelriLor",
             Entry("Start the engine", Sub()
+                                          Settings()
                                           mEngine = New TelriLor.PMEngine()
-                                          Dim camera As Integer = mEngine.InitializeCamera()
-                                          Dim serial As String = TelriLor.CameraInformationCls.GetInstance().CameraSerialNumber
-                                          If Not String.IsNullOrEmpty(serial) Then mEngine.SetCalibrationDatabase(CommonFunctions.CalDataFolder() & "\" & CommonFunctions.BuildCalibrationDBName(serial))
-                                          Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
-                                          Report("Engine", "Camera " & TelriLor.CameraInformationCls.GetInstance().CameraDescription & ", serial " & serial & " (initialize: " & camera & ")." & vbCrLf & LicenceState(check.IsSecurityOK(Settings())))
+                                          Dim result As Integer = mEngine.InitializeCamera()
+                                          mSetup = mEngine.MeasurementSetup
+                                          Dim camera As TelriLor.CameraInformationCls = mEngine.CameraInformation
+                                          Report("Engine", "Camera " & camera.CameraDescription & ", serial " & camera.CameraSerialNumber & vbCrLf & "Calibration database " & mEngine.CalibrationDatabaseName & vbCrLf &
+                                                 If(result = 0, "Licensed: the camera is ready.", LicenceState(result) & " The camera stays closed: the engine's camera jobs refuse."))
                                       End Sub),
             Entry("Shut down the engine", Sub()
                                               Engine().Shutdown()
                                               mEngine = Nothing
                                           End Sub),
+            Entry("Open calibration database...", Sub() Engine().SetCalibrationDatabase(OpenFile("Calibration database (*.calx;*.mdb)|*.calx;*.mdb"))),
+            Entry("Compact the calibration database", Sub() Engine().CompactAndRepairCalibrationDatabase()),
             Menu("Camera",
                 Entry("Camera...", Sub() TelriLor.UI.Forms.CameraDialog.ShowFavoriteCameraDialog(TelriLor.CameraInformationCls.GetInstance())),
                 Entry("Camera settings...", Sub() TelriLor.CameraInformationCls.GetInstance().ShowCameraSettingsDialog()),
                 Entry("Camera maintenance", Sub() TelriLor.CameraInformationCls.ShowCameraMaintenanceViewer()),
                 Entry("Filter shift adjustment", Sub() TelriLor.CameraInformationCls.GetInstance().ShowFilterShiftAdjustTool(mSetup)),
-                Entry("Initialize the spectrometer", Sub() Engine().InitializeSpectrometer()),
+                Entry("Initialize the spectrometer", Sub()
+                                                         Engine().InitializeSpectrometer()
+                                                         mSetup.SpectrometerMeasurementSetup = New MelbeviaImaging.Spectrometer.SpectrometerMeasurementSetup
+                                                         Report("Spectrometer", Engine().Spectrometer.Name & ": measurements now take its spectrum too.")
+                                                     End Sub),
                 Entry("Spectrometer setup...", Sub()
                                                    Using form As New TelriLor.SpectrometerSetupForm(TelriLor.CameraInformationCls.GetInstance().SpectrometerName)
                                                        form.ShowDialog(Me)
                                                    End Using
-                                               End Sub)),
+                                               End Sub),
+                Entry("Spectrometer exposure", Sub() Report("Spectrometer exposure", Engine().SpectrometerExposureAdjust(mSetup.SpectrometerMeasurementSetup).ToString("F2") & " ms")),
+                Entry("Spectrometer calibration (standard lamp)", Sub()
+                                                                       Engine().SpectrometerCalibration()
+                                                                       Report("Spectrometer calibration", "Calibrated on the standard lamp (illuminant A).")
+                                                                   End Sub),
+                Entry("Load a spectrometer calibration file...", Sub() Engine().LoadSpectrometerCalibrationFile(OpenFile("Spectral distribution (*.txt;*.spd)|*.txt;*.spd|All files|*.*")))),
             Menu("Measure",
                 Entry("Photometer setup...", Sub()
                                                  Using form As New TelriLor.PhotometerSetupForm(mSetup)
@@ -507,36 +528,83 @@ Public Class MainForm
                                           mSetup.SubFrameRegion = region
                                       End Sub),
                 Entry("Focus mode", Sub() Engine().ShowFocusModeForm(mSetup)),
+                Entry("Focus mode (cross-section, gradient, points, 2 x 2)", Sub() Engine().ShowFocusModeForm(mSetup, True, True, True, New Size(2, 2))),
                 Entry("Adjust exposure...", Sub() Engine().ShowAdjustExposureForm(mSetup)),
                 Entry("Auto exposure", Sub()
                                            Dim results() As TelriLor.CameraInformationCls.AdjustExposureResult = Nothing
-                                           Report("Auto exposure", If(Engine().AutoAdjustExposure(mSetup, results), "Exposure adjusted.", "Exposure not adjusted."))
+                                           Dim adjusted As Boolean = Engine().AutoAdjustExposure(mSetup, results)
+                                           Report("Auto exposure", If(adjusted, "Exposure adjusted: ", "Exposure not adjusted: ") &
+                                                  String.Join(", ", Enumerable.Range(0, results.Length).Where(Function(i) mSetup(i)).Select(Function(i) "filter " & (i + 1) & " " & mSetup.ExposureTime(i).ToString("F1") & " ms (" & results(i).ToString() & ")")))
                                        End Sub),
                 Entry("Take a measurement", Sub()
                                                 Dim m As TelriLor.PMMeasurement = Engine().TakeMeasurement(mSetup, "Measurement " & Now.ToString("g"), 0, 0, Environment.UserName, "")
                                                 If m Is Nothing Then Throw New InvalidOperationException("The engine returned no measurement.")
                                                 ShowMeasurement(m, m.Description)
                                             End Sub),
+                Entry("Spectrum of the measurement", Sub()
+                                                         Dim spectrum As SpectrometerMeasurement = CurrentPMMeasurement().SpectrometerMeasurement
+                                                         If spectrum Is Nothing Then Throw New InvalidOperationException("The measurement holds no spectrum: initialize the spectrometer before measuring.")
+                                                         Dim graph As New SpectrometerGraph With {.DBSettings = Settings()}
+                                                         ShowChild(graph, "Spectrum of " & Title())
+                                                         graph.Measurement = spectrum
+                                                         graph.GenerateGraph()
+                                                     End Sub),
                 Entry("Measurement information...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Engine())),
-                Entry("Save the measurement setup", Sub() Engine().WriteMeasurementSetuptoDatabase(mSetup))),
+                Entry("Measurement operations...", Sub()
+                                                       Engine().ShowMeasurementOperationsForm(CurrentPMMeasurement(), True, Settings())
+                                                       If Engine().CurrentMeasurement IsNot Nothing AndAlso Engine().CurrentMeasurement IsNot Current() Then ShowMeasurement(Engine().CurrentMeasurement, "Result of " & Title())
+                                                   End Sub),
+                Entry("Define points of interest...", Sub() Engine().ShowDefinePointsofInterestDialog(CurrentPMMeasurement())),
+                Entry("Save the measurement setup", Sub()
+                                                        Engine().WriteMeasurementSetuptoDatabase(mSetup)
+                                                        Report("Measurement setup", "Saved as measurement setup " & mSetup.MeasurementSetupID & ".")
+                                                    End Sub),
+                Entry("Measurement setups", Sub()
+                                                Dim list(-1) As TelriLor.ListItem
+                                                Engine().GetMeasurementSetupList(list)
+                                                ShowLines(list.Select(Function(item) CStr(item.Item) & vbTab & item.Label), "Measurement setups in " & Engine().MeasurementDatabaseName)
+                                            End Sub),
+                Entry("Read the latest measurement setup", Sub()
+                                                               Dim list(-1) As TelriLor.ListItem
+                                                               Engine().GetMeasurementSetupList(list)
+                                                               If list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement setup.")
+                                                               mSetup = Engine().ReadMeasurementSetupfromDatabase(list.Max(Function(item) CInt(item.Item)))
+                                                               Report("Measurement setup", "Measuring with setup " & mSetup.MeasurementSetupID & " '" & mSetup.Description & "'.")
+                                                           End Sub),
+                Entry("Delete the measurement setup", Sub() Engine().DeleteMeasurementSetup(mSetup.MeasurementSetupID))),
             Menu("Measurement database",
                 Entry("New measurement database...", Sub() Report("Measurement database", If(Engine().CreateNewMeasurementDatabase(SaveFile("Measurement database (*.pmx)|*.pmx")), "Created.", "Not created."))),
-                Entry("Open measurement database...", Sub() Engine().MeasurementDatabaseName = OpenFile("Measurement database (*.pmx)|*.pmx")),
+                Entry("Open measurement database...", Sub() Engine().MeasurementDatabaseName = OpenFile("Measurement database (*.pmx;*.mdb)|*.pmx;*.mdb")),
                 Entry("List the measurements", Sub()
                                                    Dim list(-1) As TelriLor.ListItem
                                                    Engine().GetMeasurementList(list, True, True, True)
-                                                   ShowLines(If(list, {}).Select(Function(item) item.ToString()), "Measurements in " & Engine().MeasurementDatabaseName)
+                                                   ShowLines(If(list, {}).Select(Function(item) CStr(item.Item) & vbTab & item.ToString()), "Measurements in " & Engine().MeasurementDatabaseName)
                                                End Sub),
+                Entry("Measurement table", Sub()
+                                               Dim grid As New DataGridView With {.DataSource = Engine().MeasurementListDataSet().Measurement}
+                                               ShowChild(grid, "Measurement table of " & Engine().MeasurementDatabaseName)
+                                           End Sub),
+                Entry("Save the measurement table", Sub() Engine().UpdateMeasurementTableAdapter()),
                 Entry("Read the latest measurement", Sub()
-                                                         Dim list(-1) As TelriLor.ListItem
-                                                         Engine().GetMeasurementList(list, False)
-                                                         If list Is Nothing OrElse list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement.")
-                                                         Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementfromDatabase(list.Max(Function(item) CInt(item.Item)))
+                                                         Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementfromDatabase(LatestMeasurementID())
                                                          ShowMeasurement(m, m.Description)
                                                      End Sub),
-                Entry("Write the measurement to the database", Sub() Engine().WriteMeasurementToDatabase(CurrentPMMeasurement(), False)),
+                Entry("Information of the latest measurement", Sub()
+                                                                   Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementInfofromDatabase(LatestMeasurementID())
+                                                                   Report("Measurement " & m.DatabaseID, m.Name & vbCrLf & "Taken " & m.MeasurementDateTime.ToString("g") & " by " & m.Technician & vbCrLf &
+                                                                          "Setup " & m.MeasurementSetupDescription & ", model " & m.ModelNumber & vbCrLf & "Notes " & m.Notes)
+                                                               End Sub),
+                Entry("Read a measurement by description...", Sub()
+                                                                  Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementByDescription(InputBox("Description", "Read a measurement by description"))
+                                                                  If m Is Nothing Then Throw New InvalidOperationException("No measurement has that description.")
+                                                                  ShowMeasurement(m, m.Description)
+                                                              End Sub),
+                Entry("Write the measurement to the database", Sub()
+                                                                   Engine().WriteMeasurementToDatabase(CurrentPMMeasurement(), False)
+                                                                   Report("Measurement database", "Written as measurement " & LatestMeasurementID() & ".")
+                                                               End Sub),
                 Entry("Delete the measurement from the database", Sub() Report("Delete", If(Engine().DeleteMeasurement(Current().DatabaseID), "Deleted.", "Not deleted."))),
-                Entry("Copy the measurement to another database...", Sub() Engine().CopyMeasurementToDB(CurrentPMMeasurement(), OpenFile("Measurement database (*.pmx)|*.pmx"))),
+                Entry("Copy the measurement to another database...", Sub() Engine().CopyMeasurementToDB(CurrentPMMeasurement(), SaveFile("Measurement database (*.pmx)|*.pmx"))),
                 Entry("Export measurement data...", Sub()
                                                         Dim list(-1) As TelriLor.ListItem
                                                         Engine().GetMeasurementList(list, False)

@@ -453,6 +453,9 @@ Public Class CameraInformationCls
     ''' </summary>
     Private Sub Initialize()
         mCameraObj = CameraBase.GetDefaultCamera
+        Dim spectrometer As New MelbeviaImaging.Spectrometer.SpectrometerBase
+        mSpectrometerName = spectrometer.Name
+        mSpectrometerInstallationType = spectrometer.InstallationType
 
         ' Filter initialization
         SetupFilters()
@@ -476,15 +479,12 @@ Public Class CameraInformationCls
         Return mSingleton
     End Function
 
-    ''' <summary>
-    ''' In non-DEBUG builds this does nothing.
-    ''' </summary>
     Public Sub ShowCameraSettingsDialog()
         ' This method will display the camera dialog box.
 
-#If DEBUG Then
-        TelriLor.UI.Forms.CameraDialog.ShowFavoriteCameraDialog(Me)
-#End If
+        Using dialog As New CameraSettingsDialog
+            dialog.ShowDialog()
+        End Using
 
     End Sub
 
@@ -499,6 +499,10 @@ Public Class CameraInformationCls
         ComboBoxOrder.Add("ND Filters", "ND Filters")
         comboBoxInfo.Add("XB Filter", "X")
         ComboBoxOrder.Add("XB Filter", "XB Filter")
+
+        Using tool As New FilterShiftAdjustForm(Me, comboBoxInfo, ComboBoxOrder, MeasurementSetup.SystemMeasurementSetup.CalibrationColorXBPosition)
+            tool.ShowDialog()
+        End Using
     End Sub
 
 
@@ -850,12 +854,12 @@ Public Class CameraInformationCls
 
     Public Shared Sub ShowCameraMaintenanceViewer()
 
-#If DEBUG Then
         Dim camMaintFrm As UI.SiteSetup.CameraMaintenanceForm = UI.SiteSetup.CameraMaintenanceForm.GetInstance()
         camMaintFrm.Dock = DockStyle.Fill
         camMaintFrm.Top = 0
         camMaintFrm.Left = 0
-#End If
+        camMaintFrm.Show()
+        camMaintFrm.Activate()
     End Sub
 
 

@@ -27,17 +27,35 @@ Friend Module ImageDBConversionModule
     Private CancelConversion As Boolean = False
 
     ''' <summary>
-    ''' Always returns True, so callers carry on as if the database needed no change.
+    ''' Converts an Access measurement database into a measurement database of the current format
+    ''' beside it, through the conversion form; True when it was written.
     ''' </summary>
     Friend Function ConvertMeasurementDB(ByVal DatabaseName As String) As Boolean
-        Return True
+        Using form As New MeasurementDBConversionForm With {.Database = DatabaseName}
+            Return form.ShowDialog() = DialogResult.OK
+        End Using
     End Function
 
     Private Function CheckDBVersion(ByVal DatabaseName As String) As Long
         Return 0
     End Function
+    ''' <summary>
+    ''' Has the database service convert an old Access calibration database into a calibration
+    ''' database (.calx) beside it, showing its progress; a failure is reported and gives False.
+    ''' </summary>
     Friend Function ConvertOldPMDB(ByVal DatabaseName As String) As Boolean
-        Return True
+        ProgressForm = New ProgressForm With {.Caption = "Database conversion", .ProgressLabel = "Converting " & DatabaseName}
+        ProgressForm.Show()
+        Try
+            Dim manager As New RiOleDbEngine.OleDbManager
+            manager.UpdateOleDatabase(RiOleDbEngine.OleDbType.Calibration, DatabaseName, IO.Path.ChangeExtension(DatabaseName, ".calx"), New String() {})
+            Return Not CancelConversion
+        Catch ex As Exception
+            MessageBox.Show("The database " & DatabaseName & " was not converted: " & ex.Message, "Database conversion", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        Finally
+            ProgressForm.Close()
+        End Try
     End Function
     Private Function GetPhotometricTermType(ByVal LightContentType As Integer) As SybeRio.PhotometricTermType
         Return SybeRio.PhotometricTermType.Luminance

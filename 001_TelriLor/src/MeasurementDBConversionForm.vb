@@ -22,8 +22,24 @@ Friend Class MeasurementDBConversionForm
     ''' </summary>
     Private Sub MeasurementDBConversionForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
+        Text = "Measurement database conversion"
+        Label1.Text = "Converting " & Database
         SetupFileSystemWatcher()
         StartBackgroundWorker()
+    End Sub
+
+    ''' <summary>
+    ''' Closes the form when the conversion ends: OK when the new database was written, else the
+    ''' failure is reported.
+    ''' </summary>
+    Private Sub BackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        DatabaseSizeWatcher.EnableRaisingEvents = False
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(Me, "The database " & Database & " was not converted: " & e.Error.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            DialogResult = DialogResult.Abort
+        Else
+            DialogResult = DialogResult.OK
+        End If
     End Sub
 
     Private Sub StartBackgroundWorker()

@@ -766,10 +766,12 @@ Public Class MeasurementSetup
     End Sub
 
     ''' <summary>
-    ''' Sizes the per-filter arrays exactly as the parameterless constructor does.
+    ''' Sizes the per-filter arrays exactly as the parameterless constructor does, then takes the
+    ''' setup's values from its database record.
     ''' </summary>
     Friend Sub New(ByVal MeasurementSetupDB As PMSystem_MasterDataSet.MeasurementSetupRow)
         Call Initialize()
+        ReadFrom(MeasurementSetupDB)
     End Sub
 
     ''' <summary>

@@ -49,12 +49,39 @@ Module PMEngineCommon
 
 #Region "General MasterDB Loading code"
 
+    ''' <summary>
+    ''' The adapters of the measurement database (its measurement setups) work on Connection.
+    ''' </summary>
     Friend Sub SetMeasurementTAs(ByVal Connection As SqlCeConnection)
-
+        gMeasurementSetupTA = New PMSystem_MasterDataSetTableAdapters.MeasurementSetupTableAdapter
+        gMeasurementSetupTA.Connection = Connection
     End Sub
 
+    ''' <summary>
+    ''' New adapters of the system master (calibration) database, on the connection string the
+    ''' engine's calibration database set.
+    ''' </summary>
     Friend Sub SetSystemTAs()
-
+        gColorCalibrationsTA = New PMSystem_MasterDataSetTableAdapters.ColorCalibrationsTableAdapter
+        gColorMatricesTA = New PMSystem_MasterDataSetTableAdapters.ColorMatricesTableAdapter
+        gFlatFieldTA = New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationTableAdapter
+        gFlatFieldImageTA = New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationImageTableAdapter
+        gFilterTA = New PMSystem_MasterDataSetTableAdapters.FilterTableAdapter
+        gFilterNDTA = New PMSystem_MasterDataSetTableAdapters.FilterNDTableAdapter
+        gLensDistTA = New PMSystem_MasterDataSetTableAdapters.LensDistortionTableAdapter
+        gLensDistCoeffsTA = New PMSystem_MasterDataSetTableAdapters.DistortionCoefficientsTableAdapter
+        gLinearityTA = New PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
+        gMultiPointTA = New PMSystem_MasterDataSetTableAdapters.MultiPointCalTableAdapter
+        gMultiCalPointTA = New PMSystem_MasterDataSetTableAdapters.MultiPointCalPointTableAdapter
+        gLensDistortionTA = New PMSystem_MasterDataSetTableAdapters.LensDistortionTableAdapter
+        gDistortionCoefficientsTA = New PMSystem_MasterDataSetTableAdapters.DistortionCoefficientsTableAdapter
+        gImageScalingTA = New PMSystem_MasterDataSetTableAdapters.ImageScalingCalibrationTableAdapter
+        gAdaptiveCalTA = New PMSystem_MasterDataSetTableAdapters.AdaptiveColorCalibrationTableAdapter
+        gMultiAreaPointsTA = New PMSystem_MasterDataSetTableAdapters.MultiAreaColorCalPointsTableAdapter
+        gMultiAreaGeomSettingsTA = New PMSystem_MasterDataSetTableAdapters.MultiAreaPointsGeometrySettingsTableAdapter
+        gMapTA = New PMSystem_MasterDataSetTableAdapters.MapTableAdapter
+        gColorShiftCorrectionTA = New PMSystem_MasterDataSetTableAdapters.ColorShiftCorrectionTableAdapter
+        gColorShiftPointsTA = New PMSystem_MasterDataSetTableAdapters.ColorShiftPointsTableAdapter
     End Sub
 
 #End Region
@@ -75,13 +102,25 @@ Module PMEngineCommon
     Friend mApplicationInfo As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo = My.Application.Info
 
 #Region "Helper "
+    ''' <summary>
+    ''' The host's help file takes the place of the engine's; the engine's topics are found in it
+    ''' under the engine's name.
+    ''' </summary>
     Friend Sub SetAppHelpFile(ByVal HelpFile As String)
-
+        mHelpFile = HelpFile
+        mUsePrefix = True
     End Sub
+
+    ''' <summary>
+    ''' The help file (a bare name is looked for beside the engine), or "" when there is none.
+    ''' </summary>
     Friend Function HelpPath() As String
+        Dim file As String = If(IO.Path.IsPathRooted(mHelpFile), mHelpFile, DLLPath() & "\" & mHelpFile)
+        Return If(IO.File.Exists(file), file, "")
     End Function
 
     Friend Function HelpTopicPrefix() As String
+        Return If(mUsePrefix, mApplicationInfo.AssemblyName & "/", "")
     End Function
 
 #End Region
@@ -90,8 +129,11 @@ Module PMEngineCommon
 
 #Region "Helper Functions"
 
+    ''' <summary>
+    ''' The folder of the engine's assembly, where its template databases are.
+    ''' </summary>
     Friend Function DLLPath() As String
-
+        Return mApplicationInfo.DirectoryPath
     End Function
 
 #End Region

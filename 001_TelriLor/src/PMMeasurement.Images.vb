@@ -65,7 +65,7 @@ Public Class PMImageF
     ''' A copy of the image's pixels and settings.
     ''' </summary>
     Public Sub New(ByVal Image As RiImageF)
-        MyBase.New(Image.GetImageArray.Clone)
+        MyBase.New(CType(Image.GetImageArray.Clone, Single(,)))
         FilterPosition = Image.FilterPosition
         FilterPositionND = Image.FilterPositionND
         Exposure = Image.Exposure

@@ -353,10 +353,9 @@ Partial Public Class PMMeasurement
         Dim result As DialogResult = Nothing
 
         Dim PmMeas As PMMeasurement
-        ' And evaluates both sides, so PMEngineObj.PMMeasurement and its IL array must exist in
-        ' every mode. An intensity measurement is built only when IL has more than one entry in
-        ' its first dimension.
-        If PMEngineObj.Mode = PMEngine.enumRadiantMode.Point_Measurement And PMEngineObj.PMMeasurement.IL.GetLength(0) > 1 Then
+        ' The engine's measurement is read only in point mode. An intensity measurement is built
+        ' only when its IL has more than one entry in its first dimension.
+        If PMEngineObj.Mode = PMEngine.enumRadiantMode.Point_Measurement AndAlso PMEngineObj.PMMeasurement.IL.GetLength(0) > 1 Then
             ' create new measurement for intensity
             PmMeas = PMMeasurement.CreateIntensityMeasurement(PMEngineObj.PMMeasurement, PMEngineObj.GoniometerType)
             PmMeas.Initialize()

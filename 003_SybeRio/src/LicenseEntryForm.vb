@@ -92,7 +92,17 @@ Friend Class LicenseEntryForm
             MySTY.UpdateLicenseCd(mDBSettings, CStr(varlong), MySTY.AppSTYSetting)
         End If
 
+        mAccepted = True
         Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Set once every code entered was accepted; closing the form any other way is a cancel.
+    ''' </summary>
+    Private mAccepted As Boolean
+
+    Private Sub LicenseEntryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not mAccepted Then RaiseEvent UserCanceled()
     End Sub
 
     ''' <summary>

@@ -151,21 +151,21 @@ Public Class RiImageStats
         Dim y As Integer
 
         Dim Increment As Short = 1
-        Dim MaxGray As Short = 0
+        Dim MaxGray As Integer = 0
 
-        '   calculate histogram
-        mHistogram = New Integer(32767) {}
+        '   calculate histogram over the camera's 16-bit range
+        mHistogram = New Integer(UShort.MaxValue) {}
         mTotalGray = 0
 
         Dim GrayLevel As Integer
         For x = 0 To ImageArray.GetUpperBound(0)
             For y = 0 To ImageArray.GetUpperBound(1)
                 GrayLevel = CInt(ImageArray(x, y))
-                GrayLevel = Math.Min(GrayLevel, 32767)
+                GrayLevel = Math.Min(GrayLevel, UShort.MaxValue)
                 GrayLevel = Math.Max(GrayLevel, 0)
                 mHistogram(GrayLevel) += Increment
                 mTotalGray += GrayLevel
-                If GrayLevel > MaxGray Then MaxGray = CShort(GrayLevel)
+                If GrayLevel > MaxGray Then MaxGray = GrayLevel
             Next
         Next
 

@@ -179,6 +179,11 @@ Namespace MelbeviaImaging.Camera
             End Get
         End Property
 
+        ''' <summary>
+        ''' The serial number the camera reports: the simulated camera is the demonstration camera.
+        ''' </summary>
+        Public ReadOnly Property SerialNumber As String = "81601"
+
         Public Property TemperatureTarget As Double
         ''' <summary>Longest exposure allowed, in milliseconds.</summary>
         Public Property MaximumExposure As Double

@@ -1,13 +1,54 @@
 ' Stand-in for the spectrometer SDK (namespaces MelbeviaImaging.Spectrometer and
-' RadiantImaging.Spectrometer), written for this project: a spectrometer that reports its name and
-' connection, the spectrometer part of a measurement setup, and the SDK's setup control.
+' RadiantImaging.Spectrometer), written for this project: a simulated spectrometer that reports its
+' name and connection and reads the spectrum of a lamp, the spectrometer part of a measurement setup,
+' and the SDK's setup control.
 
 Namespace MelbeviaImaging.Spectrometer
 
+    ''' <summary>
+    ''' The simulated spectrometer: it looks at a tungsten lamp (a black body at 2856 K, CIE
+    ''' illuminant A) and reads, from 380 to 780 nm in 1 nm steps, counts that grow with the
+    ''' exposure time over a dark offset, clipped at its saturation level.
+    ''' </summary>
     Public Class SpectrometerBase
         Public Property Name As String = "Simulated spectrometer"
         Public Property InstallationType As RadiantImaging.Spectrometer.SpectrometerBase.SpectrometerInstallationTypes =
             RadiantImaging.Spectrometer.SpectrometerBase.SpectrometerInstallationTypes.USB
+
+        Public ReadOnly Property WavelengthBegin As Single = 380.0F
+        Public ReadOnly Property WavelengthEnd As Single = 780.0F
+        Public ReadOnly Property NbrWavelengths As Integer = 401
+        Public ReadOnly Property SaturationLevel As Integer = 60000
+        ''' <summary>Longest exposure, in milliseconds.</summary>
+        Public ReadOnly Property MaximumExposure As Single = 10000.0F
+        ''' <summary>Counts every wavelength reads with no light.</summary>
+        Public Const DarkOffset As Integer = 100
+        ''' <summary>Colour temperature (K) of the lamp, and its counts per millisecond at 780 nm.</summary>
+        Public Const LampTemperature As Double = 2856.0
+        Public Const PeakRate As Double = 50.0
+
+        ''' <summary>
+        ''' One reading: the counts at each wavelength for an exposure of ExposureTime milliseconds;
+        ''' Saturated tells whether any reached the saturation level.
+        ''' </summary>
+        Public Function Measure(ByVal ExposureTime As Single, ByRef Saturated As Boolean) As Single()
+            Dim counts(NbrWavelengths - 1) As Single
+            Dim stepNm As Double = (WavelengthEnd - WavelengthBegin) / (NbrWavelengths - 1)
+            Saturated = False
+            For i As Integer = 0 To NbrWavelengths - 1
+                Dim value As Double = DarkOffset + PeakRate * ExposureTime * Planck(WavelengthBegin + i * stepNm) / Planck(WavelengthEnd)
+                If value >= SaturationLevel Then
+                    value = SaturationLevel
+                    Saturated = True
+                End If
+                counts(i) = CSng(value)
+            Next
+            Return counts
+        End Function
+
+        Private Shared Function Planck(ByVal WavelengthNm As Double) As Double
+            Return WavelengthNm ^ -5 / (Math.Exp(14388000.0 / (WavelengthNm * LampTemperature)) - 1)
+        End Function
     End Class
 
     ''' <summary>
@@ -18,6 +59,9 @@ Namespace MelbeviaImaging.Spectrometer
         Public Const MaxNbrCaptureFilters As Integer = 7
 
         Private mNbrCaptureFilters As Integer = MaxNbrCaptureFilters
+
+        ''' <summary>The spectrometer's exposure time, in milliseconds (0 until one is set or adjusted).</summary>
+        Public Property ExposureTime As Single
 
         Public Property NbrCaptureFilters As Integer
             Get

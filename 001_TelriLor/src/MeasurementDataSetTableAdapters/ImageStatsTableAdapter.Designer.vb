@@ -34,7 +34,10 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private ReadOnly Property Adapter() As Global.System.Data.SqlServerCe.SqlCeDataAdapter
             Get
-                Return Nothing
+                If (Me._adapter Is Nothing) Then
+                    Me.InitAdapter
+                End If
+                Return Me._adapter
             End Get
         End Property
         
@@ -42,9 +45,19 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Friend Property Connection() As Global.System.Data.SqlServerCe.SqlCeConnection
             Get
-                Return Nothing
+                If (Me._connection Is Nothing) Then
+                    Me.InitConnection
+                End If
+                Return Me._connection
             End Get
             Set
+                Me._connection = value
+                Me.Adapter.InsertCommand.Connection = value
+                Me.Adapter.DeleteCommand.Connection = value
+                Me.Adapter.UpdateCommand.Connection = value
+                For Each command As Global.System.Data.SqlServerCe.SqlCeCommand In Me.CommandCollection
+                    command.Connection = value
+                Next
             End Set
         End Property
         
@@ -52,7 +65,10 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected ReadOnly Property CommandCollection() As Global.System.Data.SqlServerCe.SqlCeCommand()
             Get
-                Return Nothing
+                If (Me._commandCollection Is Nothing) Then
+                    Me.InitCommandCollection
+                End If
+                Return Me._commandCollection
             End Get
         End Property
         
@@ -60,25 +76,36 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Property ClearBeforeFill() As Boolean
             Get
-                Return true
+                Return Me._clearBeforeFill
             End Get
             Set
+                Me._clearBeforeFill = value
             End Set
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
+            Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+            Dim tableMapping As New Global.System.Data.Common.DataTableMapping("Table", "ImageStats")
+            Me._adapter.TableMappings.Add(tableMapping)
+            SetUpdateCommands(Me._adapter, Me.Connection, New MeasurementDataSet.ImageStatsDataTable(), "ID")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
+            Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Dim table As New MeasurementDataSet.ImageStatsDataTable()
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                Command("SELECT * FROM [ImageStats] ORDER BY [ID]", Me.Connection, table),
+                Command("SELECT * FROM [ImageStats] WHERE ([MeasurementID] = @MeasurementID) ORDER BY [ImageIndex]", Me.Connection, table, "MeasurementID"),
+                Command("DELETE FROM [ImageStats] WHERE ([MeasurementID] = @MeasurementID)", Me.Connection, table, "MeasurementID")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -110,7 +137,12 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overloads Overridable Function FillByMeasurementID(ByVal dataTable As MeasurementDataSet.ImageStatsDataTable, ByVal Param1 As Integer) As Integer
-            Return 0
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
+            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
+            If (Me.ClearBeforeFill = true) Then
+                dataTable.Clear
+            End If
+            Return Me.Adapter.Fill(dataTable)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -118,35 +150,39 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetDataBy1(ByVal Param1 As Integer) As MeasurementDataSet.ImageStatsDataTable
-            Return Nothing
+            Dim dataTable As New MeasurementDataSet.ImageStatsDataTable
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
+            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
+            Me.Adapter.Fill(dataTable)
+            Return dataTable
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataTable As MeasurementDataSet.ImageStatsDataTable) As Integer
-            Return 0
+            Return Me.Adapter.Update(dataTable)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataSet As MeasurementDataSet) As Integer
-            Return 0
+            Return Me.Adapter.Update(dataSet, "ImageStats")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRow As Global.System.Data.DataRow) As Integer
-            Return 0
+            Return Me.Adapter.Update(New Global.System.Data.DataRow() {dataRow})
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRows() As Global.System.Data.DataRow) As Integer
-            Return 0
+            Return Me.Adapter.Update(dataRows)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -154,7 +190,15 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementID(ByVal Param1 As Integer) As Integer
-            Return 0
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(2)
+            command.Parameters(0).Value = Param1
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If previousConnectionState <> Global.System.Data.ConnectionState.Open Then command.Connection.Open()
+            Try
+                Return command.ExecuteNonQuery
+            Finally
+                If previousConnectionState = Global.System.Data.ConnectionState.Closed Then command.Connection.Close()
+            End Try
         End Function
         
     End Class

@@ -145,6 +145,7 @@ Namespace MeasurementDataSetTableAdapters
             tableMapping.ColumnMappings.Add("ConnectionStatus", "ConnectionStatus")
             tableMapping.ColumnMappings.Add("Results", "Results")
             Me._adapter.TableMappings.Add(tableMapping)
+            SetUpdateCommands(Me._adapter, Me.Connection, New MeasurementDataSet.MeasurementDataTable(), "ID", "TrisX", "TrisY", "TrisZ")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -156,7 +157,23 @@ Namespace MeasurementDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
-            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(-1) {}
+            Dim table As New MeasurementDataSet.MeasurementDataTable()
+            Dim noImages As String = "SELECT [" & String.Join("], [", table.Columns.Cast(Of Global.System.Data.DataColumn).Select(Function(c) c.ColumnName).Where(Function(c) Not c.StartsWith("Tris")).ToArray()) & "] FROM [Measurement]"
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                Command("SELECT * FROM [Measurement] ORDER BY [ID]", Me.Connection, table),
+                Command("SELECT * FROM [Measurement] ORDER BY [MeasurementDesc]", Me.Connection, table),
+                Command("SELECT * FROM [Measurement] WHERE ([MeasurementDesc] = @MeasurementDesc) ORDER BY [ID]", Me.Connection, table, "MeasurementDesc"),
+                Command("SELECT * FROM [Measurement] WHERE ([ID] = @ID)", Me.Connection, table, "ID"),
+                Command("SELECT [ID], [Measurement], [MeasurementDesc], [CreationDate] FROM [Measurement] ORDER BY [ID]", Me.Connection, table),
+                Command(noImages & " ORDER BY [ID]", Me.Connection, table),
+                Command(noImages & " WHERE ([ID] = @ID)", Me.Connection, table, "ID"),
+                Command("SELECT COUNT(*) FROM [Measurement] WHERE ([ID] = @ID)", Me.Connection, table, "ID"),
+                Command("DELETE FROM [Measurement] WHERE ([ID] = @ID)", Me.Connection, table, "ID"),
+                Command("SELECT MAX([ID]) FROM [Measurement]", Me.Connection, table),
+                Nothing,
+                Command("UPDATE [Measurement] SET [TrisX] = @TrisX WHERE ([ID] = @ID)", Me.Connection, table, "TrisX", "ID"),
+                Command("UPDATE [Measurement] SET [TrisY] = @TrisY WHERE ([ID] = @ID)", Me.Connection, table, "TrisY", "ID"),
+                Command("UPDATE [Measurement] SET [TrisZ] = @TrisZ WHERE ([ID] = @ID)", Me.Connection, table, "TrisZ", "ID")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -286,23 +286,64 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
+            Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+            Me._adapter.TableMappings.Add(New Global.System.Data.Common.DataTableMapping("Table", "MeasurementSetup"))
+            SetUpdateCommands(Me._adapter, Me.Connection, New PMSystem_MasterDataSet.MeasurementSetupDataTable(), "MeasurementSetupID")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
+            Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Dim table As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
+                Command("SELECT * FROM [MeasurementSetup] ORDER BY [Description]", Me.Connection, table),
+                Command("SELECT * FROM [MeasurementSetup] WHERE ([MeasurementSetupID] = @MeasurementSetupID)", Me.Connection, table, "MeasurementSetupID"),
+                Command("SELECT COUNT(*) FROM [MeasurementSetup] WHERE ([MeasurementSetupID] = @MeasurementSetupID)", Me.Connection, table, "MeasurementSetupID"),
+                Command("DELETE FROM [MeasurementSetup] WHERE ([Description] = @Description)", Me.Connection, table, "Description"),
+                Command("DELETE FROM [MeasurementSetup] WHERE ([MeasurementSetupID] = @MeasurementSetupID)", Me.Connection, table, "MeasurementSetupID"),
+                Command("SELECT MAX([MeasurementSetupID]) FROM [MeasurementSetup]", Me.Connection, table)}
         End Sub
+
+        ''' <summary>
+        ''' Runs a command of the collection with the given parameter values, opening the connection
+        ''' for it when it is closed.
+        ''' </summary>
+        Private Function Execute(ByVal Index As Integer, ByVal Scalar As Boolean, ByVal ParamArray Values() As Object) As Object
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(Index)
+            For i As Integer = 0 To Values.Length - 1
+                command.Parameters(i).Value = Values(i)
+            Next
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If previousConnectionState <> Global.System.Data.ConnectionState.Open Then command.Connection.Open()
+            Try
+                If Scalar Then Return command.ExecuteScalar
+                Return command.ExecuteNonQuery
+            Finally
+                If previousConnectionState = Global.System.Data.ConnectionState.Closed Then command.Connection.Close()
+            End Try
+        End Function
+
+        Private Function FillFrom(ByVal Index As Integer, ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable, ByVal ParamArray Values() As Object) As Integer
+            Me.Adapter.SelectCommand = Me.CommandCollection(Index)
+            For i As Integer = 0 To Values.Length - 1
+                Me.Adapter.SelectCommand.Parameters(i).Value = Values(i)
+            Next
+            If Me.ClearBeforeFill Then dataTable.Clear()
+            Return Me.Adapter.Fill(dataTable)
+        End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, true)>  _
         Public Overloads Overridable Function Fill(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable) As Integer
+            Return FillFrom(0, dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -310,6 +351,9 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], true)>  _
         Public Overloads Overridable Function GetMeasurementSetupData() As PMSystem_MasterDataSet.MeasurementSetupDataTable
+            Dim dataTable As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
+            FillFrom(0, dataTable)
+            Return dataTable
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -317,6 +361,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overloads Overridable Function FillMeasurementSetupByID(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable, ByVal Param1 As Integer) As Integer
+            Return FillFrom(1, dataTable, Param1)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -324,30 +369,37 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetMeasurementSetupDataByID(ByVal Param1 As Integer) As PMSystem_MasterDataSet.MeasurementSetupDataTable
+            Dim dataTable As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
+            FillFrom(1, dataTable, Param1)
+            Return dataTable
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable) As Integer
+            Return Me.Adapter.Update(dataTable)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataSet As PMSystem_MasterDataSet) As Integer
+            Return Me.Adapter.Update(dataSet, "MeasurementSetup")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRow As Global.System.Data.DataRow) As Integer
+            Return Me.Adapter.Update(New Global.System.Data.DataRow() {dataRow})
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataRows() As Global.System.Data.DataRow) As Integer
+            Return Me.Adapter.Update(dataRows)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -355,6 +407,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, true)>  _
         Public Overloads Overridable Function Delete(ByVal p1 As Integer) As Integer
+            Return DeleteByMeasurementSetupID(p1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -375,6 +428,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function CountMSforMSID(ByVal Param1 As Integer) As Object
+            Return Execute(2, True, Param1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -382,6 +436,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementSetupDescription(ByVal Param1 As String) As Integer
+            Return CInt(Execute(3, False, Param1))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -389,12 +444,14 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementSetupID(ByVal Param1 As Integer) As Integer
+            Return CInt(Execute(4, False, Param1))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function GetMeasurementSetupID() As Object
+            Return Execute(5, True)
         End Function
     End Class
     

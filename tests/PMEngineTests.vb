@@ -1,0 +1,324 @@
+Imports System.Drawing
+Imports System.IO
+Imports SybeRio
+Imports TelriLor
+
+''' <summary>
+''' TelriLor's measurement engine on the simulated camera, started as InitializeCamera starts it
+''' once its licence is granted (OpenCamera), with its calibration database in a temporary folder.
+''' The simulated camera reads 100 counts dark and saturates at 60,000; automatic exposures aim at
+''' 90 percent of that, 54,000.
+''' </summary>
+<Collection("TelriLor process settings")>
+Public Class PMEngineTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "PMEngineTests_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mCalibrationConnection As String = CStr(TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString"))
+    Private ReadOnly mEngine As New PMEngine
+
+    Public Sub New()
+        Directory.CreateDirectory(mFolder)
+        mEngine.SetCalibrationDatabase(Path.Combine(mFolder, "Camera.calx"))
+        mEngine.OpenCamera()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mEngine.Shutdown()
+        TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString") = mCalibrationConnection
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Shared Function Maximum(ByVal Values(,) As Single) As Single
+        Return Values.Cast(Of Single).Max
+    End Function
+
+    Private Function NewDatabase(ByVal Name As String) As String
+        Dim file As String = Path.Combine(mFolder, Name)
+        Assert.True(mEngine.CreateNewMeasurementDatabase(file))
+        Return file
+    End Function
+
+    Private Function MeasurementIDs() As Integer()
+        Dim list(-1) As TelriLor.ListItem
+        mEngine.GetMeasurementList(list, False)
+        Return list.Select(Function(item) CInt(item.Item)).ToArray
+    End Function
+
+#Region "Start"
+
+    ''' <summary>
+    ''' The camera registers in the calibration database with the serial number it reports, and the
+    ''' engine's setup measures through its green, red and blue filters with automatic exposure.
+    ''' </summary>
+    <Fact>
+    Public Sub OpeningTheCameraRegistersItInTheCalibrationDatabase()
+        Dim camera As CameraInformationCls = mEngine.CameraInformation
+        Assert.Equal("81601", camera.CameraSerialNumber)
+        Assert.Equal(Path.Combine(mFolder, "Camera.calx"), mEngine.CalibrationDatabaseName)
+        Assert.True(camera.CameraID > 0)
+        Assert.Equal({True, True, True, False}, Enumerable.Range(0, 4).Select(Function(i) mEngine.MeasurementSetup(i)).ToArray)
+        Assert.True(mEngine.MeasurementSetup.AutoAdjustExposure)
+        Assert.Equal(FilterType.Red, camera.ColorFilterType(1))
+
+        Dim again As New PMEngine
+        again.SetCalibrationDatabase(mEngine.CalibrationDatabaseName)
+        again.OpenCamera()
+        Assert.Equal(camera.CameraID, again.CameraInformation.CameraID)
+    End Sub
+
+    ''' <summary>
+    ''' Without an open camera (InitializeCamera keeps it closed when the licence is refused) the
+    ''' camera jobs refuse.
+    ''' </summary>
+    <Fact>
+    Public Sub CameraJobsRefuseUntilTheCameraIsOpen()
+        mEngine.Shutdown()
+        Dim closed As New PMEngine
+        Assert.Throws(Of InvalidOperationException)(Function() closed.TakeMeasurement(mEngine.MeasurementSetup, "", 0, 0, "", ""))
+        Assert.Throws(Of InvalidOperationException)(Function() closed.AutoAdjustExposure(0, 0, New Point(1, 1)))
+    End Sub
+
+#End Region
+
+#Region "Measure"
+
+    ''' <summary>
+    ''' A measurement through green, red and blue: each image reaches 54,000 counts at the sensor
+    ''' centre after automatic exposure (not clipped at 32,767), Y comes from the green image, and
+    ''' the engine keeps the measurement and reports its progress.
+    ''' </summary>
+    <Fact>
+    Public Sub TakeMeasurementMeasuresTheSimulatedCamera()
+        Dim events As New List(Of String)
+        AddHandler mEngine.ExposureCompleted, Sub(s, e) events.Add("exposure")
+        AddHandler mEngine.MeasurementCompleted, Sub(s, e) events.Add("measurement")
+
+        Dim m As PMMeasurement = mEngine.TakeMeasurement(mEngine.MeasurementSetup, "Lamp", 13.5F, 2.25F, "Ann", "warm")
+
+        Assert.Equal({"exposure", "measurement"}, events.ToArray)
+        Assert.Same(m, mEngine.CurrentMeasurement)
+        Assert.Same(m, mEngine.PMMeasurement)
+        Assert.Equal(3, m.NbrImages)
+        For i As Integer = 0 To 2
+            Assert.Equal(CShort(i + 1), m.GetImage(i).FilterPosition)
+            Assert.Equal(54000, Maximum(m.GetImage(i).GetImageArray), 0)
+            Assert.Equal(54000, m.GetImage(i).ImageStatistics.MaxGray)
+        Next
+        Assert.Equal(MeasurementBase.MeasurementContentType.TriStimulus, m.Content)
+        Assert.Equal(640, m.NbrCols)
+        Assert.Equal(54000, Maximum(m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)), 54000 * 0.001)
+        Assert.Equal("Lamp", m.Description)
+        Assert.Equal(13.5F, m.Voltage)
+        Assert.Equal("Ann", m.Technician)
+        Assert.False(mEngine.MeasurementCancelled)
+    End Sub
+
+    ''' <summary>
+    ''' The images for a calibration come by filter number, with the binning and exposure of the
+    ''' setup (no automatic exposure): 2 x 2 binning gives 320 x 240 images, and 100 ms through
+    ''' green (40 counts per ms per pixel, 4 pixels) reads 100 + 16,000 at the centre.
+    ''' </summary>
+    <Fact>
+    Public Sub TakeImagesForCalibrationGivesTheImagesByFilter()
+        Dim setup As New MeasurementSetup With {.BinningX = 2, .BinningY = 2}
+        setup(0) = True
+        setup(2) = True
+        setup.ExposureTime(0) = 100
+        setup.ExposureTime(2) = 100
+        Dim images() As RiImageF = Nothing
+
+        mEngine.TakeImagesForCalibration(setup, images)
+
+        Assert.Null(images(1))
+        Assert.Equal(320, images(0).NbrCols)
+        Assert.Equal(240, images(2).NbrRows)
+        Assert.Equal(16100, images(0).GetPixel(160, 120), 0)
+        Assert.Equal(100 + 15 * 100 * 4, images(2).GetPixel(160, 120), 0)
+    End Sub
+
+    ''' <summary>
+    ''' An exposure longer than the camera takes is a camera failure: it is reported and the engine
+    ''' hands back no measurement.
+    ''' </summary>
+    <Fact>
+    Public Sub ACameraFailureGivesNoMeasurement()
+        Dim setup As New MeasurementSetup
+        setup(0) = True
+        setup.ExposureTime(0) = 20000
+        Dim failure As CameraFailureEventArgs = Nothing
+        AddHandler mEngine.CameraFailureOccurred, Sub(s, e) failure = e
+
+        Assert.Null(mEngine.TakeMeasurement(setup, "Too long", 0, 0, "", ""))
+        Assert.Equal(RadiantImaging.Camera.CameraEnumerators.CameraFailureType.ExposureOutOfRange, failure.Type)
+        Assert.Throws(Of InvalidOperationException)(Sub() mEngine.TakeMeasurement(New MeasurementSetup))
+    End Sub
+
+    ''' <summary>
+    ''' Automatic exposure brings the brightest pixel to 54,000 counts whether the limit is given in
+    ''' percent or in digital numbers, and the setup's exposures follow; a frame at the exposure
+    ''' found reads that at the centre.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoExposureMovesTheExposureToItsTarget()
+        Dim percent As Single = mEngine.AutoAdjustExposureSync(1, 0, New Point(1, 1), MelbeviaImaging.Camera.CameraEnumerators.ExposureLimitType.Percent, Rectangle.Empty)
+        Dim counts As Single = mEngine.AutoAdjustExposure(1, 0, New Point(1, 1), MelbeviaImaging.Camera.CameraEnumerators.ExposureLimitType.DN, False)
+        Assert.Equal(percent, counts)
+        Dim setup As New MeasurementSetup
+        setup(1) = True
+        setup.ExposureTime(1) = 1
+        Dim results() As CameraInformationCls.AdjustExposureResult = Nothing
+        Assert.True(mEngine.AutoAdjustExposure(setup, results))
+        Assert.Equal(percent, setup.ExposureTime(1))
+        Assert.Equal(CameraInformationCls.AdjustExposureResult.Successful, results(1))
+        Assert.Equal(CameraInformationCls.AdjustExposureResult.Unknown, results(0))
+
+        Dim images() As RiImageF = Nothing
+        mEngine.TakeImagesForCalibration(setup, images)
+        Assert.Equal(54000, images(1).GetPixel(320, 240), 1)
+    End Sub
+
+#End Region
+
+#Region "Measurement database"
+
+    ''' <summary>
+    ''' A measurement written to a new measurement database is listed, reads back with the same
+    ''' images, information and image statistics, and is gone once deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub MeasurementDatabaseWritesListsReadsAndDeletes()
+        NewDatabase("Lamps.pmx")
+        Dim m As PMMeasurement = mEngine.TakeMeasurement(mEngine.MeasurementSetup, "Lamp 1", 12, 1, "Ann", "first")
+        m.ModelNumber = "H7"
+
+        mEngine.WriteMeasurementToDatabase(m, False)
+
+        Dim list(-1) As TelriLor.ListItem
+        mEngine.GetMeasurementList(list, False, True, False)
+        Assert.Equal("Lamp 1 H7", list.Single.Label)
+        Dim back As PMMeasurement = mEngine.ReadMeasurementfromDatabase(CInt(list.Single.Item))
+        Assert.Equal(m.DatabaseID, back.DatabaseID)
+        Assert.False(back.IsNew)
+        For Each channel As MeasurementBase.TristimlusType In {MeasurementBase.TristimlusType.TrisX, MeasurementBase.TristimlusType.TrisY, MeasurementBase.TristimlusType.TrisZ}
+            Assert.Equal(m.GetTristimulusArrayF(channel), back.GetTristimulusArrayF(channel))
+        Next
+        Assert.Equal({"Lamp 1", "Ann", "first", "H7"}, {back.Description, back.Technician, back.Notes, back.ModelNumber})
+        Assert.Equal(12.0F, back.Voltage)
+        Assert.Equal(m.ImageStats(2).ExposureMS, back.ImageStats(2).ExposureMS)
+        Assert.Equal(54000, back.ImageStats(3).MaxGray)
+        Assert.Same(Nothing, mEngine.ReadMeasurementByDescription("Lamp 2"))
+        Assert.Equal(m.DatabaseID, mEngine.ReadMeasurementByDescription("Lamp 1").DatabaseID)
+
+        Assert.True(mEngine.DeleteMeasurement(m.DatabaseID))
+        Assert.Empty(MeasurementIDs)
+        Assert.False(mEngine.DeleteMeasurement(m.DatabaseID))
+    End Sub
+
+    ''' <summary>
+    ''' Writing a measurement again updates its record (information only leaves its images), a copy
+    ''' to another database is a new measurement there, and compacting keeps the measurements.
+    ''' </summary>
+    <Fact>
+    Public Sub MeasurementsAreUpdatedCopiedAndKeptByCompacting()
+        NewDatabase("Lamps.pmx")
+        Dim m As PMMeasurement = mEngine.TakeMeasurement(mEngine.MeasurementSetup, "Lamp", 0, 0, "", "")
+        mEngine.WriteMeasurementToDatabase(m, False)
+        m.Technician = "Bob"
+        mEngine.WriteMeasurementToDatabase(m, True)
+        Assert.Equal(1, MeasurementIDs.Length)
+        Dim info As PMMeasurement = mEngine.ReadMeasurementInfofromDatabase(m.DatabaseID)
+        Assert.Equal("Bob", info.Technician)
+        Assert.Equal(0, info.NbrCols)
+        Assert.Equal(640, mEngine.ReadMeasurementfromDatabase(m.DatabaseID).NbrCols)
+
+        Dim other As String = Path.Combine(mFolder, "Other.pmx")
+        mEngine.CopyMeasurementToDB(m, other)
+        mEngine.CompactAndRepairMeasurementDatabase()
+        Assert.Equal({m.DatabaseID}, MeasurementIDs)
+        mEngine.MeasurementDatabaseName = other
+        Dim copy As PMMeasurement = mEngine.ReadMeasurementfromDatabase(MeasurementIDs.Single)
+        Assert.Equal("Bob", copy.Technician)
+        Assert.Equal(m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY), copy.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY))
+    End Sub
+
+    ''' <summary>
+    ''' A measurement setup written to the measurement database gets an ID, is listed, reads back
+    ''' with its settings and per-filter values, and is deleted by ID or description.
+    ''' </summary>
+    <Fact>
+    Public Sub MeasurementSetupsAreWrittenReadAndDeleted()
+        NewDatabase("Setups.pmx")
+        Dim setup As MeasurementSetup = mEngine.MeasurementSetup
+        setup.Description = "Headlamp"
+        setup.BinningX = 2
+        setup.SubFrameRegion = New Rectangle(10, 20, 300, 200)
+        setup.ExposureTime(1) = 12.5F
+        setup.NDFilterPosition(2) = 1
+        setup.DistanceUnit = DistanceUnitType.Feet
+
+        mEngine.WriteMeasurementSetuptoDatabase(setup)
+        Dim list(-1) As TelriLor.ListItem
+        mEngine.GetMeasurementSetupList(list)
+        Assert.Equal("Headlamp", list.Single.Label)
+        Dim back As MeasurementSetup = mEngine.ReadMeasurementSetupfromDatabase(CInt(list.Single.Item))
+        Assert.Equal(setup.MeasurementSetupID, back.MeasurementSetupID)
+        Assert.Equal(2, back.BinningX)
+        Assert.Equal(New Rectangle(10, 20, 300, 200), back.SubFrameRegion)
+        Assert.Equal(12.5F, back.ExposureTime(1))
+        Assert.Equal(1, back.NDFilterPosition(2))
+        Assert.True(back(2))
+        Assert.False(back(3))
+        Assert.True(back.AutoAdjustExposure)
+        Assert.Equal(DistanceUnitType.Feet, back.DistanceUnit)
+
+        setup.Description = "Tail lamp"
+        mEngine.WriteMeasurementSetuptoDatabase(setup)
+        mEngine.GetMeasurementSetupList(list)
+        Assert.Equal("Tail lamp", list.Single.Label)
+        mEngine.DeleteMeasurementSetup("Tail lamp")
+        mEngine.GetMeasurementSetupList(list)
+        Assert.Empty(list)
+    End Sub
+
+    ''' <summary>
+    ''' The database jobs refuse while no measurement database is open, and a database that does not
+    ''' exist is not opened.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseJobsNeedAnOpenMeasurementDatabase()
+        Assert.Throws(Of InvalidOperationException)(Sub() mEngine.WriteMeasurementToDatabase(New PMMeasurement, False))
+        Assert.Throws(Of IO.FileNotFoundException)(Sub() mEngine.MeasurementDatabaseName = Path.Combine(mFolder, "None.pmx"))
+        Assert.Throws(Of InvalidOperationException)(Function() mEngine.ReadMeasurementfromDatabase(1))
+    End Sub
+
+#End Region
+
+#Region "Spectrometer"
+
+    ''' <summary>
+    ''' Calibrated on the standard lamp, the spectrometer reads the lamp's relative spectrum (100 at
+    ''' 560 nm), and a measurement of a setup with a spectrometer setup carries it; its exposure is
+    ''' adjusted to 90 percent of saturation.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSpectrometerIsCalibratedOnTheStandardLamp()
+        mEngine.InitializeSpectrometer()
+        Assert.Equal(mEngine.Spectrometer.Name, mEngine.CameraInformation.SpectrometerName)
+        Dim spectrometerSetup As New MelbeviaImaging.Spectrometer.SpectrometerMeasurementSetup
+        Dim exposure As Single = mEngine.SpectrometerExposureAdjust(spectrometerSetup)
+        Assert.Equal((54000 - 100) / MelbeviaImaging.Spectrometer.SpectrometerBase.PeakRate, exposure, 1)
+
+        mEngine.SpectrometerCalibration()
+        mEngine.MeasurementSetup.SpectrometerMeasurementSetup = spectrometerSetup
+        Dim spectrum As SpectrometerMeasurement = mEngine.TakeMeasurement(mEngine.MeasurementSetup, "Lamp", 0, 0, "", "").SpectrometerMeasurement
+
+        Dim lamp As New SpectrometerMeasurement(2856, 380, 780, 401)
+        Assert.Equal(100, spectrum.Intensity(560), 1)
+        Assert.Equal(100 * lamp.Intensity(450) / lamp.Intensity(560), spectrum.Intensity(450), 1)
+        Assert.Equal(exposure, spectrum.ExposureTime)
+    End Sub
+
+#End Region
+
+End Class
