@@ -475,7 +475,10 @@ Public Class MainForm
     Private Function CurrentPMMeasurement() As TelriLor.PMMeasurement
         Dim m As Measurement = CurrentMeasurement()
         If TypeOf m Is TelriLor.PMMeasurement Then Return DirectCast(m, TelriLor.PMMeasurement)
-        Return New TelriLor.PMMeasurement(m)
+        ' The window keeps the converted measurement, so its information and database ID stay with it.
+        Dim converted As New TelriLor.PMMeasurement(m)
+        ActiveView().Measurement = converted
+        Return converted
     End Function
 
     Private Function TelriLorMenu() As ToolStripMenuItem

@@ -299,7 +299,8 @@ Public Class PMEngineTests
     ''' <summary>
     ''' Calibrated on the standard lamp, the spectrometer reads the lamp's relative spectrum (100 at
     ''' 560 nm), and a measurement of a setup with a spectrometer setup carries it; its exposure is
-    ''' adjusted to 90 percent of saturation.
+    ''' adjusted to 90 percent of saturation. A calibration file of factor 2 doubles the counts per
+    ''' millisecond (50 at 780 nm).
     ''' </summary>
     <Fact>
     Public Sub TheSpectrometerIsCalibratedOnTheStandardLamp()
@@ -317,6 +318,12 @@ Public Class PMEngineTests
         Assert.Equal(100, spectrum.Intensity(560), 1)
         Assert.Equal(100 * lamp.Intensity(450) / lamp.Intensity(560), spectrum.Intensity(450), 1)
         Assert.Equal(exposure, spectrum.ExposureTime)
+
+        Dim file As String = Path.Combine(mFolder, "Twice.txt")
+        IO.File.WriteAllText(file, "380 2" & vbLf & "780 2")
+        mEngine.LoadSpectrometerCalibrationFile(file)
+        spectrum = mEngine.TakeMeasurement(mEngine.MeasurementSetup, "Lamp", 0, 0, "", "").SpectrometerMeasurement
+        Assert.Equal(2 * MelbeviaImaging.Spectrometer.SpectrometerBase.PeakRate, spectrum.Intensity(780), 2)
     End Sub
 
 #End Region

@@ -82,7 +82,11 @@ Public Class AdjustExposureForm
     Private Sub mAuto_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mAuto.Click
         KeepSetup()
         Dim results() As CameraInformationCls.AdjustExposureResult = Nothing
-        mEngine.AutoAdjustExposure(mSetup, results)
+        Try
+            mEngine.AutoAdjustExposure(mSetup, results)
+        Catch ex As InvalidOperationException
+            MessageBox.Show(Me, ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
         ShowSetup()
     End Sub
 

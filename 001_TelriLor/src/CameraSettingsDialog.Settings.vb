@@ -39,6 +39,54 @@ Partial Friend Class CameraSettingsDialog
     End Property
 
     ''' <summary>
+    ''' Fills the dialog's copy of the system master database from the calibration database (the
+    ''' cameras, with the camera in use when the database lists none, and the color and ND
+    ''' filters) and shows the filters in the grids.
+    ''' </summary>
+    Private Sub LoadMasterDataSet()
+        Using connection As New System.Data.SqlServerCe.SqlCeConnection(My.Settings.PMSystem_MasterConnectionString),
+              cameras As New System.Data.SqlServerCe.SqlCeDataAdapter With {.SelectCommand = Command("SELECT * FROM [Camera]", connection, PMSystem_MasterDataSet.Camera)},
+              filters As New System.Data.SqlServerCe.SqlCeDataAdapter With {.SelectCommand = Command("SELECT * FROM [Filter]", connection, PMSystem_MasterDataSet.Filter)},
+              ndFilters As New PMSystem_MasterDataSetTableAdapters.FilterNDTableAdapter
+            cameras.Fill(PMSystem_MasterDataSet.Camera)
+            filters.Fill(PMSystem_MasterDataSet.Filter)
+            ndFilters.Fill(PMSystem_MasterDataSet.FilterND)
+        End Using
+        If PMSystem_MasterDataSet.Camera.Count = 0 Then
+            Dim camera As PMSystem_MasterDataSet.CameraRow = CType(PMSystem_MasterDataSet.Camera.NewRow, PMSystem_MasterDataSet.CameraRow)
+            camera.CameraType = CameraInformationCls.GetInstance.CameraDescription
+            PMSystem_MasterDataSet.Camera.Rows.Add(camera)
+        End If
+        FilterBindingSource.DataSource = PMSystem_MasterDataSet
+        FilterBindingSource.DataMember = "Filter"
+        FilterDataGridView.DataSource = FilterBindingSource
+        FilterNDBindingSource.DataSource = PMSystem_MasterDataSet
+        FilterNDBindingSource.DataMember = "FilterND"
+        FilterNDDataGridView.DataSource = FilterNDBindingSource
+    End Sub
+
+    ''' <summary>
+    ''' Shows the settings of the camera in use: its serial number, cooler target, exposure,
+    ''' saturation and hot pixel limits, discarded rows and columns and warnings.
+    ''' </summary>
+    Private Sub ShowCameraValues()
+        Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
+        CameraSerialNumberTextBox.Text = camera.Camera.SerialNumber
+        DatabaseSerialNumberTextBox.Text = camera.CameraSerialNumber
+        CameraSetTempRiDouble.DBValue = camera.TemperatureTarget
+        MaximumExposureRiDouble.DBValue = camera.MaximumExposure
+        SaturationLevelRiDouble.DBValue = camera.SaturationLevel
+        PercentHotPixelsLimitRiDouble.DBValue = camera.PercentHotPixelsLimit
+        DiscardedTopRowsRiInt.DBValue = camera.DiscardedTopRows
+        DiscardedBottomRowsRiInt.DBValue = camera.DiscardedBottomRows
+        DiscardedLeftColsRiInt.DBValue = camera.DiscardedLeftCols
+        DiscardedRightColsRiInt.DBValue = camera.DiscardedRightCols
+        WarnonerrorCheckBox.Checked = camera.WarnOnCommunicationErrorImage
+        WarnonMissingCheckBox.Checked = camera.WarnOnOutofMemoryorMissingImage
+        SoftwareFocusControlCapableCheckBox.Checked = camera.SoftwareFocusControlCapable
+    End Sub
+
+    ''' <summary>
     ''' Lists the calibrations of the spectrometer SpectrometerID: the spectrometers of the device
     ''' manager database with that ID, by name.
     ''' </summary>

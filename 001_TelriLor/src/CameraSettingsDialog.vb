@@ -240,6 +240,7 @@ Friend Class CameraSettingsDialog
         ' not count as user edits.
         MakingChanges = True
         Me.SuspendLayout()
+        LoadMasterDataSet()
 
         ' All five numeric fields share one handler. It only marks that a change was made.
         AddHandler CameraSetTempRiDouble.KeyInput, AddressOf CameraSetTempRiDouble_KeyUp
@@ -281,6 +282,7 @@ Friend Class CameraSettingsDialog
         SaturationLevelRiDouble.DisplayUnit = RiDouble.DisplayUnits.SaturationLevelCounts
 
 
+        ShowCameraValues()
         Me.ResumeLayout()
 
         MakingChanges = False

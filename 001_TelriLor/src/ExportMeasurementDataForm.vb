@@ -12,7 +12,7 @@ Public Class ExportMeasurementDataForm
     Private ReadOnly mEngine As PMEngine
     Private ReadOnly mIDs As List(Of Integer)
     Private ReadOnly mList As New CheckedListBox With {.Dock = DockStyle.Fill, .CheckOnClick = True}
-    Private ReadOnly mFile As New TextBox With {.Name = "File", .Text = "Measurements.txt", .Location = New Point(50, 8), .Width = 300}
+    Private ReadOnly mFile As New TextBox With {.Name = "FileName", .Text = "Measurements.txt", .Location = New Point(50, 8), .Width = 300}
     Private ReadOnly mStatus As New Label With {.AutoSize = True, .Location = New Point(10, 40)}
     Private WithEvents mExport As New Button With {.Text = "Export", .Location = New Point(360, 6)}
 

@@ -35,7 +35,7 @@ Public Class MeasurementOperationsForm
         ReDim mRegion(3)
         For i As Integer = 0 To 3
             Controls.Add(New Label With {.Text = names(i), .Location = New Point(10, 43 + 30 * i), .AutoSize = True})
-            mRegion(i) = New NumericUpDown With {.Name = names(i), .Maximum = Math.Max(Measurement.NbrCols, Measurement.NbrRows), .Value = values(i), .Location = New Point(110, 40 + 30 * i), .Width = 90}
+            mRegion(i) = New NumericUpDown With {.Name = "Region" & names(i), .Maximum = Math.Max(Measurement.NbrCols, Measurement.NbrRows), .Value = values(i), .Location = New Point(110, 40 + 30 * i), .Width = 90}
             Controls.Add(mRegion(i))
         Next
         Controls.Add(New Label With {.Text = "Threshold", .Location = New Point(10, 163), .AutoSize = True})
@@ -56,12 +56,16 @@ Public Class MeasurementOperationsForm
 
     Private Sub mApply_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mApply.Click
         Dim region As New Rectangle(CInt(mRegion(0).Value), CInt(mRegion(1).Value), CInt(mRegion(2).Value), CInt(mRegion(3).Value))
-        If mOperation.SelectedIndex = 0 Then
-            Result = mMeasurement.CropOut(region)
-        Else
-            Result = mMeasurement.Threshold(CSng(mThreshold.Value), ImageProcess.ThresholdMethod.AbsoluteValue, region)
-        End If
-        mStatus.Text = mOperation.Text & ": " & CStr(Result.NbrCols) & " x " & CStr(Result.NbrRows)
+        Try
+            If mOperation.SelectedIndex = 0 Then
+                Result = mMeasurement.CropOut(region)
+            Else
+                Result = mMeasurement.Threshold(CSng(mThreshold.Value), ImageProcess.ThresholdMethod.AbsoluteValue, region)
+            End If
+            mStatus.Text = mOperation.Text & ": " & CStr(Result.NbrCols) & " x " & CStr(Result.NbrRows)
+        Catch ex As Exception
+            mStatus.Text = mOperation.Text & " failed: " & ex.Message
+        End Try
     End Sub
 
     Private Sub mRoad_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mRoad.Click

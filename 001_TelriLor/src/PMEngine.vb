@@ -787,9 +787,9 @@ Public Class PMEngine
 
     ''' <summary>
     ''' The camera's record in the calibration database: its serial number (the one the camera
-    ''' reports), the ID of its record (made the first time the camera is opened), its color
-    ''' filters (from the camera), and the shifts, transmission and names of its ND filters that the
-    ''' database holds.
+    ''' reports), the ID of its record, its color filters (from the camera), and the shifts,
+    ''' transmission and names of its ND filters (the camera's record and ND filters are made the
+    ''' first time the camera is opened).
     ''' </summary>
     Friend Sub ReadCameraInformationfromDatabase(ByRef cameraInfo As CameraInformationCls)
         Dim serialNumber As String = mCamera.SerialNumber
@@ -814,7 +814,20 @@ Public Class PMEngine
             cameraInfo.NDFilterLevel(i) = MelbeviaImaging.Camera.CameraBase.NDTransmissions(i)
         Next
         Using ndTA As New PMSystem_MasterDataSetTableAdapters.FilterNDTableAdapter
-            For Each nd As PMSystem_MasterDataSet.FilterNDRow In ndTA.GetData
+            Dim ndFilters As PMSystem_MasterDataSet.FilterNDDataTable = ndTA.GetData
+            If ndFilters.Count = 0 Then
+                For i As Integer = 1 To Math.Min(cameraInfo.NbrNDFilters, MelbeviaImaging.Camera.CameraBase.NDTransmissions.Length) - 1
+                    Dim nd As PMSystem_MasterDataSet.FilterNDRow = CType(ndFilters.NewRow, PMSystem_MasterDataSet.FilterNDRow)
+                    nd("FilterDescript") = cameraInfo.NDFilterDescription(i)
+                    nd("Position") = i
+                    nd.Transmission = cameraInfo.NDFilterLevel(i)
+                    nd.XShift = 0
+                    nd.YShift = 0
+                    ndFilters.Rows.Add(nd)
+                Next
+                ndTA.Update(ndFilters)
+            End If
+            For Each nd As PMSystem_MasterDataSet.FilterNDRow In ndFilters
                 Dim position As Integer = If(IsDBNull(nd("Position")), -1, CInt(nd("Position")))
                 If position < 0 OrElse position >= cameraInfo.NbrNDFilters Then Continue For
                 cameraInfo.NDFilterShift(position) = New PointF(nd.XShift, nd.YShift)
@@ -1127,6 +1140,7 @@ Public Class PMEngine
         MeasurementSetup.BinningY = 1
         MeasurementSetup.NbrFramesToAverage = 1
         MeasurementSetup.AutoAdjustExposure = True
+        If String.IsNullOrEmpty(MeasurementSetup.Description) Then MeasurementSetup.Description = "Color filters, automatic exposure"
     End Sub
 
     ''' <summary>

@@ -23,7 +23,7 @@ Public Class SubFrameDialog
         ReDim mBoxes(3)
         For i As Integer = 0 To 3
             Controls.Add(New Label With {.Text = names(i), .Location = New Point(10, 13 + 30 * i), .AutoSize = True})
-            mBoxes(i) = New NumericUpDown With {.Name = names(i), .Minimum = If(i < 2, 0, 1), .Maximum = limits(i), .Location = New Point(100, 10 + 30 * i), .Width = 90}
+            mBoxes(i) = New NumericUpDown With {.Name = "SubFrame" & names(i), .Minimum = If(i < 2, 0, 1), .Maximum = limits(i), .Location = New Point(100, 10 + 30 * i), .Width = 90}
             mBoxes(i).Value = Math.Max(mBoxes(i).Minimum, Math.Min(mBoxes(i).Maximum, values(i)))
             Controls.Add(mBoxes(i))
         Next

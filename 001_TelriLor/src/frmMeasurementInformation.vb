@@ -8,10 +8,10 @@ Imports SybeRio
 Public Class frmMeasurementInformation
     Inherits Form
 
-    Friend WithEvents txtMeasurementName As New TextBox
-    Private WithEvents txtTechnician As New TextBox
-    Private WithEvents txtModelNumber As New TextBox
-    Private WithEvents txtNotes As New TextBox
+    Friend WithEvents txtMeasurementName As New TextBox With {.Name = "txtMeasurementName"}
+    Private WithEvents txtTechnician As New TextBox With {.Name = "txtTechnician"}
+    Private WithEvents txtModelNumber As New TextBox With {.Name = "txtModelNumber"}
+    Private WithEvents txtNotes As New TextBox With {.Name = "txtNotes"}
     Private WithEvents btnOK As New Button
     Private WithEvents btnCancel As New Button
 
