@@ -406,9 +406,9 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementID(ByVal Param1 As Integer) As Integer
-            Me.Adapter.DeleteCommand = Me.CommandCollection(8)
-            Me.Adapter.DeleteCommand.Parameters(0).Value = CType(Param1,Integer)
-            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = Me.Adapter.DeleteCommand.Connection
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(8)
+            command.Parameters(0).Value = CType(Param1,Integer)
+            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = command.Connection
             Dim previousConnectionState As Global.System.Data.ConnectionState = connection.State
             If ((connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
@@ -416,7 +416,7 @@ Namespace MeasurementDataSetTableAdapters
             End If
             Dim returnValue As Integer
             Try 
-                returnValue = Me.Adapter.DeleteCommand.ExecuteNonQuery
+                returnValue = command.ExecuteNonQuery
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
                     connection.Close
@@ -452,105 +452,105 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, false)>  _
         Public Overloads Overridable Function UpdateNoImages(ByVal Param1 As String, ByVal Param2 As Short, ByVal Param3 As Integer, ByVal Param4 As Short, ByVal Param5 As Short, ByVal Param6 As Short, ByVal Param7 As Short, ByVal Param8 As Integer, ByVal Param9 As Integer, ByVal Param10 As Single, ByVal Param11 As Single, ByVal Param12 As Single, ByVal Param13 As Single, ByVal Param14 As Short, ByVal Param15 As Short, ByVal Param16 As Short, ByVal Param17 As String, ByVal Param18 As Date, ByVal Param19 As Date, ByVal Param20 As Single, ByVal Param21 As Single, ByVal Param22 As Single, ByVal Param23 As Single, ByVal Param24 As Single, ByVal Param25 As Single, ByVal Param26 As Single, ByVal Param27 As Single, ByVal Param28 As Single, ByVal Param29 As Single, ByVal Param30 As String, ByVal Param31 As Double, ByVal Param32 As String, ByVal Param33 As String, ByVal Param34 As String, ByVal Param35 As String, ByVal Param36 As String, ByVal Param37 As String, ByVal Param38 As Integer, ByVal Param39 As String, ByVal Param40 As Integer, ByVal Param41 As String, ByVal Param42 As Integer, ByVal Param43 As String, ByVal Param44 As Global.System.Nullable(Of Double), ByVal Param45 As Integer) As Integer
-            Me.Adapter.UpdateCommand = Me.CommandCollection(10)
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(10)
             If (Param1 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(0).Value = Global.System.DBNull.Value
+                command.Parameters(0).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(0).Value = CType(Param1,String)
+                command.Parameters(0).Value = CType(Param1,String)
             End If
-            Me.Adapter.UpdateCommand.Parameters(1).Value = CType(Param2,Short)
-            Me.Adapter.UpdateCommand.Parameters(2).Value = CType(Param3,Integer)
-            Me.Adapter.UpdateCommand.Parameters(3).Value = CType(Param4,Short)
-            Me.Adapter.UpdateCommand.Parameters(4).Value = CType(Param5,Short)
-            Me.Adapter.UpdateCommand.Parameters(5).Value = CType(Param6,Short)
-            Me.Adapter.UpdateCommand.Parameters(6).Value = CType(Param7,Short)
-            Me.Adapter.UpdateCommand.Parameters(7).Value = CType(Param8,Integer)
-            Me.Adapter.UpdateCommand.Parameters(8).Value = CType(Param9,Integer)
-            Me.Adapter.UpdateCommand.Parameters(9).Value = CType(Param10,Single)
-            Me.Adapter.UpdateCommand.Parameters(10).Value = CType(Param11,Single)
-            Me.Adapter.UpdateCommand.Parameters(11).Value = CType(Param12,Single)
-            Me.Adapter.UpdateCommand.Parameters(12).Value = CType(Param13,Single)
-            Me.Adapter.UpdateCommand.Parameters(13).Value = CType(Param14,Short)
-            Me.Adapter.UpdateCommand.Parameters(14).Value = CType(Param15,Short)
-            Me.Adapter.UpdateCommand.Parameters(15).Value = CType(Param16,Short)
+            command.Parameters(1).Value = CType(Param2,Short)
+            command.Parameters(2).Value = CType(Param3,Integer)
+            command.Parameters(3).Value = CType(Param4,Short)
+            command.Parameters(4).Value = CType(Param5,Short)
+            command.Parameters(5).Value = CType(Param6,Short)
+            command.Parameters(6).Value = CType(Param7,Short)
+            command.Parameters(7).Value = CType(Param8,Integer)
+            command.Parameters(8).Value = CType(Param9,Integer)
+            command.Parameters(9).Value = CType(Param10,Single)
+            command.Parameters(10).Value = CType(Param11,Single)
+            command.Parameters(11).Value = CType(Param12,Single)
+            command.Parameters(12).Value = CType(Param13,Single)
+            command.Parameters(13).Value = CType(Param14,Short)
+            command.Parameters(14).Value = CType(Param15,Short)
+            command.Parameters(15).Value = CType(Param16,Short)
             If (Param17 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(16).Value = Global.System.DBNull.Value
+                command.Parameters(16).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(16).Value = CType(Param17,String)
+                command.Parameters(16).Value = CType(Param17,String)
             End If
-            Me.Adapter.UpdateCommand.Parameters(17).Value = CType(Param18,Date)
-            Me.Adapter.UpdateCommand.Parameters(18).Value = CType(Param19,Date)
-            Me.Adapter.UpdateCommand.Parameters(19).Value = CType(Param20,Single)
-            Me.Adapter.UpdateCommand.Parameters(20).Value = CType(Param21,Single)
-            Me.Adapter.UpdateCommand.Parameters(21).Value = CType(Param22,Single)
-            Me.Adapter.UpdateCommand.Parameters(22).Value = CType(Param23,Single)
-            Me.Adapter.UpdateCommand.Parameters(23).Value = CType(Param24,Single)
-            Me.Adapter.UpdateCommand.Parameters(24).Value = CType(Param25,Single)
-            Me.Adapter.UpdateCommand.Parameters(25).Value = CType(Param26,Single)
-            Me.Adapter.UpdateCommand.Parameters(26).Value = CType(Param27,Single)
-            Me.Adapter.UpdateCommand.Parameters(27).Value = CType(Param28,Single)
-            Me.Adapter.UpdateCommand.Parameters(28).Value = CType(Param29,Single)
+            command.Parameters(17).Value = CType(Param18,Date)
+            command.Parameters(18).Value = CType(Param19,Date)
+            command.Parameters(19).Value = CType(Param20,Single)
+            command.Parameters(20).Value = CType(Param21,Single)
+            command.Parameters(21).Value = CType(Param22,Single)
+            command.Parameters(22).Value = CType(Param23,Single)
+            command.Parameters(23).Value = CType(Param24,Single)
+            command.Parameters(24).Value = CType(Param25,Single)
+            command.Parameters(25).Value = CType(Param26,Single)
+            command.Parameters(26).Value = CType(Param27,Single)
+            command.Parameters(27).Value = CType(Param28,Single)
+            command.Parameters(28).Value = CType(Param29,Single)
             If (Param30 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(29).Value = Global.System.DBNull.Value
+                command.Parameters(29).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(29).Value = CType(Param30,String)
+                command.Parameters(29).Value = CType(Param30,String)
             End If
-            Me.Adapter.UpdateCommand.Parameters(30).Value = CType(Param31,Double)
+            command.Parameters(30).Value = CType(Param31,Double)
             If (Param32 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(31).Value = Global.System.DBNull.Value
+                command.Parameters(31).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(31).Value = CType(Param32,String)
+                command.Parameters(31).Value = CType(Param32,String)
             End If
             If (Param33 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(32).Value = Global.System.DBNull.Value
+                command.Parameters(32).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(32).Value = CType(Param33,String)
+                command.Parameters(32).Value = CType(Param33,String)
             End If
             If (Param34 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(33).Value = Global.System.DBNull.Value
+                command.Parameters(33).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(33).Value = CType(Param34,String)
+                command.Parameters(33).Value = CType(Param34,String)
             End If
             If (Param35 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(34).Value = Global.System.DBNull.Value
+                command.Parameters(34).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(34).Value = CType(Param35,String)
+                command.Parameters(34).Value = CType(Param35,String)
             End If
             If (Param36 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(35).Value = Global.System.DBNull.Value
+                command.Parameters(35).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(35).Value = CType(Param36,String)
+                command.Parameters(35).Value = CType(Param36,String)
             End If
             If (Param37 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(36).Value = Global.System.DBNull.Value
+                command.Parameters(36).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(36).Value = CType(Param37,String)
+                command.Parameters(36).Value = CType(Param37,String)
             End If
-            Me.Adapter.UpdateCommand.Parameters(37).Value = CType(Param38,Integer)
+            command.Parameters(37).Value = CType(Param38,Integer)
             If (Param39 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(38).Value = Global.System.DBNull.Value
+                command.Parameters(38).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(38).Value = CType(Param39,String)
+                command.Parameters(38).Value = CType(Param39,String)
             End If
-            Me.Adapter.UpdateCommand.Parameters(39).Value = CType(Param40,Integer)
+            command.Parameters(39).Value = CType(Param40,Integer)
             If (Param41 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(40).Value = Global.System.DBNull.Value
+                command.Parameters(40).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(40).Value = CType(Param41,String)
+                command.Parameters(40).Value = CType(Param41,String)
             End If
-            Me.Adapter.UpdateCommand.Parameters(41).Value = CType(Param42,Integer)
+            command.Parameters(41).Value = CType(Param42,Integer)
             If (Param43 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(42).Value = Global.System.DBNull.Value
+                command.Parameters(42).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(42).Value = CType(Param43,String)
+                command.Parameters(42).Value = CType(Param43,String)
             End If
             If (Param44.HasValue = true) Then
-                Me.Adapter.UpdateCommand.Parameters(43).Value = CType(Param44.Value,Double)
+                command.Parameters(43).Value = CType(Param44.Value,Double)
             Else
-                Me.Adapter.UpdateCommand.Parameters(43).Value = Global.System.DBNull.Value
+                command.Parameters(43).Value = Global.System.DBNull.Value
             End If
-            Me.Adapter.UpdateCommand.Parameters(44).Value = CType(Param45,Integer)
-            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = Me.Adapter.UpdateCommand.Connection
+            command.Parameters(44).Value = CType(Param45,Integer)
+            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = command.Connection
             Dim previousConnectionState As Global.System.Data.ConnectionState = connection.State
             If ((connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
@@ -558,7 +558,7 @@ Namespace MeasurementDataSetTableAdapters
             End If
             Dim returnValue As Integer
             Try 
-                returnValue = Me.Adapter.UpdateCommand.ExecuteNonQuery
+                returnValue = command.ExecuteNonQuery
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
                     connection.Close
@@ -572,14 +572,14 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, false)>  _
         Public Overloads Overridable Function UpdateTrisX(ByVal Param1 As Byte(), ByVal Param2 As Integer) As Integer
-            Me.Adapter.UpdateCommand = Me.CommandCollection(11)
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(11)
             If (Param1 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(0).Value = Global.System.DBNull.Value
+                command.Parameters(0).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(0).Value = CType(Param1,Byte())
+                command.Parameters(0).Value = CType(Param1,Byte())
             End If
-            Me.Adapter.UpdateCommand.Parameters(1).Value = CType(Param2,Integer)
-            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = Me.Adapter.UpdateCommand.Connection
+            command.Parameters(1).Value = CType(Param2,Integer)
+            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = command.Connection
             Dim previousConnectionState As Global.System.Data.ConnectionState = connection.State
             If ((connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
@@ -587,7 +587,7 @@ Namespace MeasurementDataSetTableAdapters
             End If
             Dim returnValue As Integer
             Try 
-                returnValue = Me.Adapter.UpdateCommand.ExecuteNonQuery
+                returnValue = command.ExecuteNonQuery
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
                     connection.Close
@@ -601,14 +601,14 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, false)>  _
         Public Overloads Overridable Function UpdateTrisY(ByVal Param1 As Byte(), ByVal Param2 As Integer) As Integer
-            Me.Adapter.UpdateCommand = Me.CommandCollection(12)
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(12)
             If (Param1 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(0).Value = Global.System.DBNull.Value
+                command.Parameters(0).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(0).Value = CType(Param1,Byte())
+                command.Parameters(0).Value = CType(Param1,Byte())
             End If
-            Me.Adapter.UpdateCommand.Parameters(1).Value = CType(Param2,Integer)
-            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = Me.Adapter.UpdateCommand.Connection
+            command.Parameters(1).Value = CType(Param2,Integer)
+            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = command.Connection
             Dim previousConnectionState As Global.System.Data.ConnectionState = connection.State
             If ((connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
@@ -616,7 +616,7 @@ Namespace MeasurementDataSetTableAdapters
             End If
             Dim returnValue As Integer
             Try 
-                returnValue = Me.Adapter.UpdateCommand.ExecuteNonQuery
+                returnValue = command.ExecuteNonQuery
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
                     connection.Close
@@ -630,14 +630,14 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, false)>  _
         Public Overloads Overridable Function UpdateTrisZ(ByVal Param1 As Byte(), ByVal Param2 As Integer) As Integer
-            Me.Adapter.UpdateCommand = Me.CommandCollection(13)
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(13)
             If (Param1 Is Nothing) Then
-                Me.Adapter.UpdateCommand.Parameters(0).Value = Global.System.DBNull.Value
+                command.Parameters(0).Value = Global.System.DBNull.Value
             Else
-                Me.Adapter.UpdateCommand.Parameters(0).Value = CType(Param1,Byte())
+                command.Parameters(0).Value = CType(Param1,Byte())
             End If
-            Me.Adapter.UpdateCommand.Parameters(1).Value = CType(Param2,Integer)
-            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = Me.Adapter.UpdateCommand.Connection
+            command.Parameters(1).Value = CType(Param2,Integer)
+            Dim connection As Global.System.Data.SqlServerCe.SqlCeConnection = command.Connection
             Dim previousConnectionState As Global.System.Data.ConnectionState = connection.State
             If ((connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
@@ -645,7 +645,7 @@ Namespace MeasurementDataSetTableAdapters
             End If
             Dim returnValue As Integer
             Try 
-                returnValue = Me.Adapter.UpdateCommand.ExecuteNonQuery
+                returnValue = command.ExecuteNonQuery
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
                     connection.Close
