@@ -588,9 +588,7 @@ Public Class MainForm
     Private Function RayGeneratorMenu() As ToolStripMenuItem
         Dim writers As ToolStripMenuItem = Menu("Write ray file")
         For Each format As RayGenerator.RayWriterBase.RayFormatEnum In [Enum].GetValues(GetType(RayGenerator.RayWriterBase.RayFormatEnum))
-            Dim writer As RayGenerator.RayWriterBase = RayWriter(format)
-            If writer Is Nothing Then Continue For
-            writers.DropDownItems.Add(Entry(format.ToString() & "...", Sub() WriteRays(RayWriter(format))))
+            writers.DropDownItems.Add(Entry(format.ToString() & "...", Sub() WriteRays(RayGenerator.RayWriterMultiple.getRayWriter(format))))
         Next
         Return Menu("RayGenerator",
             Entry("Open a source model...", Sub()
@@ -601,6 +599,7 @@ Public Class MainForm
                                             End Sub),
             Entry("Generate 10000 rays", Sub() GenerateRays(10000)),
             writers,
+            Entry("Write several ray files (10000 and 1000 rays, every format)...", AddressOf WriteSeveralRayFiles),
             Entry("Spectrum of the source model", Sub()
                                                       Dim spectrum As SpectrometerMeasurement = SourceEngine().GetIntegratedSPD()
                                                       If spectrum Is Nothing Then Throw New InvalidOperationException("The source model gave no spectrum.")
@@ -666,29 +665,21 @@ Public Class MainForm
         Report("Rays", generated & " of " & count & " rays generated (expected " & expected & ").")
     End Sub
 
-    Private Shared Function RayWriter(ByVal format As RayGenerator.RayWriterBase.RayFormatEnum) As RayGenerator.RayWriterBase
-        Select Case format
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ASCII : Return New RayGenerator.RayWriterGenericASCII
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ALVANOR : Return New RayGenerator.RayWriterALVANOR
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightTools : Return New RayGenerator.RayWriterLightTools
-            Case RayGenerator.RayWriterBase.RayFormatEnum.TracePro : Return New RayGenerator.RayWriterTracePro
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ASAP : Return New RayGenerator.RayWriterASAP
-            Case RayGenerator.RayWriterBase.RayFormatEnum.OptiCAD : Return New RayGenerator.RayWriterOptiCad
-            Case RayGenerator.RayWriterBase.RayFormatEnum.TraceProBinary : Return New RayGenerator.RayWriterTraceProBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LUCID : Return New RayGenerator.RayWriterLucid
-            Case RayGenerator.RayWriterBase.RayFormatEnum.BinaryIntegerWindows : Return New RayGenerator.RayWriterBinaryIntegerWindows
-            Case RayGenerator.RayWriterBase.RayFormatEnum.SIMULUX : Return New RayGenerator.RayWriterSimulux
-            Case RayGenerator.RayWriterBase.RayFormatEnum.FRED : Return New RayGenerator.RayWriterFRED
-            Case RayGenerator.RayWriterBase.RayFormatEnum.OPTIS : Return New RayGenerator.RayWriterOPTIS
-            Case RayGenerator.RayWriterBase.RayFormatEnum.SPECTER : Return New RayGenerator.RayWriterSpecter
-            Case RayGenerator.RayWriterBase.RayFormatEnum.PHOTOPIA : Return New RayGenerator.RayWriterPhotopia
-            Case RayGenerator.RayWriterBase.RayFormatEnum.Integra : Return New RayGenerator.RayWriterIntegra
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightToolsBinary : Return New RayGenerator.RayWriterLightToolsBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.GenericBinary : Return New RayGenerator.RayWriterGenericBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightTools62 : Return New RayGenerator.RayWriterLightTools62
-        End Select
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' RayWriterMultiple generates 10000 rays from the open source model on its own engine and writes them, and every
+    ''' tenth of them, in every format, as base_count_format.extension.
+    ''' </summary>
+    Private Sub WriteSeveralRayFiles()
+        Dim model As String = SourceEngine().RSM_FileName
+        Dim baseName As String = SaveFile("Base name of the ray files (*.*)|*.*")
+        Dim formats As New List(Of RayGenerator.RayWriterBase.RayFormatEnum)([Enum].GetValues(GetType(RayGenerator.RayWriterBase.RayFormatEnum)).Cast(Of RayGenerator.RayWriterBase.RayFormatEnum))
+        Dim multiple As New RayGenerator.RayWriterMultiple(Path.Combine(Path.GetDirectoryName(baseName), Path.GetFileNameWithoutExtension(baseName)),
+                                                           New List(Of Integer) From {10000, 1000}, formats, RayGenerator.RayEngine.RayColorTypeEnum.TrisY)
+        multiple.RayEngine.RSMOpenAndConnect(model, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & model))
+        Dim result As RayGenerator.RayWriterMultiple.eReturnVals = multiple.WriteRayFiles()
+        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success, "Written: ", "Not completed (" & result.ToString() & "): ") &
+               formats.Count & " formats at 10000 and 1000 rays, " & Path.GetFileNameWithoutExtension(baseName) & "_<count>_<format>.* in " & Path.GetDirectoryName(baseName))
+    End Sub
 
     ''' <summary>Writes the generated ray set through a ray writer, the status form showing the progress.</summary>
     Private Sub WriteRays(ByVal writer As RayGenerator.RayWriterBase)

@@ -2,6 +2,9 @@ Option Strict On
 Option Explicit On
 Option Infer Off
 
+Imports System.IO
+Imports SybeRio
+
 Public Class RayWriterALVANOR
   Inherits RayWriterBase
 
@@ -10,6 +13,32 @@ Public Class RayWriterALVANOR
   End Sub
 
   Protected Overrides Sub protWriteRayFile(ByVal raySetSource As RayWriterBase.cGenericBinaryRaySetIO)
+    With raySetSource
+      Using fs As New FileStream(MyBase.mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.Read, 8192)
+        Dim sw As New StreamWriter(fs, System.Text.Encoding.ASCII)
+
+        ' The header is one line, the ray count; a line per ray follows (position, direction,
+        ' flux).
+        sw.WriteLine(.RaySetInfo.actualRayCount.ToString(Globalization.CultureInfo.InvariantCulture))
+
+        Dim ray As Ray
+        Dim ProgressLoc As Integer
+        Do
+          ray = .GetNextRay
+          If (ray Is Nothing) Then
+            Exit Do
+          End If
+          WriteRayText(sw, ray, " ", WavelengthScaleFactor, False)
+          If (MyBase.mCancelRequested) Then
+            MyBase.mRayGenSuccessful = False
+            Exit Do
+          End If
+          ProgressLoc = raySetSource.ProgressLocation
+        Loop
+        MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+        sw.Close()
+      End Using
+    End With
   End Sub
 
 End Class

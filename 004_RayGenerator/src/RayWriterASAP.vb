@@ -6,6 +6,16 @@ Imports System.io
 Public Class RayWriterASAP
     Inherits RayWriterBase
 
+    ''' <summary>
+    ''' The ray set's distance unit in metres, set by the header: positions are written in mm.
+    ''' </summary>
+    Private mSourceUnitScaleFactor As Double = 1.0
+    ''' <summary>
+    ''' Bytes of the header; the ray count sits at byte 80.
+    ''' </summary>
+    Private Const HeaderLength As Integer = 100
+    Private Const RecordLength As Integer = 52
+
 
     ''' <summary>
     ''' The header goes first, then one record per ray the source yields. Rays rejected by the
@@ -28,7 +38,7 @@ Public Class RayWriterASAP
                     If (ray Is Nothing) Then
                         Exit Do
                     End If
-                    WriteASAPRay(bw, ray)
+                    WriteASAPRay(bw, ray, .RaySetInfo.rayColorType)
                     ' Checked after the current ray is written, so a cancelled file still
                     ' holds that ray.
                     If (MyBase.mCancelRequested) Then
@@ -39,13 +49,18 @@ Public Class RayWriterASAP
 
                 Loop
                 MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                ' The header's ray count becomes the number of records written.
+                bw.Flush()
+                Dim written As Integer = CInt((fs.Length - HeaderLength) \ RecordLength)
+                fs.Position = 80
+                bw.Write(written)
                 bw.Close()
             End Using
         End With
 
     End Sub
 
-    Private Sub WriteASAPRay(ByVal bw As BinaryWriter, ByVal myRay As Ray)
+    Private Sub WriteASAPRay(ByVal bw As BinaryWriter, ByVal myRay As Ray, ByVal rayColorType As RayEngine.RayColorTypeEnum)
         ' Only active rays with positive flux and a direction length between 0.96 and 1.04 are
         ' written. Example: (0.6, 0.8, 0) has length 1 and is kept; (0.5, 0.5, 0) has length
         ' about 0.71 and is dropped.
@@ -56,19 +71,22 @@ Public Class RayWriterASAP
             'Position in mm
             'copy all the source ray information into the ASAP ray
 
-            bw.Write(CSng(myRay.mXPosition * 1000.0)) 'x position in mm
-            bw.Write(CSng(myRay.mYPosition * 1000.0)) 'y position in mm
-            bw.Write(CSng(myRay.mZPosition * 1000.0)) 'z position in mm
+            bw.Write(CSng(myRay.mXPosition * mSourceUnitScaleFactor * 1000.0)) 'x position in mm
+            bw.Write(CSng(myRay.mYPosition * mSourceUnitScaleFactor * 1000.0)) 'y position in mm
+            bw.Write(CSng(myRay.mZPosition * mSourceUnitScaleFactor * 1000.0)) 'z position in mm
 
             bw.Write(CSng(myRay.mCosX)) 'X direction
             bw.Write(CSng(myRay.mCosY)) 'Y direction
             bw.Write(CSng(myRay.mCosZ)) 'Z direction
 
-            ' WavelengthScaleFactor must be set beforehand, or every flux is written as 0.
             bw.Write(CSng(myRay.mFlux * WavelengthScaleFactor))
 
-            ' The same fixed value is written for every ray, whatever its own wavelength.
-            bw.Write(CSng(590)) 'wavelength
+            ' The ray's own wavelength where its colour type has one, else the fixed 590 nm.
+            If (CarriesWavelength(rayColorType)) Then
+                bw.Write(CSng(myRay.mWavelength_nm))
+            Else
+                bw.Write(CSng(590)) 'wavelength
+            End If
 
             ' Five zero Singles complete the record: 13 Singles, 52 bytes per ray.
             bw.Write(0.0!)
@@ -114,6 +132,15 @@ Public Class RayWriterASAP
             Case Else
                 'error
         End Select
+        mSourceUnitScaleFactor = SourceUnitScaleFactor
 
+        ' 100 bytes: the source file name in 80 characters, the ray count (Int32, rewritten once
+        ' the rays are written), the Singles per ray (13), the position unit in 8 characters and
+        ' the flux of the set (Single).
+        WriteStringToDis(fs, If(raySetInfo.sourceRSMFileName, String.Empty), 80)
+        fs.Write(BitConverter.GetBytes(raySetInfo.actualRayCount), 0, 4)
+        fs.Write(BitConverter.GetBytes(13), 0, 4)
+        WriteStringToDis(fs, "MM", 8)
+        fs.Write(BitConverter.GetBytes(raySetInfo.raySetFlux * WavelengthScaleFactor), 0, 4)
     End Sub
 End Class

@@ -16,10 +16,10 @@ Public MustInherit Class RayWriterBase
     ''' </summary>
     Protected mCancelRequested As Boolean
     ''' <summary>
-    ''' A Single defaults to 0, so this must be set before an export; every flux written through
-    ''' it is multiplied by it.
+    ''' Every flux written through it is multiplied by it: 1, fluxes as the ray set holds them,
+    ''' unless a writer sets another factor.
     ''' </summary>
-    Protected Property WavelengthScaleFactor As Single
+    Protected Property WavelengthScaleFactor As Single = 1.0!
     Protected mRayGenSuccessful As Boolean
 
 
@@ -178,6 +178,49 @@ Public MustInherit Class RayWriterBase
         LightTools62 = 18
     End Enum
 
+#Region "Text Formats"
+    ''' <summary>
+    ''' Rays of these colour types carry their own wavelength; rays of one tristimulus value and
+    ''' monochrome rays carry none.
+    ''' </summary>
+    Protected Shared Function CarriesWavelength(ByVal rayColorType As RayEngine.RayColorTypeEnum) As Boolean
+        Return rayColorType = RayEngine.RayColorTypeEnum.Spectral OrElse rayColorType = RayEngine.RayColorTypeEnum.TrisColor
+    End Function
+
+    ''' <summary>
+    ''' The header lines of the text formats, each begun by prefix: the title, then source file,
+    ''' ray count, distance unit, colour type, flux of the set (times fluxScale) and the column
+    ''' names. Numbers are written in the invariant culture.
+    ''' </summary>
+    Protected Shared Sub WriteHeaderText(ByVal sw As StreamWriter, ByVal prefix As String, ByVal title As String, ByVal raySetInfo As cRaySetInfo, ByVal fluxScale As Single, ByVal columns As String)
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        sw.WriteLine(prefix & title)
+        sw.WriteLine(prefix & "Source: " & raySetInfo.sourceRSMFileName)
+        sw.WriteLine(prefix & "Rays: " & raySetInfo.actualRayCount.ToString(inv))
+        sw.WriteLine(prefix & "Units: " & raySetInfo.distanceUnit.ToString())
+        sw.WriteLine(prefix & "Color: " & raySetInfo.rayColorType.ToString())
+        sw.WriteLine(prefix & "Flux: " & (raySetInfo.raySetFlux * fluxScale).ToString(inv))
+        sw.WriteLine(prefix & columns)
+    End Sub
+
+    ''' <summary>
+    ''' One text line per ray: position, direction cosines and flux times fluxScale, then the
+    ''' wavelength in nm when withWavelength, separated by separator and written in the
+    ''' invariant culture.
+    ''' </summary>
+    Protected Shared Sub WriteRayText(ByVal sw As StreamWriter, ByVal myray As Ray, ByVal separator As String, ByVal fluxScale As Single, ByVal withWavelength As Boolean)
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        With myray
+            sw.Write(String.Join(separator, .mXPosition.ToString(inv), .mYPosition.ToString(inv), .mZPosition.ToString(inv),
+                                 .mCosX.ToString(inv), .mCosY.ToString(inv), .mCosZ.ToString(inv), (.mFlux * fluxScale).ToString(inv)))
+            If (withWavelength) Then
+                sw.Write(separator & .mWavelength_nm.ToString(inv))
+            End If
+            sw.WriteLine()
+        End With
+    End Sub
+#End Region
+
 #Region "Generic Binary Format"
     ''' <summary>
     ''' Writes the generic header with the given code, then one 120-byte record per ray.
@@ -284,6 +327,12 @@ Public MustInherit Class RayWriterBase
         ' Written as a 7-bit encoded length followed by UTF-8 bytes, so readers must decode
         ' the prefix first.
         bw.Write(raySetInfo.sourceRSMFileName) 'This string is variable in length
+
+        ' A special ray type (LUCID's extension of the header) follows the name as an Int32; the
+        ' default -1 writes none.
+        If (specialRayType <> -1) Then
+            bw.Write(specialRayType)
+        End If
 
     End Sub
 

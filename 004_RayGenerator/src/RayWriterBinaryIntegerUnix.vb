@@ -52,6 +52,8 @@ Friend Class RayWriterBinaryIntegerUnix
                 Loop
                 ' After a cancel, the conversion below still runs on the rays written so far.
                 MyBase.mRayGenSuccessful = (ProgressLoc > 0)
+                ' The end marker the conversion's reader stops at.
+                bw.Write(Double.NaN)
                 bw.Flush()
                 bw.Close()
             End Using  'fs
@@ -70,11 +72,12 @@ Friend Class RayWriterBinaryIntegerUnix
         ' header unchanged.
         Dim MinXPos As Double = Decimal.MaxValue, MinYPos As Double = Decimal.MaxValue, MinZPos As Double = Decimal.MaxValue
         Dim MaxXPos As Double = Decimal.MinValue, MaxYPos As Double = Decimal.MinValue, MaxZPos As Double = Decimal.MinValue
+        Dim MaxFlux As Double = 0
 
         ' Taken from the file size before conversion, so rays later skipped for a zero
-        ' direction are still counted. Convert.ToInt32 rounds the quotient to the nearest
-        ' integer.
-        Dim RayCount As Integer = Convert.ToInt32((New FileInfo(TempFileName).Length) / (Marshal.SizeOf(GetType(RayInteger))))
+        ' direction are still counted. Each record is 120 bytes; the integer division drops the
+        ' 8-byte end marker.
+        Dim RayCount As Integer = Convert.ToInt32((New FileInfo(TempFileName).Length) \ 120)
 
         'First pass to get the min/max positions
         Using fs As New FileStream(TempFileName, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
@@ -92,6 +95,7 @@ Friend Class RayWriterBinaryIntegerUnix
                         MaxXPos = Math.Max(MaxXPos, .mXPosition)
                         MaxYPos = Math.Max(MaxYPos, .mYPosition)
                         MaxZPos = Math.Max(MaxZPos, .mZPosition)
+                        MaxFlux = Math.Max(MaxFlux, Math.Abs(.mFlux))
 
                     End With
 
@@ -102,6 +106,13 @@ Friend Class RayWriterBinaryIntegerUnix
                 br.Close()
             End Using
         End Using
+
+        ' The largest coordinate (of X, Y and Z) maps to Int32.MaxValue, a direction cosine of 1
+        ' to Int32.MaxValue and the largest flux to Int16.MaxValue.
+        Dim MaxAbsPos As Double = Math.Max(Math.Max(Math.Max(Math.Abs(MinXPos), Math.Abs(MaxXPos)), Math.Max(Math.Abs(MinYPos), Math.Abs(MaxYPos))), Math.Max(Math.Abs(MinZPos), Math.Abs(MaxZPos)))
+        ConvFactorPos = If(MaxAbsPos > 0 AndAlso RayCount > 0, Integer.MaxValue / MaxAbsPos, 1.0)
+        ConvFactorDir = Integer.MaxValue
+        ConvFactorInt = If(MaxFlux > 0, Short.MaxValue / MaxFlux, 1.0)
 
         'Use the second pass write values to a new binary file
         Using ioStream As New FileStream(mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.None, 8192)

@@ -41,6 +41,8 @@ Public Class RayWriterBinaryIntegerWindows
 
                 Loop
                 MyBase.mRayGenSuccessful = (ProgressLoc > 0)
+                ' The end marker the conversion's reader stops at.
+                bw.Write(Double.NaN)
                 bw.Flush()
                 bw.Close()
             End Using
@@ -57,9 +59,11 @@ Public Class RayWriterBinaryIntegerWindows
         Dim RayInt As RayInteger
         Dim MinXPos As Double = Decimal.MaxValue, MinYPos As Double = Decimal.MaxValue, MinZPos As Double = Decimal.MaxValue
         Dim MaxXPos As Double = Decimal.MinValue, MaxYPos As Double = Decimal.MinValue, MaxZPos As Double = Decimal.MinValue
+        Dim MaxFlux As Double = 0
 
-        ' Integer division by 42. Example: a 4200-byte temporary file gives 100.
-        Dim RayCount As Integer = Convert.ToInt32((New FileInfo(TempFileName).Length) \ (24 + 18))
+        ' Integer division by the 120-byte record, which drops the 8-byte end marker. Example: a
+        ' 12008-byte temporary file gives 100.
+        Dim RayCount As Integer = Convert.ToInt32((New FileInfo(TempFileName).Length) \ 120)
 
         'First pass to get the min/max positions
         Using fs As New FileStream(TempFileName, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
@@ -77,6 +81,7 @@ Public Class RayWriterBinaryIntegerWindows
                         MaxXPos = Math.Max(MaxXPos, .mXPosition)
                         MaxYPos = Math.Max(MaxYPos, .mYPosition)
                         MaxZPos = Math.Max(MaxZPos, .mZPosition)
+                        MaxFlux = Math.Max(MaxFlux, Math.Abs(.mFlux))
 
                     End With
 
@@ -85,6 +90,13 @@ Public Class RayWriterBinaryIntegerWindows
                 br.Close()
             End Using
         End Using
+
+        ' The largest coordinate (of X, Y and Z) maps to Int32.MaxValue, a direction cosine of 1
+        ' to Int32.MaxValue and the largest flux to Int16.MaxValue.
+        Dim MaxAbsPos As Double = Math.Max(Math.Max(Math.Max(Math.Abs(MinXPos), Math.Abs(MaxXPos)), Math.Max(Math.Abs(MinYPos), Math.Abs(MaxYPos))), Math.Max(Math.Abs(MinZPos), Math.Abs(MaxZPos)))
+        ConvFactorPos = If(MaxAbsPos > 0 AndAlso RayCount > 0, Integer.MaxValue / MaxAbsPos, 1.0)
+        ConvFactorDir = Integer.MaxValue
+        ConvFactorInt = If(MaxFlux > 0, Short.MaxValue / MaxFlux, 1.0)
 
         'Use the second pass write values to a new binary file
         Using ioStream As New FileStream(mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.None, 8192)

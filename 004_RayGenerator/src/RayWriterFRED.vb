@@ -21,6 +21,9 @@ Public Class RayWriterFRED
                     If (ray Is Nothing) Then
                         Exit Do
                     End If
+                    ' No header: one tab-separated line per ray, the wavelength (nm) last where the
+                    ' colour type has one.
+                    WriteRayText(sw, ray, vbTab, WavelengthScaleFactor, CarriesWavelength(.RaySetInfo.rayColorType))
                     ' Tested before the progress update, so a cancelled run keeps the last
                     ' position reached.
                     If (MyBase.mCancelRequested) Then

@@ -26,8 +26,7 @@ Public Class RayWriterIntegra
                     If (ray Is Nothing) Then
                         Exit Do
                     End If
-                    ' Flux scaling uses WavelengthScaleFactor, which must be set before the
-                    ' export.
+                    ' Flux scaled by WavelengthScaleFactor.
                     WriteRay(sw, ray, WavelengthScaleFactor, .RaySetInfo.rayColorType)
                     If (MyBase.mCancelRequested) Then
                         MyBase.mRayGenSuccessful = False
@@ -44,13 +43,20 @@ Public Class RayWriterIntegra
 
     End Sub
 
+    ''' <summary>
+    ''' Upper-case keyword lines, no comment mark.
+    ''' </summary>
     Private Sub WriteHeader(ByVal sw As StreamWriter, ByVal raySetInfo As cRaySetInfo)
-
-
+        WriteHeaderText(sw, "", "INTEGRA RAY FILE", raySetInfo, WavelengthScaleFactor,
+                        "X Y Z DX DY DZ FLUX" & If(CarriesWavelength(raySetInfo.rayColorType), " WAVELENGTH", ""))
     End Sub
 
+    ''' <summary>
+    ''' Position, direction, flux times ScaleFactor and, where the colour type has one, the
+    ''' wavelength in nm, separated by spaces.
+    ''' </summary>
     Private Sub WriteRay(ByVal sw As StreamWriter, ByVal myray As Ray, ByVal ScaleFactor As Single, ByVal rayColorType As RayEngine.RayColorTypeEnum)
-
+        WriteRayText(sw, myray, " ", ScaleFactor, CarriesWavelength(rayColorType))
     End Sub
 
 End Class

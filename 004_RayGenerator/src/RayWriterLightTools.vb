@@ -15,6 +15,9 @@ Public Class RayWriterLightTools
             Using fs As New FileStream(MyBase.mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.Read, 8192)
                 Dim sw As New StreamWriter(fs, System.Text.ASCIIEncoding.ASCII)
 
+                'Write the header information
+                WriteHeader(sw, .RaySetInfo)
+
                 Dim ray As Ray
                 Dim ProgressLoc As Integer
                 Do
@@ -22,6 +25,7 @@ Public Class RayWriterLightTools
                     If (ray Is Nothing) Then
                         Exit Do
                     End If
+                    WriteRayText(sw, ray, " ", WavelengthScaleFactor, False)
                     If (MyBase.mCancelRequested) Then
                         MyBase.mRayGenSuccessful = False
                         Exit Do
@@ -38,9 +42,12 @@ Public Class RayWriterLightTools
     End Sub
 
 
+    ''' <summary>
+    ''' Comment lines begun by "# "; the rays follow as position, direction and flux, no
+    ''' wavelength.
+    ''' </summary>
     Private Sub WriteHeader(ByVal sw As StreamWriter, ByVal raySetInfo As cRaySetInfo)
-
-
+        WriteHeaderText(sw, "# ", "LightTools ray data", raySetInfo, WavelengthScaleFactor, "X Y Z L M N Flux")
     End Sub
 
 

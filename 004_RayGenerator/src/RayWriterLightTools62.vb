@@ -15,6 +15,9 @@ Public Class RayWriterLightTools62
             Using fs As New FileStream(MyBase.mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.Read, 8192)
                 Dim sw As New StreamWriter(fs, System.Text.ASCIIEncoding.ASCII)
 
+                'Write the header information
+                WriteHeader(sw, .RaySetInfo)
+
                 Dim ray As Ray
                 Dim ProgressLoc As Integer
                 Do
@@ -22,6 +25,7 @@ Public Class RayWriterLightTools62
                     If (ray Is Nothing) Then
                         Exit Do
                     End If
+                    WriteRayText(sw, ray, " ", WavelengthScaleFactor, CarriesWavelength(.RaySetInfo.rayColorType))
                     If (MyBase.mCancelRequested) Then
                         MyBase.mRayGenSuccessful = False
                         Exit Do
@@ -37,9 +41,13 @@ Public Class RayWriterLightTools62
 
     End Sub
 
+    ''' <summary>
+    ''' As the LightTools header, for version 6.2, whose rays carry their wavelength (nm) where the
+    ''' colour type has one.
+    ''' </summary>
     Private Sub WriteHeader(ByVal sw As StreamWriter, ByVal raySetInfo As cRaySetInfo)
-
-
+        WriteHeaderText(sw, "# ", "LightTools 6.2 ray data", raySetInfo, WavelengthScaleFactor,
+                        "X Y Z L M N Flux" & If(CarriesWavelength(raySetInfo.rayColorType), " Wavelength", ""))
     End Sub
 
 End Class

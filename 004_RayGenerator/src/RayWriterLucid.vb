@@ -25,6 +25,7 @@ Public Class RayWriterLucid
                     If (ray Is Nothing) Then
                         Exit Do
                     End If
+                    WriteGenericRayBinary(bw, ray, .RaySetInfo.rayColorType)
                     If (MyBase.mCancelRequested) Then
                         MyBase.mRayGenSuccessful = False
                         Exit Do
@@ -58,8 +59,8 @@ Public Class RayWriterLucid
                 'error
         End Select
 
-        ' Code 11 with specialRayType 1. The shared method converts the maximum positions to
-        ' metres itself from distanceUnit.
+        ' Code 11 with specialRayType 1, written as an Int32 after the file name. The shared
+        ' method converts the maximum positions to metres itself from distanceUnit.
         RayWriterBase.SharedWriteHeaderGenericBinary(bw, 11, WavelengthScaleFactor, raySetInfo, 1)
 
     End Sub

@@ -6,6 +6,9 @@ Public Class RayWriterOPTIS
     Inherits RayWriterBase
 
     Private RandomNumber As Random
+    ''' <summary>
+    ''' Set by the header from the ray set's distance unit: positions are written in mm.
+    ''' </summary>
     Private ConvFactorPos As Double
     Protected Overrides Sub protWriteRayFile(ByVal raySetSource As cGenericBinaryRaySetIO)
 
@@ -84,12 +87,49 @@ Public Class RayWriterOPTIS
     End Function
 
 
+    ''' <summary>
+    ''' Singles: position in mm, direction cosines, flux times WavelengthScaleFactor and, where the
+    ''' colour type has one, the wavelength in nm (28 or 32 bytes).
+    ''' </summary>
     Private Sub WriteOPTISRay(ByVal bw As BinaryWriter, ByVal myRay As Ray, ByVal rayColorType As RayEngine.RayColorTypeEnum)
-
+        With myRay
+            bw.Write(CSng(.mXPosition * ConvFactorPos))
+            bw.Write(CSng(.mYPosition * ConvFactorPos))
+            bw.Write(CSng(.mZPosition * ConvFactorPos))
+            bw.Write(CSng(.mCosX))
+            bw.Write(CSng(.mCosY))
+            bw.Write(CSng(.mCosZ))
+            bw.Write(CSng(.mFlux * WavelengthScaleFactor))
+            If (CarriesWavelength(rayColorType)) Then
+                bw.Write(CSng(.mWavelength_nm))
+            End If
+        End With
     End Sub
 
+    ''' <summary>
+    ''' 16 bytes: ray count and colour type (Int32), flux of the set and of the source (Singles,
+    ''' times WavelengthScaleFactor).
+    ''' </summary>
     Private Sub WriteHeaderOPTISBinary(ByVal sw As FileStream, ByVal raySetInfo As cRaySetInfo)
+        Select Case raySetInfo.distanceUnit
+            Case DistanceUnitType.Meters
+                ConvFactorPos = 1000.0
+            Case DistanceUnitType.Millimeters
+                ConvFactorPos = 1.0
+            Case DistanceUnitType.Inches
+                ConvFactorPos = 25.4
+            Case Else
+                'error: other units are written as they are
+                ConvFactorPos = 1.0
+        End Select
 
+        ' Written straight to the stream, so the ray records' BinaryWriter follows on.
+        Dim hw As New BinaryWriter(sw)
+        hw.Write(raySetInfo.actualRayCount)
+        hw.Write(CInt(raySetInfo.rayColorType))
+        hw.Write(raySetInfo.raySetFlux * WavelengthScaleFactor)
+        hw.Write(raySetInfo.sourceFlux * WavelengthScaleFactor)
+        hw.Flush()
     End Sub
 
 End Class

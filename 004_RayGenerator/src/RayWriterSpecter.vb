@@ -3,6 +3,7 @@ Option Explicit On
 Option Infer Off
 
 Imports System.IO
+Imports SybeRio
 
 Public Class RayWriterSpecter
   Inherits RayWriterBase
@@ -12,9 +13,40 @@ Public Class RayWriterSpecter
   End Sub
 
   Protected Overrides Sub protWriteRayFile(ByVal raySetSource As RayWriterBase.cGenericBinaryRaySetIO)
+    With raySetSource
+      Using fs As New FileStream(MyBase.mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.Read, 8192)
+        Dim sw As New StreamWriter(fs, System.Text.Encoding.ASCII)
+
+        'Write the header information
+        WriteHeader(sw, .RaySetInfo)
+
+        Dim ray As Ray
+        Dim ProgressLoc As Integer
+        Do
+          ray = .GetNextRay
+          If (ray Is Nothing) Then
+            Exit Do
+          End If
+          WriteRayText(sw, ray, " ", WavelengthScaleFactor, CarriesWavelength(.RaySetInfo.rayColorType))
+          If (MyBase.mCancelRequested) Then
+            MyBase.mRayGenSuccessful = False
+            Exit Do
+          End If
+          ProgressLoc = raySetSource.ProgressLocation
+        Loop
+        MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+        sw.Close()
+      End Using
+    End With
   End Sub
 
+  ''' <summary>
+  ''' Comment lines begun by "; "; the rays follow as position, direction, flux and, where the
+  ''' colour type has one, the wavelength in nm.
+  ''' </summary>
   Private Sub WriteHeader(ByVal sw As StreamWriter, ByVal raySetInfo As RayWriterBase.cRaySetInfo)
+    WriteHeaderText(sw, "; ", "SPECTER ray file", raySetInfo, WavelengthScaleFactor,
+                    "X Y Z DirX DirY DirZ Flux" & If(CarriesWavelength(raySetInfo.rayColorType), " Wavelength", ""))
   End Sub
 
 End Class
