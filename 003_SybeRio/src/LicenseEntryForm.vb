@@ -20,6 +20,7 @@ Friend Class LicenseEntryForm
     Private mSerialNbr As Integer
     Private mProductCode As Integer
     Private mDBSettings As DBSettings
+    Private mAccepted As Boolean
 #End Region
 
 #Region "Private Methods"
@@ -92,7 +93,15 @@ Friend Class LicenseEntryForm
             MySTY.UpdateLicenseCd(mDBSettings, CStr(varlong), MySTY.AppSTYSetting)
         End If
 
+        mAccepted = True
         Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A window closed without its codes accepted (close box, Alt+F4) counts as cancelled, as the Cancel button does.
+    ''' </summary>
+    Private Sub LicenseEntryForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If Not mAccepted Then RaiseEvent UserCanceled()
     End Sub
 
     ''' <summary>
