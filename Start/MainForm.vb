@@ -676,8 +676,10 @@ Public Class MainForm
         Dim multiple As New RayGenerator.RayWriterMultiple(Path.Combine(Path.GetDirectoryName(baseName), Path.GetFileNameWithoutExtension(baseName)),
                                                            New List(Of Integer) From {10000, 1000}, formats, RayGenerator.RayEngine.RayColorTypeEnum.TrisY)
         multiple.RayEngine.RSMOpenAndConnect(model, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & model))
+        Dim engineStatus As String = ""
+        AddHandler multiple.RayEngine.StatusUpdate, Sub(sender As Object, message As String) engineStatus = " " & message
         Dim result As RayGenerator.RayWriterMultiple.eReturnVals = multiple.WriteRayFiles()
-        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success, "Written: ", "Not completed (" & result.ToString() & "): ") &
+        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success, "Written: ", "Not completed (" & result.ToString() & ")." & engineStatus & " ") &
                formats.Count & " formats at 10000 and 1000 rays, " & Path.GetFileNameWithoutExtension(baseName) & "_<count>_<format>.* in " & Path.GetDirectoryName(baseName))
     End Sub
 
