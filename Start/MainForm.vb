@@ -679,8 +679,9 @@ Public Class MainForm
         Dim engineStatus As String = ""
         AddHandler multiple.RayEngine.StatusUpdate, Sub(sender As Object, message As String) engineStatus = " " & message
         Dim result As RayGenerator.RayWriterMultiple.eReturnVals = multiple.WriteRayFiles()
-        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success, "Written: ", "Not completed (" & result.ToString() & ")." & engineStatus & " ") &
-               formats.Count & " formats at 10000 and 1000 rays, " & Path.GetFileNameWithoutExtension(baseName) & "_<count>_<format>.* in " & Path.GetDirectoryName(baseName))
+        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success,
+                               "Written: " & formats.Count & " formats at 10000 and 1000 rays, " & Path.GetFileNameWithoutExtension(baseName) & "_<count>_<format>.* in " & Path.GetDirectoryName(baseName),
+                               "Not completed (" & result.ToString() & ")." & engineStatus))
     End Sub
 
     ''' <summary>Writes the generated ray set through a ray writer, the status form showing the progress.</summary>
