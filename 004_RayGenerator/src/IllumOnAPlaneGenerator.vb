@@ -1,6 +1,7 @@
 Option Strict On
 
 Imports SybeRio.CIEColor.eColorSpaces
+Imports SybeRio
 
 ''' <summary>
 ''' Builds a planar illuminance source. It generates a lookup table into a temporary RSM file,
@@ -28,6 +29,12 @@ Public Class IllumOnAPlaneGenerator
     Private mPlaneWidth As Single
     Private mPlaneHeight As Single
     Private mIlluminanceUnit As SybeRio.PhotometricUnitType
+    ' the last word of the engine (StatusUpdate): why it generated no rays
+    Private mLastStatus As String = ""
+    ''' <summary>
+    ''' Rays traced to the plane when the engine is not told another count.
+    ''' </summary>
+    Private Const DEFAULT_NBR_OF_RAYS As Long = 1000000
     Public Event StatusUpdate(ByVal AllStatus As RayStatusEventArg)
 #End Region
 
@@ -210,6 +217,7 @@ Public Class IllumOnAPlaneGenerator
     Public Sub New()
 
         mRayEngine = New RayEngine()
+        mRayEngine.RayColorType = RayEngine.RayColorTypeEnum.TrisY
         mCancelRequested = False
     End Sub
 
@@ -221,6 +229,7 @@ Public Class IllumOnAPlaneGenerator
                    ByVal PlaneHeight As Single, ByVal IlluminanceUnit As SybeRio.PhotometricUnitType)
 
         mRayEngine = New RayEngine()
+        mRayEngine.RayColorType = RayEngine.RayColorTypeEnum.TrisY
         mCancelRequested = False
 
         mDistanceToPlane = DistanceToPlane
@@ -259,9 +268,12 @@ Public Class IllumOnAPlaneGenerator
         mRayEngine.TakeAsMuchMemoryAsPossible = Preferences.maximizeMemoryLoadingViewLUT
 
 
+        Try
         ' ShowStatusForm is passed on so the source generator can report its own progress.
         success = SG.GenerateLookUpTable(enSolidModels.smPlanarIllumY, NewFileName:=filename, forUseToMeasureIlluminanceOnAPlane:=True, ShowStatusForm:=ShowStatusForm)   'Here is where you setup the source file for an illuminance measurement.
 
+        ' Without a source from the host there is nothing to measure.
+        If Not success Then Throw New Exception(Form1.NO_STL_MODEL_MESSAGE)
         If success Then
             mSourceDefinitionFile = SG.SourceDefinitionObject
             ' These go into the definition produced by GenerateLookUpTable. They are set only
@@ -276,9 +288,13 @@ Public Class IllumOnAPlaneGenerator
             ' status.
             If Not SG.CreateSource Then Throw New Exception(Form1.NO_STL_MODEL_MESSAGE)
 
-            FinalizeIllumGen()
+            FinalizeIllumGen(filename, IllumMeas)
 
         End If
+        Finally
+            If Statusformobj IsNot Nothing Then Statusformobj.Close()
+            Statusformobj = Nothing
+        End Try
 
     End Sub
 
@@ -286,15 +302,102 @@ Public Class IllumOnAPlaneGenerator
 
 #Region "Generate Illumination on a plane"
     ''' <summary>
-    ''' Frees the traced rays; runs only after a successful CreateSource.
+    ''' Runs only after a successful CreateSource: the host's source (the model file it made) is read through
+    ''' the engine, its rays make the illuminance on the plane, and the traced rays are freed.
     ''' </summary>
-    Private Sub FinalizeIllumGen()
+    Private Sub FinalizeIllumGen(ByVal fileName As String, ByRef IllumMeas As SIGMeasurement)
 
-        '
-        ' Empty stuff
-        '
+        mRayEngine.RSMOpenAndConnect(fileName, New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & fileName))
+        If mSourceFlux > 0 Then mRayEngine.SourceFlux = mSourceFlux
+        If mRayEngine.NbrOfRaysToGenerate <= 0 Then mRayEngine.NbrOfRaysToGenerate = DEFAULT_NBR_OF_RAYS
+        ' The engine asks for the licence; without it no ray, and no illuminance, is made.
+        If mRayEngine.InitializeRaySet() = 0 Then Throw New InvalidOperationException("No illuminance on the plane: " & mLastStatus)
+        IllumMeas = BuildIlluminanceMeasurement()
         mRayEngine.ClearAllRays()
 
+    End Sub
+
+    ''' <summary>
+    ''' The engine's rays (started by InitializeRaySet) crossing the plane DistanceToPlane above the source (its
+    ''' normal +Z; lengths in inches), summed on PlaneResolutionX x PlaneResolutionY cells over PlaneWidth x
+    ''' PlaneHeight centred on the Z axis and smoothed NbrSmooths times: the illuminance in IlluminanceUnit.
+    ''' </summary>
+    Friend Function BuildIlluminanceMeasurement() As SIGMeasurement
+        mRayEngine.DistanceUnit = SybeRio.DistanceUnitType.Inches
+        Dim plane As RotationMatrix = RayEngine.getPlaneRotationMatrix(0, 0)
+        Dim cellWidth As Double = mPlaneWidth / mPlaneResolutionX, cellHeight As Double = mPlaneHeight / mPlaneResolutionY
+        Dim flux(mPlaneResolutionX - 1, mPlaneResolutionY - 1) As Double
+        Dim planeFlux As Double = 0
+        Dim rays As Integer = 0
+        Dim ray As Ray = mRayEngine.GetNextRay()
+        While ray IsNot Nothing AndAlso Not mCancelled AndAlso Not mCancelRequested
+            rays += 1
+            ray.mZPosition -= mDistanceToPlane
+            Dim point As PointF
+            If RayEngine.getPointInPlane(ray, plane, point) Then
+                Dim ix As Integer = CInt(Math.Floor((point.X + mPlaneWidth / 2) / cellWidth))
+                Dim iy As Integer = CInt(Math.Floor((point.Y + mPlaneHeight / 2) / cellHeight))
+                If ix >= 0 AndAlso ix < mPlaneResolutionX AndAlso iy >= 0 AndAlso iy < mPlaneResolutionY Then
+                    flux(ix, iy) += ray.mFlux
+                    planeFlux += ray.mFlux
+                End If
+            End If
+            ray = mRayEngine.GetNextRay()
+        End While
+
+        ' lumens per square metre (lux), in the unit asked for
+        Dim factor As Double = 1 / (cellWidth * 0.0254 * cellHeight * 0.0254)
+        Select Case mIlluminanceUnit
+            Case PhotometricUnitType.Illuminance_FtCandles : factor /= 10.7639104
+            Case PhotometricUnitType.Illuminance_MilliLux : factor *= 1000
+            Case PhotometricUnitType.Illuminance_KiloLux : factor /= 1000
+            Case PhotometricUnitType.Illuminance_Megalux : factor /= 1000000
+        End Select
+        For smooth As Integer = 1 To mNbrSmooths
+            Dim smoothed(mPlaneResolutionX - 1, mPlaneResolutionY - 1) As Double
+            For ix As Integer = 0 To mPlaneResolutionX - 1
+                For iy As Integer = 0 To mPlaneResolutionY - 1
+                    Dim sum As Double = 0, count As Integer = 0
+                    For jx As Integer = Math.Max(0, ix - 1) To Math.Min(mPlaneResolutionX - 1, ix + 1)
+                        For jy As Integer = Math.Max(0, iy - 1) To Math.Min(mPlaneResolutionY - 1, iy + 1)
+                            sum += flux(jx, jy) : count += 1
+                        Next
+                    Next
+                    smoothed(ix, iy) = sum / count
+                Next
+            Next
+            flux = smoothed
+        Next
+        Dim maxValue As Double = 0
+        For Each value As Double In flux
+            maxValue = Math.Max(maxValue, value * factor)
+        Next
+        ' held as the measurement's whole numbers times its scale factor
+        Dim scale As Single = CSng(If(maxValue > 0, maxValue / 32767, 1))
+        Dim Y(mPlaneResolutionX - 1, mPlaneResolutionY - 1) As Short
+        For ix As Integer = 0 To mPlaneResolutionX - 1
+            For iy As Integer = 0 To mPlaneResolutionY - 1
+                Y(ix, iy) = CShort(Math.Round(flux(ix, iy) * factor / scale))
+            Next
+        Next
+
+        Dim meas As New SIGMeasurement
+        meas.SetTristimulusArrays(Nothing, Y, Nothing, scale)
+        meas.ScaleFactorCol = CSng(cellWidth)
+        meas.ScaleFactorRow = CSng(cellHeight)
+        meas.DistanceUnit = DistanceUnitType.Inches
+        meas.CenterCol = mPlaneResolutionX \ 2
+        meas.CenterRow = mPlaneResolutionY \ 2
+        meas.PhotometricTerm = PhotometricTermType.Illuminance
+        meas.PhotometricUnit = mIlluminanceUnit
+        meas.Category = SIGMeasurement.CatagoryEnum.IllumOnAPlaneData
+        meas.IllumOnAPlaneSettings = New IllumOnAPlaneSettings With {.NumberOfRays = rays, .NumberOfSmooths = mNbrSmooths, .PlaneDistance = mDistanceToPlane,
+            .PlaneWidth = mPlaneWidth, .PlaneHeight = mPlaneHeight, .PlaneResolutionX = mPlaneResolutionX, .PlaneResolutionY = mPlaneResolutionY, .PlaneFlux = planeFlux}
+        Return meas
+    End Function
+
+    Private Sub mRayEngine_StatusUpdate(ByVal Sender As Object, ByVal Status As String) Handles mRayEngine.StatusUpdate
+        mLastStatus = Status
     End Sub
 #End Region
 

@@ -115,7 +115,8 @@ Friend Class MeasurementDirection
 #Region "Public Methods"
 
     Friend Sub New()
-
+        ' One intensity a tristimulus value, indexed by MeasurementBase.TristimlusType (X, Y, Z).
+        ReDim mTristimulusIntensity(2)
 
     End Sub
 

@@ -43,169 +43,225 @@ Public Class SIGMeasurement
       Return mCatagory
     End Get
     Set(ByVal value As CatagoryEnum)
+      mCatagory = value
     End Set
   End Property
 
   Public Property ScanSortSeq() As Integer
     Get
-      Return 0
+      Return mScanSortSeq
     End Get
     Set(ByVal value As Integer)
+      mScanSortSeq = value
     End Set
   End Property
 
   Public Property InclinationAngleDeg() As Single
     Get
-      Return 0
+      Return mInclinationAngleDeg
     End Get
     Set(ByVal value As Single)
+      mInclinationAngleDeg = value
     End Set
   End Property
 
   Public ReadOnly Property InclinationAngle() As Single
     Get
-      Return 0
+      Return CSng(mInclinationAngleDeg * Math.PI / 180)
     End Get
   End Property
 
   Public Property AzimuthXAngleDeg() As Single
     Get
-      Return 0
+      Return mAzimuthXAngleDeg
     End Get
     Set(ByVal value As Single)
+      mAzimuthXAngleDeg = value
     End Set
   End Property
 
   Public ReadOnly Property AzimuthXAngle() As Single
     Get
-      Return 0
+      Return CSng(mAzimuthXAngleDeg * Math.PI / 180)
     End Get
   End Property
 
   Public Property InclinationPhysicalAngleDeg() As Single
     Get
-      Return 0
+      Return mInclinationPhysicalAngleDeg
     End Get
     Set(ByVal value As Single)
+      mInclinationPhysicalAngleDeg = value
     End Set
   End Property
 
   Public Property AzimuthXPhysicalAngleDeg() As Single
     Get
-      Return 0
+      Return mAzimuthXPhysicalAngleDeg
     End Get
     Set(ByVal value As Single)
+      mAzimuthXPhysicalAngleDeg = value
     End Set
   End Property
 
   Public Property RotationFlag() As Boolean
     Get
-      Return True
+      Return mRotationFlag
     End Get
     Set(ByVal value As Boolean)
+      mRotationFlag = value
     End Set
   End Property
 
   Public ReadOnly Property TotalFlux() As Single
     Get
-      Return 0
+      ' The Y image summed over the area of its pixels: the intensity (cd) of a luminance view, the flux (lm)
+      ' of an illuminance plane.
+      Dim image As Single(,) = GetTristimulusArrayF(TristimlusType.TrisY)
+      If image Is Nothing Then Return 0
+      Dim sum As Double = 0
+      For Each v As Single In image
+        sum += v
+      Next
+      Return CSng(sum * PixelAreaM2())
     End Get
   End Property
 
   Public Property SpectrometerMeasurement() As SybeRio.SpectrometerMeasurement
     Get
-      Return Nothing
+      Return mSpectrometerMeasurement
     End Get
     Set(ByVal value As SybeRio.SpectrometerMeasurement)
+      mSpectrometerMeasurement = value
     End Set
   End Property
 
   Public Property IllumOnAPlaneSettings() As IllumOnAPlaneGenerator.IllumOnAPlaneSettings
     Get
-      Return Nothing
+      Return mIllumOnAPlaneSettings
     End Get
     Set(ByVal value As IllumOnAPlaneGenerator.IllumOnAPlaneSettings)
+      mIllumOnAPlaneSettings = value
     End Set
   End Property
 
   Public Property Cx() As Single
     Get
-      Return 0
+      Return mCx
     End Get
     Set(ByVal value As Single)
+      mCx = value
     End Set
   End Property
 
   Public Property Cy() As Single
     Get
-      Return 0
+      Return mCy
     End Get
     Set(ByVal value As Single)
+      mCy = value
     End Set
   End Property
 
   Public Property CCT() As Single
     Get
-      Return 0
+      Return mCCT
     End Get
     Set(ByVal value As Single)
+      mCCT = value
     End Set
   End Property
 
   Public Property SpectCx() As Single
     Get
-      Return 0
+      Return mSpectCx
     End Get
     Set(ByVal value As Single)
+      mSpectCx = value
     End Set
   End Property
 
   Public Property SpectCy() As Single
     Get
-      Return 0
+      Return mSpectCy
     End Get
     Set(ByVal value As Single)
+      mSpectCy = value
     End Set
   End Property
 
   Public Property SpectCCT() As Single
     Get
-      Return 0
+      Return mSpectCCT
     End Get
     Set(ByVal value As Single)
+      mSpectCCT = value
     End Set
   End Property
 
   Public Property CRI() As Single
     Get
-      Return 0
+      Return mCRI
     End Get
     Set(ByVal value As Single)
+      mCRI = value
     End Set
   End Property
 
 #Region " Intensities "
 
   Public Sub CalcIntensity()
+    ' Each tristimulus image (cd/m2) summed over the area of its pixels (m2): the intensity (cd).
+    ReDim mIntensity(2)
+    For Each tv As TristimlusType In New TristimlusType() {TristimlusType.TrisX, TristimlusType.TrisY, TristimlusType.TrisZ}
+      Dim image As Single(,) = GetTristimulusArrayF(tv)
+      If image Is Nothing Then Continue For
+      Dim sum As Double = 0
+      For Each v As Single In image
+        sum += v
+        If v > mMaxGrayLevel Then mMaxGrayLevel = v
+      Next
+      mIntensity(tv) = CSng(sum * PixelAreaM2())
+    Next
   End Sub
+
+  ''' <summary>
+  ''' The area of a pixel in square metres, its sides ScaleFactorCol and ScaleFactorRow in DistanceUnit.
+  ''' </summary>
+  Friend Function PixelAreaM2() As Double
+    Dim metres As Double
+    Select Case DistanceUnit
+      Case DistanceUnitType.Meters : metres = 1
+      Case DistanceUnitType.Centimeters : metres = 0.01
+      Case DistanceUnitType.Inches : metres = 0.0254
+      Case DistanceUnitType.Feet : metres = 0.3048
+      Case DistanceUnitType.Micron : metres = 0.000001
+      Case Else : metres = 0.001
+    End Select
+    Return ScaleFactorCol * metres * ScaleFactorRow * metres
+  End Function
 
   Default Public Property Intensity(ByVal TristimlusValue As MeasurementBase.TristimlusType) As Single
     Get
-      Return 0
+      If mIntensity Is Nothing Then Return 0
+      Return mIntensity(TristimlusValue)
     End Get
     Set(ByVal value As Single)
+      If mIntensity Is Nothing Then ReDim mIntensity(2)
+      mIntensity(TristimlusValue) = value
     End Set
   End Property
 
   Public ReadOnly Property MaxGrayLevel() As Integer
     Get
-      Return 0
+      Return CInt(mMaxGrayLevel)
     End Get
   End Property
 
   Public ReadOnly Property CameraDirection() As Vector
     Get
-      Return Nothing
+      ' The unit vector from the source towards the camera: inclination from +Z, azimuth from +X.
+      Return New Vector(InclinationAngle, AzimuthXAngle, GoniometerType.Spherical)
     End Get
   End Property
 
@@ -213,23 +269,50 @@ Public Class SIGMeasurement
 
   Public Property FlatFieldCalibrationID() As Integer
     Get
-      Return 0
+      Return mFlatFieldCalibrationID
     End Get
     Set(ByVal value As Integer)
+      mFlatFieldCalibrationID = value
     End Set
   End Property
 
   Public Overrides Sub Initialize()
+    MyBase.Initialize()
+    ReDim mIntensity(2)
+    mMaxGrayLevel = 0
   End Sub
 
   Public Sub Clone(ByRef MyClone As SIGMeasurement)
+    Dim copy As Measurement = MyClone
+    MyBase.Clone(copy)
+    CloneSIGMeasBaseMembers(MyClone, Me)
   End Sub
 
   Public Function Clone() As SIGMeasurement
-    Return Nothing
+    Dim MyClone As New SIGMeasurement
+    Clone(MyClone)
+    Return MyClone
   End Function
 
   Friend Shared Sub CloneSIGMeasBaseMembers(ByRef MyClone As SIGMeasurement, ByVal MySource As SIGMeasurement)
+    With MyClone
+      .mFlatFieldCalibrationID = MySource.mFlatFieldCalibrationID
+      .mScanSortSeq = MySource.mScanSortSeq
+      .mRotationFlag = MySource.mRotationFlag
+      .mInclinationAngleDeg = MySource.mInclinationAngleDeg
+      .mAzimuthXAngleDeg = MySource.mAzimuthXAngleDeg
+      .mInclinationPhysicalAngleDeg = MySource.mInclinationPhysicalAngleDeg
+      .mAzimuthXPhysicalAngleDeg = MySource.mAzimuthXPhysicalAngleDeg
+      .mIntensity = If(MySource.mIntensity Is Nothing, Nothing, CType(MySource.mIntensity.Clone(), Single()))
+      .mMaxGrayLevel = MySource.mMaxGrayLevel
+      .mCatagory = MySource.mCatagory
+      .mSpectrometerMeasurement = MySource.mSpectrometerMeasurement
+      .mIllumOnAPlaneSettings = MySource.mIllumOnAPlaneSettings
+      .mCx = MySource.mCx : .mCy = MySource.mCy : .mCCT = MySource.mCCT
+      .mSpectCx = MySource.mSpectCx : .mSpectCy = MySource.mSpectCy : .mSpectCCT = MySource.mSpectCCT
+      .mCRI = MySource.mCRI
+      .RSTypeNumber = MySource.RSTypeNumber
+    End With
   End Sub
 
 #Region "  overload Operators "
@@ -314,7 +397,17 @@ Public Class SIGMeasurement
   End Sub
 
   Private Sub ReadRS8Meas(ByVal MeasurementID As Integer)
+    Dim NbrCols As Integer
+    Dim NbrRows As Integer
 
+    Using command As SqlCeCommand = SIGApplication.SourceModel.connection.CreateCommand()
+      command.CommandText = "SELECT * FROM Measurement WHERE MeasurementID = @MeasurementID"
+      command.Parameters.AddWithValue("@MeasurementID", MeasurementID)
+      Using reader As SqlCeDataReader = command.ExecuteReader()
+        If Not reader.Read() Then Throw New ArgumentException("The source model has no measurement " & MeasurementID & ".")
+        ReadBasicRS8Info(reader, NbrCols, NbrRows)
+      End Using
+    End Using
     Me.RSTypeNumber = SIGApplication.SourceModel.gRSMModelType
   End Sub
 
@@ -325,10 +418,48 @@ Public Class SIGMeasurement
 
     'Read Image Data from the Database
     MeasImageTable = Me.GetImage(MeasurementID, TristimulusValue)
+    Dim row As DataRow = CType(MeasImageTable, DataTable).Rows(0)
+    If Not Convert.IsDBNull(row("Image")) Then
+      Me.SetTristimulusArray(TristimulusValue, CType(CInt(row("CompressionFormat")), CompressedFormat), CType(row("Image"), Byte()), CInt(row("NbrCols")), CInt(row("NbrRows")))
+      Me.TrisScaleFactor = CSng(row("TrisScaleFactor"))
+    End If
   End Sub
 
   Private Sub ReadBasicRS8Info(ByVal rsSysInfoMeas As SqlCeDataReader, ByRef NbrCols As Integer, ByRef NbrRows As Integer)
+    With rsSysInfoMeas
+      Me.DatabaseID = CInt(.Item("MeasurementID"))
+      mCatagory = CType(CInt(.Item("Category")), CatagoryEnum)
+      mScanSortSeq = CInt(Number(.Item("ScanSortSeq")))
+      mInclinationAngleDeg = CSng(Number(.Item("InclinationAngleDeg")))
+      mAzimuthXAngleDeg = CSng(Number(.Item("AzimuthXAngleDeg")))
+      mInclinationPhysicalAngleDeg = mInclinationAngleDeg
+      mAzimuthXPhysicalAngleDeg = mAzimuthXAngleDeg
+      NbrCols = CInt(Number(.Item("NbrCols")))
+      NbrRows = CInt(Number(.Item("NbrRows")))
+      Me.CenterCol = CInt(Number(.Item("CenterCol")))
+      Me.CenterRow = CInt(Number(.Item("CenterRow")))
+      Me.ScaleFactorCol = CSng(Number(.Item("ScaleFactorCol")))
+      Me.ScaleFactorRow = CSng(Number(.Item("ScaleFactorRow")))
+      Me.DistanceUnit = DistanceUnitType.Millimeters
+      Me.GoniType = GoniometerType.Spherical
+      Me.PhotometricTerm = PhotometricTermType.Luminance
+      Me.PhotometricUnit = PhotometricUnitType.Luminance_CandelaPerMeter
+      ReDim mIntensity(2)
+      mIntensity(TristimlusType.TrisX) = CSng(Number(.Item("IntensityX")))
+      mIntensity(TristimlusType.TrisY) = CSng(Number(.Item("IntensityY")))
+      mIntensity(TristimlusType.TrisZ) = CSng(Number(.Item("IntensityZ")))
+      mCx = CSng(Number(.Item("Cx"))) : mCy = CSng(Number(.Item("Cy"))) : mCCT = CSng(Number(.Item("CCT"))) : mCRI = CSng(Number(.Item("CRI")))
+      If Not Convert.IsDBNull(.Item("Spectrum")) Then
+        mSpectrometerMeasurement = SourceModelClass.ReadSpectrum(CType(.Item("Spectrum"), Byte()), CSng(.Item("WavelengthBeg")), CSng(.Item("WavelengthEnd")))
+      End If
+      If Not Convert.IsDBNull(.Item("MeasurementDateTime")) Then Me.MeasurementDateTime = CDate(.Item("MeasurementDateTime"))
+    End With
   End Sub
+
+  Private Shared Function Number(ByVal field As Object) As Object
+    If Convert.IsDBNull(field) Then Return 0
+    Return field
+  End Function
 
 #End Region
 

@@ -7,9 +7,9 @@
 Public Class Form1
 
     ''' <summary>
-    ''' Shown when no STL model is loaded; the stand-in never loads one.
+    ''' Shown when the host has no source to hand on: here, no source model is open.
     ''' </summary>
-    Public Const NO_STL_MODEL_MESSAGE As String = "No STL model is loaded."
+    Public Const NO_STL_MODEL_MESSAGE As String = "No source is loaded: open a source model first."
 
     ''' <summary>
     ''' The folder for log and temporary files, ending with a path separator: the system's

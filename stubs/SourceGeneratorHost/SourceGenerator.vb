@@ -1,6 +1,6 @@
 ' Stand-in for the host program's source generator (it traces an STL model into a lookup table and
-' a source), written for this project: the stand-in has no STL model and no tracer, so it makes no
-' lookup table.
+' a source), written for this project: it has no STL model and no tracer; the source it hands on is the
+' source model the host has open (SourceModelFileName), copied to the file asked for.
 
 ''' <summary>
 ''' The solid models a source can be generated for.
@@ -28,26 +28,38 @@ End Class
 Public Class SourceGenerator
 
     ''' <summary>
+    ''' The source model (.rsm) the host has open; empty when none is.
+    ''' </summary>
+    Public Shared Property SourceModelFileName As String = ""
+
+    Private mDefinition As SourceDefinitionFile
+    Private mFileName As String
+
+    ''' <summary>
     ''' The definition made by the last successful GenerateLookUpTable; Nothing before.
     ''' </summary>
     Public ReadOnly Property SourceDefinitionObject() As SourceDefinitionFile
         Get
-            Return Nothing
+            Return mDefinition
         End Get
     End Property
 
     ''' <summary>
-    ''' False: without an STL model there is nothing to trace.
+    ''' Copies the open source model to NewFileName; False when the host has none open.
     ''' </summary>
     Public Function GenerateLookUpTable(ByVal SolidModel As enSolidModels, Optional ByVal NewFileName As String = "", Optional ByVal forUseToMeasureIlluminanceOnAPlane As Boolean = False, Optional ByVal ShowStatusForm As Boolean = False) As Boolean
-        Return False
+        If String.IsNullOrEmpty(SourceModelFileName) OrElse Not IO.File.Exists(SourceModelFileName) Then Return False
+        IO.File.Copy(SourceModelFileName, NewFileName, True)
+        mFileName = NewFileName
+        mDefinition = New SourceDefinitionFile
+        Return True
     End Function
 
     ''' <summary>
-    ''' False: without an STL model no source can be made.
+    ''' True when the source file of the last GenerateLookUpTable is there.
     ''' </summary>
     Public Function CreateSource() As Boolean
-        Return False
+        Return mFileName IsNot Nothing AndAlso IO.File.Exists(mFileName)
     End Function
 
 End Class

@@ -9,6 +9,10 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained the spectrum of each view.
+            DBUpdater.AddColumn(connection, "Measurement", "Spectrum", "IMAGE")
+            DBUpdater.AddColumn(connection, "Measurement", "WavelengthBeg", "FLOAT")
+            DBUpdater.AddColumn(connection, "Measurement", "WavelengthEnd", "FLOAT")
         End Sub
     End Class
 End Namespace

@@ -9,6 +9,8 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained whether the model includes spectra.
+            DBUpdater.AddColumn(connection, "System", "SpectralMeasurementIncluded", "BIT")
         End Sub
     End Class
 End Namespace

@@ -9,6 +9,10 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained the chromaticity of each view's spectrum.
+            DBUpdater.AddColumn(connection, "Measurement", "Cx", "REAL")
+            DBUpdater.AddColumn(connection, "Measurement", "Cy", "REAL")
+            DBUpdater.AddColumn(connection, "Measurement", "CCT", "REAL")
         End Sub
     End Class
 End Namespace

@@ -9,6 +9,8 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained the colour rendering index of each view.
+            DBUpdater.AddColumn(connection, "Measurement", "CRI", "REAL")
         End Sub
     End Class
 End Namespace

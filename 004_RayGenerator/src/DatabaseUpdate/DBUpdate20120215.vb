@@ -9,6 +9,8 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained the watermark of the model.
+            DBUpdater.AddColumn(connection, "System", "Watermark", "INT")
         End Sub
     End Class
 End Namespace

@@ -9,6 +9,8 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained the kind of machine that measured it.
+            DBUpdater.AddColumn(connection, "System", "MachineType", "INT")
         End Sub
     End Class
 End Namespace

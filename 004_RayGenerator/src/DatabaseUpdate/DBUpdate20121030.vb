@@ -9,6 +9,10 @@ Namespace DatabaseUpdate
         Implements IDatabaseUpdate
 
         Sub Update(connection As SqlCeConnection) Implements IDatabaseUpdate.Update
+            ' Models of this date gained the intensities of each view in X, Y and Z (SourceModelClass fills them from the images).
+            DBUpdater.AddColumn(connection, "Measurement", "IntensityX", "REAL")
+            DBUpdater.AddColumn(connection, "Measurement", "IntensityY", "REAL")
+            DBUpdater.AddColumn(connection, "Measurement", "IntensityZ", "REAL")
         End Sub
     End Class
 End Namespace

@@ -91,6 +91,23 @@ Namespace DatabaseUpdate
             End Try
         End Function
 
+        ''' <summary>
+        ''' Adds the column (NULL in the rows there are) unless the table has it already, so a step can run
+        ''' again on a database it has updated.
+        ''' </summary>
+        Friend Shared Sub AddColumn(connection As SqlCeConnection, table As String, column As String, type As String)
+            Using command As SqlCeCommand = connection.CreateCommand()
+                command.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = @Table AND COLUMN_NAME = @Column"
+                command.Parameters.AddWithValue("Table", table)
+                command.Parameters.AddWithValue("Column", column)
+                If Convert.ToInt32(command.ExecuteScalar()) > 0 Then Return
+            End Using
+            Using command As SqlCeCommand = connection.CreateCommand()
+                command.CommandText = "ALTER TABLE [" & table & "] ADD [" & column & "] " & type
+                command.ExecuteNonQuery()
+            End Using
+        End Sub
+
         Private Enum DatabaseStatus
             Current
             NeedsUpdate

@@ -41,9 +41,13 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Friend Property Connection() As Global.System.Data.SqlServerCe.SqlCeConnection
             Get
+                If (Me._connection Is Nothing) Then
+                    Me.InitConnection
+                End If
                 Return Me._connection
             End Get
             Set
+                Me._connection = value
             End Set
         End Property
         
@@ -54,6 +58,7 @@ Namespace MeasurementDataSetTableAdapters
                 Return Me._transaction
             End Get
             Set
+                Me._transaction = value
             End Set
         End Property
         
@@ -72,25 +77,31 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Property ClearBeforeFill() As Boolean
             Get
-                Return true
+                Return Me._clearBeforeFill
             End Get
             Set
+                Me._clearBeforeFill = value
             End Set
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
+            Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
+            Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection(Global.RayGenerator.My.MySettings.Default.MeasurementDatabaseConnectionString)
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(0) {}
+            Me._commandCollection(0) = Me.Connection.CreateCommand
+            Me._commandCollection(0).CommandText = "SELECT * FROM Measurement"
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -98,7 +109,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, true)>  _
         Public Overridable Function Fill(ByVal dataTable As MeasurementDataSet.MeasurementDataTable) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT * FROM Measurement")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -106,7 +117,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], true)>  _
         Public Overridable Function GetData() As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT * FROM Measurement")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -130,7 +141,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overridable Function FillByCatagory(ByVal dataTable As MeasurementDataSet.MeasurementDataTable, ByVal Param1 As Global.System.Nullable(Of Integer)) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT * FROM Measurement WHERE Category = @Param1 ORDER BY MeasurementID", Param1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -138,7 +149,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetDataByCatagory(ByVal Param1 As Global.System.Nullable(Of Integer)) As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT * FROM Measurement WHERE Category = @Param1 ORDER BY MeasurementID", Param1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -146,7 +157,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overridable Function FillByIntegratedSpectrum(ByVal dataTable As MeasurementDataSet.MeasurementDataTable) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT * FROM Measurement WHERE Category = 9 AND Spectrum IS NOT NULL")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -154,7 +165,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetIntegratedSpectrum() As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT * FROM Measurement WHERE Category = 9 AND Spectrum IS NOT NULL")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -162,7 +173,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overridable Function FillByMeasurementID(ByVal dataTable As MeasurementDataSet.MeasurementDataTable, ByVal Param1 As Integer) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT * FROM Measurement WHERE MeasurementID = @Param1", Param1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -170,7 +181,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetDataByMeasurementID(ByVal Param1 As Integer) As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT * FROM Measurement WHERE MeasurementID = @Param1", Param1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -194,7 +205,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overridable Function FillByTrisX(ByVal dataTable As MeasurementDataSet.MeasurementDataTable, ByVal MeasurementID As Integer) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT MeasurementID, NbrCols, NbrRows, TrisScaleFactor, CompressionFormat, TrisX AS Image FROM Measurement WHERE MeasurementID = @MeasurementID", MeasurementID)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -202,7 +213,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetDataByTrisX(ByVal MeasurementID As Integer) As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT MeasurementID, NbrCols, NbrRows, TrisScaleFactor, CompressionFormat, TrisX AS Image FROM Measurement WHERE MeasurementID = @MeasurementID", MeasurementID)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -210,7 +221,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overridable Function FillByTrisY(ByVal dataTable As MeasurementDataSet.MeasurementDataTable, ByVal MeasurementID As Integer) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT MeasurementID, NbrCols, NbrRows, TrisScaleFactor, CompressionFormat, TrisY AS Image FROM Measurement WHERE MeasurementID = @MeasurementID", MeasurementID)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -218,7 +229,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetDataByTrisY(ByVal MeasurementID As Integer) As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT MeasurementID, NbrCols, NbrRows, TrisScaleFactor, CompressionFormat, TrisY AS Image FROM Measurement WHERE MeasurementID = @MeasurementID", MeasurementID)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -226,7 +237,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overridable Function FillByTrisZ(ByVal dataTable As MeasurementDataSet.MeasurementDataTable, ByVal MeasurementID As Integer) As Integer
-            Return 0
+            Return Me.FillBy(dataTable, "SELECT MeasurementID, NbrCols, NbrRows, TrisScaleFactor, CompressionFormat, TrisZ AS Image FROM Measurement WHERE MeasurementID = @MeasurementID", MeasurementID)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -234,7 +245,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetDataByTrisZ(ByVal MeasurementID As Integer) As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT MeasurementID, NbrCols, NbrRows, TrisScaleFactor, CompressionFormat, TrisZ AS Image FROM Measurement WHERE MeasurementID = @MeasurementID", MeasurementID)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -242,7 +253,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetAlignmentImageInfo() As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT MeasurementID, InclinationAngleDeg, AzimuthXAngleDeg, NbrCols, NbrRows, CenterCol, CenterRow, ScaleFactorCol, ScaleFactorRow FROM Measurement WHERE Category = 1 ORDER BY MeasurementID")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -258,7 +269,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetMaxImageSize() As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT Category, MAX(NbrCols) AS NbrCols, MAX(NbrRows) AS NbrRows FROM Measurement WHERE Category IN (0, 1) GROUP BY Category")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -266,7 +277,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetMeasurementDateTime() As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT MIN(MeasurementDateTime) AS MeasurementDateTime FROM Measurement WHERE Category = 0")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -282,7 +293,7 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overridable Function GetMeasurementIDwithAngles() As MeasurementDataSet.MeasurementDataTable
-            Return Nothing
+            Return Me.Query("SELECT MeasurementID, InclinationAngleDeg, AzimuthXAngleDeg, IntensityX, IntensityY, IntensityZ, NbrCols, NbrRows, CenterCol, CenterRow, ScaleFactorCol, ScaleFactorRow, Spectrum, WavelengthBeg, WavelengthEnd FROM Measurement WHERE Category = 0 ORDER BY MeasurementID")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -349,28 +360,28 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function CountAlignmentImages() As Global.System.Nullable(Of Integer)
-            Return Nothing
+            Return Me.Count("SELECT COUNT(*) FROM Measurement WHERE Category = 1")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function CountMeasurement() As Global.System.Nullable(Of Integer)
-            Return Nothing
+            Return Me.Count("SELECT COUNT(*) FROM Measurement WHERE Category = 0")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function CountMeasurementImages() As Global.System.Nullable(Of Integer)
-            Return Nothing
+            Return Me.Count("SELECT COUNT(*) FROM Measurement WHERE Category = 0 AND TrisY IS NOT NULL")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function CountSpectra() As Object
-            Return Nothing
+            Return Me.Count("SELECT COUNT(*) FROM Measurement WHERE Spectrum IS NOT NULL")
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -400,14 +411,18 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function GetMaxMeasuredInclinationAngle() As Global.System.Nullable(Of Single)
-            Return Nothing
+            Dim value As Object = Me.Scalar("SELECT MAX(InclinationAngleDeg) FROM Measurement WHERE Category = 0")
+            If value Is Nothing OrElse Convert.IsDBNull(value) Then Return Nothing
+            Return CSng(value)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function GetMaxWavelengthEnd() As Global.System.Nullable(Of Double)
-            Return Nothing
+            Dim value As Object = Me.Scalar("SELECT MAX(WavelengthEnd) FROM Measurement WHERE Spectrum IS NOT NULL")
+            If value Is Nothing OrElse Convert.IsDBNull(value) Then Return Nothing
+            Return CDbl(value)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -421,7 +436,49 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overridable Function GetMinWavelengthBeg() As Global.System.Nullable(Of Double)
-            Return Nothing
+            Dim value As Object = Me.Scalar("SELECT MIN(WavelengthBeg) FROM Measurement WHERE Spectrum IS NOT NULL")
+            If value Is Nothing OrElse Convert.IsDBNull(value) Then Return Nothing
+            Return CDbl(value)
+        End Function
+
+        '''<summary>
+        '''Fills dataTable with the rows of sql; values are the parameters @... in their order in sql.
+        '''</summary>
+        Private Function FillBy(ByVal dataTable As MeasurementDataSet.MeasurementDataTable, ByVal sql As String, ByVal ParamArray values() As Object) As Integer
+            If Me._adapter Is Nothing Then Me.InitAdapter
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.Connection.CreateCommand
+            command.CommandText = sql
+            Dim names As Global.System.Text.RegularExpressions.MatchCollection = Global.System.Text.RegularExpressions.Regex.Matches(sql, "@\w+")
+            For i As Integer = 0 To values.Length - 1
+                command.Parameters.AddWithValue(names(i).Value, If(values(i), Global.System.DBNull.Value))
+            Next
+            Me.Adapter.SelectCommand = command
+            If Me.ClearBeforeFill Then dataTable.Clear
+            Return Me.Adapter.Fill(dataTable)
+        End Function
+
+        Private Function Query(ByVal sql As String, ByVal ParamArray values() As Object) As MeasurementDataSet.MeasurementDataTable
+            Dim dataTable As New MeasurementDataSet.MeasurementDataTable()
+            Me.FillBy(dataTable, sql, values)
+            Return dataTable
+        End Function
+
+        Private Function Scalar(ByVal sql As String) As Object
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.Connection.CreateCommand
+            command.CommandText = sql
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If ((command.Connection.State And Global.System.Data.ConnectionState.Open) <> Global.System.Data.ConnectionState.Open) Then command.Connection.Open
+            Try
+                Return command.ExecuteScalar
+            Finally
+                If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then command.Connection.Close
+            End Try
+        End Function
+
+        Private Function Count(ByVal sql As String) As Global.System.Nullable(Of Integer)
+            Dim value As Object = Me.Scalar(sql)
+            If value Is Nothing OrElse Convert.IsDBNull(value) Then Return Nothing
+            Return CInt(value)
         End Function
     End Class
 End Namespace
