@@ -595,9 +595,15 @@ Public Class MainForm
         Return Menu("RayGenerator",
             Entry("Open a source model...", Sub()
                                                 Dim file As String = OpenFile("Source model (*.rsm)|*.rsm")
-                                                mRayEngine = New RayGenerator.RayEngine()
-                                                mRayEngine.RSMOpenAndConnect(file, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & file))
-                                                Report("Source model", file & ": " & mRayEngine.NumberOfMeasurements & " measurements, flux " & mRayEngine.MeasuredFlux)
+                                                Dim engine As New RayGenerator.RayEngine()
+                                                engine.RSMOpenAndConnect(file, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & file))
+                                                mRayEngine = engine
+                                                ' the host's source generator hands the open model on (illuminance on a plane)
+                                                SourceGenerator.SourceModelFileName = file
+                                                Report("Source model", file & ": " & engine.NumberOfMeasurements & " measurements, flux " & engine.MeasuredFlux.ToString("0.###") &
+                                                       " lm (rated " & engine.RatedFlux & " lm), " & engine.MachineType.ToString() & ", scanned " & engine.DateScanned.ToString("yyyy-MM-dd") &
+                                                       ", spectra: " & If(engine.SpectralDataIncluded, "yes, dominant wavelength " & engine.DominantWavelength & " nm", "no") &
+                                                       ", largest image " & engine.MaxImageSize.Width & " x " & engine.MaxImageSize.Height & ", inclinations to " & engine.MaxMeasuredInclinationAngle & " degrees")
                                             End Sub),
             Entry("Generate 10000 rays", Sub() GenerateRays(10000)),
             writers,
@@ -643,7 +649,16 @@ Public Class MainForm
         Dim engine As RayGenerator.RayEngine = SourceEngine()
         engine.NbrOfRaysToGenerate = count
         engine.RayColorType = RayGenerator.RayEngine.RayColorTypeEnum.TrisY
+        ' The engine says why it generates nothing (the licence check) through its status.
+        Dim said As String = Nothing
+        Dim listen As RayGenerator.RayEngine.StatusUpdateEventHandler = Sub(sender, message) said = message
+        AddHandler engine.StatusUpdate, listen
         Dim expected As Long = engine.InitializeRaySet()
+        RemoveHandler engine.StatusUpdate, listen
+        If expected = 0 Then
+            Report("Rays", If(said, "The source model gives no rays."))
+            Return
+        End If
         Dim status As New RayGenerator.StatusForm
         status.Show(Me)
         mRaySetFile = Path.Combine(Path.GetTempPath(), "Start_rays.bin")
