@@ -233,7 +233,9 @@ Public Class RayEngineTests
         engine.RayOriginationMethod = RayEngine.RayOriginationMethodEnum.OnSphereSurface
         engine.RayOriginationRadius = 20
         engine.SourceTranslation = New Vector(100, 0, 0)
-        For Each r As Ray In Rays(engine, 200)
+        Dim generated As List(Of Ray) = Rays(engine, 200)
+        Assert.Equal(200, generated.Count)
+        For Each r As Ray In generated
             Assert.Equal(20, Math.Sqrt((r.mXPosition - 100) ^ 2 + r.mYPosition ^ 2 + r.mZPosition ^ 2), 6)
             ' started behind the source centre's plane across the ray: it leaves towards the sphere's far side
             Assert.True((r.mXPosition - 100) * r.mCosX + r.mYPosition * r.mCosY + r.mZPosition * r.mCosZ < 0)
@@ -242,6 +244,27 @@ Public Class RayEngineTests
         engine.SourceTranslation = New Vector(0, 0, 0)
         engine.DistanceUnit = DistanceUnitType.Meters
         Assert.All(Rays(engine, 200), Sub(r) Assert.Equal(0, r.mZPosition, 9))
+    End Sub
+
+    <Fact>
+    Public Sub ColourRaysCarryTheViewsTristimulusAndSpectralRaysTheirSpectrum()
+        Dim engine As RayEngine = Open(MakeModel(AddressOf Lambertian, 30, 90))
+        engine.RayColorType = RayEngine.RayColorTypeEnum.TrisColor
+        For Each r As Ray In Rays(engine, 100)
+            Assert.Equal(0.95, r.FluxX / r.FluxY, 3)
+            Assert.Equal(1.09, r.FluxZ / r.FluxY, 3)
+        Next
+        ' a user's spectrum: a line at 530 nm, 10 nm wide
+        Dim line(400) As Single
+        For i As Integer = 0 To 400
+            line(i) = CSng(Math.Exp(-((380 + i - 530) / 10.0) ^ 2))
+        Next
+        engine.RayColorType = RayEngine.RayColorTypeEnum.Spectral
+        engine.SpectralGenerationMethod = RayEngine.SpectralGenerationMethodEnum.UserSupplied
+        engine.SPD_User = New SpectrometerMeasurement(line, 380, 780)
+        Dim wavelengths As List(Of Double) = Rays(engine, 2000).Select(Function(r) r.mWavelength_nm).ToList()
+        Assert.Equal(530, wavelengths.Average(), 0)
+        Assert.All(wavelengths, Sub(w) Assert.InRange(w, 495, 565))
     End Sub
 
     <Fact>

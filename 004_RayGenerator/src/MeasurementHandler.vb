@@ -23,6 +23,8 @@ Friend Class MeasurementHandler
             If mMeasurements.Count >= Math.Max(1, mEngine.RRTBufferSize) Then Clear()
             m = New SIGMeasurement
             m.ReadFromDatabase(id, tris)
+            ' the Y image too: it gives the measurement its size
+            If tris <> MeasurementBase.TristimlusType.TrisY Then m.ReadFromDatabase(id, MeasurementBase.TristimlusType.TrisY)
             mMeasurements(Key(id, tris)) = m
         End If
         Return m

@@ -318,15 +318,54 @@ Public Class SIGMeasurement
 #Region "  overload Operators "
 
   Public Shared Operator +(ByVal Measurement1 As SIGMeasurement, ByVal Measurement2 As SIGMeasurement) As SIGMeasurement
-    Return Nothing
+    ' Pixel by pixel sums of the images both have (of one size), with the first one's settings; the
+    ' intensities add up.
+    Dim sums(2)(,) As Single
+    Dim maxValue As Single = 0
+    For Each tv As TristimlusType In New TristimlusType() {TristimlusType.TrisX, TristimlusType.TrisY, TristimlusType.TrisZ}
+      If Measurement1.GetTristimulusArray(tv) Is Nothing OrElse Measurement2.GetTristimulusArray(tv) Is Nothing Then Continue For
+      Dim a As Single(,) = Measurement1.GetTristimulusArrayF(tv), b As Single(,) = Measurement2.GetTristimulusArrayF(tv)
+      Dim sum(a.GetUpperBound(0), a.GetUpperBound(1)) As Single
+      For col As Integer = 0 To a.GetUpperBound(0)
+        For row As Integer = 0 To a.GetUpperBound(1)
+          sum(col, row) = a(col, row) + b(col, row)
+          maxValue = Math.Max(maxValue, Math.Abs(sum(col, row)))
+        Next
+      Next
+      sums(tv) = sum
+    Next
+    Dim scale As Single = If(maxValue > 0, maxValue / 32767, 1)
+    Dim result As SIGMeasurement = Measurement1.Clone()
+    result.SetTristimulusArrays(ToShort(sums(0), scale), ToShort(sums(1), scale), ToShort(sums(2), scale), scale)
+    For tv As Integer = 0 To 2
+      result.mIntensity(tv) = Measurement1.Intensity(CType(tv, TristimlusType)) + Measurement2.Intensity(CType(tv, TristimlusType))
+    Next
+    Return result
   End Operator
 
+  Private Shared Function ToShort(ByVal values As Single(,), ByVal scale As Single) As Short(,)
+    If values Is Nothing Then Return Nothing
+    Dim result(values.GetUpperBound(0), values.GetUpperBound(1)) As Short
+    For col As Integer = 0 To values.GetUpperBound(0)
+      For row As Integer = 0 To values.GetUpperBound(1)
+        result(col, row) = CShort(Math.Round(values(col, row) / scale))
+      Next
+    Next
+    Return result
+  End Function
+
   Public Shared Operator *(ByVal ScaleFactor As Single, ByVal Measurement1 As SIGMeasurement) As SIGMeasurement
-    Return Nothing
+    Return Measurement1 * ScaleFactor
   End Operator
 
   Public Shared Operator *(ByVal Measurement1 As SIGMeasurement, ByVal ScaleFactor As Single) As SIGMeasurement
-    Return Nothing
+    ' The images and intensities times the factor (through the images' scale factor).
+    Dim result As SIGMeasurement = Measurement1.Clone()
+    result.TrisScaleFactor = Measurement1.TrisScaleFactor * ScaleFactor
+    For tv As Integer = 0 To 2
+      result.mIntensity(tv) = Measurement1.Intensity(CType(tv, TristimlusType)) * ScaleFactor
+    Next
+    Return result
   End Operator
 
 #End Region

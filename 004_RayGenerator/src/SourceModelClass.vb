@@ -291,7 +291,9 @@ Friend Class SourceModelClass
       End Using
       For Each id As Integer In ids
         Dim meas As New SIGMeasurement
-        meas.ReadFromDatabase(id, MeasurementBase.TristimlusType.TrisY)
+        For Each tv As MeasurementBase.TristimlusType In New MeasurementBase.TristimlusType() {MeasurementBase.TristimlusType.TrisX, MeasurementBase.TristimlusType.TrisY, MeasurementBase.TristimlusType.TrisZ}
+          meas.ReadFromDatabase(id, tv)
+        Next
         meas.CalcIntensity()
         Using command As SqlCeCommand = mConnection.CreateCommand()
           command.CommandText = "UPDATE Measurement SET IntensityX = @IntensityX, IntensityY = @IntensityY, IntensityZ = @IntensityZ WHERE MeasurementID = @MeasurementID"
