@@ -470,6 +470,58 @@ Public Class MainForm
         Return New TelriLor.PMMeasurement(m)
     End Function
 
+    ''' <summary>The current measurement as a PMMeasurement made from its image, whose intensity table is the image's.</summary>
+    Private Function IntensityMeasurement() As TelriLor.PMMeasurement
+        Return New TelriLor.PMMeasurement(CurrentMeasurement())
+    End Function
+
+    ''' <summary>
+    ''' Combines the active window's measurement with the first other open measurement window's (active op other) and
+    ''' shows the result.
+    ''' </summary>
+    Private Sub Combine(ByVal name As String, ByVal operation As Func(Of TelriLor.PMMeasurement, TelriLor.PMMeasurement, TelriLor.PMMeasurement))
+        Dim first As TelriLor.PMMeasurement = IntensityMeasurement()
+        Dim other As RiBitmapCtl = MdiChildren.Where(Function(child) child IsNot ActiveMdiChild).SelectMany(Function(child) child.Controls.OfType(Of RiBitmapCtl)()).FirstOrDefault(Function(view) view.Measurement IsNot Nothing)
+        If other Is Nothing Then Throw New InvalidOperationException("Open a second measurement window.")
+        Dim second As MeasurementBase = other.Measurement
+        If TypeOf second Is MeasurementF Then second = New Measurement(DirectCast(second, MeasurementF), 0)
+        ShowMeasurement(operation(first, New TelriLor.PMMeasurement(DirectCast(second, Measurement))), name & " of " & Title() & " and " & other.FindForm().Text)
+    End Sub
+
+    ''' <summary>
+    ''' The ECE R20 passing-beam points fitted to the current measurement, taken at its distance (the headlamp setting is
+    ''' set to it), written to the POI database and evaluated on the measurement: each point's value and limits, pass or fail.
+    ''' </summary>
+    Private Sub EvaluateECEPoints()
+        Dim m As MeasurementBase = Current()
+        Settings().SaveSetting("ECERegulation", "RH_DUTDistance_mm", (m.DUTDistance * 1000).ToString(Globalization.CultureInfo.InvariantCulture))
+        Dim eceSet As POISet = Nothing
+        TelriLor.ECERegPassingBeam.adjustECERegPOISetSimple(eceSet, m, TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
+            TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow, 0.065F * m.DUTDistance / 25)
+        eceSet.POISetDescription = "ECE R20 passing beam"
+        Points().WritePOISet(eceSet)
+        ShowLines(eceSet.POIs.Where(Function(point) point.EvaluationTypes(0).ScalarUnits = Limit_Scalar_Units.Lux).Select(Function(point)
+                      Dim result As EvaluationClass = point.GetEvaluations(m)(0)
+                      Return point.Description & vbTab & result.Value.ToString("G5") & " lx" & vbTab & "min " & result.EvaluationCriteria.Minimum & ", max " & result.EvaluationCriteria.Maximum & vbTab & If(result.Passing, "pass", "FAIL")
+                  End Function).ToList(), "ECE R20 points of " & Title())
+    End Sub
+
+    ''' <summary>Chooses the goniometer type of the measurement setup (and of the engine when it runs).</summary>
+    Private Sub ChooseGoniometerType()
+        Using form As New Form With {.Text = "Goniometer type", .FormBorderStyle = FormBorderStyle.FixedDialog, .ClientSize = New Size(250, 44)}
+            Dim types As New ComboBox With {.Name = "GoniometerTypeComboBox", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(10, 10)}
+            TelriLor.PMEngineFunctions.LoadGoniometerTypeComboBox(types)
+            types.SelectedItem = mSetup.GoniometerType.ToString()
+            Dim ok As New Button With {.Name = "OKButton", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(160, 9)}
+            form.Controls.AddRange({types, ok})
+            form.AcceptButton = ok
+            If form.ShowDialog(Me) <> DialogResult.OK OrElse types.SelectedItem Is Nothing Then Return
+            mSetup.GoniometerType = CType([Enum].Parse(GetType(GoniometerType), CStr(types.SelectedItem)), GoniometerType)
+            If mEngine IsNot Nothing Then mEngine.GoniometerType = mSetup.GoniometerType
+            Report("Goniometer type", "Goniometer type " & mSetup.GoniometerType.ToString() & ".")
+        End Using
+    End Sub
+
     Private Function TelriLorMenu() As ToolStripMenuItem
         Return Menu("TelriLor",
             Entry("Start the engine", Sub()
@@ -566,19 +618,32 @@ Public Class MainForm
                                             Dim form As New TelriLor.MoireAnalysisForm(CurrentMeasurementF(), Settings()) With {.MdiParent = Me}
                                             form.Show()
                                         End Sub),
-                Entry("ECE R20 passing-beam points", Sub()
-                                                         Dim eceSet As SybeRio.POISet = New TelriLor.ECERegPassingBeam().getECERegPOISet(Current(), TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
-                                                             TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow)
-                                                         Points().WritePOISet(eceSet)
-                                                         Report("ECE R20", eceSet.POIs.Count & " test points written as the POI set '" & eceSet.POISetDescription & "'.")
-                                                     End Sub),
-                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(CurrentPMMeasurement(), 0).ToString("G5"))),
+                Entry("ECE R20 passing-beam points", AddressOf EvaluateECEPoints),
+                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(IntensityMeasurement(), 0).ToString("G5") & " lm")),
+                Entry("Threshold area (intensity at least half the maximum)", Sub()
+                                                                                   Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                                                   Dim half As Single = m.IZ.Cast(Of Single)().Max() / 2
+                                                                                   Report("Threshold area", TelriLor.PMEngineFunctions.ThresholdArea(m, half).ToString("G5") & " sr where the intensity is at least " & half.ToString("G5") & " cd.")
+                                                                               End Sub),
                 Entry("Write an IES file", Sub()
                                                Dim parameters As New TelriLor.IESParams With {.TestReportNbr = "1", .Manufacturer = "Start", .LuminaireCatNbr = "L1",
                                                                                            .LuminaireDescript = Title(), .LampCatNbr = "B1", .LampDescript = "Lamp"}
-                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(CurrentPMMeasurement(), parameters)
-                                               Report("IES file", "Written: RI-L1_B1.ies in " & Environment.CurrentDirectory)
-                                           End Sub)))
+                                               Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(m, parameters)
+                                               Report("IES file", "Written: " & Path.GetFullPath("RI-L1_B1.ies") & " (" & m.NumberOfVerticalAngles & " intensities of the plane at azimuth 0, " & m.IZ(0, 0).ToString("G5") & " cd on the axis).")
+                                           End Sub),
+                Entry("Crop to the middle half", Sub()
+                                                     Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                     ShowMeasurement(m.CropOut(New Rectangle(m.NbrCols \ 4, m.NbrRows \ 4, m.NbrCols \ 2, m.NbrRows \ 2)), "Cropped " & Title())
+                                                 End Sub),
+                Entry("Threshold at 50 % of the maximum", Sub() ShowMeasurement(IntensityMeasurement().Threshold(50, ImageProcess.ThresholdMethod.PercentOfMax, Rectangle.Empty), "Threshold of " & Title())),
+                Menu("Combine with the other open measurement",
+                    Entry("Difference", Sub() Combine("Difference", Function(a, b) a - b)),
+                    Entry("Sum", Sub() Combine("Sum", Function(a, b) a + b)),
+                    Entry("Product", Sub() Combine("Product", Function(a, b) a * b)),
+                    Entry("Ratio", Sub() Combine("Ratio", Function(a, b) a / b))),
+                Entry("Measurement information, owned by the main window...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Me, Engine())),
+                Entry("Goniometer type...", AddressOf ChooseGoniometerType)))
     End Function
 
 #End Region

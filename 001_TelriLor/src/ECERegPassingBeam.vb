@@ -52,6 +52,38 @@ Public Class ECERegPassingBeam
     End Property
 
     
+    ''' <summary>
+    ''' The passing beam's test points: their angles in degrees on the measuring screen (right and up
+    ''' positive) and their lux limits for class A and class B lamps (a maximum for the points that
+    ''' must stay dark, a minimum for those that must be lit). A _Right point is the point for
+    ''' right-hand traffic, its _Left twin the mirror point for left-hand traffic.
+    ''' </summary>
+    Public Sub New()
+        PointB50L = New ECETestPoint(-3.43F, 0.57F, 0.4F, 0.4F, True, "B50L")
+        pointB50R = New ECETestPoint(3.43F, 0.57F, 0.4F, 0.4F, True, "B50R")
+        Point75R_Right = New ECETestPoint(1.15F, -0.57F, 6.0F, 12.0F, False, "75R")
+        Point75R_Left = New ECETestPoint(-1.15F, -0.57F, 6.0F, 12.0F, False, "75R LH")
+        Point75L_Right = New ECETestPoint(-3.43F, -0.57F, 12.0F, 12.0F, True, "75L")
+        Point75L_Left = New ECETestPoint(3.43F, -0.57F, 12.0F, 12.0F, True, "75L LH")
+        Point50L_Right = New ECETestPoint(-3.43F, -0.86F, 15.0F, 15.0F, True, "50L")
+        Point50L_Left = New ECETestPoint(3.43F, -0.86F, 15.0F, 15.0F, True, "50L LH")
+        Point50R_Right = New ECETestPoint(1.72F, -0.86F, 6.0F, 12.0F, False, "50R")
+        Point50R_Left = New ECETestPoint(-1.72F, -0.86F, 6.0F, 12.0F, False, "50R LH")
+        Point50V = New ECETestPoint(0.0F, -0.86F, 0.0F, 6.0F, False, "50V")
+        Point25L = New ECETestPoint(-9.0F, -1.72F, 1.5F, 2.0F, False, "25L")
+        point25R = New ECETestPoint(9.0F, -1.72F, 1.5F, 2.0F, False, "25R")
+        point1 = New ECETestPoint(-8.0F, 4.0F, 0.1F, 0.1F, False, "1")
+        point2 = New ECETestPoint(0.0F, 4.0F, 0.1F, 0.1F, False, "2")
+        point3 = New ECETestPoint(8.0F, 4.0F, 0.1F, 0.1F, False, "3")
+        point4 = New ECETestPoint(-4.0F, 2.0F, 0.2F, 0.2F, False, "4")
+        point5 = New ECETestPoint(0.0F, 2.0F, 0.2F, 0.2F, False, "5")
+        point6 = New ECETestPoint(4.0F, 2.0F, 0.2F, 0.2F, False, "6")
+        point7_Right = New ECETestPoint(-8.0F, 0.0F, 0.1F, 0.1F, False, "7")
+        point7_Left = New ECETestPoint(8.0F, 0.0F, 0.1F, 0.1F, False, "7 LH")
+        point8_Right = New ECETestPoint(-4.0F, 0.0F, 0.2F, 0.2F, False, "8")
+        point8_Left = New ECETestPoint(4.0F, 0.0F, 0.2F, 0.2F, False, "8 LH")
+    End Sub
+
     Private m_RH_DUTDistance As Single
     Private m_LH_DUTDistance As Single
     Private m_RH_ApplyProjection As Boolean
@@ -328,6 +360,7 @@ Public Class ECERegPassingBeam
         pointOfInterest = pSet.createPOI(tp.description, SybeRio.Limit_Direction.Max, geometry, SybeRio.Limit_Scalar_Units.Lux)
         preparePOI(pointOfInterest, tp)
         prepareGeometryCircle(geometry, tp, DUTDistance)
+        eval = pointOfInterest.EvaluationTypes(0)
         prepareEvaluation(eval, tp, HeadLampClass, m, DUTDistance)
         ' This is set after preparePOI, so these values replace the raw 2 written there. Group
         ' POIs keep the 2.
@@ -363,6 +396,7 @@ Public Class ECERegPassingBeam
         pointOfInterest.Rows = 1
         pointOfInterest.Cols = 1
 
+        eval = pointOfInterest.EvaluationTypes(0)
         prepareEvaluation(eval, minLux, maxLux)
     End Sub
     Private Sub preparePOI(ByRef pointOfInterest As SybeRio.POI, ByRef tp As ECETestPoint)
@@ -383,10 +417,14 @@ Public Class ECERegPassingBeam
         Dim Max As Single
 
         
-        ' Limits always come from the class A fields of tp. HeadLampClass does not choose class B
-        ' here.
-        Min = tp.classAMinimumLux
-        Max = tp.classAMaximumLux
+        ' The limits of the lamp's class; a maximum of 0 is no upper limit.
+        If HeadLampClass = ECERegHeadLampClass.classB Then
+            Min = tp.classBMinimumLux
+            Max = tp.classBMaximumLux
+        Else
+            Min = tp.classAMinimumLux
+            Max = tp.classAMaximumLux
+        End If
 
 
 
@@ -410,8 +448,18 @@ Public Class ECERegPassingBeam
         eval.Maximum = maximum
     End Sub
 
+    ''' <summary>
+    ''' Places the circle where the point's angles meet the measuring screen at the test distance
+    ''' (mm), in the geometry's unit; in degrees the angles are the place.
+    ''' </summary>
     Private Sub prepareGeometryCircle(ByRef geometry As SybeRio.POIGeomC, tp As ECETestPoint, dutDistance As Single)
-  
+        Dim distance As Double = dutDistance / 1000.0 * SybeRio.UOM.GetDistanceConversionFactor(geometry.GeometryDistanceUnit)
+        geometry.GeometryDistanceScale = SybeRio.DistanceScaleType.Physical
+        geometry.LocationDistanceScale = SybeRio.DistanceScaleType.Physical
+        If geometry.GeometryDistanceUnit <> SybeRio.DistanceUnitType.Degrees Then
+            geometry.CenterLocationX = CSng(distance * Math.Tan(tp.locPoint.X * Math.PI / 180.0))
+            geometry.CenterLocationY = CSng(distance * Math.Tan(tp.locPoint.Y * Math.PI / 180.0))
+        End If
         geometry.Diameter = _point_diameter
 
 

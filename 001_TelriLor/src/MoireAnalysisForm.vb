@@ -15,6 +15,9 @@ Public Class MoireAnalysisForm
     End Sub
     Private Sub MoireAnalysisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MoireTestCtl1.Measurement = mOriginalMeasurement
+        ' The moire and RADA parameters saved before are read back.
+        MoireTestCtl1.MoireParameters = MoirePropertiesManager.GetMoireParamObj(mDBSettings)
+        MoireTestCtl1.RADAParameters = RADAPropertiesManager.GetRADAParamObj(mDBSettings)
         MoireTestCtl1.RefreshBitmaps()
         Debug.Print("Camera Sensor Type=" & mOriginalMeasurement.CameraSettings.SensorType.ToString)
         ' Only CCD and CMOS set SpectrumMode. Any other sensor type leaves SpectrumMode as it was.
@@ -34,6 +37,15 @@ Public Class MoireAnalysisForm
     End Sub
     Private Sub MoireTestCtl_SaveRADAParamsToDatabase(ByVal sender As Object, ByVal e As SaveRADAParamsToDBEventArg) Handles MoireTestCtl1.SaveRADAParamsToDatabase
         RADAPropertiesManager.SetRADAParamObj(mDBSettings, e.RADAParameters)
+    End Sub
+
+    ''' <summary>
+    ''' The mask's moire parameters are saved with the others, and the mask itself as a moire
+    ''' measurement of its own, with the device's first moire region if it has one.
+    ''' </summary>
+    Private Sub MoireTestCtl_SaveFrequencyMaskToDatabase(ByVal sender As Object, ByVal e As FreqMaskSaveToDBEventArg) Handles MoireTestCtl1.SaveFrequencyMaskToDatabase
+        MoirePropertiesManager.SetMoireParamObj(mDBSettings, e.MoireParams)
+        SaveMoireMeasureMent(e.MeasurementCF, "FrequencyMask", If(MeasurementData.MoireRegionTable.Rows.Count > 0, MeasurementData.MoireRegionTable.Rows(0), Nothing))
     End Sub
 
     Private Sub MoireTestCtl_SaveMeasurementToDB(ByVal sender As Object, ByVal e As MoireSaveMeasToDBEventArg) Handles MoireTestCtl1.SaveMeasurementToDatabase

@@ -17,7 +17,8 @@ End Enum
 ''' cell per half degree, whose columns are horizontal angles and whose rows are vertical (polar)
 ''' angles from 0 to 180 degrees (rows 0 to 360). Slice 0 holds the luminous intensity in candela
 ''' (IZ); ILayer selects the slice IL shows. Ixyz holds the tristimulus values X, Y, Z and Icoord
-''' the chromaticity x, y of each cell when the measurement is colorimetric.
+''' the chromaticity x, y of each cell when the measurement is colorimetric. A measurement made
+''' from an image takes the table from the image's intensities (LoadIntensityTable).
 ''' </summary>
 Partial Public Class PMMeasurement
 
@@ -263,6 +264,41 @@ Partial Public Class PMMeasurement
     End Sub
 
     ''' <summary>
+    ''' Fills slice 0 with the luminous intensities of the measurement's image, column c the
+    ''' azimuth c/2 degrees counterclockwise from the image's +X axis, row r the polar angle r/2
+    ''' degrees from its axis; directions outside the image get 0. An intensity measurement's
+    ''' image holds the intensities over its angles in degrees (a polar image through
+    ''' AngletoPixel); any other image is the light falling on a plane square to the axis at
+    ''' DUTDistance (m), where the value E at polar angle g comes from the intensity
+    ''' E DUTDistance^2 / cos^3 g, as in ImageProcess.CreateIntensityMeasurement.
+    ''' </summary>
+    Private Sub LoadIntensityTable()
+        ResetSize(CInt(360 / CellDegrees), CInt(180 / CellDegrees) + 1)
+        If NbrCols = 0 Then Return
+        Dim table(,) As Single = mSlices(0)
+        Dim angular As Boolean = PhotometricTerm = PhotometricTermType.Intensity
+        Dim unit As Double = UOM.GetPhotometricConversionFactor(SpectralResponse, PhotometricTerm, PhotometricUnit)
+        For r As Integer = 0 To table.GetUpperBound(1)
+            Dim polar As Double = r * CellDegrees * PI_OVER_180
+            If Not angular AndAlso polar >= Math.PI / 2 Then Exit For
+            For c As Integer = 0 To table.GetUpperBound(0)
+                Dim azimuth As Double = c * CellDegrees * PI_OVER_180
+                Dim pixel As PointF
+                Dim weight As Double = 1
+                If angular AndAlso CoordinateSystem = CoordinateSystemType.Polar Then
+                    pixel = AngletoPixel(New PointF(CSng(c * CellDegrees), CSng(r * CellDegrees)))
+                Else
+                    Dim radius As Double = If(angular, r * CellDegrees, DUTDistance * Math.Tan(polar))
+                    pixel = New PointF(CSng(CenterColF + radius * Math.Cos(azimuth) / ScaleFactorCol), CSng(CenterRowF - radius * Math.Sin(azimuth) / ScaleFactorRow))
+                    If Not angular Then weight = DUTDistance ^ 2 / Math.Cos(polar) ^ 3
+                End If
+                If pixel.X < 0 OrElse pixel.Y < 0 OrElse pixel.X > NbrCols - 1 OrElse pixel.Y > NbrRows - 1 Then Continue For
+                table(c, r) = CSng(GetColor(pixel.X, pixel.Y).Y / unit * weight)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Replaces the current slice with Data, whose size becomes the table's.
     ''' </summary>
     Public Sub ReplaceAllFrom(ByVal Data(,) As Single)
@@ -469,11 +505,27 @@ Partial Public Class PMMeasurement
 
     ''' <summary>
     ''' A copy of Measurement1 whose slices hold, cell by cell, Measurement1 and Measurement2
-    ''' combined by the operator ("+", "-", "*" or "/"); the two must be the same size.
+    ''' combined by the operator ("+", "-", "*" or "/"); the two must be the same size. Two
+    ''' measurements with images are combined pixel by pixel in their images (aligned on their
+    ''' centres, as MeasurementF's operators do), and the result's intensities come from its image.
     ''' </summary>
     Public Shared Function ArithmaticOperator(ByVal Measurement1 As PMMeasurement, ByVal Measurement2 As PMMeasurement, ByVal [Operator] As String) As PMMeasurement
         Dim result As New PMMeasurement
         Measurement1.PreRegister(result)
+        If Measurement1.NbrCols > 0 AndAlso Measurement2.NbrCols > 0 Then
+            Dim image1 As New MeasurementF(Measurement1), image2 As New MeasurementF(Measurement2), image As MeasurementF
+            Select Case [Operator]
+                Case "+" : image = image1 + image2
+                Case "-" : image = image1 - image2
+                Case "*" : image = image1 * image2
+                Case "/" : image = image1 / image2
+                Case Else : Throw New ArgumentException("Unknown operator " & [Operator])
+            End Select
+            Dim combined As New Measurement(image, 0)
+            combined.Clone(result)
+            result.LoadIntensityTable()
+            Return result
+        End If
         For s As Integer = 0 To Math.Min(result.mSlices.Count, Measurement2.mSlices.Count) - 1
             Dim a(,) As Single = result.mSlices(s)
             Dim b(,) As Single = Measurement2.mSlices(s)

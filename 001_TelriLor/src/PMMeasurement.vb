@@ -273,10 +273,11 @@ Partial Public Class PMMeasurement
         'Copy constructor
         Public Sub New(ByVal m As Measurement)
             ' Only the base state is copied from m. The fields declared in this class keep their
-            ' defaults of Nothing and 0.
+            ' defaults of Nothing and 0; the intensity table is taken from m's image.
             MyBase.New()
 
             m.Clone(Me)
+            LoadIntensityTable()
 
         End Sub
 
@@ -405,6 +406,10 @@ Partial Public Class PMMeasurement
 	''' </summary>
 	Public Function CropOut(ByVal SubFrameRegion As Rectangle) As PMMeasurement
 
+		' A measurement with an image is cropped in its image (Measurement.CropOut keeps the
+		' rectangle's right and bottom), and its intensities are taken from the cropped image.
+		If NbrCols > 0 Then Return New PMMeasurement(MyBase.CropOut(New Rectangle(SubFrameRegion.X, SubFrameRegion.Y, SubFrameRegion.Width - 1, SubFrameRegion.Height - 1)))
+
 		'create a new PMMeasurement of the specified size
 		Dim PMMeasTemp As PMMeasurement = New PMMeasurement()
 
@@ -448,24 +453,32 @@ Partial Public Class PMMeasurement
 
         PreRegister(measTemp) 'Clone and initialize a new temp measurement.
 
+        ' The Y image is cut at the threshold inside ThresholdArea (X and Z masked with it), and the
+        ' intensities follow the thresholded image.
+        If NbrCols > 0 Then
+            ImageProcess.Threshold(Me, MeasurementBase.TristimlusType.TrisY, ThresholdMethod, ThresholdValue, ThresholdArea).Clone(measTemp)
+            measTemp.LoadIntensityTable()
+        End If
+
         Return measTemp
     End Function
 
     Public Shared Operator +(ByVal PMMeasurement1 As PMMeasurement, ByVal PMMeasurement2 As PMMeasurement) As PMMeasurement
 
+		Return ArithmaticOperator(PMMeasurement1, PMMeasurement2, "+")
 	End Operator
 	Public Shared Operator -(ByVal PMMeasurement1 As PMMeasurement, ByVal PMMeasurement2 As PMMeasurement) As PMMeasurement
 
-		ArithmaticOperator(PMMeasurement1, PMMeasurement2, "-")
+		Return ArithmaticOperator(PMMeasurement1, PMMeasurement2, "-")
 
 	End Operator
     Public Shared Operator /(ByVal PMMeasurement1 As PMMeasurement, ByVal PMMeasurement2 As PMMeasurement) As PMMeasurement
 
-        Return PMMeasurement1
+        Return ArithmaticOperator(PMMeasurement1, PMMeasurement2, "/")
     End Operator
     Public Shared Operator *(ByVal PMMeasurement1 As PMMeasurement, ByVal PMMeasurement2 As PMMeasurement) As PMMeasurement
 
-        Return PMMeasurement1
+        Return ArithmaticOperator(PMMeasurement1, PMMeasurement2, "*")
 	End Operator
 
 	Public Property SpectrometerMeasurement() As SybeRio.SpectrometerMeasurement
@@ -509,8 +522,9 @@ Partial Public Class PMMeasurement
 		Dim sin1_a_prime As Single ' To hold f[a] = (1 - sin(a))
 		Dim vertical_increment, horizontal_increment As Single ' to hold the vertical and horizontal increment from the measurement
 
-        ' Set up on the new, empty measurement before the loop reads its XMin and XMax.
+        ' Set up on the new measurement, the size of PMMeas's table, before the loop reads its XMin and XMax.
         PMMeasTable2.TwoDEEArray = False
+        PMMeasTable2.ResetSize(PMMeas.IL.GetLength(0), PMMeas.IL.GetLength(1))
         PMMeasTable2.DetermineViewHorAngle()
 		PMMeasTable2.DetermineCF()
 
@@ -532,7 +546,7 @@ Partial Public Class PMMeasurement
                 yWorkDown = REGIONINSPHERE_4PI_RI
                 yWorkUp = REGIONINSPHERE_0PI_RI
 
-                For LocY = .XMin To .XMax Step .DyAngleIncrement
+                For LocY = .YMin To .YMax Step .DyAngleIncrement
                     ' LocY 60 gives 1 - sin 30° = 0.5, and the next step at LocY 62 gives 1 - sin
                     ' 31° ≈ 0.4850, so the divisor in wIL is about 0.0150. The two sines draw
                     ' closer as LocY/2 nears 90°, so the divisor shrinks toward 0 there.
@@ -545,6 +559,7 @@ Partial Public Class PMMeasurement
                     horizontal_increment = CSng((PI_OVER_180 * (1.254830 - dblRadInRI * vertical_increment ^ 2)))
 
                     wIL = .IL(nFiLocalColumn, LocY) / WhitePointAdjust(LocY) * sin1_a * TAFi / (sin1_a - sin1_a_prime)
+                    PMMeasTable2.IL(nFiLocalColumn, LocY) = wIL
 
                 Next
             End With
