@@ -464,37 +464,110 @@ Public Class MainForm
         Return calibration
     End Function
 
+    ''' <summary>The ID of the latest measurement of the engine's measurement database.</summary>
+    Private Function LatestMeasurementID() As Integer
+        Dim list(-1) As TelriLor.ListItem
+        Engine().GetMeasurementList(list, False)
+        If list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement.")
+        Return list.Max(Function(item) CInt(item.Item))
+    End Function
+
     Private Function CurrentPMMeasurement() As TelriLor.PMMeasurement
         Dim m As Measurement = CurrentMeasurement()
         If TypeOf m Is TelriLor.PMMeasurement Then Return DirectCast(m, TelriLor.PMMeasurement)
         Return New TelriLor.PMMeasurement(m)
     End Function
 
+    ''' <summary>The current measurement as a PMMeasurement made from its image, whose intensity table is the image's.</summary>
+    Private Function IntensityMeasurement() As TelriLor.PMMeasurement
+        Return New TelriLor.PMMeasurement(CurrentMeasurement())
+    End Function
+
+    ''' <summary>
+    ''' Combines the active window's measurement with the first other open measurement window's (active op other) and
+    ''' shows the result.
+    ''' </summary>
+    Private Sub Combine(ByVal name As String, ByVal operation As Func(Of TelriLor.PMMeasurement, TelriLor.PMMeasurement, TelriLor.PMMeasurement))
+        Dim first As TelriLor.PMMeasurement = IntensityMeasurement()
+        Dim other As RiBitmapCtl = MdiChildren.Where(Function(child) child IsNot ActiveMdiChild).SelectMany(Function(child) child.Controls.OfType(Of RiBitmapCtl)()).FirstOrDefault(Function(view) view.Measurement IsNot Nothing)
+        If other Is Nothing Then Throw New InvalidOperationException("Open a second measurement window.")
+        Dim second As MeasurementBase = other.Measurement
+        If TypeOf second Is MeasurementF Then second = New Measurement(DirectCast(second, MeasurementF), 0)
+        ShowMeasurement(operation(first, New TelriLor.PMMeasurement(DirectCast(second, Measurement))), name & " of " & Title() & " and " & other.FindForm().Text)
+    End Sub
+
+    ''' <summary>
+    ''' The ECE R20 passing-beam points fitted to the current measurement, taken at its distance (the headlamp setting is
+    ''' set to it), written to the POI database and evaluated on the measurement: each point's value and limits, pass or fail.
+    ''' </summary>
+    Private Sub EvaluateECEPoints()
+        Dim m As MeasurementBase = Current()
+        Settings().SaveSetting("ECERegulation", "RH_DUTDistance_mm", (m.DUTDistance * 1000).ToString(Globalization.CultureInfo.InvariantCulture))
+        Dim eceSet As POISet = Nothing
+        TelriLor.ECERegPassingBeam.adjustECERegPOISetSimple(eceSet, m, TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
+            TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow, 0.065F * m.DUTDistance / 25)
+        eceSet.POISetDescription = "ECE R20 passing beam"
+        Points().WritePOISet(eceSet)
+        ShowLines(eceSet.POIs.Where(Function(point) point.EvaluationTypes(0).ScalarUnits = Limit_Scalar_Units.Lux).Select(Function(point)
+                      Dim result As EvaluationClass = point.GetEvaluations(m)(0)
+                      Return point.Description & vbTab & result.Value.ToString("G5") & " lx" & vbTab & "min " & result.EvaluationCriteria.Minimum & ", max " & result.EvaluationCriteria.Maximum & vbTab & If(result.Passing, "pass", "FAIL")
+                  End Function).ToList(), "ECE R20 points of " & Title())
+    End Sub
+
+    ''' <summary>Chooses the goniometer type of the measurement setup (and of the engine when it runs).</summary>
+    Private Sub ChooseGoniometerType()
+        Using form As New Form With {.Text = "Goniometer type", .FormBorderStyle = FormBorderStyle.FixedDialog, .ClientSize = New Size(250, 44)}
+            Dim types As New ComboBox With {.Name = "GoniometerTypeComboBox", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(10, 10)}
+            TelriLor.PMEngineFunctions.LoadGoniometerTypeComboBox(types)
+            types.SelectedItem = mSetup.GoniometerType.ToString()
+            Dim ok As New Button With {.Name = "OKButton", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(160, 9)}
+            form.Controls.AddRange({types, ok})
+            form.AcceptButton = ok
+            If form.ShowDialog(Me) <> DialogResult.OK OrElse types.SelectedItem Is Nothing Then Return
+            mSetup.GoniometerType = CType([Enum].Parse(GetType(GoniometerType), CStr(types.SelectedItem)), GoniometerType)
+            If mEngine IsNot Nothing Then mEngine.GoniometerType = mSetup.GoniometerType
+            Report("Goniometer type", "Goniometer type " & mSetup.GoniometerType.ToString() & ".")
+        End Using
+    End Sub
+
     Private Function TelriLorMenu() As ToolStripMenuItem
         Return Menu("TelriLor",
             Entry("Start the engine", Sub()
+                                          Settings()
                                           mEngine = New TelriLor.PMEngine()
-                                          Dim camera As Integer = mEngine.InitializeCamera()
-                                          Dim serial As String = TelriLor.CameraInformationCls.GetInstance().CameraSerialNumber
-                                          If Not String.IsNullOrEmpty(serial) Then mEngine.SetCalibrationDatabase(CommonFunctions.CalDataFolder() & "\" & CommonFunctions.BuildCalibrationDBName(serial))
-                                          Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
-                                          Report("Engine", "Camera " & TelriLor.CameraInformationCls.GetInstance().CameraDescription & ", serial " & serial & " (initialize: " & camera & ")." & vbCrLf & LicenceState(check.IsSecurityOK(Settings())))
+                                          Dim result As Integer = mEngine.InitializeCamera()
+                                          mSetup = mEngine.MeasurementSetup
+                                          Dim camera As TelriLor.CameraInformationCls = mEngine.CameraInformation
+                                          Report("Engine", "Camera " & camera.CameraDescription & ", serial " & camera.CameraSerialNumber & vbCrLf & "Calibration database " & mEngine.CalibrationDatabaseName & vbCrLf &
+                                                 If(result = 0, "Licensed: the camera is ready.", LicenceState(result) & " The camera stays closed: the engine's camera jobs refuse."))
                                       End Sub),
             Entry("Shut down the engine", Sub()
                                               Engine().Shutdown()
                                               mEngine = Nothing
                                           End Sub),
+            Entry("Open calibration database...", Sub() Engine().SetCalibrationDatabase(OpenFile("Calibration database (*.calx;*.mdb)|*.calx;*.mdb"))),
+            Entry("Compact the calibration database", Sub() Engine().CompactAndRepairCalibrationDatabase()),
             Menu("Camera",
                 Entry("Camera...", Sub() TelriLor.UI.Forms.CameraDialog.ShowFavoriteCameraDialog(TelriLor.CameraInformationCls.GetInstance())),
                 Entry("Camera settings...", Sub() TelriLor.CameraInformationCls.GetInstance().ShowCameraSettingsDialog()),
                 Entry("Camera maintenance", Sub() TelriLor.CameraInformationCls.ShowCameraMaintenanceViewer()),
                 Entry("Filter shift adjustment", Sub() TelriLor.CameraInformationCls.GetInstance().ShowFilterShiftAdjustTool(mSetup)),
-                Entry("Initialize the spectrometer", Sub() Engine().InitializeSpectrometer()),
+                Entry("Initialize the spectrometer", Sub()
+                                                         Engine().InitializeSpectrometer()
+                                                         mSetup.SpectrometerMeasurementSetup = New MelbeviaImaging.Spectrometer.SpectrometerMeasurementSetup
+                                                         Report("Spectrometer", Engine().Spectrometer.Name & ": measurements now take its spectrum too.")
+                                                     End Sub),
                 Entry("Spectrometer setup...", Sub()
                                                    Using form As New TelriLor.SpectrometerSetupForm(TelriLor.CameraInformationCls.GetInstance().SpectrometerName)
                                                        form.ShowDialog(Me)
                                                    End Using
-                                               End Sub)),
+                                               End Sub),
+                Entry("Spectrometer exposure", Sub() Report("Spectrometer exposure", Engine().SpectrometerExposureAdjust(mSetup.SpectrometerMeasurementSetup).ToString("F2") & " ms")),
+                Entry("Spectrometer calibration (standard lamp)", Sub()
+                                                                       Engine().SpectrometerCalibration()
+                                                                       Report("Spectrometer calibration", "Calibrated on the standard lamp (illuminant A).")
+                                                                   End Sub),
+                Entry("Load a spectrometer calibration file...", Sub() Engine().LoadSpectrometerCalibrationFile(OpenFile("Spectral distribution (*.txt;*.spd)|*.txt;*.spd|All files|*.*")))),
             Menu("Measure",
                 Entry("Photometer setup...", Sub()
                                                  Using form As New TelriLor.PhotometerSetupForm(mSetup)
@@ -507,36 +580,83 @@ Public Class MainForm
                                           mSetup.SubFrameRegion = region
                                       End Sub),
                 Entry("Focus mode", Sub() Engine().ShowFocusModeForm(mSetup)),
+                Entry("Focus mode (cross-section, gradient, points, 2 x 2)", Sub() Engine().ShowFocusModeForm(mSetup, True, True, True, New Size(2, 2))),
                 Entry("Adjust exposure...", Sub() Engine().ShowAdjustExposureForm(mSetup)),
                 Entry("Auto exposure", Sub()
                                            Dim results() As TelriLor.CameraInformationCls.AdjustExposureResult = Nothing
-                                           Report("Auto exposure", If(Engine().AutoAdjustExposure(mSetup, results), "Exposure adjusted.", "Exposure not adjusted."))
+                                           Dim adjusted As Boolean = Engine().AutoAdjustExposure(mSetup, results)
+                                           Report("Auto exposure", If(adjusted, "Exposure adjusted: ", "Exposure not adjusted: ") &
+                                                  String.Join(", ", Enumerable.Range(0, results.Length).Where(Function(i) mSetup(i)).Select(Function(i) "filter " & (i + 1) & " " & mSetup.ExposureTime(i).ToString("F1") & " ms (" & results(i).ToString() & ")")))
                                        End Sub),
                 Entry("Take a measurement", Sub()
                                                 Dim m As TelriLor.PMMeasurement = Engine().TakeMeasurement(mSetup, "Measurement " & Now.ToString("g"), 0, 0, Environment.UserName, "")
                                                 If m Is Nothing Then Throw New InvalidOperationException("The engine returned no measurement.")
                                                 ShowMeasurement(m, m.Description)
                                             End Sub),
+                Entry("Spectrum of the measurement", Sub()
+                                                         Dim spectrum As SpectrometerMeasurement = CurrentPMMeasurement().SpectrometerMeasurement
+                                                         If spectrum Is Nothing Then Throw New InvalidOperationException("The measurement holds no spectrum: initialize the spectrometer before measuring.")
+                                                         Dim graph As New SpectrometerGraph With {.DBSettings = Settings()}
+                                                         ShowChild(graph, "Spectrum of " & Title())
+                                                         graph.Measurement = spectrum
+                                                         graph.GenerateGraph()
+                                                     End Sub),
                 Entry("Measurement information...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Engine())),
-                Entry("Save the measurement setup", Sub() Engine().WriteMeasurementSetuptoDatabase(mSetup))),
+                Entry("Measurement operations...", Sub()
+                                                       Engine().ShowMeasurementOperationsForm(CurrentPMMeasurement(), True, Settings())
+                                                       If Engine().CurrentMeasurement IsNot Nothing AndAlso Engine().CurrentMeasurement IsNot Current() Then ShowMeasurement(Engine().CurrentMeasurement, "Result of " & Title())
+                                                   End Sub),
+                Entry("Define points of interest...", Sub() Engine().ShowDefinePointsofInterestDialog(CurrentPMMeasurement())),
+                Entry("Save the measurement setup", Sub()
+                                                        Engine().WriteMeasurementSetuptoDatabase(mSetup)
+                                                        Report("Measurement setup", "Saved as measurement setup " & mSetup.MeasurementSetupID & ".")
+                                                    End Sub),
+                Entry("Measurement setups", Sub()
+                                                Dim list(-1) As TelriLor.ListItem
+                                                Engine().GetMeasurementSetupList(list)
+                                                ShowLines(list.Select(Function(item) CStr(item.Item) & vbTab & item.Label), "Measurement setups in " & Engine().MeasurementDatabaseName)
+                                            End Sub),
+                Entry("Read the latest measurement setup", Sub()
+                                                               Dim list(-1) As TelriLor.ListItem
+                                                               Engine().GetMeasurementSetupList(list)
+                                                               If list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement setup.")
+                                                               mSetup = Engine().ReadMeasurementSetupfromDatabase(list.Max(Function(item) CInt(item.Item)))
+                                                               Report("Measurement setup", "Measuring with setup " & mSetup.MeasurementSetupID & " '" & mSetup.Description & "'.")
+                                                           End Sub),
+                Entry("Delete the measurement setup", Sub() Engine().DeleteMeasurementSetup(mSetup.MeasurementSetupID))),
             Menu("Measurement database",
                 Entry("New measurement database...", Sub() Report("Measurement database", If(Engine().CreateNewMeasurementDatabase(SaveFile("Measurement database (*.pmx)|*.pmx")), "Created.", "Not created."))),
-                Entry("Open measurement database...", Sub() Engine().MeasurementDatabaseName = OpenFile("Measurement database (*.pmx)|*.pmx")),
+                Entry("Open measurement database...", Sub() Engine().MeasurementDatabaseName = OpenFile("Measurement database (*.pmx;*.mdb)|*.pmx;*.mdb")),
                 Entry("List the measurements", Sub()
                                                    Dim list(-1) As TelriLor.ListItem
                                                    Engine().GetMeasurementList(list, True, True, True)
-                                                   ShowLines(If(list, {}).Select(Function(item) item.ToString()), "Measurements in " & Engine().MeasurementDatabaseName)
+                                                   ShowLines(If(list, {}).Select(Function(item) CStr(item.Item) & vbTab & item.ToString()), "Measurements in " & Engine().MeasurementDatabaseName)
                                                End Sub),
+                Entry("Measurement table", Sub()
+                                               Dim grid As New DataGridView With {.DataSource = Engine().MeasurementListDataSet().Measurement}
+                                               ShowChild(grid, "Measurement table of " & Engine().MeasurementDatabaseName)
+                                           End Sub),
+                Entry("Save the measurement table", Sub() Engine().UpdateMeasurementTableAdapter()),
                 Entry("Read the latest measurement", Sub()
-                                                         Dim list(-1) As TelriLor.ListItem
-                                                         Engine().GetMeasurementList(list, False)
-                                                         If list Is Nothing OrElse list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement.")
-                                                         Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementfromDatabase(list.Max(Function(item) CInt(item.Item)))
+                                                         Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementfromDatabase(LatestMeasurementID())
                                                          ShowMeasurement(m, m.Description)
                                                      End Sub),
-                Entry("Write the measurement to the database", Sub() Engine().WriteMeasurementToDatabase(CurrentPMMeasurement(), False)),
+                Entry("Information of the latest measurement", Sub()
+                                                                   Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementInfofromDatabase(LatestMeasurementID())
+                                                                   Report("Measurement " & m.DatabaseID, m.Name & vbCrLf & "Taken " & m.MeasurementDateTime.ToString("g") & " by " & m.Technician & vbCrLf &
+                                                                          "Setup " & m.MeasurementSetupDescription & ", model " & m.ModelNumber & vbCrLf & "Notes " & m.Notes)
+                                                               End Sub),
+                Entry("Read a measurement by description...", Sub()
+                                                                  Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementByDescription(InputBox("Description", "Read a measurement by description"))
+                                                                  If m Is Nothing Then Throw New InvalidOperationException("No measurement has that description.")
+                                                                  ShowMeasurement(m, m.Description)
+                                                              End Sub),
+                Entry("Write the measurement to the database", Sub()
+                                                                   Engine().WriteMeasurementToDatabase(CurrentPMMeasurement(), False)
+                                                                   Report("Measurement database", "Written as measurement " & LatestMeasurementID() & ".")
+                                                               End Sub),
                 Entry("Delete the measurement from the database", Sub() Report("Delete", If(Engine().DeleteMeasurement(Current().DatabaseID), "Deleted.", "Not deleted."))),
-                Entry("Copy the measurement to another database...", Sub() Engine().CopyMeasurementToDB(CurrentPMMeasurement(), OpenFile("Measurement database (*.pmx)|*.pmx"))),
+                Entry("Copy the measurement to another database...", Sub() Engine().CopyMeasurementToDB(CurrentPMMeasurement(), SaveFile("Measurement database (*.pmx)|*.pmx"))),
                 Entry("Export measurement data...", Sub()
                                                         Dim list(-1) As TelriLor.ListItem
                                                         Engine().GetMeasurementList(list, False)
@@ -566,19 +686,32 @@ Public Class MainForm
                                             Dim form As New TelriLor.MoireAnalysisForm(CurrentMeasurementF(), Settings()) With {.MdiParent = Me}
                                             form.Show()
                                         End Sub),
-                Entry("ECE R20 passing-beam points", Sub()
-                                                         Dim eceSet As SybeRio.POISet = New TelriLor.ECERegPassingBeam().getECERegPOISet(Current(), TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
-                                                             TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow)
-                                                         Points().WritePOISet(eceSet)
-                                                         Report("ECE R20", eceSet.POIs.Count & " test points written as the POI set '" & eceSet.POISetDescription & "'.")
-                                                     End Sub),
-                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(CurrentPMMeasurement(), 0).ToString("G5"))),
+                Entry("ECE R20 passing-beam points", AddressOf EvaluateECEPoints),
+                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(IntensityMeasurement(), 0).ToString("G5") & " lm")),
+                Entry("Threshold area (intensity at least half the maximum)", Sub()
+                                                                                   Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                                                   Dim half As Single = m.IZ.Cast(Of Single)().Max() / 2
+                                                                                   Report("Threshold area", TelriLor.PMEngineFunctions.ThresholdArea(m, half).ToString("G5") & " sr where the intensity is at least " & half.ToString("G5") & " cd.")
+                                                                               End Sub),
                 Entry("Write an IES file", Sub()
                                                Dim parameters As New TelriLor.IESParams With {.TestReportNbr = "1", .Manufacturer = "Start", .LuminaireCatNbr = "L1",
                                                                                            .LuminaireDescript = Title(), .LampCatNbr = "B1", .LampDescript = "Lamp"}
-                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(CurrentPMMeasurement(), parameters)
-                                               Report("IES file", "Written: RI-L1_B1.ies in " & Environment.CurrentDirectory)
-                                           End Sub)))
+                                               Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(m, parameters)
+                                               Report("IES file", "Written: " & Path.GetFullPath("RI-L1_B1.ies") & " (" & m.NumberOfVerticalAngles & " intensities of the plane at azimuth 0, " & m.IZ(0, 0).ToString("G5") & " cd on the axis).")
+                                           End Sub),
+                Entry("Crop to the middle half", Sub()
+                                                     Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                     ShowMeasurement(m.CropOut(New Rectangle(m.NbrCols \ 4, m.NbrRows \ 4, m.NbrCols \ 2, m.NbrRows \ 2)), "Cropped " & Title())
+                                                 End Sub),
+                Entry("Threshold at 50 % of the maximum", Sub() ShowMeasurement(IntensityMeasurement().Threshold(50, ImageProcess.ThresholdMethod.PercentOfMax, Rectangle.Empty), "Threshold of " & Title())),
+                Menu("Combine with the other open measurement",
+                    Entry("Difference", Sub() Combine("Difference", Function(a, b) a - b)),
+                    Entry("Sum", Sub() Combine("Sum", Function(a, b) a + b)),
+                    Entry("Product", Sub() Combine("Product", Function(a, b) a * b)),
+                    Entry("Ratio", Sub() Combine("Ratio", Function(a, b) a / b))),
+                Entry("Measurement information, owned by the main window...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Me, Engine())),
+                Entry("Goniometer type...", AddressOf ChooseGoniometerType)))
     End Function
 
 #End Region
