@@ -481,6 +481,58 @@ Public Class MainForm
         Return converted
     End Function
 
+    ''' <summary>The current measurement as a PMMeasurement made from its image, whose intensity table is the image's.</summary>
+    Private Function IntensityMeasurement() As TelriLor.PMMeasurement
+        Return New TelriLor.PMMeasurement(CurrentMeasurement())
+    End Function
+
+    ''' <summary>
+    ''' Combines the active window's measurement with the first other open measurement window's (active op other) and
+    ''' shows the result.
+    ''' </summary>
+    Private Sub Combine(ByVal name As String, ByVal operation As Func(Of TelriLor.PMMeasurement, TelriLor.PMMeasurement, TelriLor.PMMeasurement))
+        Dim first As TelriLor.PMMeasurement = IntensityMeasurement()
+        Dim other As RiBitmapCtl = MdiChildren.Where(Function(child) child IsNot ActiveMdiChild).SelectMany(Function(child) child.Controls.OfType(Of RiBitmapCtl)()).FirstOrDefault(Function(view) view.Measurement IsNot Nothing)
+        If other Is Nothing Then Throw New InvalidOperationException("Open a second measurement window.")
+        Dim second As MeasurementBase = other.Measurement
+        If TypeOf second Is MeasurementF Then second = New Measurement(DirectCast(second, MeasurementF), 0)
+        ShowMeasurement(operation(first, New TelriLor.PMMeasurement(DirectCast(second, Measurement))), name & " of " & Title() & " and " & other.FindForm().Text)
+    End Sub
+
+    ''' <summary>
+    ''' The ECE R20 passing-beam points fitted to the current measurement, taken at its distance (the headlamp setting is
+    ''' set to it), written to the POI database and evaluated on the measurement: each point's value and limits, pass or fail.
+    ''' </summary>
+    Private Sub EvaluateECEPoints()
+        Dim m As MeasurementBase = Current()
+        Settings().SaveSetting("ECERegulation", "RH_DUTDistance_mm", (m.DUTDistance * 1000).ToString(Globalization.CultureInfo.InvariantCulture))
+        Dim eceSet As POISet = Nothing
+        TelriLor.ECERegPassingBeam.adjustECERegPOISetSimple(eceSet, m, TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
+            TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow, 0.065F * m.DUTDistance / 25)
+        eceSet.POISetDescription = "ECE R20 passing beam"
+        Points().WritePOISet(eceSet)
+        ShowLines(eceSet.POIs.Where(Function(point) point.EvaluationTypes(0).ScalarUnits = Limit_Scalar_Units.Lux).Select(Function(point)
+                      Dim result As EvaluationClass = point.GetEvaluations(m)(0)
+                      Return point.Description & vbTab & result.Value.ToString("G5") & " lx" & vbTab & "min " & result.EvaluationCriteria.Minimum & ", max " & result.EvaluationCriteria.Maximum & vbTab & If(result.Passing, "pass", "FAIL")
+                  End Function).ToList(), "ECE R20 points of " & Title())
+    End Sub
+
+    ''' <summary>Chooses the goniometer type of the measurement setup (and of the engine when it runs).</summary>
+    Private Sub ChooseGoniometerType()
+        Using form As New Form With {.Text = "Goniometer type", .FormBorderStyle = FormBorderStyle.FixedDialog, .ClientSize = New Size(250, 44)}
+            Dim types As New ComboBox With {.Name = "GoniometerTypeComboBox", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(10, 10)}
+            TelriLor.PMEngineFunctions.LoadGoniometerTypeComboBox(types)
+            types.SelectedItem = mSetup.GoniometerType.ToString()
+            Dim ok As New Button With {.Name = "OKButton", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(160, 9)}
+            form.Controls.AddRange({types, ok})
+            form.AcceptButton = ok
+            If form.ShowDialog(Me) <> DialogResult.OK OrElse types.SelectedItem Is Nothing Then Return
+            mSetup.GoniometerType = CType([Enum].Parse(GetType(GoniometerType), CStr(types.SelectedItem)), GoniometerType)
+            If mEngine IsNot Nothing Then mEngine.GoniometerType = mSetup.GoniometerType
+            Report("Goniometer type", "Goniometer type " & mSetup.GoniometerType.ToString() & ".")
+        End Using
+    End Sub
+
     Private Function TelriLorMenu() As ToolStripMenuItem
         Return Menu("TelriLor",
             Entry("Start the engine", Sub()
@@ -637,19 +689,32 @@ Public Class MainForm
                                             Dim form As New TelriLor.MoireAnalysisForm(CurrentMeasurementF(), Settings()) With {.MdiParent = Me}
                                             form.Show()
                                         End Sub),
-                Entry("ECE R20 passing-beam points", Sub()
-                                                         Dim eceSet As SybeRio.POISet = New TelriLor.ECERegPassingBeam().getECERegPOISet(Current(), TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
-                                                             TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow)
-                                                         Points().WritePOISet(eceSet)
-                                                         Report("ECE R20", eceSet.POIs.Count & " test points written as the POI set '" & eceSet.POISetDescription & "'.")
-                                                     End Sub),
-                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(CurrentPMMeasurement(), 0).ToString("G5"))),
+                Entry("ECE R20 passing-beam points", AddressOf EvaluateECEPoints),
+                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(IntensityMeasurement(), 0).ToString("G5") & " lm")),
+                Entry("Threshold area (intensity at least half the maximum)", Sub()
+                                                                                   Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                                                   Dim half As Single = m.IZ.Cast(Of Single)().Max() / 2
+                                                                                   Report("Threshold area", TelriLor.PMEngineFunctions.ThresholdArea(m, half).ToString("G5") & " sr where the intensity is at least " & half.ToString("G5") & " cd.")
+                                                                               End Sub),
                 Entry("Write an IES file", Sub()
                                                Dim parameters As New TelriLor.IESParams With {.TestReportNbr = "1", .Manufacturer = "Start", .LuminaireCatNbr = "L1",
                                                                                            .LuminaireDescript = Title(), .LampCatNbr = "B1", .LampDescript = "Lamp"}
-                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(CurrentPMMeasurement(), parameters)
-                                               Report("IES file", "Written: RI-L1_B1.ies in " & Environment.CurrentDirectory)
-                                           End Sub)))
+                                               Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(m, parameters)
+                                               Report("IES file", "Written: " & Path.GetFullPath("RI-L1_B1.ies") & " (" & m.NumberOfVerticalAngles & " intensities of the plane at azimuth 0, " & m.IZ(0, 0).ToString("G5") & " cd on the axis).")
+                                           End Sub),
+                Entry("Crop to the middle half", Sub()
+                                                     Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                     ShowMeasurement(m.CropOut(New Rectangle(m.NbrCols \ 4, m.NbrRows \ 4, m.NbrCols \ 2, m.NbrRows \ 2)), "Cropped " & Title())
+                                                 End Sub),
+                Entry("Threshold at 50 % of the maximum", Sub() ShowMeasurement(IntensityMeasurement().Threshold(50, ImageProcess.ThresholdMethod.PercentOfMax, Rectangle.Empty), "Threshold of " & Title())),
+                Menu("Combine with the other open measurement",
+                    Entry("Difference", Sub() Combine("Difference", Function(a, b) a - b)),
+                    Entry("Sum", Sub() Combine("Sum", Function(a, b) a + b)),
+                    Entry("Product", Sub() Combine("Product", Function(a, b) a * b)),
+                    Entry("Ratio", Sub() Combine("Ratio", Function(a, b) a / b))),
+                Entry("Measurement information, owned by the main window...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Me, Engine())),
+                Entry("Goniometer type...", AddressOf ChooseGoniometerType)))
     End Function
 
 #End Region
@@ -659,19 +724,24 @@ Public Class MainForm
     Private Function RayGeneratorMenu() As ToolStripMenuItem
         Dim writers As ToolStripMenuItem = Menu("Write ray file")
         For Each format As RayGenerator.RayWriterBase.RayFormatEnum In [Enum].GetValues(GetType(RayGenerator.RayWriterBase.RayFormatEnum))
-            Dim writer As RayGenerator.RayWriterBase = RayWriter(format)
-            If writer Is Nothing Then Continue For
-            writers.DropDownItems.Add(Entry(format.ToString() & "...", Sub() WriteRays(RayWriter(format))))
+            writers.DropDownItems.Add(Entry(format.ToString() & "...", Sub() WriteRays(RayGenerator.RayWriterMultiple.getRayWriter(format))))
         Next
         Return Menu("RayGenerator",
             Entry("Open a source model...", Sub()
                                                 Dim file As String = OpenFile("Source model (*.rsm)|*.rsm")
-                                                mRayEngine = New RayGenerator.RayEngine()
-                                                mRayEngine.RSMOpenAndConnect(file, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & file))
-                                                Report("Source model", file & ": " & mRayEngine.NumberOfMeasurements & " measurements, flux " & mRayEngine.MeasuredFlux)
+                                                Dim engine As New RayGenerator.RayEngine()
+                                                engine.RSMOpenAndConnect(file, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & file))
+                                                mRayEngine = engine
+                                                ' the host's source generator hands the open model on (illuminance on a plane)
+                                                SourceGenerator.SourceModelFileName = file
+                                                Report("Source model", file & ": " & engine.NumberOfMeasurements & " measurements, flux " & engine.MeasuredFlux.ToString("0.###") &
+                                                       " lm (rated " & engine.RatedFlux & " lm), " & engine.MachineType.ToString() & ", scanned " & engine.DateScanned.ToString("yyyy-MM-dd") &
+                                                       ", spectra: " & If(engine.SpectralDataIncluded, "yes, dominant wavelength " & engine.DominantWavelength & " nm", "no") &
+                                                       ", largest image " & engine.MaxImageSize.Width & " x " & engine.MaxImageSize.Height & ", inclinations to " & engine.MaxMeasuredInclinationAngle & " degrees")
                                             End Sub),
             Entry("Generate 10000 rays", Sub() GenerateRays(10000)),
             writers,
+            Entry("Write several ray files (10000 and 1000 rays, every format)...", AddressOf WriteSeveralRayFiles),
             Entry("Spectrum of the source model", Sub()
                                                       Dim spectrum As SpectrometerMeasurement = SourceEngine().GetIntegratedSPD()
                                                       If spectrum Is Nothing Then Throw New InvalidOperationException("The source model gave no spectrum.")
@@ -714,7 +784,16 @@ Public Class MainForm
         Dim engine As RayGenerator.RayEngine = SourceEngine()
         engine.NbrOfRaysToGenerate = count
         engine.RayColorType = RayGenerator.RayEngine.RayColorTypeEnum.TrisY
+        ' The engine says why it generates nothing (the licence check) through its status.
+        Dim said As String = Nothing
+        Dim listen As RayGenerator.RayEngine.StatusUpdateEventHandler = Sub(sender, message) said = message
+        AddHandler engine.StatusUpdate, listen
         Dim expected As Long = engine.InitializeRaySet()
+        RemoveHandler engine.StatusUpdate, listen
+        If expected = 0 Then
+            Report("Rays", If(said, "The source model gives no rays."))
+            Return
+        End If
         Dim status As New RayGenerator.StatusForm
         status.Show(Me)
         mRaySetFile = Path.Combine(Path.GetTempPath(), "Start_rays.bin")
@@ -737,29 +816,24 @@ Public Class MainForm
         Report("Rays", generated & " of " & count & " rays generated (expected " & expected & ").")
     End Sub
 
-    Private Shared Function RayWriter(ByVal format As RayGenerator.RayWriterBase.RayFormatEnum) As RayGenerator.RayWriterBase
-        Select Case format
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ASCII : Return New RayGenerator.RayWriterGenericASCII
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ALVANOR : Return New RayGenerator.RayWriterALVANOR
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightTools : Return New RayGenerator.RayWriterLightTools
-            Case RayGenerator.RayWriterBase.RayFormatEnum.TracePro : Return New RayGenerator.RayWriterTracePro
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ASAP : Return New RayGenerator.RayWriterASAP
-            Case RayGenerator.RayWriterBase.RayFormatEnum.OptiCAD : Return New RayGenerator.RayWriterOptiCad
-            Case RayGenerator.RayWriterBase.RayFormatEnum.TraceProBinary : Return New RayGenerator.RayWriterTraceProBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LUCID : Return New RayGenerator.RayWriterLucid
-            Case RayGenerator.RayWriterBase.RayFormatEnum.BinaryIntegerWindows : Return New RayGenerator.RayWriterBinaryIntegerWindows
-            Case RayGenerator.RayWriterBase.RayFormatEnum.SIMULUX : Return New RayGenerator.RayWriterSimulux
-            Case RayGenerator.RayWriterBase.RayFormatEnum.FRED : Return New RayGenerator.RayWriterFRED
-            Case RayGenerator.RayWriterBase.RayFormatEnum.OPTIS : Return New RayGenerator.RayWriterOPTIS
-            Case RayGenerator.RayWriterBase.RayFormatEnum.SPECTER : Return New RayGenerator.RayWriterSpecter
-            Case RayGenerator.RayWriterBase.RayFormatEnum.PHOTOPIA : Return New RayGenerator.RayWriterPhotopia
-            Case RayGenerator.RayWriterBase.RayFormatEnum.Integra : Return New RayGenerator.RayWriterIntegra
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightToolsBinary : Return New RayGenerator.RayWriterLightToolsBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.GenericBinary : Return New RayGenerator.RayWriterGenericBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightTools62 : Return New RayGenerator.RayWriterLightTools62
-        End Select
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' RayWriterMultiple generates 10000 rays from the open source model on its own engine and writes them, and every
+    ''' tenth of them, in every format, as base_count_format.extension.
+    ''' </summary>
+    Private Sub WriteSeveralRayFiles()
+        Dim model As String = SourceEngine().RSM_FileName
+        Dim baseName As String = SaveFile("Base name of the ray files (*.*)|*.*")
+        Dim formats As New List(Of RayGenerator.RayWriterBase.RayFormatEnum)([Enum].GetValues(GetType(RayGenerator.RayWriterBase.RayFormatEnum)).Cast(Of RayGenerator.RayWriterBase.RayFormatEnum))
+        Dim multiple As New RayGenerator.RayWriterMultiple(Path.Combine(Path.GetDirectoryName(baseName), Path.GetFileNameWithoutExtension(baseName)),
+                                                           New List(Of Integer) From {10000, 1000}, formats, RayGenerator.RayEngine.RayColorTypeEnum.TrisY)
+        multiple.RayEngine.RSMOpenAndConnect(model, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & model))
+        Dim engineStatus As String = ""
+        AddHandler multiple.RayEngine.StatusUpdate, Sub(sender As Object, message As String) engineStatus = " " & message
+        Dim result As RayGenerator.RayWriterMultiple.eReturnVals = multiple.WriteRayFiles()
+        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success,
+                               "Written: " & formats.Count & " formats at 10000 and 1000 rays, " & Path.GetFileNameWithoutExtension(baseName) & "_<count>_<format>.* in " & Path.GetDirectoryName(baseName),
+                               "Not completed (" & result.ToString() & ")." & engineStatus))
+    End Sub
 
     ''' <summary>Writes the generated ray set through a ray writer, the status form showing the progress.</summary>
     Private Sub WriteRays(ByVal writer As RayGenerator.RayWriterBase)

@@ -20,6 +20,7 @@ Friend Class LicenseEntryForm
     Private mSerialNbr As Integer
     Private mProductCode As Integer
     Private mDBSettings As DBSettings
+    Private mAccepted As Boolean
 #End Region
 
 #Region "Private Methods"
@@ -97,11 +98,9 @@ Friend Class LicenseEntryForm
     End Sub
 
     ''' <summary>
-    ''' Set once every code entered was accepted; closing the form any other way is a cancel.
+    ''' A window closed without its codes accepted (close box, Alt+F4) counts as cancelled, as the Cancel button does.
     ''' </summary>
-    Private mAccepted As Boolean
-
-    Private Sub LicenseEntryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub LicenseEntryForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If Not mAccepted Then RaiseEvent UserCanceled()
     End Sub
 
