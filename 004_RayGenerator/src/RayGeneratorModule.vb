@@ -32,7 +32,8 @@ Friend Module RayGeneratorModule
     End Function
 
     Friend Function GetTrisString(ByVal RayColorType As RayEngine.RayColorTypeEnum) As String
-        Return Nothing
+        ' The status label of the colour type: X, Y, Z, Color, Spectral or Monochrome.
+        Return RayColorType.ToString().Replace("Tris", "")
     End Function
 
     Friend Enum IntensityMethodEnum
