@@ -570,7 +570,11 @@ Public Class MainForm
                                                                        Engine().SpectrometerCalibration()
                                                                        Report("Spectrometer calibration", "Calibrated on the standard lamp (illuminant A).")
                                                                    End Sub),
-                Entry("Load a spectrometer calibration file...", Sub() Engine().LoadSpectrometerCalibrationFile(OpenFile("Spectral distribution (*.txt;*.spd)|*.txt;*.spd|All files|*.*")))),
+                Entry("Load a spectrometer calibration file...", Sub()
+                                                                      Dim file As String = OpenFile("Spectral distribution (*.txt;*.spd)|*.txt;*.spd|All files|*.*")
+                                                                      Engine().LoadSpectrometerCalibrationFile(file)
+                                                                      Report("Spectrometer calibration", "Calibration loaded from " & file & ".")
+                                                                  End Sub)),
             Menu("Measure",
                 Entry("Photometer setup...", Sub()
                                                  Using form As New TelriLor.PhotometerSetupForm(mSetup)

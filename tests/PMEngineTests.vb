@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.IO
+Imports System.Windows.Forms
 Imports SybeRio
 Imports TelriLor
 
@@ -176,6 +177,33 @@ Public Class PMEngineTests
         Dim images() As RiImageF = Nothing
         mEngine.TakeImagesForCalibration(setup, images)
         Assert.Equal(54000, images(1).GetPixel(320, 240), 1)
+    End Sub
+
+    ''' <summary>
+    ''' Focus mode shows the camera's frames through the setup's first filter at the binning asked
+    ''' for (2 x 2: 320 x 240, green for 100 ms: 100 + 16,000 at the centre) with the cross-section
+    ''' and the focus gradient, until it is closed.
+    ''' </summary>
+    <Fact>
+    Public Sub FocusModeShowsTheCamerasFrames()
+        mEngine.MeasurementSetup.ExposureTime(0) = 100
+        mEngine.ShowFocusModeForm(mEngine.MeasurementSetup, True, False, True, New Size(2, 2))
+        Dim form As FocusModeForm = Application.OpenForms.OfType(Of FocusModeForm).Single
+        Try
+            Dim picture As PictureBox = form.Controls.OfType(Of PictureBox).First
+            Dim status As ToolStripLabel = form.Controls.OfType(Of ToolStrip).Single.Items.OfType(Of ToolStripLabel).Single
+            CType(status.Owner.Items(1), ToolStripButton).Checked = True
+            Dim timeout As Date = Now.AddSeconds(10)
+            Do While (picture.Image Is Nothing OrElse Not status.Text.Contains("gradient")) AndAlso Now < timeout
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.Equal(New Size(320, 240), picture.Image.Size)
+            Assert.StartsWith("Maximum 16100", status.Text)
+        Finally
+            form.Close()
+        End Try
+        Assert.Empty(Application.OpenForms.OfType(Of FocusModeForm))
     End Sub
 
 #End Region
