@@ -399,7 +399,8 @@ Public Class MainForm
                                                        f.CharacterList = New List(Of String)({"°", "µ", "Ω", "±"})
                                                        f.ShowDialog(Me)
                                                    End Using
-                                               End Sub)))
+                                               End Sub)),
+            DefectsMenu(), CorrectionsMenu(), WindowsMenu(), MaintenanceMenu())
     End Function
 
     Private mUsers As UserMaintenance
@@ -447,6 +448,257 @@ Public Class MainForm
             Next
         Next
         Return lines
+    End Function
+
+#End Region
+
+#Region "SybeRio: defects, corrections, windows, maintenance"
+
+    ''' <summary>The pixel level below which a pixel counts as outside the device: 5 % of the mean Y.</summary>
+    Private Shared Function DeviceEdgeValue(ByVal m As Measurement) As Integer
+        Dim low, high As Short
+        Return CInt(0.05 * SybeRioCS.UnSafe.GetAvgValue(m.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY), low, high))
+    End Function
+
+    ''' <summary>The regions that show the defects found on a view: each one's circle, rectangle or ellipse.</summary>
+    Private Shared Function DefectRegions(ByVal defects As IEnumerable(Of DefectBase)) As RegionOfInterest()
+        Dim regions As New List(Of RegionOfInterest)
+        For Each d As DefectBase In If(defects, New List(Of DefectBase))
+            If TypeOf d Is ROIDotDefect Then regions.Add(DirectCast(d, ROIDotDefect).ROICircle)
+            If TypeOf d Is ROILineDefect Then regions.Add(DirectCast(d, ROILineDefect).ROIRectangle)
+            If TypeOf d Is ROIDefect Then regions.Add(DirectCast(d, ROIDefect).ROIEllipse)
+        Next
+        Return regions.ToArray()
+    End Function
+
+    Private Shared Function DotReport(ByVal dots As List(Of ROIDotDefect), ByVal name As String) As String
+        Return dots.Where(Function(d) d.Value < 0).Count() & " dark and " & dots.Where(Function(d) d.Value >= 0).Count() & " bright defects in " & name & " (column, row: contrast):" & vbNewLine &
+               String.Join(vbNewLine, dots.Take(30).Select(Function(d) d.PixelLocation.X.ToString("F0") & ", " & d.PixelLocation.Y.ToString("F0") & ": " & d.Value.ToString("F0") & " %"))
+    End Function
+
+    Private Shared Function LineReport(ByVal lines As List(Of ROILineDefect)) As String
+        If lines Is Nothing OrElse lines.Count = 0 Then Return "No line defects."
+        Return lines.Count & " line defects:" & vbNewLine & String.Join(vbNewLine, lines.Select(Function(d) d.Orientation.ToString() & " at " & d.Rect.ToString() & ", " & (100 * d.Value).ToString("F1") & " %"))
+    End Function
+
+    Private Function DefectsMenu() As ToolStripMenuItem
+        Return Menu("Defects",
+            Entry("Pixel defects by local contrast (9 x 9 median, ±20 %)", Sub()
+                                                                              Dim m As Measurement = CurrentMeasurement(), name As String = Title()
+                                                                              Dim contrast As MeasurementF = ImageProcess.FindPixelDefects(m, TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, ImageProcessUnSafe.AverageFilter.Median,
+                                                                                                                                          20, New Size(9, 9), Rectangle.Empty, DeviceEdgeValue(m), False)
+                                                                              Dim dots As List(Of ROIDotDefect) = ImageProcess.GetROIDotDefectList(contrast, False, 1, 1, Rectangle.Empty, 0)
+                                                                              ShowMeasurement(contrast, "Pixel defect contrast of " & name).ROIArray = DefectRegions(dots)
+                                                                              Report("Pixel defects", DotReport(dots, name))
+                                                                          End Sub),
+            Entry("All pixel defects, interior and edge (9 x 9, ±20 %)", Sub()
+                                                                             Dim view As RiBitmapCtl = ActiveView()
+                                                                             Dim m As Measurement = CurrentMeasurement()
+                                                                             Dim interior As New Rectangle(9, 9, m.NbrCols - 18, m.NbrRows - 18)
+                                                                             Dim dots As List(Of ROIDotDefect) = ImageProcess.FindAllPixelDefects(m, TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, 20, 20, New Size(9, 9),
+                                                                                                                                                  interior, False, 5, Color.Blue, Color.Red)
+                                                                             view.ROIArray = DefectRegions(dots)
+                                                                             Report("Pixel defects", DotReport(dots, Title()))
+                                                                         End Sub),
+            Entry("Remove pixel defects (9 x 9 median, ±20 %)", Sub()
+                                                                    Dim m As Measurement = CurrentMeasurement(), name As String = Title()
+                                                                    Dim dark, bright As Integer
+                                                                    Dim repaired As Measurement = ImageProcess.RemovePixelDefects(m, TristimType.Both, ImageProcessUnSafe.PixelDefectMode.BothDefects, ImageProcessUnSafe.AverageFilter.Median,
+                                                                                                                                  20, New Size(9, 9), Rectangle.Empty, DeviceEdgeValue(m), False, dark, bright)
+                                                                    ShowMeasurement(repaired, "Defects removed from " & name)
+                                                                    Report("Pixel defects", dark & " dark and " & bright & " bright pixel defects replaced in " & name & " (counted in each of X, Y and Z).")
+                                                                End Sub),
+            Entry("Blemishes (Sobel ringing, 1.5 x mean)", Sub()
+                                                               Dim name As String = Title()
+                                                               ShowMeasurement(ImageProcess.FindBlemishes(CurrentMeasurementF(), TristimType.Y, ImageProcessUnSafe.FilterMask.LowerCone, ImageProcessUnSafe.FilterMask.UpperCone,
+                                                                                                          New Size(5, 5), 1.5, 1, New Size(3, 3), Rectangle.Empty), "Blemishes of " & name)
+                                                           End Sub),
+            Entry("Local standard deviation (7 x 7, % of local mean)", Sub()
+                                                                           Dim name As String = Title()
+                                                                           ShowMeasurement(ImageProcess.LocalStdDev(CurrentMeasurementF(), TristimType.Luminance, New Size(7, 7), True), "Local deviation of " & name)
+                                                                       End Sub),
+            Entry("Smoothness (31 x 31 blocks, cubic)", Sub()
+                                                            Dim name As String = Title()
+                                                            Dim fit As MeasurementF = Nothing
+                                                            Dim smoothness As MeasurementF = ImageProcess.SmoothnessEvaluation(CurrentMeasurementF(), TristimType.Y,
+                                                                New SmoothnessParams(New Size(31, 31), 4, 3, ImageProcess.DirectionType.Magnitude, 30, 20, False), Rectangle.Empty, fit)
+                                                            ShowMeasurement(fit, "Smooth background of " & name)
+                                                            ShowMeasurement(smoothness, "Smoothness of " & name)
+                                                        End Sub),
+            Entry("Line defects (rows and columns, 5 %)", Sub()
+                                                              Dim view As RiBitmapCtl = ActiveView()
+                                                              Dim lines As List(Of ROILineDefect) = ImageProcess.FindLineDefects(CurrentMeasurement(), TristimType.Y, ImageProcess.LineDefectType.Both, 0.05, Rectangle.Empty)
+                                                              view.ROIArray = DefectRegions(lines)
+                                                              Report("Line defects", LineReport(lines))
+                                                          End Sub),
+            Entry("Row defects (brighter or darker, 5 %, 4 rows)", Sub()
+                                                                       Dim view As RiBitmapCtl = ActiveView()
+                                                                       Dim lines As List(Of ROILineDefect) = ImageProcess.FindRowDefects(CurrentMeasurement(), TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, 0.05, 4, Rectangle.Empty)
+                                                                       view.ROIArray = DefectRegions(lines)
+                                                                       Report("Row defects", LineReport(lines))
+                                                                   End Sub),
+            Entry("Column defects (brighter or darker, 5 %, 4 columns)", Sub()
+                                                                             Dim view As RiBitmapCtl = ActiveView()
+                                                                             Dim lines As List(Of ROILineDefect) = ImageProcess.FindColDefects(CurrentMeasurement(), TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, 0.05, 4, Rectangle.Empty)
+                                                                             view.ROIArray = DefectRegions(lines)
+                                                                             Report("Column defects", LineReport(lines))
+                                                                         End Sub),
+            Entry("Mura (local quadratic fit, 101 x 101)", Sub()
+                                                             Dim name As String = Title()
+                                                             ShowMeasurement(ImageProcess.Mura(CurrentMeasurementF(), TristimType.Luminance, 2, New Size(101, 101), New Size(16, 16)), "Mura of " & name)
+                                                         End Sub),
+            Entry("Colour mura blobs (u'v', 0.01)", Sub()
+                                                        Dim view As RiBitmapCtl = ActiveView()
+                                                        Dim m As MeasurementF = CurrentMeasurementF(), name As String = Title()
+                                                        Dim reference As CIEColor = Nothing
+                                                        Dim colours As List(Of ImageProcess.BlobColorEnum) = Nothing
+                                                        Dim blobs As List(Of DefectBase) = Nothing
+                                                        Dim difference As MeasurementF = ImageProcess.FindColorMuraBlobs(m, New Rectangle(0, 0, m.NbrCols - 1, m.NbrRows - 1), 20, 5, ImageProcess.CIEColorSpace.CIE76uv, Nothing, ImageProcess.ReferenceEnum.Average, reference,
+                                                                                                                        ImageProcess.ColorMuraSpace.CIE76uv, Enumerable.Repeat(0.01F, 8).ToArray(), colours, blobs, 1, 0, 100)
+                                                        view.ROIArray = DefectRegions(blobs)
+                                                        ShowMeasurement(difference, "Colour difference of " & name)
+                                                        Dim numbered As MeasurementF = ImageProcess.MakeBlobMeasurement(blobs, m, ImageProcess.BlobUnitEnum.BlobNumber)
+                                                        If numbered IsNot Nothing Then ShowMeasurement(numbered, "Colour mura blobs of " & name)
+                                                        Report("Colour mura", If(blobs, New List(Of DefectBase)).Count & " colour blobs in " & name & " against u'v' " & reference.u.ToString("F4") & ", " & reference.v.ToString("F4") & ".")
+                                                    End Sub))
+    End Function
+
+    Private Function CorrectionsMenu() As ToolStripMenuItem
+        Return Menu("Corrections",
+            Entry("Histogram equalization", Sub()
+                                                Dim name As String = Title()
+                                                ShowMeasurement(ImageProcess.HistoEqualize(CurrentMeasurement(), TristimType.Both, Rectangle.Empty), "Equalized " & name)
+                                            End Sub),
+            Entry("Gaussian filter (9 x 9, scale 4 pixels)", Sub()
+                                                                 Dim name As String = Title()
+                                                                 ShowMeasurement(New GaussianFilter(New Size(9, 9), New SizeF(4, 4), True) * CurrentMeasurementF(), "Gaussian filtered " & name)
+                                                             End Sub),
+            Entry("Photopic (luminance only)", Sub()
+                                                   Dim name As String = Title()
+                                                   ShowMeasurement(ImageProcess.MakePhotopic(CurrentMeasurement()), "Photopic " & name)
+                                               End Sub),
+            Entry("Colour temperature as a measurement", Sub()
+                                                             Dim name As String = Title()
+                                                             ShowMeasurement(ImageProcess.BuildQuantityMeasurement(CurrentMeasurement(), QuantityEnum.CCT), "CCT of " & name)
+                                                         End Sub),
+            Entry("Colour error against the mean (u'v' ellipse 0.004, 8 x 8 blocks)", Sub()
+                                                                                         Dim m As Measurement = CurrentMeasurement(), name As String = Title()
+                                                                                         Dim errors As RiImage = ImageProcess.CalcColorError(m, New ColorErrorParams(m.GetAverageColor(), 0.004, 0.004, 0, New Size(8, 8), ColorLuminanceDifferenceType.GlobalCLD), Rectangle.Empty)
+                                                                                         ShowMeasurement(New Measurement(Nothing, errors.ImageArray, Nothing, errors.LuminanceScaleFactor), "Colour error of " & name)
+                                                                                     End Sub),
+            Entry("Road illumination from a 20 m screen at 25 m...", Sub()
+                                                                         ' The active measurement taken as the illuminance on a screen 20 m wide, 25 m from the lamp.
+                                                                         Dim screen As Measurement = CurrentMeasurement().Clone()
+                                                                         Dim name As String = Title()
+                                                                         screen.PhotometricTerm = PhotometricTermType.Illuminance
+                                                                         screen.PhotometricUnit = PhotometricUnitType.Illuminance_Lux
+                                                                         screen.DUTDistance = 25
+                                                                         screen.ScaleFactorCol = 20.0F / screen.NbrCols
+                                                                         screen.ScaleFactorRow = screen.ScaleFactorCol
+                                                                    Using dialog As New RoadDialog(-3.5F, 0, 3.5F)
+                                                                        If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+                                                                        ShowMeasurement(ImageProcess.CreateRoadIlluminationMeasurement(screen, dialog.CenterLine, dialog.CenterLine, 0.75, -1, dialog.LeftLine, dialog.RightLine, 100,
+                                                                                        New Size(200, 60), ImageProcess.RoadIlluminationType.Luminance), "Road illumination of " & name)
+                                                                    End Using
+                                                                End Sub))
+    End Function
+
+    ''' <summary>
+    ''' Fills the 3-D iso view with the luminance of every tenth row of a measurement, one line each, and sets its
+    ''' colour legend to the range of the luminance.
+    ''' </summary>
+    Private Shared Sub FillIsoView(ByVal view As Xceed3dIsoControl, ByVal legend As Legend2, ByVal m As MeasurementBase)
+        Dim low, high As Single
+        Dim values(,) As Single = m.BuildQuantityArray(QuantityEnum.Luminance, low, high)
+        low = values.Cast(Of Single)().Min() : high = values.Cast(Of Single)().Max()
+        Dim chart As Xceed.Chart.Core.Chart = If(view.Charts.Count > 0, view.Charts(0), view.Charts.Add())
+        For row As Integer = 0 To m.NbrRows - 1 Step Math.Max(1, m.NbrRows \ 10)
+            Dim line As Xceed.Chart.Core.LineSeries = DirectCast(chart.Series.Add(Xceed.Chart.Core.SeriesType.Line), Xceed.Chart.Core.LineSeries)
+            Dim profile As New List(Of Single)
+            For col As Integer = 0 To m.NbrCols - 1
+                profile.Add(values(col, row))
+            Next
+            line.Values.FillFromEnumerable(profile)
+        Next
+        legend.MinValue = low
+        legend.MaxValue = high
+        legend.Title = "Luminance"
+        legend.RefreshLegend()
+    End Sub
+
+    Private Function WindowsMenu() As ToolStripMenuItem
+        Return Menu("Windows",
+            Entry("Iso plot with isometric analysis", Sub()
+                                                          Dim plot As New IsoPlot2dCtl With {.DBSettings = Settings(), .EnableIsometricAnalysis = True}
+                                                          AddHandler plot.PrintForm, Sub(s, e) PrintWindow(plot.FindForm())
+                                                          Dim m As MeasurementBase = Current()
+                                                          ShowChild(plot, "Iso plot of " & Title())
+                                                          plot.Measurement = m
+                                                      End Sub),
+            Entry("3-D iso view with its colour legend", Sub()
+                                                             Dim m As MeasurementBase = Current()
+                                                             Dim view As New Xceed3dIsoControl With {.Dock = DockStyle.Fill}
+                                                             Dim legend As New Legend2 With {.Dock = DockStyle.Right}
+                                                             Dim panel As New Panel
+                                                             panel.Controls.Add(view)
+                                                             panel.Controls.Add(legend)
+                                                             ShowChild(panel, "3-D iso view of " & Title())
+                                                             FillIsoView(view, legend, m)
+                                                             view.Refresh()
+                                                         End Sub),
+            Entry("Vertical film strip of the open measurements", Sub()
+                                                                      Dim strip As New VFilmStrip
+                                                                      Dim children() As Form = Nothing
+                                                                      Dim fill As Action = Sub()
+                                                                                               children = MdiChildren
+                                                                                               strip.Clear()
+                                                                                               For i As Integer = 0 To children.Length - 1
+                                                                                                   For Each view As RiBitmapCtl In children(i).Controls.OfType(Of RiBitmapCtl)()
+                                                                                                       If view.Measurement Is Nothing Then Continue For
+                                                                                                       Dim gray(,) As Byte = Nothing
+                                                                                                       strip.Add(view.Measurement.CreateBitmapTrueColor(MeasurementBase.TransformMethod.sRGB_D65, {1, 1, 1}, False, 1, False, gray), children(i).Text, i + 1)
+                                                                                                   Next
+                                                                                               Next
+                                                                                           End Sub
+                                                                      fill()
+                                                                      AddHandler strip.ReloadRequested, Sub(s, e) fill()
+                                                                      AddHandler strip.ImageDoubleClicked, Sub(s, e) children(CInt(e.Tag) - 1).Activate()
+                                                                      ShowChild(strip, "Film strip").Size = New Size(200, 600)
+                                                                  End Sub),
+            Entry("Window tabs", Sub()
+                                     If Controls.OfType(Of MDITabstrip)().Any() Then Return
+                                     Controls.Add(New MDITabstrip With {.ShowOnlyMaximized = False, .NbrTabsForVisible = 1, .Dock = DockStyle.Top})
+                                     If ActiveMdiChild IsNot Nothing Then ActiveMdiChild.Activate()
+                                 End Sub),
+            Entry("Download a file...", Sub()
+                                            Dim source As String = OpenFile("Any file (*.*)|*.*")
+                                            Dim target As String = SaveFile("Any file (*.*)|*.*")
+                                            Using form As New DownloadingFileForm("Downloading " & Path.GetFileName(source), New Uri(source).AbsoluteUri, target, 0, "Download", False)
+                                                form.ShowDialog(Me)
+                                                Report("Download", If(form.DownloadedOK, "Downloaded to " & target & " (" & New FileInfo(target).Length & " bytes).", "Not downloaded."))
+                                            End Using
+                                        End Sub),
+            Entry("Message with a link to a web page", Sub()
+                                                           Dim readme As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "README.md"))
+                                                           Using box As New MessageBoxWithClickableLinkToWebPage("The libraries, the start and their stand-ins are described in the README." & vbNewLine &
+                                                                                                                 "SybeRio " & GetType(Measurement).Assembly.GetName().Version.ToString(), "About the libraries", New Uri(readme).AbsoluteUri)
+                                                               box.ShowDialog(Me)
+                                                           End Using
+                                                       End Sub))
+    End Function
+
+    Private Function MaintenanceMenu() As ToolStripMenuItem
+        Return Menu("Maintenance",
+            Entry("Compact and repair the settings database", Sub() CommonFunctions.CompactAndRepairCEDatabase(Settings().Database)),
+            Entry("Compact and repair an Access database...", Sub() CommonFunctions.CompactAndRepairDatabase(OpenFile("Access database (*.mdb)|*.mdb"))),
+            Entry("Update and convert an Access measurement database...", Sub()
+                                                                              Dim source As String = OpenFile("Access database (*.mdb)|*.mdb")
+                                                                              CommonFunctions.UpdateAndConvertDatabaseToSqlCE(RiOleDbEngine.OleDbType.Measurement, source, "|DataDirectory|\" & Path.GetFileNameWithoutExtension(source) & ".sdf")
+                                                                          End Sub),
+            Entry("Convert a database to Access...", Sub()
+                                                         Dim source As String = OpenFile("Database (*.sdf)|*.sdf")
+                                                         CommonFunctions.ConvertDatabaseToOLE(source, "", "", "", Path.ChangeExtension(source, ".mdb"))
+                                                     End Sub))
     End Function
 
 #End Region

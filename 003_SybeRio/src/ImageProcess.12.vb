@@ -558,8 +558,8 @@ Partial Public Class ImageProcess
             Return Nothing
         End If
         Meas.GoniType = GType
-        Meas.DistanceUnit = DistanceUnitType.Degrees
         Meas.PhotometricTerm = PhotometricTermType.Intensity
+        Meas.DistanceUnit = DistanceUnitType.Degrees
         Meas.PhotometricUnit = PhotometricUnitType.Intensity_Candela
 
         Dim ConvFact As Single = UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit)

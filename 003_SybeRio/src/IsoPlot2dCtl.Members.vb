@@ -29,7 +29,11 @@ Partial Public Class IsoPlot2dCtl
     ''' </summary>
     Private LevelList As ListItem()
     Private HelpButtonVisible As Boolean
-    Private EnableIsometricAnalysis As Boolean
+    ''' <summary>
+    ''' Offers the isometric analysis (the areas, fluxes and sizes of each level in the legend)
+    ''' through its check box; set it before the control is shown.
+    ''' </summary>
+    Public Property EnableIsometricAnalysis As Boolean
     Private mPerformIsometricAnalysis As Boolean
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Option Strict On
 Option Compare Binary
 
-Friend Class Legend2
+Public Class Legend2
 
 
     Private myBitmap As Bitmap
@@ -29,7 +29,7 @@ Friend Class Legend2
         End Set
     End Property
 
-    Public Property UserLevelSet As UserLevelSet
+    Friend Property UserLevelSet As UserLevelSet
         Get
             Return mUserLevelSet
         End Get

@@ -322,8 +322,6 @@ Public Class MDITabstrip
             Return mreturn
         End If
     End Function
-    Private Declare Function GetSystemMenu Lib "user32" (ByVal hWnd As IntPtr, ByVal revert As Boolean) As IntPtr
-    Private Declare Function EnableMenuItem Lib "user32" (ByVal hMenu As IntPtr, ByVal nIDEnableItem As Integer, ByVal wEnable As Integer) As Integer
     Private Sub MDITabstrip_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick
         Dim i As Integer = 0
         For Each item As ToolStripItem In Items

@@ -5,8 +5,6 @@ Public Class MessageBoxWithClickableLinkToWebPage
     Private mTitleText As String
     Private mClickableText As String
 
-    Public Declare Function GetScrollInfo Lib "user32" (ByVal hWnd As IntPtr, ByVal nBar As Integer, ByRef lpScrollInfo As SCROLLINFO) As Boolean
-
     Public Sub New(ByVal msgText As String, ByVal titleText As String, ByVal clickableText As String)
         InitializeComponent()
         mMsgText = msgText

@@ -4,7 +4,7 @@ Imports Xceed.Chart.Standard
 ''' Thin wrapper: every property reads or writes the hosted IsoPlotChartControl directly, so nothing
 ''' is cached here.
 ''' </summary>
-Class Xceed3dIsoControl
+Public Class Xceed3dIsoControl
     Inherits System.Windows.Forms.UserControl
 
     Public Sub New()
