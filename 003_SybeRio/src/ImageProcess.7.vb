@@ -403,7 +403,7 @@ Partial Public Class ImageProcess
         ' Callers get Nothing, not an empty list, when the measurement has no such plane.
         If ImageArray Is Nothing Then Return Nothing
 
-        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetDarkNeighborDefectList(ImageArray, ThresholdValue, TristimType)
+        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetDarkNeighborDefectList(NeighborContrast(ImageArray, -1), -ThresholdValue, TristimType)
         Return MakeROIDefectListFromDefectList(DefectList, Measurement)
     End Function
 
@@ -415,9 +415,32 @@ Partial Public Class ImageProcess
         ' Callers get Nothing, not an empty list, when the measurement has no such plane.
         If ImageArray Is Nothing Then Return Nothing
 
-        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetBrightNeighborDefectList(ImageArray, ThresholdValue, TristimType)
+        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetBrightNeighborDefectList(NeighborContrast(ImageArray, 1), ThresholdValue, TristimType)
 
         Return MakeROIDefectListFromDefectList(DefectList, Measurement)
+    End Function
+
+    ''' <summary>
+    ''' How far each pixel stands out from all of its eight neighbours (those inside the image): for
+    ''' Sign 1 its value less the brightest neighbour's, for Sign -1 its value less the darkest
+    ''' neighbour's, within the Short range. The neighbour defect searches group the pixels where this
+    ''' passes the threshold, so a pixel defect is found and a dot, an edge or a ripple is not.
+    ''' </summary>
+    Private Shared Function NeighborContrast(ByVal ImageArray(,) As Short, ByVal Sign As Integer) As Short(,)
+        Dim LastCol As Integer = ImageArray.GetUpperBound(0), LastRow As Integer = ImageArray.GetUpperBound(1)
+        Dim Contrast(LastCol, LastRow) As Short
+        For y As Integer = 0 To LastRow
+            For x As Integer = 0 To LastCol
+                Dim Least As Integer = Integer.MaxValue
+                For yy As Integer = Math.Max(0, y - 1) To Math.Min(LastRow, y + 1)
+                    For xx As Integer = Math.Max(0, x - 1) To Math.Min(LastCol, x + 1)
+                        If xx <> x Or yy <> y Then Least = Math.Min(Least, Sign * (CInt(ImageArray(x, y)) - ImageArray(xx, yy)))
+                    Next
+                Next
+                If Least < Integer.MaxValue Then Contrast(x, y) = CShort(Sign * Math.Max(-Short.MaxValue, Math.Min(CInt(Short.MaxValue), Least)))
+            Next
+        Next
+        Return Contrast
     End Function
 
     ''' <summary>

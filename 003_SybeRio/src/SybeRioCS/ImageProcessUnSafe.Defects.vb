@@ -125,45 +125,22 @@ Namespace Global.SybeRioCS
         End Function
 
         ''' <summary>
-        ''' The pixels brighter by more than Threshold than each of their eight neighbours (those
-        ''' inside the image), as Defects in the order met row by row, each holding the pixel's
-        ''' value; a feature wider than a pixel (a dot, an edge) has neighbours as bright as itself
-        ''' and is no defect. With MaxDefectCount above 0 only that many are kept (see GetDefectList).
+        ''' The 8-connected groups of pixels above Threshold, as Defects in the order met row by
+        ''' row. With MaxDefectCount above 0 only that many are kept (see GetDefectList).
         ''' </summary>
         Public Shared Function GetBrightNeighborDefectList(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal TristimType As TristimType, ByVal MaxDefectCount As Integer) As List(Of Defect)
-            Return Strongest(NeighborDefects(ImgArr, Threshold, 1, TristimType), MaxDefectCount)
+            Dim t As Single = Threshold
+            Return Strongest(FindClusters(ToSingle(ImgArr), 1, 1, TristimType, Nothing, Function(v) v > t), MaxDefectCount)
         End Function
 
         Public Shared Function GetBrightNeighborDefectList(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal TristimType As TristimType) As List(Of Defect)
             Return GetBrightNeighborDefectList(ImgArr, Threshold, TristimType, 0)
         End Function
 
-        ''' <summary>The pixels darker by more than Threshold than each of their neighbours, as Defects (see GetBrightNeighborDefectList).</summary>
+        ''' <summary>The 8-connected groups of pixels below Threshold, as Defects.</summary>
         Public Shared Function GetDarkNeighborDefectList(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal TristimType As TristimType) As List(Of Defect)
-            Return NeighborDefects(ImgArr, Threshold, -1, TristimType)
-        End Function
-
-        ''' <summary>
-        ''' The pixels whose Sign · (value - neighbour) passes Threshold for every one of their
-        ''' eight neighbours, grouped as in FindClusters with their values.
-        ''' </summary>
-        Private Shared Function NeighborDefects(ByVal ImgArr As Short(,), ByVal Threshold As Short, ByVal Sign As Integer, ByVal TristimType As TristimType) As List(Of Defect)
-            If ImgArr Is Nothing Then Return New List(Of Defect)
-            Dim W As Integer = ImgArr.GetUpperBound(0) + 1
-            Dim H As Integer = ImgArr.GetUpperBound(1) + 1
-            Dim Marked(W - 1, H - 1) As Single
-            For y As Integer = 0 To H - 1
-                For x As Integer = 0 To W - 1
-                    Dim Least As Integer = Integer.MaxValue
-                    For yy As Integer = Math.Max(0, y - 1) To Math.Min(H - 1, y + 1)
-                        For xx As Integer = Math.Max(0, x - 1) To Math.Min(W - 1, x + 1)
-                            If xx <> x Or yy <> y Then Least = Math.Min(Least, Sign * (CInt(ImgArr(x, y)) - ImgArr(xx, yy)))
-                        Next
-                    Next
-                    Marked(x, y) = If(Least > Threshold AndAlso Least < Integer.MaxValue, CSng(ImgArr(x, y)), Single.NaN)
-                Next
-            Next
-            Return FindClusters(Marked, 1, 1, TristimType, Nothing, Function(v) Not Single.IsNaN(v))
+            Dim t As Single = Threshold
+            Return FindClusters(ToSingle(ImgArr), 1, 1, TristimType, Nothing, Function(v) v < t)
         End Function
 
         Private Shared Function FindClusters(ByVal ImgArr As Single(,), ByVal ClustSize As Integer, ByVal MinSize As Integer, ByVal TristimType As TristimType, ByVal Rect As Rectangle, ByVal Selected As Func(Of Single, Boolean)) As List(Of Defect)
