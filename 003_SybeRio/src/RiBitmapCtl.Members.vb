@@ -22,6 +22,8 @@ Partial Public Class RiBitmapCtl
         mShowCrossHairsButton = True
         mTrueColorString = "True Color"
         ShowOptions = False
+        ' The detector size box shows the size of the round detector the image starts with (mm).
+        VDSizeToolStripRiDouble.Value = DirectCast(ImageCtl.VirtualDetector, ROICircle).Diameter
     End Sub
 
 #Region "Measurement and regions"
@@ -614,7 +616,7 @@ Partial Public Class RiBitmapCtl
     ''' </summary>
     Private Sub VDSizeToolStripRiDouble_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles VDSizeToolStripRiDouble.ValueChanged
         Dim Diameter As Single = CSng(VDSizeToolStripRiDouble.Value)
-        VirtualDetectorRegion = If(Diameter > 0, New ROICircle(DistanceUnitType.Millimeters, Diameter), Nothing)
+        VirtualDetectorRegion = If(Diameter > 0, New ROICircle(DistanceUnitType.Millimeters, Diameter) With {.LocationDistanceScale = DistanceScaleType.Pixels}, Nothing)
         RaiseEvent VDSizeChanged(Me, e)
     End Sub
 
