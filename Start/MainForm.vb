@@ -355,10 +355,29 @@ Public Class MainForm
                                                           form.ShowDialog(Me)
                                                       End Using
                                                   End Sub),
+                Entry("Define points of interest with Find LEDs...", Sub()
+                                                                         Using form As New DefinePOIForm(CurrentMeasurement(), Points()) With {.ShowFindLEDsButton = True}
+                                                                             form.ShowDialog(Me)
+                                                                         End Using
+                                                                     End Sub),
+                Entry("Define points of interest with area and threshold entry...", Sub()
+                                                                                        Dim setID As Integer = 0
+                                                                                        Points().ShowDefinePOIFormWithAreaEntry(CurrentMeasurement(), True, setID)
+                                                                                    End Sub),
+                Entry("Define modules of points of interest...", Sub()
+                                                                     Using form As New DefinePOIForm(CurrentMeasurement(), Points()) With {.ShowDefineModuleEvaluationType = True}
+                                                                         form.ShowDialog(Me)
+                                                                     End Using
+                                                                 End Sub),
+                Entry("Mark points (marker tool)...", Sub() Points().ShowDefinePOIForm(CurrentMeasurement(), True)),
+                Entry("Merge a POI database into the current one...", Sub() Points().MergePOIDBIntoCurrent(OpenFile("POI database (*.sdf)|*.sdf"))),
+                Menu("Display test points", [Enum].GetValues(GetType(TestStandard)).Cast(Of TestStandard)().Select(Function(standard) CType(Entry(standard.ToString(), Sub() ShowTestPoints(standard)), ToolStripItem)).ToArray()),
                 Entry("Evaluate the latest POI set", Sub() ShowLines(POIResults(), "POI results of " & Title())),
                 Entry("Export POI results to a text file...", Sub() Export(ExportType.Text, POIResults(), SaveFile("Text (*.txt)|*.txt"))),
                 Entry("Copy POI results to the clipboard", Sub() Export(ExportType.Clipboard, POIResults())),
-                Entry("Export POI results to an Excel file...", Sub() Export(ExportType.Excel, POIResults(), SaveFile("Excel workbook (*.xls)|*.xls")))),
+                Entry("Export POI results to an Excel file...", Sub() Export(ExportType.Excel, POIResults(), SaveFile("Excel workbook (*.xls)|*.xls"))),
+                Entry("Export POI results to an Excel 2007 file...", Sub() Export(ExportType.Excel12, POIResults(), SaveFile("Excel workbook (*.xlsx)|*.xlsx"))),
+                Entry("Export POI results to a binary file...", Sub() Export(ExportType.Binary, POIResults(), SaveFile("Binary (*.bin)|*.bin")))),
             Menu("Print",
                 Entry("Print the active window...", Sub() PrintWindow(ActiveMdiChild)),
                 Entry("Print preview of the active window", Sub()
@@ -376,6 +395,14 @@ Public Class MainForm
                 Entry("Log in...", Sub() Report("Log in", If(Users().ShowLoginForm(), "Logged in as " & Users().CurrentUserName & ".", "Not logged in."))),
                 Entry("Change password...", Sub() Users().ShowChangePasswordForm()),
                 Entry("User maintenance...", Sub() Users().ShowUserMaintenanceForm()),
+                Menu("Permission levels",
+                    Entry("One (administrator)", Sub() Users().SetNbrPermissionLevels(UserMaintenance.NbrPermissionLevels.OneLevel)),
+                    Entry("Two (administrator, operator)", Sub() Users().SetNbrPermissionLevels(UserMaintenance.NbrPermissionLevels.TwoLevels)),
+                    Entry("Three (administrator, engineer, operator)", Sub() Users().SetNbrPermissionLevels(UserMaintenance.NbrPermissionLevels.ThreeLevels))),
+                Entry("Show or hide the logo on the login form", Sub()
+                                                                     Users().LogoVisible = Not Users().LogoVisible
+                                                                     Report("Log in", If(Users().LogoVisible, "The login form shows the logo.", "The login form shows no logo."))
+                                                                 End Sub),
                 Entry("Log out", Sub() Users().LogoutCurrentUser()),
                 Entry("Licence check", Sub()
                                            Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
@@ -397,7 +424,7 @@ Public Class MainForm
                 Entry("Choose a character...", Sub()
                                                    Using f As New ChooseCharacterForm()
                                                        f.CharacterList = New List(Of String)({"°", "µ", "Ω", "±"})
-                                                       f.ShowDialog(Me)
+                                                       If f.ShowDialog(Me) = DialogResult.OK Then Report("Character", "Chosen: " & f.SelectedCharacter)
                                                    End Using
                                                End Sub)))
     End Function
@@ -425,6 +452,33 @@ Public Class MainForm
     Private Shared Function CameraSerialNumber() As Integer
         Return CInt(Val(TelriLor.CameraInformationCls.GetInstance().CameraSerialNumber))
     End Function
+
+    ''' <summary>
+    ''' The display test points of a standard, 10 mm detectors, on the current measurement: shown on
+    ''' its image, with the colour of each and their average.
+    ''' </summary>
+    Private Sub ShowTestPoints(ByVal standard As TestStandard)
+        Dim view As RiBitmapCtl = ActiveView()
+        Dim m As MeasurementBase = view.Measurement
+        Dim points As TestPoints
+        Select Case standard
+            Case TestStandard.CenterPoint : points = New CenterPoint(m, 10)
+            Case TestStandard.VESA9 : points = New VESA9Points(m, 10)
+            Case TestStandard.ANSI9 : points = New ANSI9Points(m, 10)
+            Case TestStandard.ANSI13 : points = New ANSI13Points(m, 10)
+            Case TestStandard.ANSI16 : points = New ANSI16Points(m, 10)
+            Case Else : points = New EntireImage(m)
+        End Select
+        view.ROIArray = points.ROIArray
+        Dim lines As New List(Of String) From {standard.ToString() & " test points of " & Title(), "Point" & vbTab & "Lv" & vbTab & "x" & vbTab & "y"}
+        Dim colors As List(Of CIEColor) = points.GetColorList()
+        For i As Integer = 0 To colors.Count - 1
+            lines.Add((i + 1) & vbTab & colors(i).Lv.ToString("G5") & vbTab & colors(i).Cx.ToString("F4") & vbTab & colors(i).Cy.ToString("F4"))
+        Next
+        Dim average As CIEColor = points.GetAverageColor()
+        lines.Add("Average" & vbTab & average.Lv.ToString("G5") & vbTab & average.Cx.ToString("F4") & vbTab & average.Cy.ToString("F4"))
+        ShowLines(lines, standard.ToString() & " test points of " & Title())
+    End Sub
 
     ''' <summary>
     ''' Each point of the latest POI set evaluated on the current measurement: its colour, then each evaluation the

@@ -250,6 +250,8 @@ Imports System.ComponentModel
     ''' database.
     ''' </summary>
     Public Sub LoadColorGamutList()
+        ' The gamut form keeps the gamuts in the working copy of the user definitions.
+        UserLevelSet.ResetUserDefinitionsDatabase()
         Dim ds As New UserDefinitions
         Dim GamutTA As New UserDefinitionsTableAdapters.ColorGamutTableAdapter
         Dim VertexTA As New UserDefinitionsTableAdapters.ColorGamutVertexTableAdapter

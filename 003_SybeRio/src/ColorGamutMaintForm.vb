@@ -7,6 +7,9 @@ Public Class ColorGamutMaintForm
     End Sub
 
     Private Sub ColorGamutMaintForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Points the user definitions connection at the working copy before the adapters first
+        ' connect.
+        UserLevelSet.ResetUserDefinitionsDatabase()
         RefreshData()
         ' Applies the vertex filter for the gamut selected after the fill, which may not raise
         ' SelectedIndexChanged on its own.

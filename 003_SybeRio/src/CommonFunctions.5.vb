@@ -250,6 +250,9 @@ Partial Public Class CommonFunctions
                 dbCommand.CommandText = "SELECT * FROM DatabaseInfo"
                 Dim dbReader As SqlCeDataReader = dbCommand.ExecuteReader()
                 While dbReader.Read()
+                    ' A DatabaseInfo that keeps only the version (a POI database's) belongs to the
+                    ' application alone.
+                    If Not Enumerable.Range(0, dbReader.FieldCount).Any(Function(i) dbReader.GetName(i).Equals("DatabaseType", StringComparison.OrdinalIgnoreCase)) Then Return DatabaseType.ApplicationOnly
                     ' Only the first row is read. The Finally still closes the connection on this
                     ' Return.
                     Return CType(dbReader("DatabaseType"), DatabaseType)

@@ -176,6 +176,15 @@ Partial Public Class DefinePOIForm
                 Case POISets.EvaluationType.bstar
                     POIDataGridView.Rows(Row).Cells(bstarColumn.Index).Value = EvalItem.Value
                     bstarColumn.Visible = True
+                Case POISets.EvaluationType.groupMinLv
+                    POIDataGridView.Rows(Row).Cells(groupMinPOIColumn.Index).Value = EvalItem.Value
+                    groupMinPOIColumn.Visible = True
+                Case POISets.EvaluationType.groupMaxLv
+                    POIDataGridView.Rows(Row).Cells(groupMaxPOIColumn.Index).Value = EvalItem.Value
+                    groupMaxPOIColumn.Visible = True
+                Case POISets.EvaluationType.groupMinDivMaxLv
+                    POIDataGridView.Rows(Row).Cells(groupMinDivMaxColumn.Index).Value = EvalItem.Value
+                    groupMinDivMaxColumn.Visible = True
             End Select
         Next
     End Sub

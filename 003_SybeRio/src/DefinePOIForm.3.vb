@@ -230,8 +230,9 @@ Partial Public Class DefinePOIForm
                 ChangesMade = True
             End If
         ElseIf e.ColumnIndex = SelectColumn.Index Then
-            ' A checkbox cell's FormattedValue is the Boolean check state.
-            CurrentPOISet.POIs(e.RowIndex).Selected = POIDataGridView.Rows(e.RowIndex).Cells(SelectColumn.Index).FormattedValue
+            ' The click has changed only the check box being edited, not yet the cell's value, so
+            ' the state is read from the edit.
+            CurrentPOISet.POIs(e.RowIndex).Selected = POIDataGridView.Rows(e.RowIndex).Cells(SelectColumn.Index).EditedFormattedValue
             FilltheGridwiththePOISet()
             ChangesMade = True
         End If

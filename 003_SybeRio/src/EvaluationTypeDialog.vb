@@ -175,7 +175,8 @@ Public Class EvaluationTypeDialog
 
     Public Property ApplyToAllPoints() As Boolean
         Get
-            Return ApplyToAllCheckBox.Visible AndAlso ApplyToAllCheckBox.Checked
+            ' Read after the dialog has closed, when no box of it is visible any more.
+            Return mShowDefineModuleEvaluationType AndAlso ApplyToAllCheckBox.Checked
         End Get
         Set(ByVal value As Boolean)
             ApplyToAllCheckBox.Checked = value

@@ -24,7 +24,10 @@ Public Class NumericCell
         ' The base call fills the editor with the formatted value first; the lines below then
         ' replace its limits and text.
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
-        editingControl = DirectCast(Me.DataGridView.EditingControl, NumericEditingControl)
+        ' Mono's text box cell puts its own plain text box in the grid in that call; the cell is
+        ' then edited as text.
+        editingControl = TryCast(Me.DataGridView.EditingControl, NumericEditingControl)
+        If editingControl Is Nothing Then Return
         numericColumn = DirectCast(Me.OwningColumn, NumericColumn)
         ' Limits and formatting options are set before NBrValue, because its setter formats with
         ' DecimalPlaces and NoCommaSeparators.

@@ -563,10 +563,11 @@ Imports SybeRioCS
                         Case POISets.EvaluationType.groupMaxLv
                             EvalVal = maxValue
                         Case POISets.EvaluationType.groupMinDivMaxLv
+                            ' Stored as a percentage, as C_MIN_DIV_MAX: members at 40 and 50 give 80.
                             ' When the largest member value is 0 or negative, the ratio is left at
                             ' 0.
                             If maxValue > 0 Then
-                                EvalVal = minvalue / maxValue
+                                EvalVal = 100 * minvalue / maxValue
                             End If
                     End Select
                 Else

@@ -162,6 +162,8 @@ Public Class POISets
         My.Settings("CERiPointsConnectionString") = "Max Database Size=4090;Data Source=" & Value
         DatabaseUpdate.RiPointsUpdater.Update(New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & Value))
         Me.CreateTAs()
+        ' The rows read from the previous file have no meaning in this one.
+        Me.ds.Clear()
 
     End Sub
     ' ************************************************************************************************************
@@ -183,7 +185,7 @@ Public Class POISets
         End Get
     End Property
     ' ************************************************************************************************************
-    Friend Sub MergePOIDBIntoCurrent(ByVal Value As String)
+    Public Sub MergePOIDBIntoCurrent(ByVal Value As String)
 
         ' The current path is captured before switching, so the merge can return to it.
         Dim oldValue As String = Me.POIDBName

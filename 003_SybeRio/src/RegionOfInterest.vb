@@ -20,7 +20,10 @@ Public MustInherit Class RegionOfInterest
     ''' rather than altering this one.
     ''' </summary>
     Private mPen As Pen = Pens.Black
-    Private mBackgroundBrush As Brush
+    ''' <summary>
+    ''' Transparent unless set: a region is drawn as an outline, and ROIPolygon skips the fill.
+    ''' </summary>
+    Private mBackgroundBrush As Brush = Brushes.Transparent
 
     ''' <summary>
     ''' Starts as an empty, transparent label with the default font.

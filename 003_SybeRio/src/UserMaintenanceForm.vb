@@ -3,6 +3,7 @@ Friend Class UserMaintenanceForm
 
     Private Sub UserMaintenanceForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.UsersTableAdapter.Fill(Me.UserMaintenanceDataSet.Users)
+        UserLevelsLabels()
         ' With no rows, Current has no row to read, so the actions that call GetCurrentRowUserID
         ' are disabled.
         If Not (UsersBindingSource.Count > 0) Then
@@ -42,6 +43,7 @@ Friend Class UserMaintenanceForm
     Private Sub RefreshGrid()
         Me.UsersTableAdapter.ClearBeforeFill = True
         Me.UsersTableAdapter.Fill(Me.UserMaintenanceDataSet.Users)
+        UserLevelsLabels()
     End Sub
 
     Private Sub UserLevelsLabels()

@@ -1,8 +1,17 @@
+Imports System.IO
 Namespace DataExport
+    ''' <summary>
+    ''' Exports to a binary file: each line is written as a length-prefixed UTF-8 string, as
+    ''' BinaryWriter writes one and BinaryReader.ReadString reads it back.
+    ''' </summary>
     Public Class BinaryExport
         Implements IDataExport
 
         Dim mVisible As Boolean
+        ''' <summary>
+        ''' Created by Open; Close closes the file.
+        ''' </summary>
+        Dim mWriter As BinaryWriter
 
         Public Sub New()
         End Sub
@@ -17,7 +26,7 @@ Namespace DataExport
         End Property
 
         Public Sub Close() Implements IDataExport.Close
-
+            mWriter.Close()
         End Sub
 
         Public Sub Hide() Implements IDataExport.Hide
@@ -33,12 +42,15 @@ Namespace DataExport
             End Set
         End Property
 
+        ''' <summary>
+        ''' Writes to a fixed file name in the current working directory, as TextExport does.
+        ''' </summary>
         Public Sub Open() Implements IDataExport.Open
-
+            Open("ProMetricGeneratedDataFile.bin")
         End Sub
 
         Public Sub Save() Implements IDataExport.Save
-
+            mWriter.Flush()
         End Sub
 
         Public Sub Show() Implements IDataExport.Show
@@ -46,11 +58,14 @@ Namespace DataExport
         End Sub
 
         Public Sub AddLine(text As String) Implements IDataExport.AddLine
-
+            mWriter.Write(text)
         End Sub
 
+        ''' <summary>
+        ''' Opens the file and overwrites it.
+        ''' </summary>
         Public Sub Open(filename As String) Implements IDataExport.Open
-
+            mWriter = New BinaryWriter(File.Create(filename))
         End Sub
 
         Public Property Visible() As Boolean Implements IDataExport.Visible
