@@ -426,7 +426,8 @@ Public Class MainForm
                                                        f.CharacterList = New List(Of String)({"°", "µ", "Ω", "±"})
                                                        If f.ShowDialog(Me) = DialogResult.OK Then Report("Character", "Chosen: " & f.SelectedCharacter)
                                                    End Using
-                                               End Sub)))
+                                               End Sub)),
+            DefectsMenu(), CorrectionsMenu(), WindowsMenu(), MaintenanceMenu())
     End Function
 
     Private mUsers As UserMaintenance
@@ -505,6 +506,257 @@ Public Class MainForm
 
 #End Region
 
+#Region "SybeRio: defects, corrections, windows, maintenance"
+
+    ''' <summary>The pixel level below which a pixel counts as outside the device: 5 % of the mean Y.</summary>
+    Private Shared Function DeviceEdgeValue(ByVal m As Measurement) As Integer
+        Dim low, high As Short
+        Return CInt(0.05 * SybeRioCS.UnSafe.GetAvgValue(m.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY), low, high))
+    End Function
+
+    ''' <summary>The regions that show the defects found on a view: each one's circle, rectangle or ellipse.</summary>
+    Private Shared Function DefectRegions(ByVal defects As IEnumerable(Of DefectBase)) As RegionOfInterest()
+        Dim regions As New List(Of RegionOfInterest)
+        For Each d As DefectBase In If(defects, New List(Of DefectBase))
+            If TypeOf d Is ROIDotDefect Then regions.Add(DirectCast(d, ROIDotDefect).ROICircle)
+            If TypeOf d Is ROILineDefect Then regions.Add(DirectCast(d, ROILineDefect).ROIRectangle)
+            If TypeOf d Is ROIDefect Then regions.Add(DirectCast(d, ROIDefect).ROIEllipse)
+        Next
+        Return regions.ToArray()
+    End Function
+
+    Private Shared Function DotReport(ByVal dots As List(Of ROIDotDefect), ByVal name As String) As String
+        Return dots.Where(Function(d) d.Value < 0).Count() & " dark and " & dots.Where(Function(d) d.Value >= 0).Count() & " bright defects in " & name & " (column, row: contrast):" & vbNewLine &
+               String.Join(vbNewLine, dots.Take(30).Select(Function(d) d.PixelLocation.X.ToString("F0") & ", " & d.PixelLocation.Y.ToString("F0") & ": " & d.Value.ToString("F0") & " %"))
+    End Function
+
+    Private Shared Function LineReport(ByVal lines As List(Of ROILineDefect)) As String
+        If lines Is Nothing OrElse lines.Count = 0 Then Return "No line defects."
+        Return lines.Count & " line defects:" & vbNewLine & String.Join(vbNewLine, lines.Select(Function(d) d.Orientation.ToString() & " at " & d.Rect.ToString() & ", " & (100 * d.Value).ToString("F1") & " %"))
+    End Function
+
+    Private Function DefectsMenu() As ToolStripMenuItem
+        Return Menu("Defects",
+            Entry("Pixel defects by local contrast (9 x 9 median, ±20 %)", Sub()
+                                                                              Dim m As Measurement = CurrentMeasurement(), name As String = Title()
+                                                                              Dim contrast As MeasurementF = ImageProcess.FindPixelDefects(m, TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, ImageProcessUnSafe.AverageFilter.Median,
+                                                                                                                                          20, New Size(9, 9), Rectangle.Empty, DeviceEdgeValue(m), False)
+                                                                              Dim dots As List(Of ROIDotDefect) = ImageProcess.GetROIDotDefectList(contrast, False, 1, 1, Rectangle.Empty, 0)
+                                                                              ShowMeasurement(contrast, "Pixel defect contrast of " & name).ROIArray = DefectRegions(dots)
+                                                                              Report("Pixel defects", DotReport(dots, name))
+                                                                          End Sub),
+            Entry("All pixel defects, interior and edge (9 x 9, ±20 %)", Sub()
+                                                                             Dim view As RiBitmapCtl = ActiveView()
+                                                                             Dim m As Measurement = CurrentMeasurement()
+                                                                             Dim interior As New Rectangle(9, 9, m.NbrCols - 18, m.NbrRows - 18)
+                                                                             Dim dots As List(Of ROIDotDefect) = ImageProcess.FindAllPixelDefects(m, TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, 20, 20, New Size(9, 9),
+                                                                                                                                                  interior, False, 5, Color.Blue, Color.Red)
+                                                                             view.ROIArray = DefectRegions(dots)
+                                                                             Report("Pixel defects", DotReport(dots, Title()))
+                                                                         End Sub),
+            Entry("Remove pixel defects (9 x 9 median, ±20 %)", Sub()
+                                                                    Dim m As Measurement = CurrentMeasurement(), name As String = Title()
+                                                                    Dim dark, bright As Integer
+                                                                    Dim repaired As Measurement = ImageProcess.RemovePixelDefects(m, TristimType.Both, ImageProcessUnSafe.PixelDefectMode.BothDefects, ImageProcessUnSafe.AverageFilter.Median,
+                                                                                                                                  20, New Size(9, 9), Rectangle.Empty, DeviceEdgeValue(m), False, dark, bright)
+                                                                    ShowMeasurement(repaired, "Defects removed from " & name)
+                                                                    Report("Pixel defects", dark & " dark and " & bright & " bright pixel defects replaced in " & name & " (counted in each of X, Y and Z).")
+                                                                End Sub),
+            Entry("Blemishes (Sobel ringing, 1.5 x mean)", Sub()
+                                                               Dim name As String = Title()
+                                                               ShowMeasurement(ImageProcess.FindBlemishes(CurrentMeasurementF(), TristimType.Y, ImageProcessUnSafe.FilterMask.LowerCone, ImageProcessUnSafe.FilterMask.UpperCone,
+                                                                                                          New Size(5, 5), 1.5, 1, New Size(3, 3), Rectangle.Empty), "Blemishes of " & name)
+                                                           End Sub),
+            Entry("Local standard deviation (7 x 7, % of local mean)", Sub()
+                                                                           Dim name As String = Title()
+                                                                           ShowMeasurement(ImageProcess.LocalStdDev(CurrentMeasurementF(), TristimType.Luminance, New Size(7, 7), True), "Local deviation of " & name)
+                                                                       End Sub),
+            Entry("Smoothness (31 x 31 blocks, cubic)", Sub()
+                                                            Dim name As String = Title()
+                                                            Dim fit As MeasurementF = Nothing
+                                                            Dim smoothness As MeasurementF = ImageProcess.SmoothnessEvaluation(CurrentMeasurementF(), TristimType.Y,
+                                                                New SmoothnessParams(New Size(31, 31), 4, 3, ImageProcess.DirectionType.Magnitude, 30, 20, False), Rectangle.Empty, fit)
+                                                            ShowMeasurement(fit, "Smooth background of " & name)
+                                                            ShowMeasurement(smoothness, "Smoothness of " & name)
+                                                        End Sub),
+            Entry("Line defects (rows and columns, 5 %)", Sub()
+                                                              Dim view As RiBitmapCtl = ActiveView()
+                                                              Dim lines As List(Of ROILineDefect) = ImageProcess.FindLineDefects(CurrentMeasurement(), TristimType.Y, ImageProcess.LineDefectType.Both, 0.05, Rectangle.Empty)
+                                                              view.ROIArray = DefectRegions(lines)
+                                                              Report("Line defects", LineReport(lines))
+                                                          End Sub),
+            Entry("Row defects (brighter or darker, 5 %, 4 rows)", Sub()
+                                                                       Dim view As RiBitmapCtl = ActiveView()
+                                                                       Dim lines As List(Of ROILineDefect) = ImageProcess.FindRowDefects(CurrentMeasurement(), TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, 0.05, 4, Rectangle.Empty)
+                                                                       view.ROIArray = DefectRegions(lines)
+                                                                       Report("Row defects", LineReport(lines))
+                                                                   End Sub),
+            Entry("Column defects (brighter or darker, 5 %, 4 columns)", Sub()
+                                                                             Dim view As RiBitmapCtl = ActiveView()
+                                                                             Dim lines As List(Of ROILineDefect) = ImageProcess.FindColDefects(CurrentMeasurement(), TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BothDefects, 0.05, 4, Rectangle.Empty)
+                                                                             view.ROIArray = DefectRegions(lines)
+                                                                             Report("Column defects", LineReport(lines))
+                                                                         End Sub),
+            Entry("Mura (local quadratic fit, 101 x 101)", Sub()
+                                                             Dim name As String = Title()
+                                                             ShowMeasurement(ImageProcess.Mura(CurrentMeasurementF(), TristimType.Luminance, 2, New Size(101, 101), New Size(16, 16)), "Mura of " & name)
+                                                         End Sub),
+            Entry("Colour mura blobs (u'v', 0.01)", Sub()
+                                                        Dim view As RiBitmapCtl = ActiveView()
+                                                        Dim m As MeasurementF = CurrentMeasurementF(), name As String = Title()
+                                                        Dim reference As CIEColor = Nothing
+                                                        Dim colours As List(Of ImageProcess.BlobColorEnum) = Nothing
+                                                        Dim blobs As List(Of DefectBase) = Nothing
+                                                        Dim difference As MeasurementF = ImageProcess.FindColorMuraBlobs(m, New Rectangle(0, 0, m.NbrCols - 1, m.NbrRows - 1), 20, 5, ImageProcess.CIEColorSpace.CIE76uv, Nothing, ImageProcess.ReferenceEnum.Average, reference,
+                                                                                                                        ImageProcess.ColorMuraSpace.CIE76uv, Enumerable.Repeat(0.01F, 8).ToArray(), colours, blobs, 1, 0, 100)
+                                                        view.ROIArray = DefectRegions(blobs)
+                                                        ShowMeasurement(difference, "Colour difference of " & name)
+                                                        Dim numbered As MeasurementF = ImageProcess.MakeBlobMeasurement(blobs, m, ImageProcess.BlobUnitEnum.BlobNumber)
+                                                        If numbered IsNot Nothing Then ShowMeasurement(numbered, "Colour mura blobs of " & name)
+                                                        Report("Colour mura", If(blobs, New List(Of DefectBase)).Count & " colour blobs in " & name & " against u'v' " & reference.u.ToString("F4") & ", " & reference.v.ToString("F4") & ".")
+                                                    End Sub))
+    End Function
+
+    Private Function CorrectionsMenu() As ToolStripMenuItem
+        Return Menu("Corrections",
+            Entry("Histogram equalization", Sub()
+                                                Dim name As String = Title()
+                                                ShowMeasurement(ImageProcess.HistoEqualize(CurrentMeasurement(), TristimType.Both, Rectangle.Empty), "Equalized " & name)
+                                            End Sub),
+            Entry("Gaussian filter (9 x 9, scale 4 pixels)", Sub()
+                                                                 Dim name As String = Title()
+                                                                 ShowMeasurement(New GaussianFilter(New Size(9, 9), New SizeF(4, 4), True) * CurrentMeasurementF(), "Gaussian filtered " & name)
+                                                             End Sub),
+            Entry("Photopic (luminance only)", Sub()
+                                                   Dim name As String = Title()
+                                                   ShowMeasurement(ImageProcess.MakePhotopic(CurrentMeasurement()), "Photopic " & name)
+                                               End Sub),
+            Entry("Colour temperature as a measurement", Sub()
+                                                             Dim name As String = Title()
+                                                             ShowMeasurement(ImageProcess.BuildQuantityMeasurement(CurrentMeasurement(), QuantityEnum.CCT), "CCT of " & name)
+                                                         End Sub),
+            Entry("Colour error against the mean (u'v' ellipse 0.004, 8 x 8 blocks)", Sub()
+                                                                                         Dim m As Measurement = CurrentMeasurement(), name As String = Title()
+                                                                                         Dim errors As RiImage = ImageProcess.CalcColorError(m, New ColorErrorParams(m.GetAverageColor(), 0.004, 0.004, 0, New Size(8, 8), ColorLuminanceDifferenceType.GlobalCLD), Rectangle.Empty)
+                                                                                         ShowMeasurement(New Measurement(Nothing, errors.ImageArray, Nothing, errors.LuminanceScaleFactor), "Colour error of " & name)
+                                                                                     End Sub),
+            Entry("Road illumination from a 20 m screen at 25 m...", Sub()
+                                                                         ' The active measurement taken as the illuminance on a screen 20 m wide, 25 m from the lamp.
+                                                                         Dim screen As Measurement = CurrentMeasurement().Clone()
+                                                                         Dim name As String = Title()
+                                                                         screen.PhotometricTerm = PhotometricTermType.Illuminance
+                                                                         screen.PhotometricUnit = PhotometricUnitType.Illuminance_Lux
+                                                                         screen.DUTDistance = 25
+                                                                         screen.ScaleFactorCol = 20.0F / screen.NbrCols
+                                                                         screen.ScaleFactorRow = screen.ScaleFactorCol
+                                                                    Using dialog As New RoadDialog(-3.5F, 0, 3.5F)
+                                                                        If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+                                                                        ShowMeasurement(ImageProcess.CreateRoadIlluminationMeasurement(screen, dialog.CenterLine, dialog.CenterLine, 0.75, -1, dialog.LeftLine, dialog.RightLine, 100,
+                                                                                        New Size(200, 60), ImageProcess.RoadIlluminationType.Luminance), "Road illumination of " & name)
+                                                                    End Using
+                                                                End Sub))
+    End Function
+
+    ''' <summary>
+    ''' Fills the 3-D iso view with the luminance of every tenth row of a measurement, one line each, and sets its
+    ''' colour legend to the range of the luminance.
+    ''' </summary>
+    Private Shared Sub FillIsoView(ByVal view As Xceed3dIsoControl, ByVal legend As Legend2, ByVal m As MeasurementBase)
+        Dim low, high As Single
+        Dim values(,) As Single = m.BuildQuantityArray(QuantityEnum.Luminance, low, high)
+        low = values.Cast(Of Single)().Min() : high = values.Cast(Of Single)().Max()
+        Dim chart As Xceed.Chart.Core.Chart = If(view.Charts.Count > 0, view.Charts(0), view.Charts.Add())
+        For row As Integer = 0 To m.NbrRows - 1 Step Math.Max(1, m.NbrRows \ 10)
+            Dim line As Xceed.Chart.Core.LineSeries = DirectCast(chart.Series.Add(Xceed.Chart.Core.SeriesType.Line), Xceed.Chart.Core.LineSeries)
+            Dim profile As New List(Of Single)
+            For col As Integer = 0 To m.NbrCols - 1
+                profile.Add(values(col, row))
+            Next
+            line.Values.FillFromEnumerable(profile)
+        Next
+        legend.MinValue = low
+        legend.MaxValue = high
+        legend.Title = "Luminance"
+        legend.RefreshLegend()
+    End Sub
+
+    Private Function WindowsMenu() As ToolStripMenuItem
+        Return Menu("Windows",
+            Entry("Iso plot with isometric analysis", Sub()
+                                                          Dim plot As New IsoPlot2dCtl With {.DBSettings = Settings(), .EnableIsometricAnalysis = True}
+                                                          AddHandler plot.PrintForm, Sub(s, e) PrintWindow(plot.FindForm())
+                                                          Dim m As MeasurementBase = Current()
+                                                          ShowChild(plot, "Iso plot of " & Title())
+                                                          plot.Measurement = m
+                                                      End Sub),
+            Entry("3-D iso view with its colour legend", Sub()
+                                                             Dim m As MeasurementBase = Current()
+                                                             Dim view As New Xceed3dIsoControl With {.Dock = DockStyle.Fill}
+                                                             Dim legend As New Legend2 With {.Dock = DockStyle.Right}
+                                                             Dim panel As New Panel
+                                                             panel.Controls.Add(view)
+                                                             panel.Controls.Add(legend)
+                                                             ShowChild(panel, "3-D iso view of " & Title())
+                                                             FillIsoView(view, legend, m)
+                                                             view.Refresh()
+                                                         End Sub),
+            Entry("Vertical film strip of the open measurements", Sub()
+                                                                      Dim strip As New VFilmStrip
+                                                                      Dim children() As Form = Nothing
+                                                                      Dim fill As Action = Sub()
+                                                                                               children = MdiChildren
+                                                                                               strip.Clear()
+                                                                                               For i As Integer = 0 To children.Length - 1
+                                                                                                   For Each view As RiBitmapCtl In children(i).Controls.OfType(Of RiBitmapCtl)()
+                                                                                                       If view.Measurement Is Nothing Then Continue For
+                                                                                                       Dim gray(,) As Byte = Nothing
+                                                                                                       strip.Add(view.Measurement.CreateBitmapTrueColor(MeasurementBase.TransformMethod.sRGB_D65, {1, 1, 1}, False, 1, False, gray), children(i).Text, i + 1)
+                                                                                                   Next
+                                                                                               Next
+                                                                                           End Sub
+                                                                      fill()
+                                                                      AddHandler strip.ReloadRequested, Sub(s, e) fill()
+                                                                      AddHandler strip.ImageDoubleClicked, Sub(s, e) children(CInt(e.Tag) - 1).Activate()
+                                                                      ShowChild(strip, "Film strip").Size = New Size(200, 600)
+                                                                  End Sub),
+            Entry("Window tabs", Sub()
+                                     If Controls.OfType(Of MDITabstrip)().Any() Then Return
+                                     Controls.Add(New MDITabstrip With {.ShowOnlyMaximized = False, .NbrTabsForVisible = 1, .Dock = DockStyle.Top})
+                                     If ActiveMdiChild IsNot Nothing Then ActiveMdiChild.Activate()
+                                 End Sub),
+            Entry("Download a file...", Sub()
+                                            Dim source As String = OpenFile("Any file (*.*)|*.*")
+                                            Dim target As String = SaveFile("Any file (*.*)|*.*")
+                                            Using form As New DownloadingFileForm("Downloading " & Path.GetFileName(source), New Uri(source).AbsoluteUri, target, 0, "Download", False)
+                                                form.ShowDialog(Me)
+                                                Report("Download", If(form.DownloadedOK, "Downloaded to " & target & " (" & New FileInfo(target).Length & " bytes).", "Not downloaded."))
+                                            End Using
+                                        End Sub),
+            Entry("Message with a link to a web page", Sub()
+                                                           Dim readme As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "README.md"))
+                                                           Using box As New MessageBoxWithClickableLinkToWebPage("The libraries, the start and their stand-ins are described in the README." & vbNewLine &
+                                                                                                                 "SybeRio " & GetType(Measurement).Assembly.GetName().Version.ToString(), "About the libraries", New Uri(readme).AbsoluteUri)
+                                                               box.ShowDialog(Me)
+                                                           End Using
+                                                       End Sub))
+    End Function
+
+    Private Function MaintenanceMenu() As ToolStripMenuItem
+        Return Menu("Maintenance",
+            Entry("Compact and repair the settings database", Sub() CommonFunctions.CompactAndRepairCEDatabase(Settings().Database)),
+            Entry("Compact and repair an Access database...", Sub() CommonFunctions.CompactAndRepairDatabase(OpenFile("Access database (*.mdb)|*.mdb"))),
+            Entry("Update and convert an Access measurement database...", Sub()
+                                                                              Dim source As String = OpenFile("Access database (*.mdb)|*.mdb")
+                                                                              CommonFunctions.UpdateAndConvertDatabaseToSqlCE(RiOleDbEngine.OleDbType.Measurement, source, "|DataDirectory|\" & Path.GetFileNameWithoutExtension(source) & ".sdf")
+                                                                          End Sub),
+            Entry("Convert a database to Access...", Sub()
+                                                         Dim source As String = OpenFile("Database (*.sdf)|*.sdf")
+                                                         CommonFunctions.ConvertDatabaseToOLE(source, "", "", "", Path.ChangeExtension(source, ".mdb"))
+                                                     End Sub))
+    End Function
+
+#End Region
+
 #Region "TelriLor"
 
     Private Function Engine() As TelriLor.PMEngine
@@ -518,37 +770,117 @@ Public Class MainForm
         Return calibration
     End Function
 
+    ''' <summary>The ID of the latest measurement of the engine's measurement database.</summary>
+    Private Function LatestMeasurementID() As Integer
+        Dim list(-1) As TelriLor.ListItem
+        Engine().GetMeasurementList(list, False)
+        If list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement.")
+        Return list.Max(Function(item) CInt(item.Item))
+    End Function
+
     Private Function CurrentPMMeasurement() As TelriLor.PMMeasurement
         Dim m As Measurement = CurrentMeasurement()
         If TypeOf m Is TelriLor.PMMeasurement Then Return DirectCast(m, TelriLor.PMMeasurement)
-        Return New TelriLor.PMMeasurement(m)
+        ' The window keeps the converted measurement, so its information and database ID stay with it.
+        Dim converted As New TelriLor.PMMeasurement(m)
+        ActiveView().Measurement = converted
+        Return converted
     End Function
+
+    ''' <summary>The current measurement as a PMMeasurement made from its image, whose intensity table is the image's.</summary>
+    Private Function IntensityMeasurement() As TelriLor.PMMeasurement
+        Return New TelriLor.PMMeasurement(CurrentMeasurement())
+    End Function
+
+    ''' <summary>
+    ''' Combines the active window's measurement with the first other open measurement window's (active op other) and
+    ''' shows the result.
+    ''' </summary>
+    Private Sub Combine(ByVal name As String, ByVal operation As Func(Of TelriLor.PMMeasurement, TelriLor.PMMeasurement, TelriLor.PMMeasurement))
+        Dim first As TelriLor.PMMeasurement = IntensityMeasurement()
+        Dim other As RiBitmapCtl = MdiChildren.Where(Function(child) child IsNot ActiveMdiChild).SelectMany(Function(child) child.Controls.OfType(Of RiBitmapCtl)()).FirstOrDefault(Function(view) view.Measurement IsNot Nothing)
+        If other Is Nothing Then Throw New InvalidOperationException("Open a second measurement window.")
+        Dim second As MeasurementBase = other.Measurement
+        If TypeOf second Is MeasurementF Then second = New Measurement(DirectCast(second, MeasurementF), 0)
+        ShowMeasurement(operation(first, New TelriLor.PMMeasurement(DirectCast(second, Measurement))), name & " of " & Title() & " and " & other.FindForm().Text)
+    End Sub
+
+    ''' <summary>
+    ''' The ECE R20 passing-beam points fitted to the current measurement, taken at its distance (the headlamp setting is
+    ''' set to it), written to the POI database and evaluated on the measurement: each point's value and limits, pass or fail.
+    ''' </summary>
+    Private Sub EvaluateECEPoints()
+        Dim m As MeasurementBase = Current()
+        Settings().SaveSetting("ECERegulation", "RH_DUTDistance_mm", (m.DUTDistance * 1000).ToString(Globalization.CultureInfo.InvariantCulture))
+        Dim eceSet As POISet = Nothing
+        TelriLor.ECERegPassingBeam.adjustECERegPOISetSimple(eceSet, m, TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
+            TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow, 0.065F * m.DUTDistance / 25)
+        eceSet.POISetDescription = "ECE R20 passing beam"
+        Points().WritePOISet(eceSet)
+        ShowLines(eceSet.POIs.Where(Function(point) point.EvaluationTypes(0).ScalarUnits = Limit_Scalar_Units.Lux).Select(Function(point)
+                      Dim result As EvaluationClass = point.GetEvaluations(m)(0)
+                      Return point.Description & vbTab & result.Value.ToString("G5") & " lx" & vbTab & "min " & result.EvaluationCriteria.Minimum & ", max " & result.EvaluationCriteria.Maximum & vbTab & If(result.Passing, "pass", "FAIL")
+                  End Function).ToList(), "ECE R20 points of " & Title())
+    End Sub
+
+    ''' <summary>Chooses the goniometer type of the measurement setup (and of the engine when it runs).</summary>
+    Private Sub ChooseGoniometerType()
+        Using form As New Form With {.Text = "Goniometer type", .FormBorderStyle = FormBorderStyle.FixedDialog, .ClientSize = New Size(250, 44)}
+            Dim types As New ComboBox With {.Name = "GoniometerTypeComboBox", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(10, 10)}
+            TelriLor.PMEngineFunctions.LoadGoniometerTypeComboBox(types)
+            types.SelectedItem = mSetup.GoniometerType.ToString()
+            Dim ok As New Button With {.Name = "OKButton", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(160, 9)}
+            form.Controls.AddRange({types, ok})
+            form.AcceptButton = ok
+            If form.ShowDialog(Me) <> DialogResult.OK OrElse types.SelectedItem Is Nothing Then Return
+            mSetup.GoniometerType = CType([Enum].Parse(GetType(GoniometerType), CStr(types.SelectedItem)), GoniometerType)
+            If mEngine IsNot Nothing Then mEngine.GoniometerType = mSetup.GoniometerType
+            Report("Goniometer type", "Goniometer type " & mSetup.GoniometerType.ToString() & ".")
+        End Using
+    End Sub
 
     Private Function TelriLorMenu() As ToolStripMenuItem
         Return Menu("TelriLor",
             Entry("Start the engine", Sub()
+                                          Settings()
                                           mEngine = New TelriLor.PMEngine()
-                                          Dim camera As Integer = mEngine.InitializeCamera()
-                                          Dim serial As String = TelriLor.CameraInformationCls.GetInstance().CameraSerialNumber
-                                          If Not String.IsNullOrEmpty(serial) Then mEngine.SetCalibrationDatabase(CommonFunctions.CalDataFolder() & "\" & CommonFunctions.BuildCalibrationDBName(serial))
-                                          Dim check As New STYClass With {.EngineSTYSetting = EngineLicence(), .CameraDBSerialNbr = CameraSerialNumber()}
-                                          Report("Engine", "Camera " & TelriLor.CameraInformationCls.GetInstance().CameraDescription & ", serial " & serial & " (initialize: " & camera & ")." & vbCrLf & LicenceState(check.IsSecurityOK(Settings())))
+                                          Dim result As Integer = mEngine.InitializeCamera()
+                                          mSetup = mEngine.MeasurementSetup
+                                          Dim camera As TelriLor.CameraInformationCls = mEngine.CameraInformation
+                                          Report("Engine", "Camera " & camera.CameraDescription & ", serial " & camera.CameraSerialNumber & vbCrLf & "Calibration database " & mEngine.CalibrationDatabaseName & vbCrLf &
+                                                 If(result = 0, "Licensed: the camera is ready.", LicenceState(result) & " The camera stays closed: the engine's camera jobs refuse."))
                                       End Sub),
             Entry("Shut down the engine", Sub()
                                               Engine().Shutdown()
                                               mEngine = Nothing
                                           End Sub),
+            Entry("Open calibration database...", Sub() Engine().SetCalibrationDatabase(OpenFile("Calibration database (*.calx;*.mdb)|*.calx;*.mdb"))),
+            Entry("Compact the calibration database", Sub() Engine().CompactAndRepairCalibrationDatabase()),
             Menu("Camera",
                 Entry("Camera...", Sub() TelriLor.UI.Forms.CameraDialog.ShowFavoriteCameraDialog(TelriLor.CameraInformationCls.GetInstance())),
                 Entry("Camera settings...", Sub() TelriLor.CameraInformationCls.GetInstance().ShowCameraSettingsDialog()),
                 Entry("Camera maintenance", Sub() TelriLor.CameraInformationCls.ShowCameraMaintenanceViewer()),
                 Entry("Filter shift adjustment", Sub() TelriLor.CameraInformationCls.GetInstance().ShowFilterShiftAdjustTool(mSetup)),
-                Entry("Initialize the spectrometer", Sub() Engine().InitializeSpectrometer()),
+                Entry("Initialize the spectrometer", Sub()
+                                                         Engine().InitializeSpectrometer()
+                                                         mSetup.SpectrometerMeasurementSetup = New MelbeviaImaging.Spectrometer.SpectrometerMeasurementSetup
+                                                         Report("Spectrometer", Engine().Spectrometer.Name & ": measurements now take its spectrum too.")
+                                                     End Sub),
                 Entry("Spectrometer setup...", Sub()
                                                    Using form As New TelriLor.SpectrometerSetupForm(TelriLor.CameraInformationCls.GetInstance().SpectrometerName)
                                                        form.ShowDialog(Me)
                                                    End Using
-                                               End Sub)),
+                                               End Sub),
+                Entry("Spectrometer exposure", Sub() Report("Spectrometer exposure", Engine().SpectrometerExposureAdjust(mSetup.SpectrometerMeasurementSetup).ToString("F2") & " ms")),
+                Entry("Spectrometer calibration (standard lamp)", Sub()
+                                                                       Engine().SpectrometerCalibration()
+                                                                       Report("Spectrometer calibration", "Calibrated on the standard lamp (illuminant A).")
+                                                                   End Sub),
+                Entry("Load a spectrometer calibration file...", Sub()
+                                                                      Dim file As String = OpenFile("Spectral distribution (*.txt;*.spd)|*.txt;*.spd|All files|*.*")
+                                                                      Engine().LoadSpectrometerCalibrationFile(file)
+                                                                      Report("Spectrometer calibration", "Calibration loaded from " & file & ".")
+                                                                  End Sub)),
             Menu("Measure",
                 Entry("Photometer setup...", Sub()
                                                  Using form As New TelriLor.PhotometerSetupForm(mSetup)
@@ -561,36 +893,83 @@ Public Class MainForm
                                           mSetup.SubFrameRegion = region
                                       End Sub),
                 Entry("Focus mode", Sub() Engine().ShowFocusModeForm(mSetup)),
+                Entry("Focus mode (cross-section, gradient, points, 2 x 2)", Sub() Engine().ShowFocusModeForm(mSetup, True, True, True, New Size(2, 2))),
                 Entry("Adjust exposure...", Sub() Engine().ShowAdjustExposureForm(mSetup)),
                 Entry("Auto exposure", Sub()
                                            Dim results() As TelriLor.CameraInformationCls.AdjustExposureResult = Nothing
-                                           Report("Auto exposure", If(Engine().AutoAdjustExposure(mSetup, results), "Exposure adjusted.", "Exposure not adjusted."))
+                                           Dim adjusted As Boolean = Engine().AutoAdjustExposure(mSetup, results)
+                                           Report("Auto exposure", If(adjusted, "Exposure adjusted: ", "Exposure not adjusted: ") &
+                                                  String.Join(", ", Enumerable.Range(0, results.Length).Where(Function(i) mSetup(i)).Select(Function(i) "filter " & (i + 1) & " " & mSetup.ExposureTime(i).ToString("F1") & " ms (" & results(i).ToString() & ")")))
                                        End Sub),
                 Entry("Take a measurement", Sub()
                                                 Dim m As TelriLor.PMMeasurement = Engine().TakeMeasurement(mSetup, "Measurement " & Now.ToString("g"), 0, 0, Environment.UserName, "")
                                                 If m Is Nothing Then Throw New InvalidOperationException("The engine returned no measurement.")
                                                 ShowMeasurement(m, m.Description)
                                             End Sub),
+                Entry("Spectrum of the measurement", Sub()
+                                                         Dim spectrum As SpectrometerMeasurement = CurrentPMMeasurement().SpectrometerMeasurement
+                                                         If spectrum Is Nothing Then Throw New InvalidOperationException("The measurement holds no spectrum: initialize the spectrometer before measuring.")
+                                                         Dim graph As New SpectrometerGraph With {.DBSettings = Settings()}
+                                                         ShowChild(graph, "Spectrum of " & Title())
+                                                         graph.Measurement = spectrum
+                                                         graph.GenerateGraph()
+                                                     End Sub),
                 Entry("Measurement information...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Engine())),
-                Entry("Save the measurement setup", Sub() Engine().WriteMeasurementSetuptoDatabase(mSetup))),
+                Entry("Measurement operations...", Sub()
+                                                       Engine().ShowMeasurementOperationsForm(CurrentPMMeasurement(), True, Settings())
+                                                       If Engine().CurrentMeasurement IsNot Nothing AndAlso Engine().CurrentMeasurement IsNot Current() Then ShowMeasurement(Engine().CurrentMeasurement, "Result of " & Title())
+                                                   End Sub),
+                Entry("Define points of interest...", Sub() Engine().ShowDefinePointsofInterestDialog(CurrentPMMeasurement())),
+                Entry("Save the measurement setup", Sub()
+                                                        Engine().WriteMeasurementSetuptoDatabase(mSetup)
+                                                        Report("Measurement setup", "Saved as measurement setup " & mSetup.MeasurementSetupID & ".")
+                                                    End Sub),
+                Entry("Measurement setups", Sub()
+                                                Dim list(-1) As TelriLor.ListItem
+                                                Engine().GetMeasurementSetupList(list)
+                                                ShowLines(list.Select(Function(item) CStr(item.Item) & vbTab & item.Label), "Measurement setups in " & Engine().MeasurementDatabaseName)
+                                            End Sub),
+                Entry("Read the latest measurement setup", Sub()
+                                                               Dim list(-1) As TelriLor.ListItem
+                                                               Engine().GetMeasurementSetupList(list)
+                                                               If list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement setup.")
+                                                               mSetup = Engine().ReadMeasurementSetupfromDatabase(list.Max(Function(item) CInt(item.Item)))
+                                                               Report("Measurement setup", "Measuring with setup " & mSetup.MeasurementSetupID & " '" & mSetup.Description & "'.")
+                                                           End Sub),
+                Entry("Delete the measurement setup", Sub() Engine().DeleteMeasurementSetup(mSetup.MeasurementSetupID))),
             Menu("Measurement database",
                 Entry("New measurement database...", Sub() Report("Measurement database", If(Engine().CreateNewMeasurementDatabase(SaveFile("Measurement database (*.pmx)|*.pmx")), "Created.", "Not created."))),
-                Entry("Open measurement database...", Sub() Engine().MeasurementDatabaseName = OpenFile("Measurement database (*.pmx)|*.pmx")),
+                Entry("Open measurement database...", Sub() Engine().MeasurementDatabaseName = OpenFile("Measurement database (*.pmx;*.mdb)|*.pmx;*.mdb")),
                 Entry("List the measurements", Sub()
                                                    Dim list(-1) As TelriLor.ListItem
                                                    Engine().GetMeasurementList(list, True, True, True)
-                                                   ShowLines(If(list, {}).Select(Function(item) item.ToString()), "Measurements in " & Engine().MeasurementDatabaseName)
+                                                   ShowLines(If(list, {}).Select(Function(item) CStr(item.Item) & vbTab & item.ToString()), "Measurements in " & Engine().MeasurementDatabaseName)
                                                End Sub),
+                Entry("Measurement table", Sub()
+                                               Dim grid As New DataGridView With {.DataSource = Engine().MeasurementListDataSet().Measurement}
+                                               ShowChild(grid, "Measurement table of " & Engine().MeasurementDatabaseName)
+                                           End Sub),
+                Entry("Save the measurement table", Sub() Engine().UpdateMeasurementTableAdapter()),
                 Entry("Read the latest measurement", Sub()
-                                                         Dim list(-1) As TelriLor.ListItem
-                                                         Engine().GetMeasurementList(list, False)
-                                                         If list Is Nothing OrElse list.Length = 0 Then Throw New InvalidOperationException("The measurement database holds no measurement.")
-                                                         Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementfromDatabase(list.Max(Function(item) CInt(item.Item)))
+                                                         Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementfromDatabase(LatestMeasurementID())
                                                          ShowMeasurement(m, m.Description)
                                                      End Sub),
-                Entry("Write the measurement to the database", Sub() Engine().WriteMeasurementToDatabase(CurrentPMMeasurement(), False)),
+                Entry("Information of the latest measurement", Sub()
+                                                                   Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementInfofromDatabase(LatestMeasurementID())
+                                                                   Report("Measurement " & m.DatabaseID, m.Name & vbCrLf & "Taken " & m.MeasurementDateTime.ToString("g") & " by " & m.Technician & vbCrLf &
+                                                                          "Setup " & m.MeasurementSetupDescription & ", model " & m.ModelNumber & vbCrLf & "Notes " & m.Notes)
+                                                               End Sub),
+                Entry("Read a measurement by description...", Sub()
+                                                                  Dim m As TelriLor.PMMeasurement = Engine().ReadMeasurementByDescription(InputBox("Description", "Read a measurement by description"))
+                                                                  If m Is Nothing Then Throw New InvalidOperationException("No measurement has that description.")
+                                                                  ShowMeasurement(m, m.Description)
+                                                              End Sub),
+                Entry("Write the measurement to the database", Sub()
+                                                                   Engine().WriteMeasurementToDatabase(CurrentPMMeasurement(), False)
+                                                                   Report("Measurement database", "Written as measurement " & LatestMeasurementID() & ".")
+                                                               End Sub),
                 Entry("Delete the measurement from the database", Sub() Report("Delete", If(Engine().DeleteMeasurement(Current().DatabaseID), "Deleted.", "Not deleted."))),
-                Entry("Copy the measurement to another database...", Sub() Engine().CopyMeasurementToDB(CurrentPMMeasurement(), OpenFile("Measurement database (*.pmx)|*.pmx"))),
+                Entry("Copy the measurement to another database...", Sub() Engine().CopyMeasurementToDB(CurrentPMMeasurement(), SaveFile("Measurement database (*.pmx)|*.pmx"))),
                 Entry("Export measurement data...", Sub()
                                                         Dim list(-1) As TelriLor.ListItem
                                                         Engine().GetMeasurementList(list, False)
@@ -620,19 +999,32 @@ Public Class MainForm
                                             Dim form As New TelriLor.MoireAnalysisForm(CurrentMeasurementF(), Settings()) With {.MdiParent = Me}
                                             form.Show()
                                         End Sub),
-                Entry("ECE R20 passing-beam points", Sub()
-                                                         Dim eceSet As SybeRio.POISet = New TelriLor.ECERegPassingBeam().getECERegPOISet(Current(), TelriLor.ECERegPassingBeam.ECERegHeadLampClass.classA,
-                                                             TelriLor.ECERegPassingBeam.ECERegulationType.ECEReg20RightHandTraffic, TelriLor.ECERegPassingBeam.ECEPatternType.Elbow)
-                                                         Points().WritePOISet(eceSet)
-                                                         Report("ECE R20", eceSet.POIs.Count & " test points written as the POI set '" & eceSet.POISetDescription & "'.")
-                                                     End Sub),
-                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(CurrentPMMeasurement(), 0).ToString("G5"))),
+                Entry("ECE R20 passing-beam points", AddressOf EvaluateECEPoints),
+                Entry("Total luminous flux", Sub() Report("Total flux", TelriLor.PMEngineFunctions.TotalIntegratedFlux(IntensityMeasurement(), 0).ToString("G5") & " lm")),
+                Entry("Threshold area (intensity at least half the maximum)", Sub()
+                                                                                   Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                                                   Dim half As Single = m.IZ.Cast(Of Single)().Max() / 2
+                                                                                   Report("Threshold area", TelriLor.PMEngineFunctions.ThresholdArea(m, half).ToString("G5") & " sr where the intensity is at least " & half.ToString("G5") & " cd.")
+                                                                               End Sub),
                 Entry("Write an IES file", Sub()
                                                Dim parameters As New TelriLor.IESParams With {.TestReportNbr = "1", .Manufacturer = "Start", .LuminaireCatNbr = "L1",
                                                                                            .LuminaireDescript = Title(), .LampCatNbr = "B1", .LampDescript = "Lamp"}
-                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(CurrentPMMeasurement(), parameters)
-                                               Report("IES file", "Written: RI-L1_B1.ies in " & Environment.CurrentDirectory)
-                                           End Sub)))
+                                               Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                               TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(m, parameters)
+                                               Report("IES file", "Written: " & Path.GetFullPath("RI-L1_B1.ies") & " (" & m.NumberOfVerticalAngles & " intensities of the plane at azimuth 0, " & m.IZ(0, 0).ToString("G5") & " cd on the axis).")
+                                           End Sub),
+                Entry("Crop to the middle half", Sub()
+                                                     Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
+                                                     ShowMeasurement(m.CropOut(New Rectangle(m.NbrCols \ 4, m.NbrRows \ 4, m.NbrCols \ 2, m.NbrRows \ 2)), "Cropped " & Title())
+                                                 End Sub),
+                Entry("Threshold at 50 % of the maximum", Sub() ShowMeasurement(IntensityMeasurement().Threshold(50, ImageProcess.ThresholdMethod.PercentOfMax, Rectangle.Empty), "Threshold of " & Title())),
+                Menu("Combine with the other open measurement",
+                    Entry("Difference", Sub() Combine("Difference", Function(a, b) a - b)),
+                    Entry("Sum", Sub() Combine("Sum", Function(a, b) a + b)),
+                    Entry("Product", Sub() Combine("Product", Function(a, b) a * b)),
+                    Entry("Ratio", Sub() Combine("Ratio", Function(a, b) a / b))),
+                Entry("Measurement information, owned by the main window...", Sub() CurrentPMMeasurement().ShowMeasurementInformationForm(Me, Engine())),
+                Entry("Goniometer type...", AddressOf ChooseGoniometerType)))
     End Function
 
 #End Region
@@ -642,19 +1034,24 @@ Public Class MainForm
     Private Function RayGeneratorMenu() As ToolStripMenuItem
         Dim writers As ToolStripMenuItem = Menu("Write ray file")
         For Each format As RayGenerator.RayWriterBase.RayFormatEnum In [Enum].GetValues(GetType(RayGenerator.RayWriterBase.RayFormatEnum))
-            Dim writer As RayGenerator.RayWriterBase = RayWriter(format)
-            If writer Is Nothing Then Continue For
-            writers.DropDownItems.Add(Entry(format.ToString() & "...", Sub() WriteRays(RayWriter(format))))
+            writers.DropDownItems.Add(Entry(format.ToString() & "...", Sub() WriteRays(RayGenerator.RayWriterMultiple.getRayWriter(format))))
         Next
         Return Menu("RayGenerator",
             Entry("Open a source model...", Sub()
                                                 Dim file As String = OpenFile("Source model (*.rsm)|*.rsm")
-                                                mRayEngine = New RayGenerator.RayEngine()
-                                                mRayEngine.RSMOpenAndConnect(file, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & file))
-                                                Report("Source model", file & ": " & mRayEngine.NumberOfMeasurements & " measurements, flux " & mRayEngine.MeasuredFlux)
+                                                Dim engine As New RayGenerator.RayEngine()
+                                                engine.RSMOpenAndConnect(file, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & file))
+                                                mRayEngine = engine
+                                                ' the host's source generator hands the open model on (illuminance on a plane)
+                                                SourceGenerator.SourceModelFileName = file
+                                                Report("Source model", file & ": " & engine.NumberOfMeasurements & " measurements, flux " & engine.MeasuredFlux.ToString("0.###") &
+                                                       " lm (rated " & engine.RatedFlux & " lm), " & engine.MachineType.ToString() & ", scanned " & engine.DateScanned.ToString("yyyy-MM-dd") &
+                                                       ", spectra: " & If(engine.SpectralDataIncluded, "yes, dominant wavelength " & engine.DominantWavelength & " nm", "no") &
+                                                       ", largest image " & engine.MaxImageSize.Width & " x " & engine.MaxImageSize.Height & ", inclinations to " & engine.MaxMeasuredInclinationAngle & " degrees")
                                             End Sub),
             Entry("Generate 10000 rays", Sub() GenerateRays(10000)),
             writers,
+            Entry("Write several ray files (10000 and 1000 rays, every format)...", AddressOf WriteSeveralRayFiles),
             Entry("Spectrum of the source model", Sub()
                                                       Dim spectrum As SpectrometerMeasurement = SourceEngine().GetIntegratedSPD()
                                                       If spectrum Is Nothing Then Throw New InvalidOperationException("The source model gave no spectrum.")
@@ -697,7 +1094,16 @@ Public Class MainForm
         Dim engine As RayGenerator.RayEngine = SourceEngine()
         engine.NbrOfRaysToGenerate = count
         engine.RayColorType = RayGenerator.RayEngine.RayColorTypeEnum.TrisY
+        ' The engine says why it generates nothing (the licence check) through its status.
+        Dim said As String = Nothing
+        Dim listen As RayGenerator.RayEngine.StatusUpdateEventHandler = Sub(sender, message) said = message
+        AddHandler engine.StatusUpdate, listen
         Dim expected As Long = engine.InitializeRaySet()
+        RemoveHandler engine.StatusUpdate, listen
+        If expected = 0 Then
+            Report("Rays", If(said, "The source model gives no rays."))
+            Return
+        End If
         Dim status As New RayGenerator.StatusForm
         status.Show(Me)
         mRaySetFile = Path.Combine(Path.GetTempPath(), "Start_rays.bin")
@@ -720,29 +1126,24 @@ Public Class MainForm
         Report("Rays", generated & " of " & count & " rays generated (expected " & expected & ").")
     End Sub
 
-    Private Shared Function RayWriter(ByVal format As RayGenerator.RayWriterBase.RayFormatEnum) As RayGenerator.RayWriterBase
-        Select Case format
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ASCII : Return New RayGenerator.RayWriterGenericASCII
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ALVANOR : Return New RayGenerator.RayWriterALVANOR
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightTools : Return New RayGenerator.RayWriterLightTools
-            Case RayGenerator.RayWriterBase.RayFormatEnum.TracePro : Return New RayGenerator.RayWriterTracePro
-            Case RayGenerator.RayWriterBase.RayFormatEnum.ASAP : Return New RayGenerator.RayWriterASAP
-            Case RayGenerator.RayWriterBase.RayFormatEnum.OptiCAD : Return New RayGenerator.RayWriterOptiCad
-            Case RayGenerator.RayWriterBase.RayFormatEnum.TraceProBinary : Return New RayGenerator.RayWriterTraceProBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LUCID : Return New RayGenerator.RayWriterLucid
-            Case RayGenerator.RayWriterBase.RayFormatEnum.BinaryIntegerWindows : Return New RayGenerator.RayWriterBinaryIntegerWindows
-            Case RayGenerator.RayWriterBase.RayFormatEnum.SIMULUX : Return New RayGenerator.RayWriterSimulux
-            Case RayGenerator.RayWriterBase.RayFormatEnum.FRED : Return New RayGenerator.RayWriterFRED
-            Case RayGenerator.RayWriterBase.RayFormatEnum.OPTIS : Return New RayGenerator.RayWriterOPTIS
-            Case RayGenerator.RayWriterBase.RayFormatEnum.SPECTER : Return New RayGenerator.RayWriterSpecter
-            Case RayGenerator.RayWriterBase.RayFormatEnum.PHOTOPIA : Return New RayGenerator.RayWriterPhotopia
-            Case RayGenerator.RayWriterBase.RayFormatEnum.Integra : Return New RayGenerator.RayWriterIntegra
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightToolsBinary : Return New RayGenerator.RayWriterLightToolsBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.GenericBinary : Return New RayGenerator.RayWriterGenericBinary
-            Case RayGenerator.RayWriterBase.RayFormatEnum.LightTools62 : Return New RayGenerator.RayWriterLightTools62
-        End Select
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' RayWriterMultiple generates 10000 rays from the open source model on its own engine and writes them, and every
+    ''' tenth of them, in every format, as base_count_format.extension.
+    ''' </summary>
+    Private Sub WriteSeveralRayFiles()
+        Dim model As String = SourceEngine().RSM_FileName
+        Dim baseName As String = SaveFile("Base name of the ray files (*.*)|*.*")
+        Dim formats As New List(Of RayGenerator.RayWriterBase.RayFormatEnum)([Enum].GetValues(GetType(RayGenerator.RayWriterBase.RayFormatEnum)).Cast(Of RayGenerator.RayWriterBase.RayFormatEnum))
+        Dim multiple As New RayGenerator.RayWriterMultiple(Path.Combine(Path.GetDirectoryName(baseName), Path.GetFileNameWithoutExtension(baseName)),
+                                                           New List(Of Integer) From {10000, 1000}, formats, RayGenerator.RayEngine.RayColorTypeEnum.TrisY)
+        multiple.RayEngine.RSMOpenAndConnect(model, New System.Data.SqlServerCe.SqlCeConnection("Max Database Size=4090;Data Source=" & model))
+        Dim engineStatus As String = ""
+        AddHandler multiple.RayEngine.StatusUpdate, Sub(sender As Object, message As String) engineStatus = " " & message
+        Dim result As RayGenerator.RayWriterMultiple.eReturnVals = multiple.WriteRayFiles()
+        Report("Ray files", If(result = RayGenerator.RayWriterMultiple.eReturnVals.RV_Success,
+                               "Written: " & formats.Count & " formats at 10000 and 1000 rays, " & Path.GetFileNameWithoutExtension(baseName) & "_<count>_<format>.* in " & Path.GetDirectoryName(baseName),
+                               "Not completed (" & result.ToString() & ")." & engineStatus))
+    End Sub
 
     ''' <summary>Writes the generated ray set through a ray writer, the status form showing the progress.</summary>
     Private Sub WriteRays(ByVal writer As RayGenerator.RayWriterBase)
