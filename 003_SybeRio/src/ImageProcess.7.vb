@@ -395,31 +395,52 @@ Partial Public Class ImageProcess
 
     Public Shared Function FindDarkNeighborDefects(ByVal Measurement As Measurement, ByVal LvThresholdValue As Single, ByVal TristimType As MeasurementBase.TristimlusType) As List(Of ROIDefect)
         Dim PhotometricConvFactor As Single = UOM.GetPhotometricConversionFactor(Measurement.SpectralResponse, Measurement.PhotometricTerm, Measurement.PhotometricUnit)
-        ' Converts the photometric threshold into raw plane counts, e.g. 50 / (0.01 * 1.0) = 5000.
-        ' The quotient must fit in a Short or CShort raises OverflowException. A zero scale or
-        ' conversion factor makes it infinite and raises the same. This runs before the plane
-        ' check below, so it can throw even when the plane is missing.
-        Dim ThresholdValue As Short = CShort(LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor))
+        ' Converts the photometric threshold into raw plane counts, e.g. 50 / (0.01 * 1.0) = 5000,
+        ' at most Short.MaxValue: a picture's small scale factor gives far more counts than a Short holds.
+        Dim ThresholdValue As Short = CShort(Math.Min(Short.MaxValue, LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor)))
 
         Dim ImageArray(,) As Short = Measurement.GetTristimulusArray(TristimType)
         ' Callers get Nothing, not an empty list, when the measurement has no such plane.
         If ImageArray Is Nothing Then Return Nothing
 
-        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetDarkNeighborDefectList(ImageArray, ThresholdValue, TristimType)
+        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetDarkNeighborDefectList(NeighborContrast(ImageArray, -1), -ThresholdValue, TristimType)
         Return MakeROIDefectListFromDefectList(DefectList, Measurement)
     End Function
 
     Public Shared Function FindBrightNeighborDefects(ByVal Measurement As Measurement, ByVal LvThresholdValue As Single, ByVal TristimType As MeasurementBase.TristimlusType) As List(Of ROIDefect)
         Dim PhotometricConvFactor As Single = UOM.GetPhotometricConversionFactor(Measurement.SpectralResponse, Measurement.PhotometricTerm, Measurement.PhotometricUnit)
-        Dim ThresholdValue As Short = CShort(LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor))
+        Dim ThresholdValue As Short = CShort(Math.Min(Short.MaxValue, LvThresholdValue / (Measurement.TrisScaleFactor * PhotometricConvFactor)))
 
         Dim ImageArray(,) As Short = Measurement.GetTristimulusArray(TristimType)
         ' Callers get Nothing, not an empty list, when the measurement has no such plane.
         If ImageArray Is Nothing Then Return Nothing
 
-        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetBrightNeighborDefectList(ImageArray, ThresholdValue, TristimType)
+        Dim DefectList As List(Of Defect) = ImageProcessUnSafe.GetBrightNeighborDefectList(NeighborContrast(ImageArray, 1), ThresholdValue, TristimType)
 
         Return MakeROIDefectListFromDefectList(DefectList, Measurement)
+    End Function
+
+    ''' <summary>
+    ''' How far each pixel stands out from all of its eight neighbours (those inside the image): for
+    ''' Sign 1 its value less the brightest neighbour's, for Sign -1 its value less the darkest
+    ''' neighbour's, within the Short range. The neighbour defect searches group the pixels where this
+    ''' passes the threshold, so a pixel defect is found and a dot, an edge or a ripple is not.
+    ''' </summary>
+    Private Shared Function NeighborContrast(ByVal ImageArray(,) As Short, ByVal Sign As Integer) As Short(,)
+        Dim LastCol As Integer = ImageArray.GetUpperBound(0), LastRow As Integer = ImageArray.GetUpperBound(1)
+        Dim Contrast(LastCol, LastRow) As Short
+        For y As Integer = 0 To LastRow
+            For x As Integer = 0 To LastCol
+                Dim Least As Integer = Integer.MaxValue
+                For yy As Integer = Math.Max(0, y - 1) To Math.Min(LastRow, y + 1)
+                    For xx As Integer = Math.Max(0, x - 1) To Math.Min(LastCol, x + 1)
+                        If xx <> x Or yy <> y Then Least = Math.Min(Least, Sign * (CInt(ImageArray(x, y)) - ImageArray(xx, yy)))
+                    Next
+                Next
+                If Least < Integer.MaxValue Then Contrast(x, y) = CShort(Sign * Math.Max(-Short.MaxValue, Math.Min(CInt(Short.MaxValue), Least)))
+            Next
+        Next
+        Return Contrast
     End Function
 
     ''' <summary>
