@@ -339,7 +339,6 @@ Namespace Calibration
                     row("pmttffID") = CalibrationID
                     row("pmtcfID") = image.FilterPosition
                     row("pmndfID") = image.FilterPositionND
-                    row("BitmapID") = CalibrationID * 1000 + table.Rows.Count
                     row("BackgroundCalibrationID") = 0
                     row("pmrtID") = 0
                     row("FocusScore") = 0.0

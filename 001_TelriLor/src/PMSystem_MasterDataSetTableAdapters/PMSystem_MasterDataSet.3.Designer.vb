@@ -96,7 +96,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
             Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
-            SetUpAdapter(Me._adapter, Me.Connection, "MultiPointCal", "MultiPointCalID", True, New String() {"MultiPointCalID", "Description", "CalibrationDate", "StrayLight", "CameraID", "XScale", "YScale", "XOffset", "YOffset", "BinningX", "BinningY", "NbrPoints", "LensDistortionID", "Active", "InterpolateX", "InterpolateY"})
+            Me._adapter.TableMappings.Add(New Global.System.Data.Common.DataTableMapping("Table", "MultiPointCal"))
+            SetUpdateCommands(Me._adapter, Me.Connection, New PMSystem_MasterDataSet.MultiPointCalDataTable(), "MultiPointCalID")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -110,11 +111,12 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
             ' Param1 of the first query is the StrayLight flag: stray light or multi-point calibrations.
+            Dim table As New PMSystem_MasterDataSet.MultiPointCalDataTable()
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
-                NewCommand(Me.Connection, "SELECT * FROM [MultiPointCal] WHERE [StrayLight] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "SELECT * FROM [MultiPointCal] WHERE [MultiPointCalID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "DELETE FROM [MultiPointCal] WHERE [MultiPointCalID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "SELECT MAX([MultiPointCalID]) FROM [MultiPointCal]")}
+                Command("SELECT * FROM [MultiPointCal] WHERE [StrayLight] = @StrayLight", Me.Connection, table, "StrayLight"),
+                Command("SELECT * FROM [MultiPointCal] WHERE [MultiPointCalID] = @MultiPointCalID", Me.Connection, table, "MultiPointCalID"),
+                Command("DELETE FROM [MultiPointCal] WHERE [MultiPointCalID] = @MultiPointCalID", Me.Connection, table, "MultiPointCalID"),
+                Command("SELECT MAX([MultiPointCalID]) FROM [MultiPointCal]", Me.Connection, table)}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -357,36 +359,63 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
             Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
-            SetUpAdapter(Me._adapter, Me.Connection, "MeasurementSetup", "MeasurementSetupID", True, New String() {"MeasurementSetupID", "Description", "ModelNumber", "Notes", "LastChangedDate", "BinningX", "BinningY", "DigitizingSpeed", "DarkImageOptions", "ExposureLimitMethod", "SubFrameX", "SubFrameY", "SubFrameWidth", "SubFrameHeight", "CaptureFilters", "ExposureTimes", "FixedExposureTimes", "NDFilterPositions", "ThresholdFilters", "UseFixedExposureTimes", "AutoAdjustExposure", "NbrFramesToAverage", "NbrDarkFramesToAverage", "ColorCalID", "FlatFieldID", "ImageScalingCalibrationID", "LensDistortionID", "MultiPointID", "StrayLightID", "ColorShiftCorrectionID", "DistanceUnit", "DUTDistance", "GoniometerType", "PhotometricUnit", "SpectralResponse", "FluxScalingFactor", "SourceRatedFlux", "MakeIntensity", "Mirror", "Flip", "Transpose", "CropThreshhold", "CropThresholdType", "RequestDescription", "SaveinDatabase", "CanCancelCapture", "ShowBitmap", "ShowAnalysisForm", "Show3dPlot", "ShowCIEColorChart", "ShowCrossSectionGraph", "ShowHistogram", "ShowIsometricPlot", "ShowStatusForm", "WaitForExternalTrigger", "TriggerOut", "ExposureDelay", "TriggerOutDelay", "ExposureShowOverLimitMessage", "ApplyRADA", "RemoveMoire", "ShutterDoubleSweep", "WashMeasurement"})
+            Me._adapter.TableMappings.Add(New Global.System.Data.Common.DataTableMapping("Table", "MeasurementSetup"))
+            SetUpdateCommands(Me._adapter, Me.Connection, New PMSystem_MasterDataSet.MeasurementSetupDataTable(), "MeasurementSetupID")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
             Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
-            Me._connection.ConnectionString = Global.TelriLor.My.MySettings.Default.PMSystem_MasterConnectionString
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Dim table As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
-                NewCommand(Me.Connection, "SELECT * FROM [MeasurementSetup]"),
-                NewCommand(Me.Connection, "SELECT * FROM [MeasurementSetup] WHERE [MeasurementSetupID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "SELECT COUNT(*) FROM [MeasurementSetup] WHERE [MeasurementSetupID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "DELETE FROM [MeasurementSetup] WHERE [Description] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "DELETE FROM [MeasurementSetup] WHERE [MeasurementSetupID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "SELECT MAX([MeasurementSetupID]) FROM [MeasurementSetup]")}
+                Command("SELECT * FROM [MeasurementSetup] ORDER BY [Description]", Me.Connection, table),
+                Command("SELECT * FROM [MeasurementSetup] WHERE ([MeasurementSetupID] = @MeasurementSetupID)", Me.Connection, table, "MeasurementSetupID"),
+                Command("SELECT COUNT(*) FROM [MeasurementSetup] WHERE ([MeasurementSetupID] = @MeasurementSetupID)", Me.Connection, table, "MeasurementSetupID"),
+                Command("DELETE FROM [MeasurementSetup] WHERE ([Description] = @Description)", Me.Connection, table, "Description"),
+                Command("DELETE FROM [MeasurementSetup] WHERE ([MeasurementSetupID] = @MeasurementSetupID)", Me.Connection, table, "MeasurementSetupID"),
+                Command("SELECT MAX([MeasurementSetupID]) FROM [MeasurementSetup]", Me.Connection, table)}
         End Sub
+
+        ''' <summary>
+        ''' Runs a command of the collection with the given parameter values, opening the connection
+        ''' for it when it is closed.
+        ''' </summary>
+        Private Function Execute(ByVal Index As Integer, ByVal Scalar As Boolean, ByVal ParamArray Values() As Object) As Object
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = Me.CommandCollection(Index)
+            For i As Integer = 0 To Values.Length - 1
+                command.Parameters(i).Value = Values(i)
+            Next
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If previousConnectionState <> Global.System.Data.ConnectionState.Open Then command.Connection.Open()
+            Try
+                If Scalar Then Return command.ExecuteScalar
+                Return command.ExecuteNonQuery
+            Finally
+                If previousConnectionState = Global.System.Data.ConnectionState.Closed Then command.Connection.Close()
+            End Try
+        End Function
+
+        Private Function FillFrom(ByVal Index As Integer, ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable, ByVal ParamArray Values() As Object) As Integer
+            Me.Adapter.SelectCommand = Me.CommandCollection(Index)
+            For i As Integer = 0 To Values.Length - 1
+                Me.Adapter.SelectCommand.Parameters(i).Value = Values(i)
+            Next
+            If Me.ClearBeforeFill Then dataTable.Clear()
+            Return Me.Adapter.Fill(dataTable)
+        End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, true)>  _
         Public Overloads Overridable Function Fill(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable) As Integer
-            Me.Adapter.SelectCommand = Me.CommandCollection(0)
-            If Me.ClearBeforeFill Then dataTable.Clear
-            Return Me.Adapter.Fill(dataTable)
+            Return FillFrom(0, dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -394,9 +423,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], true)>  _
         Public Overloads Overridable Function GetMeasurementSetupData() As PMSystem_MasterDataSet.MeasurementSetupDataTable
-            Me.Adapter.SelectCommand = Me.CommandCollection(0)
             Dim dataTable As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
-            Me.Adapter.Fill(dataTable)
+            FillFrom(0, dataTable)
             Return dataTable
         End Function
 
@@ -405,10 +433,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Fill, false)>  _
         Public Overloads Overridable Function FillMeasurementSetupByID(ByVal dataTable As PMSystem_MasterDataSet.MeasurementSetupDataTable, ByVal Param1 As Integer) As Integer
-            Me.Adapter.SelectCommand = Me.CommandCollection(1)
-            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
-            If Me.ClearBeforeFill Then dataTable.Clear
-            Return Me.Adapter.Fill(dataTable)
+            Return FillFrom(1, dataTable, Param1)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -416,10 +441,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetMeasurementSetupDataByID(ByVal Param1 As Integer) As PMSystem_MasterDataSet.MeasurementSetupDataTable
-            Me.Adapter.SelectCommand = Me.CommandCollection(1)
-            Me.Adapter.SelectCommand.Parameters(0).Value = Param1
             Dim dataTable As New PMSystem_MasterDataSet.MeasurementSetupDataTable()
-            Me.Adapter.Fill(dataTable)
+            FillFrom(1, dataTable, Param1)
             Return dataTable
         End Function
 
@@ -456,8 +479,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, true)>  _
         Public Overloads Overridable Function Delete(ByVal p1 As Integer) As Integer
-            Me.Adapter.DeleteCommand.Parameters(0).Value = p1
-            Return Execute(Me.Adapter.DeleteCommand)
+            Return DeleteByMeasurementSetupID(p1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -478,8 +500,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function CountMSforMSID(ByVal Param1 As Integer) As Object
-            Me.CommandCollection(2).Parameters(0).Value = Param1
-            Return Scalar(Me.CommandCollection(2))
+            Return Execute(2, True, Param1)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -487,8 +508,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementSetupDescription(ByVal Param1 As String) As Integer
-            Me.CommandCollection(3).Parameters(0).Value = Param1
-            Return Execute(Me.CommandCollection(3))
+            Return CInt(Execute(3, False, Param1))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -496,15 +516,14 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteByMeasurementSetupID(ByVal Param1 As Integer) As Integer
-            Me.CommandCollection(4).Parameters(0).Value = Param1
-            Return Execute(Me.CommandCollection(4))
+            Return CInt(Execute(4, False, Param1))
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function GetMeasurementSetupID() As Object
-            Return Scalar(Me.CommandCollection(5))
+            Return Execute(5, True)
         End Function
     End Class
     

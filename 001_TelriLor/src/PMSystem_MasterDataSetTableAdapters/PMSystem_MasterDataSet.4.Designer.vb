@@ -126,7 +126,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
             tableMapping.ColumnMappings.Add("a55", "a55")
             tableMapping.ColumnMappings.Add("pmccID", "pmccID")
             Me._adapter.TableMappings.Add(tableMapping)
-            SetUpAdapter(Me._adapter, Me.Connection, "ColorMatrices", "pmcmID", True, New String() {"pmcmID", "colorMatrixName", "a11", "a12", "a13", "a14", "a15", "a21", "a22", "a23", "a24", "a25", "a31", "a32", "a33", "a34", "a35", "a41", "a42", "a43", "a44", "a45", "a51", "a52", "a53", "a54", "a55", "pmccID"})
+            SetUpdateCommands(Me._adapter, Me.Connection, New PMSystem_MasterDataSet.ColorMatricesDataTable(), "pmcmID")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -139,9 +139,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Dim table As New PMSystem_MasterDataSet.ColorMatricesDataTable()
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
-                NewCommand(Me.Connection, "SELECT * FROM [ColorMatrices]"),
-                NewCommand(Me.Connection, "SELECT * FROM [ColorMatrices] WHERE [pmccID] = @Param1", "Param1")}
+                Command("SELECT * FROM [ColorMatrices]", Me.Connection, table),
+                Command("SELECT * FROM [ColorMatrices] WHERE [pmccID] = @pmccID", Me.Connection, table, "pmccID")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -731,8 +732,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
             tableMapping.ColumnMappings.Add("Bitmap", "Bitmap")
             tableMapping.ColumnMappings.Add("datetimeUTC", "datetimeUTC")
             Me._adapter.TableMappings.Add(tableMapping)
-            ' An image is identified by its BitmapID.
-            SetUpAdapter(Me._adapter, Me.Connection, "FlatFieldCalibrationImage", "BitmapID", False, New String() {"pmttffID", "pmtcfID", "pmndfID", "BitmapID", "BackgroundCalibrationID", "pmrtID", "FocusScore", "Bitmap", "datetimeUTC"})
+            SetUpdateCommands(Me._adapter, Me.Connection, New PMSystem_MasterDataSet.FlatFieldCalibrationImageDataTable(), "BitmapID")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -745,9 +745,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
+            Dim table As New PMSystem_MasterDataSet.FlatFieldCalibrationImageDataTable()
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
-                NewCommand(Me.Connection, "SELECT * FROM [FlatFieldCalibrationImage] WHERE [pmttffID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "SELECT * FROM [FlatFieldCalibrationImage] WHERE [pmttffID] = @Param1 AND [pmtcfID] = @Param2 AND [pmndfID] = @Param3", "Param1", "Param2", "Param3")}
+                Command("SELECT * FROM [FlatFieldCalibrationImage] WHERE [pmttffID] = @pmttffID", Me.Connection, table, "pmttffID"),
+                Command("SELECT * FROM [FlatFieldCalibrationImage] WHERE [pmttffID] = @pmttffID AND [pmtcfID] = @pmtcfID AND [pmndfID] = @pmndfID", Me.Connection, table, "pmttffID", "pmtcfID", "pmndfID")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

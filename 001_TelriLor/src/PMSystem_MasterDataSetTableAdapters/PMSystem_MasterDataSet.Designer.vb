@@ -97,8 +97,9 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitAdapter()
             Me._adapter = New Global.System.Data.SqlServerCe.SqlCeDataAdapter()
+            Me._adapter.TableMappings.Add(New Global.System.Data.Common.DataTableMapping("Table", "FlatFieldCalibration"))
             ' WillDeleteSw is left to the table's default ('n') when a calibration is inserted.
-            SetUpAdapter(Me._adapter, Me.Connection, "FlatFieldCalibration", "ID", True, New String() {"ID", "CalibrationDesc", "LensSetID", "CamOffsetHoriz", "CamOffsetVert", "ScreenRadius", "CameraDistance", "fNumber", "ExposureFactor", "HorzBinLevel", "VertBinLevel", "SourceDist", "SourceDia", "CalOffsetHorz", "CalOffsetVert", "DUTDistance", "DistanceUnit", "CameraID", "MeasurementType", "CalibrationDate", "CalibrationNotes", "NbrAveraged", "FFImageType", "ScaleFactorCol", "ScaleFactorRow", "LuminanceScaleFactor", "SpectralResponse", "PhotometricUnit"})
+            SetUpdateCommands(Me._adapter, Me.Connection, New PMSystem_MasterDataSet.FlatFieldCalibrationDataTable(), "ID", "WillDeleteSw")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -112,15 +113,16 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
             Const AllColumns As String = "SELECT * FROM [FlatFieldCalibration]"
+            Dim table As New PMSystem_MasterDataSet.FlatFieldCalibrationDataTable()
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand() {
-                NewCommand(Me.Connection, AllColumns), NewCommand(Me.Connection, AllColumns),
-                NewCommand(Me.Connection, AllColumns & " WHERE [CalibrationDesc] = @Param1", "Param1"),
-                NewCommand(Me.Connection, AllColumns & " WHERE [ID] = @Param1", "Param1"), NewCommand(Me.Connection, AllColumns & " WHERE [ID] = @Param1", "Param1"),
-                NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @FFImageType AND [LensSetID] = @LensSetID", "FFImageType", "LensSetID"),
-                NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @FFImageType AND [LensSetID] = @LensSetID", "FFImageType", "LensSetID"),
-                NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @Param1", "Param1"), NewCommand(Me.Connection, AllColumns & " WHERE [FFImageType] = @Param1", "Param1"),
-                NewCommand(Me.Connection, "SELECT MAX([ID]) FROM [FlatFieldCalibration]"),
-                NewCommand(Me.Connection, "UPDATE [FlatFieldCalibration] SET [CalibrationDesc] = @CalibrationDesc, [CalibrationNotes] = @CalibrationNotes WHERE [ID] = @CalibrationID", "CalibrationDesc", "CalibrationNotes", "CalibrationID")}
+                Command(AllColumns, Me.Connection, table), Command(AllColumns, Me.Connection, table),
+                Command(AllColumns & " WHERE [CalibrationDesc] = @CalibrationDesc", Me.Connection, table, "CalibrationDesc"),
+                Command(AllColumns & " WHERE [ID] = @ID", Me.Connection, table, "ID"), Command(AllColumns & " WHERE [ID] = @ID", Me.Connection, table, "ID"),
+                Command(AllColumns & " WHERE [FFImageType] = @FFImageType AND [LensSetID] = @LensSetID", Me.Connection, table, "FFImageType", "LensSetID"),
+                Command(AllColumns & " WHERE [FFImageType] = @FFImageType AND [LensSetID] = @LensSetID", Me.Connection, table, "FFImageType", "LensSetID"),
+                Command(AllColumns & " WHERE [FFImageType] = @FFImageType", Me.Connection, table, "FFImageType"), Command(AllColumns & " WHERE [FFImageType] = @FFImageType", Me.Connection, table, "FFImageType"),
+                Command("SELECT MAX([ID]) FROM [FlatFieldCalibration]", Me.Connection, table),
+                Command("UPDATE [FlatFieldCalibration] SET [CalibrationDesc] = @CalibrationDesc, [CalibrationNotes] = @CalibrationNotes WHERE [ID] = @ID", Me.Connection, table, "CalibrationDesc", "CalibrationNotes", "ID")}
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
