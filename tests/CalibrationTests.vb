@@ -27,6 +27,11 @@ Public Class CalibrationTests
         For Each timer As Timer In mTimers
             timer.Dispose()
         Next
+        ' Message boxes are not disposed once answered; they are let go of while the display is
+        ' still there.
+        For Each box As Form In mAnswered
+            box.Dispose()
+        Next
         AppDomain.CurrentDomain.SetData("DataDirectory", mPreviousDataDirectory)
         Directory.Delete(mFolder, True)
     End Sub
@@ -44,6 +49,7 @@ Public Class CalibrationTests
     ''' </summary>
     Private ReadOnly mMessages As New List(Of String)
     Private ReadOnly mTimers As New List(Of Timer)
+    Private ReadOnly mAnswered As New List(Of Form)
 
     Private Sub WhenShown(Of T As Form)(ByVal Work As Action(Of T), Optional ByVal Answer As DialogResult = DialogResult.Yes)
         Dim worked As Boolean
@@ -54,6 +60,7 @@ Public Class CalibrationTests
                                    If box IsNot Nothing Then
                                        mMessages.Add(CStr(box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(box)))
                                        box.DialogResult = Answer
+                                       mAnswered.Add(box)
                                        Return
                                    End If
                                    Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(open) open.Visible)
@@ -141,6 +148,13 @@ Public Class CalibrationTests
         Dim flat(,) As Single = New FlatFieldCalibrationClass(id).GetCalibrationImage(1, 0).GetImageArray
         Assert.InRange(flat(320, 240), 0.99F, 1.01F)
         Assert.InRange(flat(0, 0), 0.48F, 0.53F)
+        ' Applied to a new frame of the green filter, it evens the frame out.
+        Dim setup As New MeasurementSetup With {.FlatFieldID = id}
+        Dim frame As New PMMeasurement(setup.Clone)
+        frame.DoMeasurement()
+        Dim raw As New SybeRio.RiImage(frame.GetImage(0)) With {.FilterPosition = 1}
+        Dim corrected(,) As Single = Calibrations.ApplyFlatFieldCalibration(raw, setup).GetImageArray
+        Assert.InRange(corrected(5, 5) / corrected(320, 240), 0.98F, 1.02F)
     End Sub
 
     ''' <summary>
@@ -291,6 +305,85 @@ Public Class CalibrationTests
         Calibrations.GetStrayLightCalibrationList(list)
         Assert.Equal({strayLight}, IDs(list))
         Assert.Equal({multiPoint, strayLight}, {setup.MultiPointID, setup.StrayLightID})
+    End Sub
+
+#End Region
+
+#Region "Rules the calibrations rest on"
+
+    ''' <summary>
+    ''' Three colors read through three filters: the least-squares matrix gives back each color's
+    ''' X, Y and Z; scaled to the second color's luminance, that one comes out exactly.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiColorMatrixFitsTheReferenceColors()
+        Dim setup As New MeasurementSetup
+        For filter As Integer = 0 To 2
+            setup.CaptureFilter(filter) = True
+        Next
+        Dim readings(,) As Single = {{0, 10, 2, 1}, {0, 3, 12, 2}, {0, 1, 2, 9}}
+        Dim references() As SybeRio.ColorXYY = {New SybeRio.ColorXYY With {.XBar = 0.4F, .YBar = 0.4F, .ZBar = 20},
+                                                New SybeRio.ColorXYY With {.XBar = 0.3F, .YBar = 0.5F, .ZBar = 30},
+                                                New SybeRio.ColorXYY With {.XBar = 0.2F, .YBar = 0.2F, .ZBar = 10}}
+        Dim colorCal As New SybeRio.ColorCalibration
+        colorCal.AddMultiColorCalibration(readings, references, 1, setup)
+
+        Dim matrix(,) As Single = colorCal.ColorMatrices.Single.Matrix
+        For color As Integer = 0 To 2
+            Dim y As Single = references(color).ZBar / references(color).YBar
+            Dim expected() As Single = {references(color).XBar * y, references(color).ZBar, (1 - references(color).XBar - references(color).YBar) * y}
+            For row As Integer = 1 To 3
+                Dim value As Single = matrix(row, 1) * readings(color, 1) + matrix(row, 2) * readings(color, 2) + matrix(row, 3) * readings(color, 3)
+                Assert.InRange(value, expected(row - 1) - 0.01F, expected(row - 1) + 0.01F)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The dots of a dot grid come back as a grid: 4 columns by 3 rows, by column along X and by
+    ''' row along Y, each at its dot's centre; a bright image has none.
+    ''' </summary>
+    <Fact>
+    Public Sub DotsAreOrderedIntoTheirGrid()
+        Dim found As List(Of SybeRioCS.Defect) = Nothing
+        Dim dots(,) As PointF = Calibrations.PutDotsintoOrderedArray(DotGrid(4, 3), 1, 2, 128, found)
+
+        Assert.Equal(12, found.Count)
+        Assert.Equal({4, 3}, {dots.GetLength(0), dots.GetLength(1)})
+        Assert.Equal(New PointF(40, 40), dots(0, 0))
+        Assert.Equal(New PointF(160, 120), dots(3, 2))
+        Assert.Empty(Calibrations.PutDotsintoOrderedArray(DotGrid(0, 0), 1, 2, 128, found))
+    End Sub
+
+    ''' <summary>
+    ''' A camera on the screen's normal needs no keystone correction; one beside it sees the
+    ''' screen's near half larger than its far half.
+    ''' </summary>
+    <Fact>
+    Public Sub KeystoneCorrectionFollowsTheCameraOffset()
+        Dim straight(,) As PointF = New KeystoneCorrection().GetKeystoneCorrectionArray(New FlatFieldCalibrationClass With {.HorzBinLevel = 1, .VertBinLevel = 1})
+        Assert.Equal(New PointF(100, 50), straight(100, 50))
+
+        Dim beside(,) As PointF = New KeystoneCorrection().GetKeystoneCorrectionArray(New FlatFieldCalibrationClass With {.HorzBinLevel = 1, .VertBinLevel = 1, .CamOffsetHoriz = 50})
+        Assert.Equal(New PointF(320, 240), beside(320, 240))
+        Assert.True(320 - beside(0, 240).X < beside(639, 240).X - 320)
+    End Sub
+
+    ''' <summary>
+    ''' Editing a flat field calibration in its list changes its description and notes only.
+    ''' </summary>
+    <Fact>
+    Public Sub FlatFieldEditChangesOnlyDescriptionAndNotes()
+        Dim flatField As New FlatFieldCalibrationClass With {.CalibrationDesc = "Before", .HorzBinLevel = 2}
+        Dim id As Integer
+        flatField.SaveCalibrationDB(id)
+        Using adapter As New PMSystem_MasterDataSetTableAdapters.FlatFieldCalibrationTableAdapter
+            adapter.UpdateFFCalibrationEditableFields("After", "Notes", id)
+        End Using
+
+        Dim saved As New FlatFieldCalibrationClass(id)
+        Assert.Equal({"After", "Notes"}, {saved.CalibrationDesc, saved.CalibrationNotes})
+        Assert.Equal(2, saved.HorzBinLevel)
     End Sub
 
 #End Region

@@ -247,7 +247,31 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Friend Shadows Function ApplyFlatFieldCalibration(ByRef Image As SybeRio.RiImage, ByVal MeasurementSetup As MeasurementSetup) As RiImageF
 
-        Return Nothing
+        ' The image divided by the flat field of its filter and ND filter, then, where the flat field
+        ' calibration needs it, corrected for keystone: each pixel taken where the camera sees its
+        ' point of the screen.
+        Dim imageF As New RiImageF(Image)
+        If MeasurementSetup.FlatFieldID = 0 Then Return imageF
+        If FlatFieldCalibrationobj Is Nothing OrElse FlatFieldCalibrationobj.CalibrationID <> MeasurementSetup.FlatFieldID Then FlatFieldCalibrationobj = New TelriLor.Calibration.FlatFieldCalibrationClass(MeasurementSetup.FlatFieldID)
+        Dim flat As RiImageF = GetFFCalibrationImageF(Image.FilterPosition, Image.FilterPositionND, MeasurementSetup.BinningX, MeasurementSetup.BinningY)
+        If flat IsNot Nothing AndAlso flat.NbrCols = imageF.NbrCols AndAlso flat.NbrRows = imageF.NbrRows Then imageF = imageF / flat
+        If Not FlatFieldCalibrationobj.NeedKeystoneCorrection Then Return imageF
+        If KeystoneCorrectionobj Is Nothing Then KeystoneCorrectionobj = New Calibration.KeystoneCorrection
+        Dim keystone(,) As PointF = KeystoneCorrectionobj.GetKeystoneCorrectionArray(FlatFieldCalibrationobj)
+        Dim source(,) As Single = imageF.GetImageArray
+        Dim corrected(source.GetUpperBound(0), source.GetUpperBound(1)) As Single
+        For c As Integer = 0 To Math.Min(source.GetUpperBound(0), keystone.GetUpperBound(0))
+            For r As Integer = 0 To Math.Min(source.GetUpperBound(1), keystone.GetUpperBound(1))
+                Dim x As Integer = CInt(Math.Round(keystone(c, r).X))
+                Dim y As Integer = CInt(Math.Round(keystone(c, r).Y))
+                If x >= 0 AndAlso y >= 0 AndAlso x <= source.GetUpperBound(0) AndAlso y <= source.GetUpperBound(1) Then corrected(c, r) = source(x, y)
+            Next
+        Next
+        Dim result As New RiImageF(corrected)
+        result.FilterPosition = imageF.FilterPosition
+        result.FilterPositionND = imageF.FilterPositionND
+        result.Exposure = imageF.Exposure
+        Return result
 
     End Function
 
@@ -941,7 +965,10 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Private Function GetFFCalibrationImageF(ByVal FilterPosition As Short, ByVal FilterPositionND As Short, ByVal BinningX As Integer, ByVal BinningY As Integer) As RiImageF
 
-        Return Nothing
+        ' The flat field calibration's image of the filter and ND filter (binning is the
+        ' calibration's own).
+        If FlatFieldCalibrationobj Is Nothing Then Return Nothing
+        Return FlatFieldCalibrationobj.GetCalibrationImage(FilterPosition, FilterPositionND)
 
     End Function
 

@@ -27,7 +27,7 @@ Public Class MeasurementSensor
     ''' </summary>
     Public Sub LoadDefectMaps()
         DefectMap.Clear()
-        DefectMap.AddRange(Instrument.BadPixels)
+        DefectMap.AddRange(Calibration.BadPixelMap.BadPixelMapManager.BadPixels)
     End Sub
 
 End Class

@@ -294,9 +294,10 @@ Namespace Calibration
         End Sub
         Friend Function GetCalibrationImage(ByVal ColorFilterPosition As Integer, ByVal NDFilterPosition As Integer) As RiImageF
 
+            ' Nothing when the calibration has no image of that filter and ND filter.
             Dim image As RiImageF = Nothing
-            If FlatFieldCalImages.TryGetValue(ImageKey(ColorFilterPosition, NDFilterPosition), image) Then Return image
-            Return New RiImageF
+            FlatFieldCalImages.TryGetValue(ImageKey(ColorFilterPosition, NDFilterPosition), image)
+            Return image
 
         End Function
 

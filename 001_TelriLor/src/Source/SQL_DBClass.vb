@@ -22,7 +22,7 @@ Friend NotInheritable Class SQL_DBClass
     ''' A new, open connection to the calibration database.
     ''' </summary>
     Friend Shared Function OpenConnection() As SqlCeConnection
-        Dim connection As New SqlCeConnection(My.Settings.PMCalibration_MasterConnectionString)
+        Dim connection As New SqlCeConnection(My.Settings.PMSystem_MasterConnectionString)
         connection.Open()
         Return connection
     End Function
