@@ -386,6 +386,31 @@ Public Class CalibrationTests
         Assert.Equal(2, saved.HorzBinLevel)
     End Sub
 
+    ''' <summary>
+    ''' A setup fits its color calibration when it takes the calibration's filters, no others, with
+    ''' ND filters the calibration has a matrix for.
+    ''' </summary>
+    <Fact>
+    Public Sub SetupMustTakeItsColorCalibrationsFilters()
+        Dim setup As New MeasurementSetup
+        For filter As Integer = 0 To 2
+            setup.CaptureFilter(filter) = True
+        Next
+        Dim colorCal As New SybeRio.ColorCalibration
+        colorCal.AddOneColorCalibrationPoint({100}, {100}, {100}, {0}, New SybeRio.CIEColor(50, 60, 70), 1, 1, setup, 0, 0)
+        Calibrations.WriteColorCalibrationToDatabase(colorCal)
+        setup.ColorCalID = colorCal.ID
+        Assert.Equal(TelriLor.Calibrations.ColorCalConsistencyEnum.Valid, Calibrations.CheckMeasurementSetupForColorCalConsistency(setup))
+
+        setup.NDFilterPosition(0) = 1
+        Assert.Equal(TelriLor.Calibrations.ColorCalConsistencyEnum.NDFiltersDontMatch, Calibrations.CheckMeasurementSetupForColorCalConsistency(setup))
+        setup.CaptureFilter(3) = True
+        Assert.Equal(TelriLor.Calibrations.ColorCalConsistencyEnum.ColorFiltersExceedCalFilters, Calibrations.CheckMeasurementSetupForColorCalConsistency(setup))
+        setup.CaptureFilter(3) = False
+        setup.CaptureFilter(2) = False
+        Assert.Equal(TelriLor.Calibrations.ColorCalConsistencyEnum.ColorFiltersDontMatch, Calibrations.CheckMeasurementSetupForColorCalConsistency(setup))
+    End Sub
+
 #End Region
 
     ''' <summary>

@@ -287,6 +287,21 @@ Public Class Calibrations
     ''' <remarks></remarks>
     Public Function CheckMeasurementSetupForColorCalConsistency(ByVal MeasurementSetup As MeasurementSetup) As ColorCalConsistencyEnum
 
+        ' The setup's filters (numbered from 1) against the color matrix calibration's: the same
+        ' filters, none beyond them, and a matrix for the setup's ND filters.
+        Dim colorCal As SybeRio.ColorCalibration = If(MeasurementSetup.ColorCalID = 0, Nothing, TryCast(ReadColorCalibrationFromDatabase(MeasurementSetup.ColorCalID), SybeRio.ColorCalibration))
+        If colorCal Is Nothing Then Return ColorCalConsistencyEnum.Valid
+        Dim used() As Boolean = DirectCast(MeasurementSetup, IColorFilterSetup).ColorFilterArray
+        Dim calibrated() As Boolean = colorCal.ColorFilters
+        For position As Integer = 1 To used.GetUpperBound(0)
+            Dim inCalibration As Boolean = position <= calibrated.GetUpperBound(0) AndAlso calibrated(position)
+            If used(position) AndAlso Not inCalibration Then Return ColorCalConsistencyEnum.ColorFiltersExceedCalFilters
+        Next
+        For position As Integer = 1 To calibrated.GetUpperBound(0)
+            If calibrated(position) AndAlso Not (position <= used.GetUpperBound(0) AndAlso used(position)) Then Return ColorCalConsistencyEnum.ColorFiltersDontMatch
+        Next
+        Dim key As String = DirectCast(MeasurementSetup, IColorFilterSetup).ColorMatrixKey
+        If Not colorCal.ColorMatrices.Any(Function(matrix) matrix.Key.PadRight(key.Length, "0"c) = key) Then Return ColorCalConsistencyEnum.NDFiltersDontMatch
         Return ColorCalConsistencyEnum.Valid
 
     End Function

@@ -29,7 +29,9 @@ Public Class ToolStripRiDouble
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
-        MyBase.Dispose(disposing)
+        ' From the finalizer the hosted text box is not touched (Mono's host would dispose it and
+        ' lay out its tool strip, which fails once the display is gone).
+        If disposing Then MyBase.Dispose(disposing)
     End Sub
 
     <System.Diagnostics.DebuggerStepThrough()> _
