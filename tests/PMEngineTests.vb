@@ -66,6 +66,7 @@ Public Class PMEngineTests
         again.SetCalibrationDatabase(mEngine.CalibrationDatabaseName)
         again.OpenCamera()
         Assert.Equal(camera.CameraID, again.CameraInformation.CameraID)
+        again.Shutdown()
     End Sub
 
     ''' <summary>
@@ -113,6 +114,39 @@ Public Class PMEngineTests
         Assert.Equal(13.5F, m.Voltage)
         Assert.Equal("Ann", m.Technician)
         Assert.False(mEngine.MeasurementCancelled)
+    End Sub
+
+    ''' <summary>
+    ''' A measurement takes the calibrations its setup names: each image divided by its filter's
+    ''' flat field (the simulated camera's light falls to half in the corners; a flat field made
+    ''' from its frames evens it out), and the tristimulus images the color calibration's matrix
+    ''' applied to those images, not the standard matrix.
+    ''' </summary>
+    <Fact>
+    Public Sub AMeasurementTakesItsSetupsCalibrations()
+        Dim setup As MeasurementSetup = mEngine.MeasurementSetup
+        Dim frames() As RiImageF = Nothing
+        mEngine.TakeImagesForCalibration(setup, frames)
+        Assert.InRange(frames(0).GetPixel(0, 0) / frames(0).GetPixel(320, 240), 0.45F, 0.55F)
+        Dim flatField As New Calibration.FlatFieldCalibrationClass With {.HorzBinLevel = 1, .VertBinLevel = 1}
+        flatField.LoadCalibrationList(frames.Where(Function(frame) frame IsNot Nothing).ToList)
+        flatField.SaveCalibrationDB(setup.FlatFieldID)
+        Dim colorCal As New ColorCalibration
+        colorCal.AddOneColorCalibrationPoint({100}, {100}, {100}, {0}, New CIEColor(50, 60, 70), 1, 1, setup, 0, 0)
+        mEngine.Calibration.WriteColorCalibrationToDatabase(colorCal)
+        setup.ColorCalID = colorCal.ID
+
+        Dim m As PMMeasurement = mEngine.TakeMeasurement(setup, "Calibrated", 0, 0, "", "")
+
+        Dim images(6) As RiImageF
+        For i As Integer = 0 To 2
+            Assert.InRange(m.GetImage(i).GetPixel(5, 5) / m.GetImage(i).GetPixel(320, 240), 0.98F, 1.02F)
+            images(i + 1) = m.GetImage(i)
+        Next
+        Dim expected As New PMMeasurement
+        expected.CreateMeasurement(images, colorCal)
+        Assert.Equal(expected.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY), m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY))
+        Assert.Equal(expected.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisZ), m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisZ))
     End Sub
 
     ''' <summary>

@@ -175,7 +175,7 @@ Public Class TelriLorTests
 
         calibration.AddOneColorCalibrationPoint({100, 0}, {999, 200}, {60, 0}, {20, 0}, reference, 0.313F, 0.313F, setup, 10, 20)
 
-        Dim matrix(,) As Single = calibration.GetColorMatrix("1000000").Matrix
+        Dim matrix(,) As Single = calibration.GetColorMatrix("100000").Matrix
         Assert.Equal(0.2F, matrix(2, 1), 5)
         Assert.Equal(0.5F, matrix(1, 2), 5)
         Assert.Equal(0.5F, matrix(3, 3), 5)
@@ -187,7 +187,7 @@ Public Class TelriLorTests
         calibration.AddOneColorCalibrationPoint({100, 0}, {999, 200}, {60, 0}, {20, 0}, reference, 0.313F, 0.313F, setup, 10, 20)
         calibration.AddOneColorMeasurementData(2, 100, SybeRio.ColorSpace.x_y_, "Y", "camera")
 
-        matrix = calibration.GetColorMatrix("1000000").Matrix
+        matrix = calibration.GetColorMatrix("100000").Matrix
         Assert.Equal(CSng(2 * 50 / 120), matrix(1, 2), 5)
         Assert.Equal(CSng(2 * 50 / 120), matrix(1, 4), 5)
         Assert.Equal(0.4F, matrix(2, 1), 5)

@@ -169,8 +169,10 @@ Partial Public Class MeasurementSetup
     End Function
 
     Private Function ColorMatrixKey() As String Implements IColorFilterSetup.ColorMatrixKey
+        ' One character a filter position of a color calibration (1 to 6, as ColorCalBase's
+        ' ColorFilters), the key Measurement.CreateMeasurement looks its matrix up by.
         Dim key As New System.Text.StringBuilder
-        For i As Integer = 0 To mCaptureFilter.Length - 1
+        For i As Integer = 0 To Math.Min(mCaptureFilter.Length, 6) - 1
             key.Append(If(FilterUsed(i), CStr(mNDFilterPosition(i)), "0"))
         Next
         Return key.ToString

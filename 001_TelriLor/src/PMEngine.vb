@@ -437,7 +437,8 @@ Public Class PMEngine
 
     ''' <summary>
     ''' The image in physical counts: the camera's full 16-bit values (UImageArray; the Short
-    ''' ImageArray of an RiImage stops at 32,767), turned as the setup asks, with its statistics.
+    ''' ImageArray of an RiImage stops at 32,767), divided by the setup's flat field calibration,
+    ''' turned as the setup asks, with its statistics.
     ''' </summary>
     Private Sub ProcessCapturedImage(ByVal MeasurementSetup As MeasurementSetup, ByVal image As RiImage, ByRef imagef As RiImageF, ByRef imgStats As RiImageStats)
         Dim counts(,) As UShort = image.UImageArray
@@ -447,7 +448,7 @@ Public Class PMEngine
                 pixels(c, r) = counts(c, r)
             Next
         Next
-        imagef = New RiImageF(pixels)
+        imagef = If(MeasurementSetup.FlatFieldID = 0, New RiImageF(pixels), Calibration.ApplyFlatFieldCalibration(image, MeasurementSetup))
         With imagef
             .FilterPosition = image.FilterPosition
             .FilterPositionDescr = image.FilterPositionDescr
@@ -509,13 +510,14 @@ Public Class PMEngine
 #Region "Write Measurement Routines"
     ''' <summary>
     ''' A measurement made from the images just captured (filter number i is image i + 1 of the
-    ''' color matrix) with the standard color matrix, keeping the images it was made from.
+    ''' color matrix) with the setup's color calibration (none: the standard color matrix), keeping
+    ''' the images it was made from.
     ''' </summary>
     Private Sub GetCapturedMeasurement(ByRef PMMeasurement As PMMeasurement, ByVal MeasurementSetup As MeasurementSetup)
         PMMeasurement = New PMMeasurement(MeasurementSetup)
         Dim images(6) As RiImageF
         Array.Copy(Imagesf, 0, images, 1, Math.Min(6, Imagesf.Length))
-        PMMeasurement.CreateMeasurement(images, New ColorMatrix().Matrix)
+        Calibration.ApplyColorCalibration(PMMeasurement, MeasurementSetup, images)
         PMMeasurement.KeepImages(Imagesf)
     End Sub
 
