@@ -32,6 +32,11 @@ Public Class MainForm
         menu.MdiWindowListItem = windows
         MainMenuStrip = menu
         Controls.Add(menu)
+        ' A failure inside a library's window (a camera job of an engine the licence keeps closed, say) is reported, not fatal.
+        AddHandler Application.ThreadException, Sub(s, e)
+                                                   Console.Error.WriteLine(e.Exception.ToString())
+                                                   MessageBox.Show(Me, e.Exception.GetType().Name & ": " & e.Exception.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                                               End Sub
     End Sub
 
 #Region "Hosting"
@@ -860,7 +865,7 @@ Public Class MainForm
                                           mSetup = mEngine.MeasurementSetup
                                           Dim camera As TelriLor.CameraInformationCls = mEngine.CameraInformation
                                           Report("Engine", "Camera " & camera.CameraDescription & ", serial " & camera.CameraSerialNumber & vbCrLf & "Calibration database " & mEngine.CalibrationDatabaseName & vbCrLf &
-                                                 If(result = 0, "Licensed: the camera is ready.", LicenceState(result) & " The camera stays closed: the engine's camera jobs refuse."))
+                                                 If(result = 0, "Licensed: the camera is ready.", LicenceState(result) & " The camera stays closed: the engine's camera jobs and the calibrations' images refuse."))
                                       End Sub),
             Entry("Shut down the engine", Sub()
                                               Engine().Shutdown()

@@ -14,6 +14,9 @@ Public Class CalibrationTests
 
     Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "CalibrationTests_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly mPreviousDataDirectory As Object = AppDomain.CurrentDomain.GetData("DataDirectory")
+    Private ReadOnly mCalibrationConnection As String = CStr(TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString"))
+    ''' <summary>The engine, its camera opened as InitializeCamera opens it once the licence is granted.</summary>
+    Private ReadOnly mEngine As New PMEngine
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(mFolder, "Data", "Calibrations"))
@@ -21,6 +24,8 @@ Public Class CalibrationTests
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", database), Path.Combine(mFolder, "Data", database))
         Next
         AppDomain.CurrentDomain.SetData("DataDirectory", mFolder)
+        mEngine.SetCalibrationDatabase(Path.Combine(mFolder, "Data", "PMCalibration_Master.sdf"))
+        mEngine.OpenCamera()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -32,6 +37,8 @@ Public Class CalibrationTests
         For Each box As Form In mAnswered
             box.Dispose()
         Next
+        mEngine.Shutdown()
+        TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString") = mCalibrationConnection
         AppDomain.CurrentDomain.SetData("DataDirectory", mPreviousDataDirectory)
         Directory.Delete(mFolder, True)
     End Sub

@@ -29,7 +29,7 @@ Public Class FocusModeForm
 
     Public Sub New(ByVal MeasurementSetup As MeasurementSetup, ByVal StartWithXSection As Boolean, ByVal ShowPOIToolStrip As Boolean, ByVal ShowGradientButton As Boolean, ByVal BinningLevel As Size)
         mSetup = MeasurementSetup
-        mCamera = RadiantImaging.Camera.CameraBase.GetDefaultCamera
+        mCamera = EngineCamera()
         mBinning = New Size(Math.Max(1, BinningLevel.Width), Math.Max(1, BinningLevel.Height))
         Text = My.Resources.FocusModeString
         ClientSize = New Size(660, 500)

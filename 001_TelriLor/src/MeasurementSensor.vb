@@ -113,12 +113,12 @@ Partial Public Class MeasurementSetup
     End Property
 
     ''' <summary>
-    ''' Takes, with the default camera, one image through each filter set in Filters from First on,
+    ''' Takes, with the engine's camera, one image through each filter set in Filters from First on,
     ''' with the filter's ND filter and exposure time; the images are indexed by filter number and
     ''' Saturated tells which reached the camera's saturation level.
     ''' </summary>
     Friend Function CaptureImages(ByVal Filters() As Boolean, ByVal First As Integer, ByRef Saturated() As Boolean) As RiImageF()
-        Dim camera As RadiantImaging.Camera.CameraBase = RadiantImaging.Camera.CameraBase.GetDefaultCamera
+        Dim camera As RadiantImaging.Camera.CameraBase = EngineCamera()
         Dim capture As New MelbeviaImaging.Camera.CaptureProperty With {.BinningX = Math.Max(1, BinningX), .BinningY = Math.Max(1, BinningY), .SubFrame = SubFrameRegion}
         Dim images(Filters.Length - 1) As RiImageF
         ReDim Saturated(Filters.Length - 1)

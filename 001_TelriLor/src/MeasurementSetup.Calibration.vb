@@ -113,7 +113,7 @@ Partial Public Class MeasurementSetup
     ''' saturates. With ShowMessage, a filter that cannot reach the level is reported.
     ''' </summary>
     Public Sub SetOptimumExposureSettings(ByVal ShowMessage As Boolean)
-        Dim camera As RadiantImaging.Camera.CameraBase = RadiantImaging.Camera.CameraBase.GetDefaultCamera
+        Dim camera As RadiantImaging.Camera.CameraBase = EngineCamera()
         Dim capture As New MelbeviaImaging.Camera.CaptureProperty With {.BinningX = Math.Max(1, BinningX), .BinningY = Math.Max(1, BinningY), .SubFrame = SubFrameRegion}
         For i As Integer = 0 To mCaptureFilter.Length - 1
             If Not FilterUsed(i) Then Continue For

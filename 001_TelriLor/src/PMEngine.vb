@@ -231,11 +231,13 @@ Public Class PMEngine
     Private mCaptureFailed As Boolean
 
     ''' <summary>
-    ''' Refuses a camera job while the camera is not open (InitializeCamera opens it).
+    ''' Refuses a camera job while the camera is not open (InitializeCamera opens it); the open
+    ''' camera, through which every image of the program is taken.
     ''' </summary>
-    Private Sub RequireCamera()
+    Friend Function RequireCamera() As CameraBase
         If mCamera Is Nothing Then Throw New InvalidOperationException("The engine's camera is not initialized: InitializeCamera opens it once the engine's licence is granted.")
-    End Sub
+        Return mCamera
+    End Function
 #End Region
 #Region "System Measurement Routines"
     ''' <summary>

@@ -11,6 +11,15 @@ Module PMEngineCommon
     ''' </summary>
     Friend WithEvents EngineObj As PMEngine
 
+    ''' <summary>
+    ''' The camera the program's engine opened: the calibrations and tools take their images only
+    ''' through it, so only once the engine's licence is granted.
+    ''' </summary>
+    Friend Function EngineCamera() As RadiantImaging.Camera.CameraBase
+        If EngineObj Is Nothing Then Throw New InvalidOperationException("The engine is not started.")
+        Return CType(EngineObj.RequireCamera(), RadiantImaging.Camera.CameraBase)
+    End Function
+
 #Region "Common Properties"
 
 #Region "Common Properties"
