@@ -178,6 +178,30 @@ Public MustInherit Class RayWriterBase
         LightTools62 = 18
     End Enum
 
+#Region "Reading the ray set"
+    ''' <summary>
+    ''' Reads the ray set to its end, handing each ray to writeRay, and stops early when a cancel
+    ''' is requested; the file counts as written when progress was made, as in the writers' own
+    ''' loops.
+    ''' </summary>
+    Protected Sub WriteEachRay(ByVal raySetSource As cGenericBinaryRaySetIO, ByVal writeRay As Action(Of Ray))
+        Dim ProgressLoc As Integer
+        Do
+            Dim ray As Ray = raySetSource.GetNextRay
+            If (ray Is Nothing) Then
+                Exit Do
+            End If
+            writeRay(ray)
+            If (mCancelRequested) Then
+                mRayGenSuccessful = False
+                Exit Do
+            End If
+            ProgressLoc = raySetSource.ProgressLocation
+        Loop
+        mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+    End Sub
+#End Region
+
 #Region "Text Formats"
     ''' <summary>
     ''' Rays of these colour types carry their own wavelength; rays of one tristimulus value and

@@ -30,21 +30,7 @@ Public Class RayWriterSimulux
         Dim bw As New BinaryWriter(fs)
         WriteHeaderSimuluxBinary(bw)
 
-        Dim ray As Ray
-        Dim ProgressLoc As Integer
-        Do
-          ray = .GetNextRay
-          If (ray Is Nothing) Then
-            Exit Do
-          End If
-          WriteSimuluxRay(bw, ray)
-          If (MyBase.mCancelRequested) Then
-            MyBase.mRayGenSuccessful = False
-            Exit Do
-          End If
-          ProgressLoc = raySetSource.ProgressLocation
-        Loop
-        MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+        WriteEachRay(raySetSource, Sub(ray As Ray) WriteSimuluxRay(bw, ray))
 
         bw.Seek(0, SeekOrigin.Begin)
         WriteHeaderSimuluxBinary(bw)

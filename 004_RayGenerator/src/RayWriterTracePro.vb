@@ -20,21 +20,7 @@ Public Class RayWriterTracePro
         'Write the header information
         WriteHeader(sw, .RaySetInfo)
 
-        Dim ray As Ray
-        Dim ProgressLoc As Integer
-        Do
-          ray = .GetNextRay
-          If (ray Is Nothing) Then
-            Exit Do
-          End If
-          WriteRayText(sw, ray, " ", WavelengthScaleFactor, CarriesWavelength(.RaySetInfo.rayColorType))
-          If (MyBase.mCancelRequested) Then
-            MyBase.mRayGenSuccessful = False
-            Exit Do
-          End If
-          ProgressLoc = raySetSource.ProgressLocation
-        Loop
-        MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+        WriteEachRay(raySetSource, Sub(ray As Ray) WriteRayText(sw, ray, " ", WavelengthScaleFactor, CarriesWavelength(.RaySetInfo.rayColorType)))
         sw.Close()
       End Using
     End With

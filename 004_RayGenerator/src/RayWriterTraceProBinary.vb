@@ -29,21 +29,7 @@ Public Class RayWriterTraceProBinary
     With raySetSource
       Using fs As New FileStream(MyBase.mOutputFileName, FileMode.Create, FileAccess.Write, FileShare.Read, 8192)
         Dim bw As New BinaryWriter(fs)
-        Dim ray As Ray
-        Dim ProgressLoc As Integer
-        Do
-          ray = .GetNextRay
-          If (ray Is Nothing) Then
-            Exit Do
-          End If
-          WriteTraceProRay(bw, ray, WavelengthScaleFactor)
-          If (MyBase.mCancelRequested) Then
-            MyBase.mRayGenSuccessful = False
-            Exit Do
-          End If
-          ProgressLoc = raySetSource.ProgressLocation
-        Loop
-        MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+        WriteEachRay(raySetSource, Sub(ray As Ray) WriteTraceProRay(bw, ray, WavelengthScaleFactor))
         bw.Close()
       End Using
     End With
