@@ -251,14 +251,8 @@ Public Class Calibrations
         ' calibration needs it, corrected for keystone: each pixel taken where the camera sees its
         ' point of the screen.
         Dim imageF As New RiImageF(Image)
-        ' A camera frame keeps its full 16-bit counts in UImageArray (its Short array stops at 32,767).
-        If Image.UImageArray IsNot Nothing Then
-            For c As Integer = 0 To imageF.NbrCols - 1
-                For r As Integer = 0 To imageF.NbrRows - 1
-                    imageF.SetPixel(c, r, Image.UImageArray(c, r))
-                Next
-            Next
-        End If
+        ' A camera frame keeps its full 16-bit counts in UImageArray.
+        If Image.UImageArray IsNot Nothing Then imageF.ImageArray = CountsToSingles(Image.UImageArray)
         If MeasurementSetup.FlatFieldID = 0 Then Return imageF
         If FlatFieldCalibrationobj Is Nothing OrElse FlatFieldCalibrationobj.CalibrationID <> MeasurementSetup.FlatFieldID Then FlatFieldCalibrationobj = New TelriLor.Calibration.FlatFieldCalibrationClass(MeasurementSetup.FlatFieldID)
         Dim flat As RiImageF = GetFFCalibrationImageF(Image.FilterPosition, Image.FilterPositionND, MeasurementSetup.BinningX, MeasurementSetup.BinningY)

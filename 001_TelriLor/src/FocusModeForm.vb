@@ -53,19 +53,9 @@ Public Class FocusModeForm
     Private Sub mPOIButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mPOIButton.Click
         If mFrame Is Nothing Then Return
         Dim measurement As New PMMeasurement
-        measurement.CreateMeasurement(New SybeRio.RiImage(New SybeRio.RiImageF(ToSingle(mFrame))))
+        measurement.CreateMeasurement(New SybeRio.RiImage(New SybeRio.RiImageF(CountsToSingles(mFrame))))
         Globals.PMEngine.ShowDefinePointsofInterestDialog(measurement)
     End Sub
-
-    Private Shared Function ToSingle(ByVal Frame(,) As UShort) As Single(,)
-        Dim pixels(Frame.GetUpperBound(0), Frame.GetUpperBound(1)) As Single
-        For c As Integer = 0 To Frame.GetUpperBound(0)
-            For r As Integer = 0 To Frame.GetUpperBound(1)
-                pixels(c, r) = Frame(c, r)
-            Next
-        Next
-        Return pixels
-    End Function
 
     ''' <summary>
     ''' The focus gradient of a frame: the mean absolute difference between horizontally

@@ -125,14 +125,7 @@ Partial Public Class MeasurementSetup
         For i As Integer = First To Filters.Length - 1
             If Not Filters(i) Then Continue For
             Dim filter As New MelbeviaImaging.Camera.CaptureFilterProperty With {.ColorFilterPosition = i, .NDFilterPosition = mNDFilterPosition(i), .ExposureTime = mExposureTime(i)}
-            Dim frame(,) As UShort = camera.TakeExposure(capture, filter, Saturated(i))
-            Dim pixels(frame.GetUpperBound(0), frame.GetUpperBound(1)) As Single
-            For c As Integer = 0 To frame.GetUpperBound(0)
-                For r As Integer = 0 To frame.GetUpperBound(1)
-                    pixels(c, r) = frame(c, r)
-                Next
-            Next
-            images(i) = New RiImageF(pixels)
+            images(i) = New RiImageF(CountsToSingles(camera.TakeExposure(capture, filter, Saturated(i))))
             images(i).FilterPosition = CShort(i + 1)
             images(i).FilterPositionND = CShort(filter.NDFilterPosition)
             images(i).Exposure = filter.ExposureTime

@@ -443,14 +443,7 @@ Public Class PMEngine
     ''' turned as the setup asks, with its statistics.
     ''' </summary>
     Private Sub ProcessCapturedImage(ByVal MeasurementSetup As MeasurementSetup, ByVal image As RiImage, ByRef imagef As RiImageF, ByRef imgStats As RiImageStats)
-        Dim counts(,) As UShort = image.UImageArray
-        Dim pixels(counts.GetUpperBound(0), counts.GetUpperBound(1)) As Single
-        For c As Integer = 0 To counts.GetUpperBound(0)
-            For r As Integer = 0 To counts.GetUpperBound(1)
-                pixels(c, r) = counts(c, r)
-            Next
-        Next
-        imagef = If(MeasurementSetup.FlatFieldID = 0, New RiImageF(pixels), Calibration.ApplyFlatFieldCalibration(image, MeasurementSetup))
+        imagef = If(MeasurementSetup.FlatFieldID = 0, New RiImageF(CountsToSingles(image.UImageArray)), Calibration.ApplyFlatFieldCalibration(image, MeasurementSetup))
         With imagef
             .FilterPosition = image.FilterPosition
             .FilterPositionDescr = image.FilterPositionDescr

@@ -20,6 +20,20 @@ Module PMEngineCommon
         Return CType(EngineObj.RequireCamera(), RadiantImaging.Camera.CameraBase)
     End Function
 
+    ''' <summary>
+    ''' A camera frame's full 16-bit counts as Singles, pixel for pixel (an RiImage's Short
+    ''' ImageArray stops at 32,767).
+    ''' </summary>
+    Friend Function CountsToSingles(ByVal counts(,) As UShort) As Single(,)
+        Dim pixels(counts.GetUpperBound(0), counts.GetUpperBound(1)) As Single
+        For c As Integer = 0 To counts.GetUpperBound(0)
+            For r As Integer = 0 To counts.GetUpperBound(1)
+                pixels(c, r) = counts(c, r)
+            Next
+        Next
+        Return pixels
+    End Function
+
 #Region "Common Properties"
 
 #Region "Common Properties"
