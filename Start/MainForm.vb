@@ -111,7 +111,7 @@ Public Class MainForm
     End Function
 
     Private Function Title() As String
-        Return ActiveMdiChild.Text
+        Return ActiveView().FindForm().Text
     End Function
 
     Private Function OpenFile(ByVal filter As String) As String
