@@ -668,7 +668,7 @@ Public Class MainForm
                                                                          screen.ScaleFactorRow = screen.ScaleFactorCol
                                                                     Using dialog As New RoadDialog(-3.5F, 0, 3.5F)
                                                                         If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
-                                                                        ShowMeasurement(ImageProcess.CreateRoadIlluminationMeasurement(screen, dialog.CenterLine, dialog.CenterLine, 0.75, -1, dialog.LeftLine, dialog.RightLine, 100,
+                                                                        ShowMeasurement(ImageProcess.CreateRoadIlluminationMeasurement(screen, dialog.CenterLine, dialog.CenterLine, 0.75, -1, Math.Max(dialog.LeftLine, dialog.RightLine), Math.Min(dialog.LeftLine, dialog.RightLine), 100,
                                                                                         New Size(200, 60), ImageProcess.RoadIlluminationType.Luminance), "Road illumination of " & name)
                                                                     End Using
                                                                 End Sub))

@@ -277,8 +277,9 @@ Public Class SybeRioJobsTests
     End Sub
 
     ''' <summary>
-    ''' A screen 20 m wide at 25 m lit evenly, taken as a lamp 0.75 m above the road: the road is lit
-    ''' beyond the screen's lower edge and dims with distance.
+    ''' A screen 20 m wide at 25 m lit evenly, taken as a lamp 0.75 m above the road, the road's lines
+    ''' handed on as the start does (xleft > xright): the road is lit beyond the screen's lower edge, dims
+    ''' with distance and, 10 m ahead, is lit alike from line to line.
     ''' </summary>
     <Fact>
     Public Sub RoadIlluminationComesFromTheScreenIlluminance()
@@ -288,11 +289,13 @@ Public Class SybeRioJobsTests
         screen.DUTDistance = 25
         screen.ScaleFactorCol = 20.0F / screen.NbrCols
         screen.ScaleFactorRow = screen.ScaleFactorCol
-        Dim road As Measurement = ImageProcess.CreateRoadIlluminationMeasurement(screen, 0, 0, 0.75, -1, -3.5, 3.5, 100, New Size(200, 60), ImageProcess.RoadIlluminationType.Luminance)
+        Dim road As Measurement = ImageProcess.CreateRoadIlluminationMeasurement(screen, 0, 0, 0.75, -1, 3.5, -3.5, 100, New Size(200, 60), ImageProcess.RoadIlluminationType.Luminance)
         Dim lux(,) As Single = road.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)
         Assert.Equal(PhotometricTermType.Illuminance, road.PhotometricTerm)
         Assert.Equal(0.0F, lux(0, 30))
         Assert.True(lux(50, 30) > lux(150, 30) AndAlso lux(150, 30) > 0)
+        Assert.True(lux(20, 59) > 0)
+        Assert.Equal(lux(20, 0), lux(20, 59), 3)
     End Sub
 
 #End Region
