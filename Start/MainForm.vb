@@ -1139,11 +1139,16 @@ Public Class MainForm
         Dim status As New RayGenerator.StatusForm
         status.Show(Me)
         mRaySetFile = Path.Combine(Path.GetTempPath(), "Start_rays.bin")
+        mRaySetInfo = New RayGenerator.RayWriterBase.cRaySetInfo With {.rayColorType = engine.RayColorType, .spectralType = engine.SpectralType,
+            .sourceRSMFileName = engine.RSM_FileName, .requestedRayCount = CInt(count), .distanceUnit = engine.DistanceUnit,
+            .azimuthXBegDeg = engine.AzimuthXBegDeg, .azimuthXEndDeg = engine.AzimuthXEndDeg, .inclinationBegDeg = engine.InclinationBegDeg,
+            .inclinationEndDeg = engine.InclinationEndDeg, .raySetFlux = engine.RaySetFlux, .sourceFlux = engine.SourceFlux}
         Dim generated As Integer = 0
         Using bw As New BinaryWriter(File.Create(mRaySetFile))
             Dim ray As SybeRio.Ray = engine.GetNextRay()
             While ray IsNot Nothing
                 RayGenerator.RayWriterBase.SharedWriteGenericRayBinary(bw, ray, engine.RayColorType, 1)
+                mRaySetInfo.TakeRay(ray)
                 generated += 1
                 If generated Mod 1000 = 0 Then status.UpdateStatusAll("Generating rays", "", 0, CInt(Math.Max(expected, 1)), generated)
                 ray = engine.GetNextRay()
@@ -1151,10 +1156,7 @@ Public Class MainForm
             bw.Write(Double.NaN)
         End Using
         status.Close()
-        mRaySetInfo = New RayGenerator.RayWriterBase.cRaySetInfo With {.rayColorType = engine.RayColorType, .spectralType = engine.SpectralType,
-            .sourceRSMFileName = engine.RSM_FileName, .requestedRayCount = CInt(count), .actualRayCount = generated, .distanceUnit = engine.DistanceUnit,
-            .azimuthXBegDeg = engine.AzimuthXBegDeg, .azimuthXEndDeg = engine.AzimuthXEndDeg, .inclinationBegDeg = engine.InclinationBegDeg,
-            .inclinationEndDeg = engine.InclinationEndDeg, .raySetFlux = engine.RaySetFlux, .sourceFlux = engine.SourceFlux}
+        mRaySetInfo.actualRayCount = generated
         Report("Rays", generated & " of " & count & " rays generated (expected " & expected & ").")
     End Sub
 

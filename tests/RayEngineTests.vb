@@ -135,6 +135,40 @@ Public Class RayEngineTests
         Assert.Equal(0.25, generated.Where(Function(r) r.mCosZ > Math.Cos(Math.PI / 6)).Count() / 20000.0, 2)
     End Sub
 
+    ''' <summary>
+    ''' A ray set generated and written as the start does it, each ray taken into the set's header as it comes: the
+    ''' header holds the rays' largest positions and flux and their total flux, the model's.
+    ''' </summary>
+    <Fact>
+    Public Sub AGeneratedRaySetIsWrittenWithTheExtentsAndFluxOfItsRays()
+        Dim engine As RayEngine = Open(MakeModel(AddressOf Lambertian, 10, 30))
+        engine.RayColorType = RayEngine.RayColorTypeEnum.TrisY
+        Dim generated As List(Of Ray) = Rays(engine, 2000)
+        Dim info As New RayWriterBase.cRaySetInfo With {.rayColorType = engine.RayColorType, .distanceUnit = engine.DistanceUnit, .actualRayCount = generated.Count}
+        Dim ms As New MemoryStream
+        Dim bw As New BinaryWriter(ms)
+        For Each ray As Ray In generated
+            RayWriterBase.SharedWriteGenericRayBinary(bw, ray, engine.RayColorType, 1)
+            info.TakeRay(ray)
+        Next
+        bw.Write(Double.NaN)
+        bw.Flush()
+        ms.Position = 0
+        Dim file As String = Path.Combine(Path.GetTempPath(), "RayEngineTests_" & Guid.NewGuid().ToString("N") & ".ray")
+        mFiles.Add(file)
+        RayWriterMultiple.getRayWriter(RayWriterBase.RayFormatEnum.GenericBinary).WriteRayFile(New RayWriterBase.cGenericBinaryRaySetIO(info, New BinaryReader(ms), 0, generated.Count, Nothing), file)
+        Using br As New BinaryReader(IO.File.OpenRead(file))
+            br.ReadBytes(5 * 4)
+            ' largest |X|, |Y|, |Z| in metres (the rays' in mm), largest X, Y, Z flux, total X, Y, Z flux
+            Dim header() As Double = Enumerable.Range(0, 9).Select(Function(i) br.ReadDouble()).ToArray()
+            Assert.Equal({generated.Max(Function(r) Math.Abs(r.mXPosition)) * 0.001, generated.Max(Function(r) Math.Abs(r.mYPosition)) * 0.001, generated.Max(Function(r) Math.Abs(r.mZPosition)) * 0.001}, header.Take(3))
+            Assert.True(header(0) > 0 AndAlso header(1) > 0)
+            Assert.Equal({0.0, generated.Max(Function(r) r.mFlux), 0.0}, header.Skip(3).Take(3))
+            Assert.Equal({0.0, 0.0}, {header(6), header(8)})
+            Assert.Equal(engine.MeasuredFlux, header(7), engine.MeasuredFlux * 0.001)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheIntegratedSpectrumCarriesTheFlux()
         Dim engine As RayEngine = Open(MakeModel(AddressOf Lambertian, 10, 30))

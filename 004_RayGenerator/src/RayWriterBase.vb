@@ -91,6 +91,21 @@ Public MustInherit Class RayWriterBase
         Public integratedSpectrumTrisY As Single
         Public raySetFlux As Single
         Public sourceFlux As Single 'sum all the smallest surface intensities * what * their area * 4*pi
+
+        ''' <summary>
+        ''' Takes a ray of the set into the header: the largest |X|, |Y| and |Z| position, and its flux into the
+        ''' largest and the total flux of its tristimulus value (X, Y or Z; Y for the other colour types).
+        ''' </summary>
+        Public Sub TakeRay(ByVal ray As Ray)
+            maxXPosition = Math.Max(maxXPosition, Math.Abs(ray.mXPosition))
+            maxYPosition = Math.Max(maxYPosition, Math.Abs(ray.mYPosition))
+            maxZPosition = Math.Max(maxZPosition, Math.Abs(ray.mZPosition))
+            Select Case RayWriterMultiple.FluxChannel(rayColorType)
+                Case 0 : maxXFlux = Math.Max(maxXFlux, ray.mFlux) : totalXFlux += ray.mFlux
+                Case 1 : maxYFlux = Math.Max(maxYFlux, ray.mFlux) : totalYFlux += ray.mFlux
+                Case Else : maxZFlux = Math.Max(maxZFlux, ray.mFlux) : totalZFlux += ray.mFlux
+            End Select
+        End Sub
     End Class
 
     ''' <summary>

@@ -202,7 +202,6 @@ Public Class RayWriterMultiple
                 With counts(c)
                     Dim subsetTotal() As Double = subsetTotals(c)
                     Dim scale As Double = If(subsetTotal(channel) <> 0, wholeTotal(channel) / subsetTotal(channel), 1.0)
-                    Dim totals(2) As Double, maxFlux(2) As Double
 
                     'Scale each record's flux in place and find the header's largest values
                     For k As Integer = 0 To .mRaySetInfo.actualRayCount - 1
@@ -211,17 +210,11 @@ Public Class RayWriterMultiple
                         ray.mFlux *= scale
                         .mFileStream.Position = k * 120L
                         RayWriterBase.SharedWriteGenericRayBinary(.mBinaryWriter, ray, info.rayColorType, 1)
-                        totals(channel) += ray.mFlux
-                        maxFlux(channel) = Math.Max(maxFlux(channel), ray.mFlux)
-                        .mRaySetInfo.maxXPosition = Math.Max(.mRaySetInfo.maxXPosition, Math.Abs(ray.mXPosition))
-                        .mRaySetInfo.maxYPosition = Math.Max(.mRaySetInfo.maxYPosition, Math.Abs(ray.mYPosition))
-                        .mRaySetInfo.maxZPosition = Math.Max(.mRaySetInfo.maxZPosition, Math.Abs(ray.mZPosition))
+                        .mRaySetInfo.TakeRay(ray)
                     Next
                     .mBinaryWriter.Write(Double.NaN)
                     .mBinaryWriter.Flush()
-                    .mRaySetInfo.totalXFlux = totals(0) : .mRaySetInfo.totalYFlux = totals(1) : .mRaySetInfo.totalZFlux = totals(2)
-                    .mRaySetInfo.maxXFlux = maxFlux(0) : .mRaySetInfo.maxYFlux = maxFlux(1) : .mRaySetInfo.maxZFlux = maxFlux(2)
-                    .mRaySetInfo.raySetFlux = CSng(totals(channel))
+                    .mRaySetInfo.raySetFlux = CSng(.mRaySetInfo.totalXFlux + .mRaySetInfo.totalYFlux + .mRaySetInfo.totalZFlux) 'only the rays' channel holds flux
 
                     For Each format As RayWriterBase.RayFormatEnum In mExportFormats
                         Dim extension As String = Nothing
@@ -254,7 +247,7 @@ Public Class RayWriterMultiple
     ''' The tristimulus value a ray's flux belongs to (0 X, 1 Y, 2 Z): its own for rays of one
     ''' tristimulus value, Y (photometric) for the others.
     ''' </summary>
-    Private Shared Function FluxChannel(ByVal rayColorType As RayEngine.RayColorTypeEnum) As Integer
+    Friend Shared Function FluxChannel(ByVal rayColorType As RayEngine.RayColorTypeEnum) As Integer
         Select Case rayColorType
             Case RayEngine.RayColorTypeEnum.TrisX
                 Return 0
