@@ -159,7 +159,7 @@ Public Class TelriLorTests
     ''' A setup taking green, red and blue (positions 1 to 3, green through ND filter 1): a
     ''' reference of X 50, Y 40, Z 30 read as green 200 (with its ND), red 100 and blue 60 gives
     ''' Y = 40 / 200 = 0.2 on green, X = 50 / 100 = 0.5 on red, Z = 30 / 60 = 0.5 on blue, under the
-    ''' key of the setup's ND positions; with XB (position 4) read as 20 and X1 = X2, X is shared:
+    ''' key of the setup's filters and ND positions ("211000"); with XB (position 4) read as 20 and X1 = X2, X is shared:
     ''' 50 / (100 + 20) on red and on XB. Scaling by a pixel sum of 2 doubles the coefficients.
     ''' </summary>
     <Fact>
@@ -175,7 +175,7 @@ Public Class TelriLorTests
 
         calibration.AddOneColorCalibrationPoint({100, 0}, {999, 200}, {60, 0}, {20, 0}, reference, 0.313F, 0.313F, setup, 10, 20)
 
-        Dim matrix(,) As Single = calibration.GetColorMatrix("100000").Matrix
+        Dim matrix(,) As Single = calibration.GetColorMatrix("211000").Matrix
         Assert.Equal(0.2F, matrix(2, 1), 5)
         Assert.Equal(0.5F, matrix(1, 2), 5)
         Assert.Equal(0.5F, matrix(3, 3), 5)
@@ -187,7 +187,7 @@ Public Class TelriLorTests
         calibration.AddOneColorCalibrationPoint({100, 0}, {999, 200}, {60, 0}, {20, 0}, reference, 0.313F, 0.313F, setup, 10, 20)
         calibration.AddOneColorMeasurementData(2, 100, SybeRio.ColorSpace.x_y_, "Y", "camera")
 
-        matrix = calibration.GetColorMatrix("100000").Matrix
+        matrix = calibration.GetColorMatrix("211100").Matrix
         Assert.Equal(CSng(2 * 50 / 120), matrix(1, 2), 5)
         Assert.Equal(CSng(2 * 50 / 120), matrix(1, 4), 5)
         Assert.Equal(0.4F, matrix(2, 1), 5)

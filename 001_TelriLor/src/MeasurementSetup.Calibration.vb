@@ -169,13 +169,8 @@ Partial Public Class MeasurementSetup
     End Function
 
     Private Function ColorMatrixKey() As String Implements IColorFilterSetup.ColorMatrixKey
-        ' One character a filter position of a color calibration (1 to 6, as ColorCalBase's
-        ' ColorFilters), the key Measurement.CreateMeasurement looks its matrix up by.
-        Dim key As New System.Text.StringBuilder
-        For i As Integer = 0 To Math.Min(mCaptureFilter.Length, 6) - 1
-            key.Append(If(FilterUsed(i), CStr(mNDFilterPosition(i)), "0"))
-        Next
-        Return key.ToString
+        ' Filter position n of a color calibration (as ColorCalBase's ColorFilters) is filter n - 1.
+        Return SybeRio.ColorCalibration.ColorMatrixKey(Function(position) If(position <= mCaptureFilter.Length AndAlso FilterUsed(position - 1), mNDFilterPosition(position - 1), -1))
     End Function
 
     ''' <summary>

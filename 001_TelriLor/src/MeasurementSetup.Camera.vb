@@ -110,11 +110,12 @@ End Class
 Public Class NDFilterWheel
 
     ''' <summary>
-    ''' True when the wheel has an ND filter at the position (position 0 is open).
+    ''' True when the wheel has the position: its open one (0, no ND filter) or one with an ND
+    ''' filter.
     ''' </summary>
     Public ReadOnly Property NDFilterPresence(ByVal Position As Integer) As Boolean
         Get
-            Return Position > 0 AndAlso Position < MelbeviaImaging.Camera.CameraBase.NDTransmissions.Length
+            Return Position >= 0 AndAlso Position < MelbeviaImaging.Camera.CameraBase.NDTransmissions.Length
         End Get
     End Property
 

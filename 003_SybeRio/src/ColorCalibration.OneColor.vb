@@ -52,8 +52,8 @@ Partial Public Class ColorCalibration
     ''' the reference color's reading through one filter, indexed by the ND filter position the
     ''' reading was taken with; the reading with the ND position Setup gives that filter is used.
     ''' Y = Y(ref) * green / green(ref) and Z = Z(ref) * blue / blue(ref); X, which the red and XB
-    ''' filters share, = X(ref) * (X1 * red + X2 * XB) / (X1 * red(ref) + X2 * XB(ref)), the XB
-    ''' term only when Setup uses the XB filter.
+    ''' filters share, = X(ref) * (X1 * red + X2 * XB) / (X1 * red(ref) + X2 * XB(ref)), each term
+    ''' only when Setup uses its filter.
     ''' </summary>
     Public Sub AddOneColorCalibrationPoint(ByVal RedBrightness() As Single, ByVal GreenBrightness() As Single, ByVal BlueBrightness() As Single, ByVal XBBrightness() As Single,
                                            ByVal RefColor As CIEColor, ByVal X1 As Single, ByVal X2 As Single, ByVal Setup As IColorFilterSetup, ByVal XCenter As Single, ByVal YCenter As Single)
@@ -65,12 +65,13 @@ Partial Public Class ColorCalibration
         Dim blue As Single = Reading(BlueBrightness, Setup, BlueColumn)
         If Used(usedFilters, BlueColumn) AndAlso blue <> 0 Then matrix(3, BlueColumn) = RefColor.Z / blue
 
+        Dim withRed As Boolean = Used(usedFilters, RedColumn)
         Dim withXB As Boolean = Used(usedFilters, XBColumn)
-        Dim red As Single = Reading(RedBrightness, Setup, RedColumn)
+        Dim red As Single = If(withRed, Reading(RedBrightness, Setup, RedColumn), 0.0F)
         Dim xb As Single = If(withXB, Reading(XBBrightness, Setup, XBColumn), 0.0F)
         Dim xReading As Single = X1 * red + X2 * xb
-        If Used(usedFilters, RedColumn) AndAlso xReading <> 0 Then
-            matrix(1, RedColumn) = RefColor.X * X1 / xReading
+        If xReading <> 0 Then
+            If withRed Then matrix(1, RedColumn) = RefColor.X * X1 / xReading
             If withXB Then matrix(1, XBColumn) = RefColor.X * X2 / xReading
         End If
 
@@ -98,8 +99,9 @@ Partial Public Class ColorCalibration
 
     ''' <summary>
     ''' Finishes a one-color calibration: the readings were summed over the reference area, whose
-    ''' pixel sum (or area) is RefPixSum, so every matrix is scaled by it to apply to single pixels;
-    ''' records how the reference was measured.
+    ''' pixel sum (or area) is RefPixSum (1 for readings that are already the area's average), so
+    ''' every matrix is scaled by it to apply to single pixels; records how the reference was
+    ''' measured.
     ''' </summary>
     Public Sub AddOneColorMeasurementData(ByVal RefPixSum As Double, ByVal PhotometerDistance As Single, ByVal ColorSpace As ColorSpace, ByVal LuminanceTerm As String, ByVal CameraType As String)
         For Each matrix As ColorMatrix In mMatrices.Values
@@ -115,6 +117,24 @@ Partial Public Class ColorCalibration
         _LuminanceTerm = LuminanceTerm
         _CameraType = CameraType
     End Sub
+
+    ''' <summary>
+    ''' The key rule of color matrices, one character for each filter position from 1 to 6: "0"
+    ''' where no image is taken through the filter, otherwise the ND filter position of its image
+    ''' plus one ("1": no ND filter), so "111000" is filters 1 to 3 without ND filter. A calibration
+    ''' keeps each matrix under the key of the filters it was made for
+    ''' (IColorFilterSetup.ColorMatrixKey), and a measurement looks its matrix up under the key of
+    ''' its images (Measurement.CreateMeasurement). NDPosition gives, for a filter position, the ND
+    ''' filter position of its image, or a negative number where no image is taken through it.
+    ''' </summary>
+    Public Shared Function ColorMatrixKey(ByVal NDPosition As Func(Of Integer, Integer)) As String
+        Dim key As New System.Text.StringBuilder
+        For position As Integer = 1 To 6
+            Dim nd As Integer = NDPosition(position)
+            key.Append(If(nd < 0, "0", CStr(nd + 1)))
+        Next
+        Return key.ToString
+    End Function
 
 End Class
 
@@ -135,8 +155,8 @@ Public Interface IColorFilterSetup
     Function FilterND(ByVal Position As Integer) As Integer
 
     ''' <summary>
-    ''' The key of the color matrix for the setup's filters: one character per filter position
-    ''' from 1, "0" for an unused filter, otherwise its ND filter position.
+    ''' The key of the color matrix for the setup's filters and their ND filters, by the rule of
+    ''' ColorCalibration.ColorMatrixKey.
     ''' </summary>
     Function ColorMatrixKey() As String
 

@@ -3,9 +3,8 @@ Option Explicit On
 
 ''' <summary>
 ''' A color calibration: the color matrices measured for one calibration, one for each combination
-''' of filters and ND positions, stored under the matrix's Key. Measurement builds the key from the
-''' images it has (one character per filter position: "0" for an unused filter, "*" for a used filter
-''' without an image, otherwise the image's ND position) and asks GetColorMatrix for it.
+''' of filters and ND positions, stored under the matrix's Key. Measurement builds the key from its
+''' images of the calibration's filters (ColorMatrixKey) and asks GetColorMatrix for it.
 ''' </summary>
 Public Class ColorCalibration
     Inherits ColorCalBase

@@ -351,25 +351,12 @@ Partial Public Class Measurement
     End Sub
 
     Private Function GetColorMatrix(ByVal Images As RiImageBase(), ByVal ColorCal As ColorCalibration) As ColorMatrix
-        ' Builds one key character per filter position from 1 upward: "0" where the calibration
-        ' does not use the filter, "*" where it is used but no image exists, and otherwise the
-        ' image's ND position. For example, ND 2 at position 1, no image at position 2 and an
-        ' unused position 3 give "2*0".
+        ' The key of the images (by filter position from 1) through the filters the calibration
+        ' uses, by ColorCalibration.ColorMatrixKey's rule: ND 1 at position 1, no image at position
+        ' 2 and a filter the calibration does not use at position 3 give "200000". Images needs an
+        ' entry for each filter position the calibration uses.
         Dim ColorFilters() As Boolean = ColorCal.ColorFilters
-        Dim Builder As String = ""
-        ' Images needs at least as many entries as the upper bound of ColorFilters.
-        For i As Integer = 1 To ColorFilters.GetUpperBound(0)
-            If ColorFilters(i) Then
-                If Images(i) Is Nothing Then
-                    Builder &= "*"
-                Else
-                    Builder &= Images(i).FilterPositionND.ToString
-                End If
-            Else
-                Builder &= "0"
-            End If
-        Next
-        Return ColorCal.GetColorMatrix(Builder)
+        Return ColorCal.GetColorMatrix(ColorCalibration.ColorMatrixKey(Function(position) If(position <= ColorFilters.GetUpperBound(0) AndAlso ColorFilters(position) AndAlso Images(position) IsNot Nothing, CInt(Images(position).FilterPositionND), -1)))
     End Function
 
     Public Sub CreateMeasurement(ByVal Image As RiImage)
