@@ -331,7 +331,7 @@ Partial Class OneColorCalibrationForm
         Me.CyRiDouble.InputRestriction_Max = -1.7976931348623157E+308R
         Me.CyRiDouble.InputRestriction_Min = -1.7976931348623157E+308R
         Me.CyRiDouble.Name = "CyRiDouble"
-        Me.CyRiDouble.OutputRounding = 3
+        Me.CyRiDouble.OutputRounding = 4
         Me.CyRiDouble.Readonly = False
         Me.CyRiDouble.UpperUnitsString = ""
         Me.CyRiDouble.Value = 0.0!
@@ -346,7 +346,7 @@ Partial Class OneColorCalibrationForm
         Me.CxRiDouble.InputRestriction_Max = -1.7976931348623157E+308R
         Me.CxRiDouble.InputRestriction_Min = -1.7976931348623157E+308R
         Me.CxRiDouble.Name = "CxRiDouble"
-        Me.CxRiDouble.OutputRounding = 3
+        Me.CxRiDouble.OutputRounding = 4
         Me.CxRiDouble.Readonly = False
         Me.CxRiDouble.UpperUnitsString = ""
         Me.CxRiDouble.Value = 0.0!

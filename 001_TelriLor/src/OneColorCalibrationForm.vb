@@ -440,58 +440,26 @@ Partial Class OneColorCalibrationForm
     End Sub
 
     ''' <summary>
-    ''' The four AddOneColorCalibrationPoint calls run red, green, blue, then XB. Each call takes
-    ''' mMeasurementSetup as it stands at that moment, so each filter setup must come right before
-    ''' its call. NumFilters goes 2, 2, 3, 4. Each position + 1 indexes NDFilterArray, so positions
-    ''' must stay between 0 and 14.
+    ''' One calibration point for each of the red, green, blue and XB filters, each through its
+    ''' filter alone (with an ND filter where the reference saturated it), so each color keeps its
+    ''' own matrix, under the key of a setup that measures through that filter. The setup is left
+    ''' as the last point's.
     ''' </summary>
     Private Sub CreateFourFilterOneColorCalibration(ByVal NDFilterArray As Boolean(), ByVal RedBrightness() As Single, ByVal GreenBrightness() As Single, ByVal BlueBrightness() As Single, ByVal XBBrightness() As Single, ByVal RefColor As CIEColor, ByVal X1 As Single, ByVal X2 As Single)
 
-        ' Load red sensor filter
-        mMeasurementSetup.NumFilters = 2
         mMeasurementSetup.IgnoreSaturation = True
-        mMeasurementSetup.FilterState(0) = CInt(EnumRiResourceState.rs_enabled)
-        mMeasurementSetup.UseNDfilter(0) = Not NDFilterArray(0)
-        mMeasurementSetup.FilterState(1) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(1) = NDFilterArray(RedPosition + 1)
+        For Each position As Integer In {RedPosition, GreenPosition, BluePosition, XBPosition}
+            If position < 0 OrElse position >= mMeasurementSetup.Filters.Length Then Continue For
+            ' Load the sensor filter
+            mMeasurementSetup.NumFilters = position + 1
+            For i As Integer = 0 To mMeasurementSetup.Filters.Length - 1
+                mMeasurementSetup.FilterState(i) = CInt(If(i = position, EnumRiResourceState.rs_enabled, EnumRiResourceState.rs_disabled))
+            Next
+            mMeasurementSetup.UseNDfilter(position) = NDFilterArray(position)
 
-        'Add red calibration point
-        NewColorCalibration.AddOneColorCalibrationPoint(RedBrightness, GreenBrightness, BlueBrightness, XBBrightness, RefColor, X1, X2, mMeasurementSetup, mMeasurementSetup.Detector.Location.XCenter, mMeasurementSetup.Detector.Location.YCenter)
-
-        ' Load green sensor filter
-        mMeasurementSetup.FilterState(0) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(0) = NDFilterArray(GreenPosition + 1)
-        mMeasurementSetup.FilterState(1) = CInt(EnumRiResourceState.rs_enabled)
-        mMeasurementSetup.UseNDfilter(1) = Not NDFilterArray(GreenPosition)
-
-        'Add green calibration point
-        NewColorCalibration.AddOneColorCalibrationPoint(RedBrightness, GreenBrightness, BlueBrightness, XBBrightness, RefColor, X1, X2, mMeasurementSetup, mMeasurementSetup.Detector.Location.XCenter, mMeasurementSetup.Detector.Location.YCenter)
-
-        ' Load blue sensor filter
-        mMeasurementSetup.NumFilters = 3
-        mMeasurementSetup.FilterState(0) = CInt(EnumRiResourceState.rs_enabled)
-        mMeasurementSetup.UseNDfilter(0) = Not NDFilterArray(0)
-        mMeasurementSetup.FilterState(1) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(1) = NDFilterArray(BluePosition + 1)
-        mMeasurementSetup.FilterState(2) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(2) = NDFilterArray(BluePosition + 1)
-
-        'Add blue calibration point
-        NewColorCalibration.AddOneColorCalibrationPoint(RedBrightness, GreenBrightness, BlueBrightness, XBBrightness, RefColor, X1, X2, mMeasurementSetup, mMeasurementSetup.Detector.Location.XCenter, mMeasurementSetup.Detector.Location.YCenter)
-
-        ' Load XB sensor filter
-        mMeasurementSetup.NumFilters = 4
-        mMeasurementSetup.FilterState(0) = CInt(EnumRiResourceState.rs_enabled)
-        mMeasurementSetup.UseNDfilter(0) = NDFilterArray(0)
-        mMeasurementSetup.FilterState(1) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(1) = NDFilterArray(XBPosition + 1)
-        mMeasurementSetup.FilterState(2) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(2) = NDFilterArray(XBPosition + 1)
-        mMeasurementSetup.FilterState(3) = CInt(EnumRiResourceState.rs_disabled)
-        mMeasurementSetup.UseNDfilter(3) = NDFilterArray(XBPosition + 1)
-
-        'Add XB calibration point
-        NewColorCalibration.AddOneColorCalibrationPoint(RedBrightness, GreenBrightness, BlueBrightness, XBBrightness, RefColor, X1, X2, mMeasurementSetup, mMeasurementSetup.Detector.Location.XCenter, mMeasurementSetup.Detector.Location.YCenter)
+            'Add its calibration point
+            NewColorCalibration.AddOneColorCalibrationPoint(RedBrightness, GreenBrightness, BlueBrightness, XBBrightness, RefColor, X1, X2, mMeasurementSetup, mMeasurementSetup.Detector.Location.XCenter, mMeasurementSetup.Detector.Location.YCenter)
+        Next
 
     End Sub
     'Create a One Color Calibration Point for each sensor
@@ -552,8 +520,9 @@ Partial Class OneColorCalibrationForm
             'set the exposure for refMeasurement to equal the MS level while keeping the filters the same
             RefMeasurement.ApplyMeasurementSetup.Exposure = mMeasurementSetup.Exposure
 
-            ' Take the reference measurement at the lowest saturated filter
-            Dim Refcolor As CIEColor = RefMeasurement.GetChromaticityValueColor(mColorSpace, True)
+            ' The reference color, as the reference was measured (Reference values): its
+            ' luminance and its chromaticity in the color space chosen.
+            Dim Refcolor As New CIEColor(CSng(BrightnessRiDouble.Value), CSng(CxRiDouble.Value), CSng(CyRiDouble.Value), mColorSpace)
 
             'Take the refencence luminance value instead to allow for comparison over filter changes
             Dim refLuminance As Single = RefMeasurement.GetChromaticityValueColor(ColorSpace.Y_, False).Y
@@ -564,8 +533,6 @@ Partial Class OneColorCalibrationForm
             mDetectorWidth = WidthRiDouble.Value
             mDetectorHeight = HeightRiDouble.Value
 
-            ' Determine the maximum unscaled value of the refrence size in pixels.
-            Dim PixelSum As Double = RefMeasurement.Average
             ' Circle area from its diameter: a size of 10 gives pi * 100 / 4 = 78.54.
             Dim RefAreaC As Double = Math.PI * mDetectorSize * mDetectorSize / 4 'circle
             ' A width of 4 and height of 5 give 20.
@@ -580,13 +547,12 @@ Partial Class OneColorCalibrationForm
             End If
 
             Dim RefPixSum As Double
-            ' When True, the reference scale is the geometric area, not a measured value.
-            ' Otherwise it is half of RefMeasurement.Average, e.g. an average of 500 gives 250.
+            ' The readings are the sums over the reference area (UsePixelSum) or its average, which
+            ' is already that of a single pixel.
             If UsePixelSum Then
                 RefPixSum = RefArea
             Else
-                'Note: Has to devide by two to get average pixel value
-                RefPixSum = PixelSum / 2
+                RefPixSum = 1
             End If
 
             ' Find the preferred x1x2 values used for calibration

@@ -80,13 +80,6 @@ Partial Public Class PMMeasurement
     End Function
 
     ''' <summary>
-    ''' The average luminance of the whole measurement.
-    ''' </summary>
-    Public Function Average() As Double
-        Return GetAverageColor().Y
-    End Function
-
-    ''' <summary>
     ''' Lets go of the setup and the saturation flags of the images it was taken with.
     ''' </summary>
     Public Sub ReleaseMeasurement()
