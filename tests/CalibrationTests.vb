@@ -96,41 +96,116 @@ Public Class CalibrationTests
     End Function
 
     ''' <summary>
-    ''' A setup whose detector is a 10 by 10 pixel square at the centre of the sensor.
+    ''' The setup the start measures with (the engine's: the green, red and blue filters, automatic
+    ''' exposure), its detector a 10 by 10 pixel square at the centre of the sensor.
     ''' </summary>
-    Private Shared Function CentreSetup() As MeasurementSetup
-        Dim setup As New MeasurementSetup
+    Private Function CentreSetup() As MeasurementSetup
+        Dim setup As MeasurementSetup = mEngine.MeasurementSetup
         setup.Detector.Location.XCenter = 320
         setup.Detector.Location.YCenter = 240
         Return setup
     End Function
 
+    ''' <summary>
+    ''' The reference on the centre detector as a calibration reads it (per millisecond, averaged
+    ''' over the detector, as a pixel of a measurement's image), through the green, red, blue and XB
+    ''' filters at each ND filter position: Readings(filter)(ND position).
+    ''' </summary>
+    Private Shared Function Readings() As Single()()
+        Dim setup As New MeasurementSetup
+        For filter As Integer = 0 To 3
+            setup.CaptureFilter(filter) = True
+        Next
+        Dim taken() As Boolean = Nothing
+        Dim images()() As SybeRio.RiImageF = Nothing
+        Dim result()() As Single = Nothing
+        Calibrations.GetColorCalibrationImages(setup, taken, images, 0)
+        Calibrations.GetColorBrightnessArrays(setup, New Point(320, 240), 0, 10, 10, 0, images, result, False)
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Asserts that the matrix, applied to the readings through its filters at the ND positions
+    ''' its key names, gives back the reference's X, Y and Z (within 1 %), or only the one of Row
+    ''' (1 to 3).
+    ''' </summary>
+    Private Shared Sub AssertMapsOnto(ByVal Matrix As SybeRio.ColorMatrix, ByVal Readings()() As Single, ByVal Reference As SybeRio.CIEColor, Optional ByVal Row As Integer = 0)
+        Dim expected() As Single = {Reference.X, Reference.Y, Reference.Z}
+        For Each tristimulus As Integer In If(Row = 0, {1, 2, 3}, {Row})
+            Dim value As Double = 0
+            For position As Integer = 1 To Matrix.Key.Length
+                If Matrix.Key(position - 1) <> "0"c Then value += Matrix.Matrix(tristimulus, position) * Readings(position - 1)(CInt(CStr(Matrix.Key(position - 1))) - 1)
+            Next
+            Assert.InRange(value, expected(tristimulus - 1) * 0.99, expected(tristimulus - 1) * 1.01)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Takes a measurement with the setup, which must find the matrix of its color calibration.
+    ''' </summary>
+    Private Sub AssertAMeasurementFindsItsMatrix(ByVal Setup As MeasurementSetup)
+        Assert.NotNull(mEngine.TakeMeasurement(Setup, "Calibrated", 0, 0, "", ""))
+    End Sub
+
 #Region "One short test a calibration job"
 
     ''' <summary>
-    ''' The one-color calibration made from a reference on the centre detector maps the green
-    ''' reading there (per millisecond, averaged over the detector) onto the reference's luminance,
-    ''' and is listed.
+    ''' The one-color calibration made on the start's setup, from the reference values entered (x
+    ''' 0.3127, y 0.329, luminance 100), maps the readings of the reference on the centre detector
+    ''' onto the reference's X, Y and Z, whether it sums the readings over the detector or averages
+    ''' them, and is listed; a measurement with the setup the form leaves finds its matrix.
     ''' </summary>
-    <Fact>
-    Public Sub OneColorCalibrationMapsTheReadingsOntoTheReference()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub OneColorCalibrationMapsTheReadingsOntoTheReference(ByVal UsePixelSum As Boolean)
         Dim setup As MeasurementSetup = CentreSetup()
         WhenShown(Of OneColorCalibrationForm)(Sub(form)
                                                   Click(form, "RefreshImageButton")
+                                                  form.CxRiDouble.Text = "0.3127"
+                                                  form.CyRiDouble.Text = "0.329"
+                                                  form.BrightnessRiDouble.Text = "100"
                                                   Click(form, "CreateCalibrationButton")
                                               End Sub)
-        Dim id As Integer = Calibrations.ShowOneColorCalibration(setup, True)
+        Dim id As Integer = Calibrations.ShowOneColorCalibration(setup, UsePixelSum)
 
         Dim list() As SybeRio.ListItem = Nothing
         Calibrations.GetColorCalibrationList(list)
         Assert.Contains(id, IDs(list))
         Dim saved As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
-        Dim reference As New PMMeasurement(setup.Clone)
-        reference.DoMeasurement()
-        Dim referenceY As Single = reference.GetChromaticityValueColor(SybeRio.ColorSpace.CIE1931xy, True).Y
-        Dim green As SybeRio.RiImageF = reference.GetImage(0)
-        Dim reading As Single = TelriLor.Calibrations.DetectorReading(green, New PointF(320, 240), 0, 10, 10, False, False)
-        Assert.InRange(saved.ColorMatrices.Single.Matrix(2, 1) * reading, referenceY * 0.99F, referenceY * 1.01F)
+        Assert.Equal("111100", saved.ColorMatrices.Single.Key)
+        AssertMapsOnto(saved.ColorMatrices.Single, Readings(), New SybeRio.CIEColor(100, 0.3127F, 0.329F, SybeRio.ColorSpace.CIE1931xy))
+        AssertAMeasurementFindsItsMatrix(setup)
+    End Sub
+
+    ''' <summary>
+    ''' The four-color calibration keeps a matrix for each of the green, red, blue and XB filters
+    ''' alone (Y from green, X from red, Z from blue, X from XB), each mapping its reading onto the
+    ''' reference; a measurement through any one of the filters finds its matrix.
+    ''' </summary>
+    <Fact>
+    Public Sub FourColorCalibrationKeepsAMatrixForEachFilter()
+        WhenShown(Of OneColorCalibrationForm)(Sub(form)
+                                                  Click(form, "RefreshImageButton")
+                                                  form.CxRiDouble.Text = "0.3127"
+                                                  form.CyRiDouble.Text = "0.329"
+                                                  form.BrightnessRiDouble.Text = "100"
+                                                  Click(form, "CreateCalibrationButton")
+                                              End Sub)
+        Dim id As Integer = Calibrations.ShowFourColorCalibration(CentreSetup())
+
+        Dim saved As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
+        Dim rows As Dictionary(Of String, Integer) = saved.ColorMatrices.ToDictionary(Function(matrix) matrix.Key, Function(matrix) Enumerable.Range(1, 3).Single(Function(row) Enumerable.Range(1, 4).Any(Function(position) matrix.Matrix(row, position) <> 0)))
+        Assert.Equal(New Dictionary(Of String, Integer) From {{"100000", 2}, {"010000", 1}, {"001000", 3}, {"000100", 1}}, rows)
+        Dim filterReadings()() As Single = Readings()
+        For Each matrix As SybeRio.ColorMatrix In saved.ColorMatrices
+            AssertMapsOnto(matrix, filterReadings, New SybeRio.CIEColor(100, 0.3127F, 0.329F, SybeRio.ColorSpace.CIE1931xy), rows(matrix.Key))
+        Next
+        For filter As Integer = 0 To 3
+            Dim through As New MeasurementSetup With {.ColorCalID = id, .AutoAdjustExposure = True}
+            through.CaptureFilter(filter) = True
+            AssertAMeasurementFindsItsMatrix(through)
+        Next
     End Sub
 
     ''' <summary>
@@ -185,22 +260,31 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
-    ''' The multi-color calibration measures its three colors and computes a matrix that takes each
-    ''' color's readings to its reference luminance.
+    ''' The multi-color calibration measures its three colors and computes a matrix, for the green,
+    ''' red and blue filters without ND filter, that takes each color's readings to its reference
+    ''' X, Y and Z; a measurement with the start's setup the form leaves finds it.
     ''' </summary>
     <Fact>
     Public Sub MultiColorCalibrationMapsEachColorOntoItsReference()
         Dim measured As New List(Of String)
+        Dim references As New List(Of SybeRio.ColorXYY)
         WhenShown(Of MultiColorCalibrationForm)(Sub(form)
                                                     Click(form, "RefreshColorButton")
                                                     Click(form, "Calibrate4FilterButton")
                                                     measured.AddRange(form.ColorDataGridView.Rows.Cast(Of DataGridViewRow).Select(Function(row) CStr(row.Cells("MeasCompleteColumn").Value)))
+                                                    references.AddRange(Enumerable.Range(0, 3).Select(Function(color) form.ColorCalibration.GridRef(color)))
                                                 End Sub)
-        Dim id As Integer = Calibrations.ShowMultiColorCalibration(CentreSetup())
+        Dim setup As MeasurementSetup = CentreSetup()
+        Dim id As Integer = Calibrations.ShowMultiColorCalibration(setup)
 
         Assert.Equal({"True", "True", "True"}, measured.ToArray)
         Dim saved As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
-        Assert.True(saved.ColorMatrices.Single.Matrix(2, 1) > 0)
+        Assert.Equal("111000", saved.ColorMatrices.Single.Key)
+        Dim filterReadings()() As Single = Readings()
+        For Each reference As SybeRio.ColorXYY In references
+            AssertMapsOnto(saved.ColorMatrices.Single, filterReadings, New SybeRio.CIEColor(reference.ZBar, reference.XBar, reference.YBar, SybeRio.ColorSpace.CIE1931xy))
+        Next
+        AssertAMeasurementFindsItsMatrix(setup)
     End Sub
 
     ''' <summary>
