@@ -165,11 +165,13 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
-    ''' An image scaling calibration's scale is the size entered over the pixels it covers.
+    ''' An image scaling calibration's scale is the size entered over the pixels it covers, and a
+    ''' measurement of the setup has pixels of that size, in meters: 640 pixels of 2.5 microns
+    ''' are 1.6 mm wide.
     ''' </summary>
     <Fact>
     Public Sub ImageScalingFollowsTheSizeEntered()
-        Dim setup As New MeasurementSetup
+        Dim setup As MeasurementSetup = mEngine.MeasurementSetup
         WhenShown(Of ImageScalingCalibrationForm)(Sub(form)
                                                       CType(form.Controls("MicronsNumericUpDown"), NumericUpDown).Value = 500
                                                       CType(form.Controls("PixelsNumericUpDown"), NumericUpDown).Value = 200
@@ -182,6 +184,9 @@ Public Class CalibrationTests
         Dim list() As SybeRio.ListItem = Nothing
         Calibrations.GetImageScalingCalibrationList(list)
         Assert.Equal({id}, IDs(list))
+        Dim m As PMMeasurement = mEngine.TakeMeasurement(setup, "Scaled", 0, 0, "", "")
+        Assert.Equal(0.0000025F, m.ScaleFactorRow, 0.0000000001F)
+        Assert.Equal(0.0016F, m.PhysicalWidth, 0.0000001F)
     End Sub
 
     ''' <summary>
@@ -279,6 +284,37 @@ Public Class CalibrationTests
         Dim list() As SybeRio.ListItem = Nothing
         Calibrations.GetLensDistortionCalibrationList(list)
         Assert.Equal({id}, IDs(list))
+    End Sub
+
+    ''' <summary>
+    ''' A measurement of a setup naming a color shift correction has it applied: where the red
+    ''' filter's dots lie 3 pixels right of and 1 below the green (reference) filter's, each pixel
+    ''' of the red image is the one 3 right and 1 below it in the image taken without the
+    ''' correction; the blue image, not shifted, stays as it is.
+    ''' </summary>
+    <Fact>
+    Public Sub AMeasurementTakesItsColorShiftCorrection()
+        Dim green(15, 19) As PointF
+        Dim red(15, 19) As PointF
+        For column As Integer = 0 To 15
+            For row As Integer = 0 To 19
+                green(column, row) = New PointF(10 + 40 * column, 10 + 24 * row)
+                red(column, row) = New PointF(green(column, row).X + 3, green(column, row).Y + 1)
+            Next
+        Next
+        Dim correction As New ColorShiftCorrection With {.Description = "Red 3 right, 1 down"}
+        correction.DotPositions(0) = green
+        correction.DotPositions(1) = red
+        correction.DotPositions(2) = green
+        correction.WritetoDatabase()
+        Dim setup As MeasurementSetup = mEngine.MeasurementSetup
+        Dim plain As PMMeasurement = mEngine.TakeMeasurement(setup, "Plain", 0, 0, "", "")
+
+        setup.ColorShiftCorrectionID = correction.ID
+        Dim corrected As PMMeasurement = mEngine.TakeMeasurement(setup, "Corrected", 0, 0, "", "")
+
+        Assert.Equal(plain.GetImage(1).GetPixel(103, 51), corrected.GetImage(1).GetPixel(100, 50))
+        Assert.Equal(plain.GetImage(2).GetPixel(100, 50), corrected.GetImage(2).GetPixel(100, 50))
     End Sub
 
     ''' <summary>

@@ -86,9 +86,10 @@ Public Class PMEngineTests
 #Region "Measure"
 
     ''' <summary>
-    ''' A measurement through green, red and blue: each image reaches 54,000 counts at the sensor
-    ''' centre after automatic exposure (not clipped at 32,767), Y comes from the green image, and
-    ''' the engine keeps the measurement and reports its progress.
+    ''' A measurement through green, red and blue: each frame reaches 54,000 counts at the sensor
+    ''' centre after automatic exposure (not clipped at 32,767), the measurement's images are those
+    ''' counts per millisecond of exposure, Y comes from the green image, and the engine keeps the
+    ''' measurement and reports its progress.
     ''' </summary>
     <Fact>
     Public Sub TakeMeasurementMeasuresTheSimulatedCamera()
@@ -104,16 +105,39 @@ Public Class PMEngineTests
         Assert.Equal(3, m.NbrImages)
         For i As Integer = 0 To 2
             Assert.Equal(CShort(i + 1), m.GetImage(i).FilterPosition)
-            Assert.Equal(54000, Maximum(m.GetImage(i).GetImageArray), 0)
-            Assert.Equal(54000, m.GetImage(i).ImageStatistics.MaxGray)
+            Assert.Equal(54000, Maximum(m.GetImage(i).GetImageArray) * m.GetImage(i).Exposure, 1)
+            Assert.Equal(54000, m.ImageStats(CShort(i + 1)).MaxGray)
         Next
         Assert.Equal(MeasurementBase.MeasurementContentType.TriStimulus, m.Content)
         Assert.Equal(640, m.NbrCols)
-        Assert.Equal(54000, Maximum(m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)), 54000 * 0.001)
+        Dim greenPeak As Single = 54000 / m.GetImage(0).Exposure
+        Assert.Equal(greenPeak, Maximum(m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)), greenPeak * 0.001)
         Assert.Equal("Lamp", m.Description)
         Assert.Equal(13.5F, m.Voltage)
         Assert.Equal("Ann", m.Technician)
         Assert.False(mEngine.MeasurementCancelled)
+    End Sub
+
+    ''' <summary>
+    ''' The same scene measured at twice the exposure gives the same luminance: a measurement is
+    ''' made from counts per millisecond, as the calibrations' readings are (the camera's dark
+    ''' offset of 100 counts over the exposure aside).
+    ''' </summary>
+    <Fact>
+    Public Sub TwoExposuresOfOneSceneGiveTheSameLuminance()
+        Dim setup As MeasurementSetup = mEngine.MeasurementSetup
+        setup.AutoAdjustExposure = False
+        Dim luminance As New List(Of Single(,))
+        For Each exposure As Single In {600.0F, 1200.0F}
+            For i As Integer = 0 To 2
+                setup.ExposureTime(i) = exposure
+            Next
+            luminance.Add(mEngine.TakeMeasurement(setup, "Lamp", 0, 0, "", "").GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY))
+        Next
+
+        For Each pixel As Point In {New Point(320, 240), New Point(5, 5)}
+            Assert.InRange(luminance(1)(pixel.X, pixel.Y) / luminance(0)(pixel.X, pixel.Y), 0.99F, 1.01F)
+        Next
     End Sub
 
     ''' <summary>

@@ -229,12 +229,17 @@ Public Class Calibrations
     End Function
 
     ''' <summary>
-    ''' Applies color shift corrections and flatfield calibrations, specifically makes it 3 (grayscale) profile
+    ''' Applies the setup's color shift correction (none: the image stays as it is): the image of a
+    ''' filter the correction measured is moved onto the reference filter's image.
     ''' </summary>
-    ''' <param name="ImageF"></param>
+    ''' <param name="ImageF">An image of the camera, FilterPosition its filter number (1 the first)</param>
     ''' <param name="MeasurementSetup"></param>
     ''' <remarks></remarks>
     Friend Shadows Sub ApplyColorShiftCorrection(ByRef ImageF As SybeRio.RiImageF, ByVal MeasurementSetup As MeasurementSetup)
+
+        If MeasurementSetup.ColorShiftCorrectionID = 0 Then Return
+        ColorShiftCorrectionobj = New TelriLor.Calibration.ColorShiftCorrection(MeasurementSetup.ColorShiftCorrectionID)
+        ColorShiftCorrectionobj.CorrectShift(ImageF, ImageF.FilterPosition - 1)
 
     End Sub
 
@@ -1088,8 +1093,17 @@ Public Class Calibrations
     ''' Firmly assumes that the RiImage is gray
     ''' </summary>
     ''' <param name="Image"></param>
-    ''' <remarks></remarks>
+    ''' <remarks>The calibration gives the size of a sensor pixel in microns; an image keeps its
+    ''' pixel size in meters (its DistanceUnit is the unit it is shown in), a binned pixel the size of
+    ''' the pixels it bins. A setup with no image scaling calibration leaves the image as it is.</remarks>
     Friend Sub ApplyScaleFactorstoImage(ByRef Image As SybeRio.RiImage, ByVal MeasurementSetup As MeasurementSetup)
+
+        If MeasurementSetup.ImageScalingCalibrationID = 0 Then Return
+        Dim scaling As TelriLor.Calibration.ImageScalingCalibrationClass = ReadImageScalingCalibrationfromDatabase(MeasurementSetup.ImageScalingCalibrationID)
+        If scaling Is Nothing Then Return
+        Dim metersPerMicron As Single = 1 / UOM.GetDistanceConversionFactor(DistanceUnitType.Micron)
+        Image.ScaleFactorCol = scaling.ScaleFactorCol * metersPerMicron * Math.Max(1, CInt(Image.BinLevelCol))
+        Image.ScaleFactorRow = scaling.ScaleFactorRow * metersPerMicron * Math.Max(1, CInt(Image.BinLevelRow))
 
     End Sub
 

@@ -440,9 +440,11 @@ Public Class PMEngine
     ''' <summary>
     ''' The image in physical counts: the camera's full 16-bit values (UImageArray; the Short
     ''' ImageArray of an RiImage stops at 32,767), divided by the setup's flat field calibration,
-    ''' turned as the setup asks, with its statistics.
+    ''' with the pixel size of its image scaling calibration, moved onto the reference filter's
+    ''' image by its color shift correction, turned as the setup asks, with its statistics.
     ''' </summary>
     Private Sub ProcessCapturedImage(ByVal MeasurementSetup As MeasurementSetup, ByVal image As RiImage, ByRef imagef As RiImageF, ByRef imgStats As RiImageStats)
+        Calibration.ApplyScaleFactorstoImage(image, MeasurementSetup)
         imagef = If(MeasurementSetup.FlatFieldID = 0, New RiImageF(CountsToSingles(image.UImageArray)), Calibration.ApplyFlatFieldCalibration(image, MeasurementSetup))
         With imagef
             .FilterPosition = image.FilterPosition
@@ -456,8 +458,11 @@ Public Class PMEngine
             .BinLevelRow = image.BinLevelRow
             .CenterCol = mCameraInformation.CCDCenterCol \ Math.Max(1, CInt(image.BinLevelCol))
             .CenterRow = mCameraInformation.CCDCenterRow \ Math.Max(1, CInt(image.BinLevelRow))
-            If MeasurementSetup.Mirror OrElse MeasurementSetup.Flip OrElse MeasurementSetup.Transpose Then .ModifyOrientation(MeasurementSetup.Mirror, MeasurementSetup.Flip, MeasurementSetup.Transpose)
+            .ScaleFactorCol = image.ScaleFactorCol
+            .ScaleFactorRow = image.ScaleFactorRow
         End With
+        Calibration.ApplyColorShiftCorrection(imagef, MeasurementSetup)
+        If MeasurementSetup.Mirror OrElse MeasurementSetup.Flip OrElse MeasurementSetup.Transpose Then imagef.ModifyOrientation(MeasurementSetup.Mirror, MeasurementSetup.Flip, MeasurementSetup.Transpose)
         imgStats = imagef.ImageStatistics
         imgStats.OverExposed = image.OverExposed
         imgStats.IsErrorImage = image.IsErrorImage
@@ -506,10 +511,16 @@ Public Class PMEngine
     ''' <summary>
     ''' A measurement made from the images just captured (filter number i is image i + 1 of the
     ''' color matrix) with the setup's color calibration (none: the standard color matrix), keeping
-    ''' the images it was made from.
+    ''' the images it was made from. Each image is first made counts per millisecond of its
+    ''' exposure, the quantity the color calibrations' readings are in (Calibrations.DetectorReading),
+    ''' so that a measurement does not depend on its exposures; the images keep the statistics of
+    ''' the frames as taken (counts, saturation), which the measurement records.
     ''' </summary>
     Private Sub GetCapturedMeasurement(ByRef PMMeasurement As PMMeasurement, ByVal MeasurementSetup As MeasurementSetup)
         PMMeasurement = New PMMeasurement(MeasurementSetup)
+        For Each image As RiImageF In Imagesf
+            If image IsNot Nothing AndAlso image.Exposure > 0 Then image.ImageArray = (image * CSng(1 / image.Exposure)).ImageArray
+        Next
         Dim images(6) As RiImageF
         Array.Copy(Imagesf, 0, images, 1, Math.Min(6, Imagesf.Length))
         Calibration.ApplyColorCalibration(PMMeasurement, MeasurementSetup, images)

@@ -96,12 +96,86 @@ Namespace Calibration
 
         End Sub
 
+        ''' <summary>
+        ''' Reads the correction mID: its description, reference filter and date, and the shift
+        ''' curves WritetoDatabase saved for each filter.
+        ''' </summary>
         Private Sub ReadFromDatabase()
 
-
-            SQL_DBClass.RaiseError("Code to read Standard FileInformation while saving fails")
+            Using connection As SqlCeConnection = SQL_DBClass.OpenConnection(),
+                  command As SqlCeCommand = SQL_DBClass.NewCommand(connection, "SELECT [Description], [ReferenceFilter], [CalibrationDate] FROM [ColorShiftCorrection] WHERE [ID] = @ID")
+                command.Parameters.AddWithValue("@ID", mID)
+                Using reader As SqlCeDataReader = command.ExecuteReader()
+                    If Not reader.Read() Then Throw New ApplicationException("There is no color shift correction " & CStr(mID) & ".")
+                    mDescription = If(reader.IsDBNull(0), "", CStr(reader(0)))
+                    mReferenceFilter = If(reader.IsDBNull(1), 0, Convert.ToInt32(reader(1)))
+                    If Not reader.IsDBNull(2) Then mLastChangedDate = CDate(reader(2))
+                End Using
+                command.CommandText = "SELECT [FilterPosition], [XCurve], [YCurve] FROM [ColorShiftPoints] WHERE [ColorShiftCorrectionID] = @ID"
+                Using reader As SqlCeDataReader = command.ExecuteReader()
+                    While reader.Read()
+                        Dim filter As Integer = Convert.ToInt32(reader(0))
+                        If reader.IsDBNull(1) OrElse reader.IsDBNull(2) Then Continue While
+                        mXShiftCurves(filter) = CurveFromBytes(CType(reader(1), Byte()))
+                        mYShiftCurves(filter) = CurveFromBytes(CType(reader(2), Byte()))
+                    End While
+                End Using
+            End Using
 
         End Sub
+
+        ''' <summary>
+        ''' A curve as SaveTo_ColorShiftFilterImage stores it: X and Y of each point, as Singles.
+        ''' </summary>
+        Private Shared Function CurveFromBytes(ByVal Bytes() As Byte) As PointF()
+            Dim curve(Bytes.Length \ 8 - 1) As PointF
+            For i As Integer = 0 To curve.Length - 1
+                curve(i) = New PointF(BitConverter.ToSingle(Bytes, i * 8), BitConverter.ToSingle(Bytes, i * 8 + 4))
+            Next
+            Return curve
+        End Function
+
+        ''' <summary>
+        ''' By filter number, the shift along X and along Y of the filter's frame against the
+        ''' reference filter's, against X: a point per dot of a row of the dot grid (GetXCrv,
+        ''' GetYCrvMeas), as read from the database.
+        ''' </summary>
+        Private ReadOnly mXShiftCurves(9)() As PointF
+        Private ReadOnly mYShiftCurves(9)() As PointF
+
+        ''' <summary>
+        ''' Moves the image of filter FilterNbr onto the reference filter's: each pixel takes the
+        ''' value the filter's frame has where it shows the reference's point, the shifts taken
+        ''' between the dots of the curves (beyond the image's edge, its edge). A filter the
+        ''' correction has no curves for stays as it is.
+        ''' </summary>
+        Friend Sub CorrectShift(ByVal ImageF As RiImageF, ByVal FilterNbr As Integer)
+            If FilterNbr < 0 OrElse FilterNbr > mXShiftCurves.GetUpperBound(0) OrElse mXShiftCurves(FilterNbr) Is Nothing Then Return
+            Dim source(,) As Single = ImageF.GetImageArray
+            Dim lastCol As Integer = source.GetUpperBound(0)
+            Dim lastRow As Integer = source.GetUpperBound(1)
+            Dim corrected(lastCol, lastRow) As Single
+            For c As Integer = 0 To lastCol
+                Dim x As Integer = Math.Min(Math.Max(c + CInt(Math.Round(ShiftAt(mXShiftCurves(FilterNbr), c))), 0), lastCol)
+                Dim dy As Integer = CInt(Math.Round(ShiftAt(mYShiftCurves(FilterNbr), c)))
+                For r As Integer = 0 To lastRow
+                    corrected(c, r) = source(x, Math.Min(Math.Max(r + dy, 0), lastRow))
+                Next
+            Next
+            ImageF.ImageArray = corrected
+        End Sub
+
+        ''' <summary>
+        ''' The shift of a curve (points in order of X) at X: between two points the straight line
+        ''' through them, before the first and after the last point that point's shift.
+        ''' </summary>
+        Private Shared Function ShiftAt(ByVal Curve() As PointF, ByVal X As Single) As Single
+            If X <= Curve(0).X Then Return Curve(0).Y
+            For i As Integer = 1 To Curve.Length - 1
+                If X <= Curve(i).X Then Return Curve(i - 1).Y + (Curve(i).Y - Curve(i - 1).Y) * (X - Curve(i - 1).X) / (Curve(i).X - Curve(i - 1).X)
+            Next
+            Return Curve(Curve.Length - 1).Y
+        End Function
 
         ''' <summary>
         ''' ReDim (9) gives ten slots, 0 through 9. Any FilterNbr outside that range makes the
@@ -225,6 +299,17 @@ Namespace Calibration
         Public Sub New()
 
             Initialize()
+
+        End Sub
+
+        ''' <summary>
+        ''' The correction saved in the calibration database under ID.
+        ''' </summary>
+        Public Sub New(ByVal ID As Integer)
+
+            Initialize()
+            mID = ID
+            ReadFromDatabase()
 
         End Sub
 
