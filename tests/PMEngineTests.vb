@@ -81,6 +81,20 @@ Public Class PMEngineTests
         Assert.Throws(Of InvalidOperationException)(Function() closed.AutoAdjustExposure(0, 0, New Point(1, 1)))
     End Sub
 
+    ''' <summary>
+    ''' The camera settings show the camera's color filters, which opening the camera records in
+    ''' the calibration database, with their types and names, and the cooler's set temperature.
+    ''' </summary>
+    <Fact>
+    Public Sub CameraSettingsShowTheCamerasFiltersAndSetTemperature()
+        Using dialog As New CameraSettingsDialog
+            dialog.Show()
+            Dim filters As DataGridView = CType(dialog.Controls.Find("FilterDataGridView", True).Single, DataGridView)
+            Assert.Equal({"1 Green", "2 Red", "3 Blue"}, filters.Rows.Cast(Of DataGridViewRow).Select(Function(row) CStr(row.Cells(1).Value) & " " & CStr(row.Cells(2).Value)).ToArray)
+            Assert.Equal(-10, CType(dialog.Controls.Find("CameraSetTempRiDouble", True).Single, RiDouble).DBValue)
+        End Using
+    End Sub
+
 #End Region
 
 #Region "Measure"

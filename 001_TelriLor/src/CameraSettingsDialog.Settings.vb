@@ -6,6 +6,7 @@ Partial Friend Class CameraSettingsDialog
 
     Private Const mCameraSettingsTransferIniFileSectionName As String = "CameraSettingsTransfer_"
     Private Const mMULTIPLIER_FOR_SECONDS_TO_MILLISECONDS As Double = 0.001
+    Private Const AbsoluteZeroCelsius As Double = -273.15
 
     ''' <summary>
     ''' The measuring position and the camera (row of the Camera table) the dialog edits.
@@ -41,9 +42,12 @@ Partial Friend Class CameraSettingsDialog
     ''' <summary>
     ''' Fills the dialog's copy of the system master database from the calibration database (the
     ''' cameras, with the camera in use when the database lists none, and the color and ND
-    ''' filters) and shows the filters in the grids.
+    ''' filters) and shows the filters in the grids, each color filter with the type and name the
+    ''' camera gives the filter of its position (the engine records them in the camera's order).
     ''' </summary>
     Private Sub LoadMasterDataSet()
+        PMSystem_MasterDataSet.Filter.Columns.Add("FilterTypeValue", GetType(Integer))
+        PMSystem_MasterDataSet.Filter.Columns.Add("FilterTypeDescript", GetType(String))
         Using connection As New System.Data.SqlServerCe.SqlCeConnection(My.Settings.PMSystem_MasterConnectionString),
               cameras As New System.Data.SqlServerCe.SqlCeDataAdapter With {.SelectCommand = Command("SELECT * FROM [Camera]", connection, PMSystem_MasterDataSet.Camera)},
               filters As New System.Data.SqlServerCe.SqlCeDataAdapter With {.SelectCommand = Command("SELECT * FROM [Filter]", connection, PMSystem_MasterDataSet.Filter)},
@@ -52,6 +56,11 @@ Partial Friend Class CameraSettingsDialog
             filters.Fill(PMSystem_MasterDataSet.Filter)
             ndFilters.Fill(PMSystem_MasterDataSet.FilterND)
         End Using
+        Dim cameraInfo As CameraInformationCls = CameraInformationCls.GetInstance
+        For position As Integer = 0 To Math.Min(PMSystem_MasterDataSet.Filter.Count, cameraInfo.NbrColorFilters) - 1
+            PMSystem_MasterDataSet.Filter(position)("FilterTypeValue") = CInt(cameraInfo.ColorFilterType(position))
+            PMSystem_MasterDataSet.Filter(position)("FilterTypeDescript") = cameraInfo.ColorFilterDescription(position)
+        Next
         If PMSystem_MasterDataSet.Camera.Count = 0 Then
             Dim camera As PMSystem_MasterDataSet.CameraRow = CType(PMSystem_MasterDataSet.Camera.NewRow, PMSystem_MasterDataSet.CameraRow)
             camera.CameraType = CameraInformationCls.GetInstance.CameraDescription
@@ -73,6 +82,8 @@ Partial Friend Class CameraSettingsDialog
         Dim camera As CameraInformationCls = CameraInformationCls.GetInstance
         CameraSerialNumberTextBox.Text = camera.Camera.SerialNumber
         DatabaseSerialNumberTextBox.Text = camera.CameraSerialNumber
+        ' A cooler's set point lies below 0 °C; the box's lowest value is 0 until it is given one.
+        CameraSetTempRiDouble.Minimum = AbsoluteZeroCelsius
         CameraSetTempRiDouble.DBValue = camera.TemperatureTarget
         MaximumExposureRiDouble.DBValue = camera.MaximumExposure
         SaturationLevelRiDouble.DBValue = camera.SaturationLevel

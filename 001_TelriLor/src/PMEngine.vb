@@ -796,8 +796,8 @@ Public Class PMEngine
     ''' <summary>
     ''' The camera's record in the calibration database: its serial number (the one the camera
     ''' reports), the ID of its record, its color filters (from the camera), and the shifts,
-    ''' transmission and names of its ND filters (the camera's record and ND filters are made the
-    ''' first time the camera is opened).
+    ''' transmission and names of its ND filters (the camera's record, its color filters, in the
+    ''' camera's order, and its ND filters are made the first time the camera is opened).
     ''' </summary>
     Friend Sub ReadCameraInformationfromDatabase(ByRef cameraInfo As CameraInformationCls)
         Dim serialNumber As String = mCamera.SerialNumber
@@ -817,6 +817,17 @@ Public Class PMEngine
             cameraInfo.ColorFilterInstalled(i) = description.Length > 0
             If [Enum].IsDefined(GetType(FilterType), description) Then cameraInfo.ColorFilterType(i) = CType([Enum].Parse(GetType(FilterType), description), FilterType)
         Next
+        Using filterTA As New PMSystem_MasterDataSetTableAdapters.FilterTableAdapter
+            Dim filters As PMSystem_MasterDataSet.FilterDataTable = filterTA.GetData
+            If filters.Count = 0 Then
+                For i As Integer = 0 To cameraInfo.NbrColorFilters - 1
+                    Dim filter As DataRow = filters.NewRow
+                    filter("BlueType") = (cameraInfo.ColorFilterType(i) = FilterType.Blue OrElse cameraInfo.ColorFilterType(i) = FilterType.XB)
+                    filters.Rows.Add(filter)
+                Next
+                filterTA.Update(filters)
+            End If
+        End Using
         For i As Integer = 1 To Math.Min(cameraInfo.NbrNDFilters, MelbeviaImaging.Camera.CameraBase.NDTransmissions.Length) - 1
             cameraInfo.NDFilterInstalled(i) = True
             cameraInfo.NDFilterLevel(i) = MelbeviaImaging.Camera.CameraBase.NDTransmissions(i)

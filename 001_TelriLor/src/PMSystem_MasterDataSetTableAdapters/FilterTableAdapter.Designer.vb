@@ -139,6 +139,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitConnection()
             Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
+            Me._connection.ConnectionString = Global.TelriLor.My.MySettings.Default.PMSystem_MasterConnectionString
         End Sub
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -170,6 +171,10 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], true)>  _
         Public Overloads Overridable Function GetData() As PMSystem_MasterDataSet.FilterDataTable
+            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            Dim dataTable As PMSystem_MasterDataSet.FilterDataTable = New PMSystem_MasterDataSet.FilterDataTable()
+            Me.Adapter.Fill(dataTable)
+            Return dataTable
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -190,6 +195,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function Update(ByVal dataTable As PMSystem_MasterDataSet.FilterDataTable) As Integer
+            Return Me.Adapter.Update(dataTable)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
