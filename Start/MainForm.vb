@@ -1033,18 +1033,23 @@ Public Class MainForm
 
     ''' <summary>
     ''' The calibrations: each makes its calibration with the current measurement setup on the engine's camera, saves it
-    ''' and says under which ID; each list shows the calibrations saved.
+    ''' and says under which ID, and the setup takes it (the calibrations set its ID in the setup they are given; the
+    ''' color calibrations the setup is not given to, its ColorCalID here); each list shows the calibrations saved.
     ''' </summary>
     Private Function CalibrationMenu() As ToolStripMenuItem
         Dim saved As Action(Of String, Integer) = Sub(kind, id) Report(kind, If(id = 0, "No calibration was made.", "Saved as calibration " & id & "."))
+        Dim savedColor As Action(Of String, Integer) = Sub(kind, id)
+                                                           If id <> 0 Then mSetup.ColorCalID = id
+                                                           saved(kind, id)
+                                                       End Sub
         Return Menu("Calibrate",
             Entry("Flat field wizard...", Sub() saved("Flat field calibration", Calibrations().ShowFlatFieldCalibrationWizard(mSetup))),
             Entry("Flat field calibrations...", Sub() Calibrations().ShowFlatFieldCalibrationList()),
             Entry("One colour calibration...", Sub() saved("One colour calibration", Calibrations().ShowOneColorCalibration(mSetup))),
             Entry("Four colour calibration...", Sub() saved("Four colour calibration", Calibrations().ShowFourColorCalibration(mSetup))),
             Entry("Multi colour calibration...", Sub() saved("Multi colour calibration", Calibrations().ShowMultiColorCalibration(mSetup))),
-            Entry("Adaptive colour calibration...", Sub() saved("Adaptive colour calibration", Calibrations().ShowAdaptiveSelectColorCalibration(mSetup))),
-            Entry("Multi-area colour calibration...", Sub() saved("Multi-area colour calibration", Calibrations().ShowMultiAreaColorCalibration(CurrentMeasurement()))),
+            Entry("Adaptive colour calibration...", Sub() savedColor("Adaptive colour calibration", Calibrations().ShowAdaptiveSelectColorCalibration(mSetup))),
+            Entry("Multi-area colour calibration...", Sub() savedColor("Multi-area colour calibration", Calibrations().ShowMultiAreaColorCalibration(CurrentMeasurement()))),
             Entry("Luminance scaling...", Sub() saved("Luminance scaling", Calibrations().ShowLuminanceScalingDialog(mSetup))),
             Entry("Colour calibrations...", Sub() Calibrations().ShowLuminanceScalingCalibrationList()),
             Entry("Lens distortion calibration...", Sub() saved("Lens distortion calibration", Calibrations().ShowLensDistortionCalibrationForm(mSetup))),
