@@ -88,4 +88,24 @@ Public Class RegistrationTests
         Assert.Equal(44, R.CenterRow)
     End Sub
 
+    ' A picture opened as a measurement is a whole image (bin levels 1, centre at its middle), so
+    ' the display it shows, light grey (200) from (50, 40) to (269, 199) on black, is registered
+    ' onto the whole 320 x 240 output: every pixel takes the display's Y, 0.578.
+    <Fact>
+    Public Sub CorrectDistortionOfAPictureWarpsItsDisplayOntoTheWholeOutput()
+        Using picture As New Bitmap(320, 240)
+            Using g As Graphics = Graphics.FromImage(picture)
+                g.Clear(Color.Black)
+                g.FillRectangle(New SolidBrush(Color.FromArgb(200, 200, 200)), 50, 40, 220, 160)
+            End Using
+            Dim Corners() As RegionOfInterest = Nothing
+            Dim R As Measurement = New Measurement(picture).RegisterActiveDisplayArea(20, New AdditionalClipping(), RegisterActiveDisplayArea.ModeEnum.CorrectDistortion, Corners)
+            Assert.Equal(320, R.NbrCols)
+            Assert.Equal(240, R.NbrRows)
+            For Each v As Short In R.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY)
+                Assert.Equal(0.578, v * R.TrisScaleFactor, 2)
+            Next
+        End Using
+    End Sub
+
 End Class

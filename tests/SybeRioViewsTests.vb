@@ -80,16 +80,33 @@ Public Class SybeRioViewsTests
         Return New DBSettings With {.Database = file}
     End Function
 
+    ''' <summary>
+    ''' A saved measurement opens with its values, scale, bin levels and centre. A file written
+    ''' before these were saved (tag XYZ1, the twelve bytes of bin levels and centre left out) opens
+    ''' with its values as a measurement of the whole image: bin levels 1, centre (160, 120).
+    ''' </summary>
     <Fact>
     Public Sub SavedMeasurementOpensWithItsValuesAndScale()
         Dim m As Measurement = TestDisplay()
+        m.BinLevelCol = 2
+        m.BinLevelRow = 3
+        m.CenterColF = 150.5F
         Dim file As String = Path.GetTempFileName()
         m.Save(file)
         Dim opened As New Measurement(file)
         Assert.Equal(0.1F, opened.TrisScaleFactor)
+        Assert.Equal({2S, 3S}, {opened.BinLevelCol, opened.BinLevelRow})
+        Assert.Equal({150.5F, 120.0F}, {opened.CenterColF, opened.CenterRowF})
         For Each t As MeasurementBase.TristimlusType In {MeasurementBase.TristimlusType.TrisX, MeasurementBase.TristimlusType.TrisY, MeasurementBase.TristimlusType.TrisZ}
             Assert.Equal(m.GetTristimulusArray(t), opened.GetTristimulusArray(t))
         Next
+
+        Dim bytes() As Byte = IO.File.ReadAllBytes(file)
+        IO.File.WriteAllBytes(file, Text.Encoding.ASCII.GetBytes("XYZ1").Concat(bytes.Skip(4).Take(12)).Concat(bytes.Skip(28)).ToArray())
+        Dim old As New Measurement(file)
+        Assert.Equal(m.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY), old.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY))
+        Assert.Equal({1S, 1S}, {old.BinLevelCol, old.BinLevelRow})
+        Assert.Equal({160, 120}, {old.CenterCol, old.CenterRow})
     End Sub
 
     <Fact>

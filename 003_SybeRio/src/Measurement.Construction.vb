@@ -6,18 +6,29 @@ Imports System.Drawing
 Partial Public Class Measurement
 
     ''' <summary>
-    ''' Loads a measurement from a file Save wrote: its X, Y and Z arrays as they were and its
-    ''' scale factor. A file of another kind (a picture, say) is refused with InvalidDataException.
+    ''' Loads a measurement from a file Save wrote: its X, Y and Z arrays as they were, its scale
+    ''' factor, bin levels and centre. A file written before the bin levels and centre were saved
+    ''' (tag XYZ1) is taken as a whole image (see SetWholeImageGeometry). A file of another kind (a
+    ''' picture, say) is refused with InvalidDataException.
     ''' </summary>
     Public Sub New(ByVal xyzPath As String)
         Me.New()
         Using reader As New IO.BinaryReader(IO.File.OpenRead(xyzPath))
-            If System.Text.Encoding.ASCII.GetString(reader.ReadBytes(XYZFileTag.Length)) <> XYZFileTag Then
+            Dim tag As String = System.Text.Encoding.ASCII.GetString(reader.ReadBytes(XYZFileTag.Length))
+            If tag <> XYZFileTag AndAlso tag <> XYZ1FileTag Then
                 Throw New IO.InvalidDataException(IO.Path.GetFileName(xyzPath) & " is no measurement file.")
             End If
             Dim cols As Integer = reader.ReadInt32()
             Dim rows As Integer = reader.ReadInt32()
             Dim scale As Single = reader.ReadSingle()
+            If tag = XYZFileTag Then
+                mBinLevelCol = reader.ReadInt16()
+                mBinLevelRow = reader.ReadInt16()
+                mCenterCol = reader.ReadSingle()
+                mCenterRow = reader.ReadSingle()
+            Else
+                SetWholeImageGeometry(cols, rows)
+            End If
             For Each index As TristimlusType In {TristimlusType.TrisX, TristimlusType.TrisY, TristimlusType.TrisZ}
                 Dim length As Integer = reader.ReadInt32()
                 If length > 0 Then SetTristimulusArray(index, CompressedFormat.ICSharpShort, reader.ReadBytes(length), cols, rows)
@@ -26,11 +37,13 @@ Partial Public Class Measurement
         End Using
     End Sub
 
-    Private Const XYZFileTag As String = "XYZ1"
+    Private Const XYZFileTag As String = "XYZ2"
+    Private Const XYZ1FileTag As String = "XYZ1"
 
     ''' <summary>
-    ''' Writes the measurement to a file New(xyzPath) reads: a tag, the size, the scale factor and
-    ''' each of X, Y and Z (none for a missing one) in the lossless compressed form.
+    ''' Writes the measurement to a file New(xyzPath) reads: a tag, the size, the scale factor, the
+    ''' bin levels (Int16) and centre (Single) of column and row, and each of X, Y and Z (none for a
+    ''' missing one) in the lossless compressed form.
     ''' </summary>
     Public Sub Save(ByVal xyzPath As String)
         Using writer As New IO.BinaryWriter(IO.File.Create(xyzPath))
@@ -38,6 +51,10 @@ Partial Public Class Measurement
             writer.Write(NbrCols)
             writer.Write(NbrRows)
             writer.Write(mTrisScaleFactor)
+            writer.Write(mBinLevelCol)
+            writer.Write(mBinLevelRow)
+            writer.Write(mCenterCol)
+            writer.Write(mCenterRow)
             For Each index As TristimlusType In {TristimlusType.TrisX, TristimlusType.TrisY, TristimlusType.TrisZ}
                 Dim bytes() As Byte = GetCompressedTristimulusArray(index, CompressedFormat.ICSharpShort)
                 writer.Write(If(bytes Is Nothing, 0, bytes.Length))
@@ -49,7 +66,7 @@ Partial Public Class Measurement
     ''' <summary>
     ''' A measurement of a bitmap's colors: each pixel's sRGB value, linearized, is turned into
     ''' X, Y, Z by the transform's RGB to XYZ matrix (white gives X, Y, Z of the matrix rows' sums).
-    ''' Monochromatic content keeps Y only.
+    ''' Monochromatic content keeps Y only. The picture is a whole image (see SetWholeImageGeometry).
     ''' </summary>
     Public Sub New(ByVal Bitmap As Bitmap, Optional ByVal TransformMethod As MeasurementBase.TransformMethod = 0, Optional ByVal Content As MeasurementBase.MeasurementContentType = 3)
         Me.New()
@@ -72,6 +89,18 @@ Partial Public Class Measurement
         Else
             SetTristimulusArrays(x, y, z, Scale)
         End If
+        SetWholeImageGeometry(Bitmap.Width, Bitmap.Height)
+    End Sub
+
+    ''' <summary>
+    ''' The bin levels and centre of a measurement of a whole image: no binning (1) and the centre at
+    ''' the middle pixel (320 x 240 gives column 160, row 120).
+    ''' </summary>
+    Private Sub SetWholeImageGeometry(ByVal Cols As Integer, ByVal Rows As Integer)
+        mBinLevelCol = 1
+        mBinLevelRow = 1
+        mCenterCol = Cols \ 2
+        mCenterRow = Rows \ 2
     End Sub
 
     ''' <summary>
