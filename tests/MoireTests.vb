@@ -3,8 +3,8 @@ Imports SybeRioCS
 
 ''' <summary>
 ''' The Fourier transform's padding of images whose size is not a power of two, the repair of the
-''' frequency axes, and moiré removal through Measurement.RemoveMoire. Expected values are worked
-''' out by hand.
+''' frequency axes, and moiré removal through Measurement.RemoveMoire and MeasurementF.RemoveMoire.
+''' Expected values are worked out by hand.
 ''' </summary>
 Public Class MoireTests
 
@@ -118,6 +118,32 @@ Public Class MoireTests
             SumSquares += (v - 100) ^ 2
         Next
         Assert.InRange(Math.Sqrt(SumSquares / result.Length), 0, 0.35)
+    End Sub
+
+    ''' <summary>
+    ''' The start's Process > Remove moiré (MeasurementF.RemoveMoire) on a 256 x 192 image, which
+    ''' is transformed at 256 x 256: Y of 1000 with a diagonal ripple of amplitude 50 and period 8
+    ''' comes back flat, and X and Z, flat at 300 and 500 with no moiré, come back as they were.
+    ''' </summary>
+    <Fact>
+    Public Sub RemovingMoireFromANonSquareImageLeavesAChannelWithoutMoireAsItWas()
+        Dim X(255, 191), Y(255, 191), Z(255, 191) As Single
+        For c As Integer = 0 To 255
+            For r As Integer = 0 To 191
+                X(c, r) = 300 : Z(c, r) = 500
+                Y(c, r) = CSng(1000 + 50 * Math.Sin(2 * Math.PI * (c + r) / 8))
+            Next
+        Next
+        Dim result As MeasurementF = New MeasurementF(X, Y, Z).RemoveMoire(New FrequencyFilter, New MoireParameters)
+        Dim Expected() As Single = {300, 1000, 500}
+        For t As Integer = 0 To 2
+            Dim values(,) As Single = result.GetTristimulusArrayF(CType(t, MeasurementBase.TristimlusType))
+            Assert.Equal(255, values.GetUpperBound(0))
+            Assert.Equal(191, values.GetUpperBound(1))
+            For Each v As Single In values
+                Assert.InRange(v, Expected(t) - 0.01F, Expected(t) + 0.01F)
+            Next
+        Next
     End Sub
 
 End Class

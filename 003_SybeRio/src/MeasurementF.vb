@@ -3814,6 +3814,14 @@ Public Class MeasurementF
 
     End Function
 
+    ''' <summary>
+    ''' The padding of the transforms moiré removal works on: the image mirrored at its ends, as
+    ''' Measurement.RemoveMoire pads. Zeros would put the step at the image's edge into the
+    ''' spectrum's axes, which the removal masks and rebuilds as noise, so a flat 256 x 192 image
+    ''' (padded to 256 x 256) would come back rippled.
+    ''' </summary>
+    Private Const PadForMoireRemoval As Fourier.PaddingMethod = Fourier.PaddingMethod.EndAndMirror
+
     Public Overridable Function RemoveMoire() As FrequencyFilter
         'Use default Moire Parameters and return the the FilterMask
         Return RemoveMoire(New MoireParameters)
@@ -3829,8 +3837,8 @@ Public Class MeasurementF
             Return Nothing
         End If
 
-        'Fourier Transform the measurement
-        Dim Mcfft As MeasurementComplexF = Me.FourierTransform(Fourier.PaddingMethod.ZeroPadding)
+        'Fourier Transform the measurement, padded as PadForMoireRemoval says
+        Dim Mcfft As MeasurementComplexF = Me.FourierTransform(PadForMoireRemoval)
 
         ' Attempt to identify then remove the Moire noise, creating a new Frequency bitmask to filter
         ' out the low frequency light falloff
@@ -3859,8 +3867,8 @@ Public Class MeasurementF
             Return Nothing
         End If
 
-        'Fourier Transform the measurement
-        Dim Mcfft As MeasurementComplexF = Me.FourierTransform(Fourier.PaddingMethod.ZeroPadding)
+        'Fourier Transform the measurement, padded as PadForMoireRemoval says
+        Dim Mcfft As MeasurementComplexF = Me.FourierTransform(PadForMoireRemoval)
 
         'Attempt to identify then remove the Moire noise, creating a new Frequency bitmask to filter 
         ' out the low frequency light falloff
