@@ -243,6 +243,31 @@ Public Class SybeRioViewsTests
     End Sub
 
     ''' <summary>
+    ''' The start's View > Cross-section: a vertical position typed into the first line's cell (in
+    ''' Mono's own text box, which Mono's grid puts in the cell) moves the line 30 rows up from the
+    ''' centre row 120, to row 90.
+    ''' </summary>
+    <Fact>
+    Public Sub CrossSectionLineMovesToTheVerticalPositionTyped()
+        Using form As New Form With {.Size = New Size(900, 600)}
+            Dim section As New RIXSection With {.Dock = DockStyle.Fill, .DBSettings = SettingsCopy()}
+            form.Controls.Add(section)
+            form.Show()
+            section.Measurement = TestDisplay()
+            Dim grid As DataGridView = section.LinesDataGridView
+            grid.CurrentCell = grid.Rows(0).Cells(section.PositionVertColumn.Index)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "30"
+            grid.NotifyCurrentCellDirty(True)
+            grid.EndEdit()
+            Application.DoEvents()
+            Dim lines() As XSection.XSectionLine = CType(GetType(RIXSection).GetField("mXSectionLine", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(section), XSection.XSectionLine())
+            Assert.Equal(90.0F, lines(0).Location.Y)
+            Assert.Equal(90.0F, lines(0).EndPoint.Y)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' CIE fluorescent lamp F2 has the published general colour rendering index 64: the mean of the
     ''' special indices of the eight CIE 13.3 test colour samples, which the spectral graph's TCS
     ''' button shows.

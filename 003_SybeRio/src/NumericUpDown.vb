@@ -86,7 +86,10 @@ Public Class NumericUpDownCell : Inherits DataGridViewTextBoxCell
         Dim col As NumericUpDownColumn
 
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
-        editingControl = DirectCast(Me.DataGridView.EditingControl, NumericUpDownEditingControl)
+        ' Mono's text box cell puts its own plain text box in the grid in that call; the cell is
+        ' then edited as text.
+        editingControl = TryCast(Me.DataGridView.EditingControl, NumericUpDownEditingControl)
+        If editingControl Is Nothing Then Return
         col = DirectCast(Me.OwningColumn, NumericUpDownColumn)
         editingControl.Minimum = New Decimal(col.Minimum)
         editingControl.Maximum = New Decimal(col.Maximum)
