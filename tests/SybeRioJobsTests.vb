@@ -299,19 +299,32 @@ Public Class SybeRioJobsTests
 
 #Region "Windows"
 
-    ''' <summary>The iso plot offers the isometric analysis; on, the legend gives each band's share of the area.</summary>
+    ''' <summary>
+    ''' The iso plot offers the isometric analysis; on, the legend gives each band's share of the
+    ''' area. Four equal stripes of 0.2, 0.4, 0.6 and 0.791284: the upper limit box shows 0.79128,
+    ''' and the brightest stripe is the top band's quarter of the area, with its average.
+    ''' </summary>
     <Fact>
     Public Sub IsoPlotIsometricAnalysisGivesTheAreaOfEachBand()
+        Dim y(39, 9) As Single
+        For c As Integer = 0 To 39
+            For r As Integer = 0 To 9
+                y(c, r) = {0.2F, 0.4F, 0.6F, 0.791284F}(c \ 10)
+            Next
+        Next
         Using form As New Form With {.Size = New Size(900, 600)}
             Dim plot As New IsoPlot2dCtl With {.Dock = DockStyle.Fill, .EnableIsometricAnalysis = True}
             form.Controls.Add(plot)
             form.Show()
-            plot.Measurement = New MeasurementF(TwoDefects())
+            plot.Measurement = New MeasurementF(CType(y.Clone(), Single(,)), y, CType(y.Clone(), Single(,)))
             Pump(300)
             Assert.True(plot.PerformIsometricAnalysisCheckBox.Visible)
             plot.PerformIsometricAnalysisCheckBox.Checked = True
             Pump(300)
+            Assert.Equal(0.79128, plot.MaxValueRiDouble.Value, 5)
             Assert.Equal(100.0F, plot.Legend.Items.Sum(Function(i) i.AreaBetween), 1)
+            Assert.Equal(25.0F, plot.Legend.Items(9).AreaBetween, 1)
+            Assert.Equal(0.791284F, plot.Legend.Items(9).AvgValueBetween, 5)
         End Using
     End Sub
 

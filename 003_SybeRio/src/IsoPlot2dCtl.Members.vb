@@ -146,6 +146,8 @@ Partial Public Class IsoPlot2dCtl
     ''' <summary>
     ''' Fills the legend with ten bands of the false colour scale between the lower and upper limit
     ''' shown, titled with the quantity; with isometric analysis on, the legend also gets the areas.
+    ''' The box shows the upper limit rounded (0.79128 for a maximum of 0.791284), so the top band
+    ''' reaches up to the image's maximum at least, and the brightest pixels fall in it.
     ''' </summary>
     Private Sub SetUpLegend()
         Legend.Clear()
@@ -160,7 +162,8 @@ Partial Public Class IsoPlot2dCtl
         Dim BandWidth As Single = (Upper - Lower) / NbrBands
         For i As Integer = 0 To NbrBands - 1
             Dim ColorIndex As Integer = CInt((i + 0.5) * 255 / NbrBands)
-            Legend.AddItem(FalseColorMap.FalseColorTable(ColorIndex), Lower + i * BandWidth, Lower + (i + 1) * BandWidth)
+            Dim BandTop As Single = If(i = NbrBands - 1, Math.Max(Upper, mMaxValue), Lower + (i + 1) * BandWidth)
+            Legend.AddItem(FalseColorMap.FalseColorTable(ColorIndex), Lower + i * BandWidth, BandTop)
         Next
         If mPerformIsometricAnalysis AndAlso mMeasurementLowRes IsNot Nothing Then Legend.PerformIsometricAnalysis(mMeasurementLowRes)
     End Sub
