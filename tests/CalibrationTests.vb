@@ -105,6 +105,21 @@ Public Class CalibrationTests
         Return setup
     End Function
 
+    ''' <summary>
+    ''' A multi-color calibration made by its form on the centre detector, the luminance of each
+    ''' reference color times Scale; its ID.
+    ''' </summary>
+    Private Function MultiColorCalibration(ByVal Scale As Single) As Integer
+        WhenShown(Of MultiColorCalibrationForm)(Sub(form)
+                                                    Click(form, "RefreshColorButton")
+                                                    For Each color As DataGridViewRow In form.ColorDataGridView.Rows
+                                                        color.Cells("LumColumn").Value = CStr(CSng(color.Cells("LumColumn").Value) * Scale)
+                                                    Next
+                                                    Click(form, "Calibrate4FilterButton")
+                                                End Sub)
+        Return Calibrations.ShowMultiColorCalibration(CentreSetup())
+    End Function
+
 #Region "One short test a calibration job"
 
     ''' <summary>
@@ -218,29 +233,61 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
-    ''' A multi-area calibration of one area calibrated by a color calibration is saved and listed
-    ''' with the multi-area calibrations.
+    ''' A rectangle dragged with the Rectangle tool on the image of a measurement is an area of a
+    ''' multi-area calibration, calibrated by one multi-color calibration and the rest by another
+    ''' (the base); saved, it reads back with that rectangle and is shown again when reopened, and a
+    ''' measurement through it is the area's calibration's inside the rectangle and the base's
+    ''' elsewhere.
     ''' </summary>
     <Fact>
-    Public Sub MultiAreaCalibrationSavesItsAreas()
-        Dim colorCal As New SybeRio.ColorCalibration With {.Description = "Area color"}
-        colorCal.Add(New SybeRio.ColorMatrix)
-        Calibrations.WriteColorCalibrationToDatabase(colorCal)
-        WhenShown(Of MultiAreaColorCalibrationForm)(Sub(form)
-                                                        Dim areas As DataGridView = CType(form.Controls.Find("POIDataGridView", True).Single, DataGridView)
-                                                        Dim index As Integer = areas.Rows.Add()
-                                                        areas.Rows(index).Cells("LocationXColumn").Value = "100"
-                                                        areas.Rows(index).Cells("LocationYColumn").Value = "50"
-                                                        areas.Rows(index).Cells("ColorCalColumn").Value = CStr(colorCal.ID)
-                                                        form.SaveToolStripButton.PerformClick()
-                                                    End Sub, DialogResult.No)
-        Dim id As Integer = Calibrations.ShowMultiAreaColorCalibration(New SybeRio.Measurement)
+    Public Sub MultiAreaCalibrationAppliesEachAreasCalibrationInItsArea()
+        Dim baseCal As Integer = MultiColorCalibration(1)
+        Dim areaCal As Integer = MultiColorCalibration(2)
+        Dim setup As New MeasurementSetup
+        For filter As Integer = 0 To 2
+            setup(filter) = True
+            setup.ExposureTime(filter) = 10
+        Next
+        setup.ColorCalID = baseCal
+        Dim throughBase As PMMeasurement = mEngine.TakeMeasurement(setup, "Base", 0, 0, "", "")
+        setup.ColorCalID = areaCal
+        Dim throughArea As PMMeasurement = mEngine.TakeMeasurement(setup, "Area", 0, 0, "", "")
 
-        Dim list() As SybeRio.ListItem = Nothing
-        Calibrations.GetColorCalibrationList(list, TelriLor.Calibrations.ColorCalibrationType.MultiArea, False)
-        Assert.Equal({id}, IDs(list))
+        Dim drawn As SybeRio.POIGeomR = Nothing
+        WhenShown(Of MultiAreaColorCalibrationForm)(Sub(form)
+                                                        form.RectangleToolStripButton.PerformClick()
+                                                        Dim image As Control = form.RiBitmapCtl1.Controls.Find("ImageCtl", True).Single
+                                                        Dim side As Integer = image.ClientSize.Height
+                                                        For Each mouse As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+                                                            Dim at As Integer = If(mouse = "OnMouseDown", side \ 5, side \ 2)
+                                                            GetType(Control).GetMethod(mouse, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(image, {New MouseEventArgs(MouseButtons.Left, 1, at, at, 0)})
+                                                        Next
+                                                        Dim area As DataGridViewRow = form.POIDataGridView.Rows.Cast(Of DataGridViewRow).Single
+                                                        drawn = DirectCast(area.Tag, SybeRio.POIGeomR)
+                                                        area.Cells("ColorCalColumn").Value = CStr(areaCal)
+                                                        form.BaseToolStripComboBox.Text = CStr(baseCal)
+                                                        form.SaveToolStripButton.PerformClick()
+                                                    End Sub)
+        Dim id As Integer = Calibrations.ShowMultiAreaColorCalibration(throughBase)
+        Dim reopened As Integer
+        WhenShown(Of MultiAreaColorCalibrationForm)(Sub(form) reopened = form.POIDataGridView.Rows.Count)
+        Calibrations.ShowMultiAreaColorCalibration(throughBase)
+
+        Assert.Equal(1, reopened)
         Dim saved As SybeRio.MultiAreaColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.MultiAreaColorCalibration)
-        Assert.Equal({colorCal.ID}, saved.ColorCalibrationIDs.ToArray)
+        Dim rectangle As SybeRio.POIGeomR = saved.ColorCalRectangles.Single
+        Assert.Equal({drawn.CenterLocationX, drawn.CenterLocationY, drawn.Width, drawn.Height}, {rectangle.CenterLocationX, rectangle.CenterLocationY, rectangle.Width, rectangle.Height})
+        Assert.Equal({areaCal, baseCal}, {saved.ColorCalibrationIDs.Single, saved.BaseColorCalID})
+        setup.ColorCalID = id
+        Dim y(,) As Single = mEngine.TakeMeasurement(setup, "Areas", 0, 0, "", "").GetTristimulusArrayF(SybeRio.MeasurementBase.TristimlusType.TrisY)
+        Dim inside As Rectangle = saved(0, throughBase)
+        Dim centre As New Point(inside.X + inside.Width \ 2, inside.Y + inside.Height \ 2)
+        Dim outside As New Point(639 - centre.X, 479 - centre.Y)
+        Assert.False(inside.Contains(outside))
+        Dim areaY As Single = throughArea.GetTristimulusArrayF(SybeRio.MeasurementBase.TristimlusType.TrisY)(centre.X, centre.Y)
+        Dim baseY As Single = throughBase.GetTristimulusArrayF(SybeRio.MeasurementBase.TristimlusType.TrisY)(outside.X, outside.Y)
+        Assert.InRange(y(centre.X, centre.Y), areaY * 0.99F, areaY * 1.01F)
+        Assert.InRange(y(outside.X, outside.Y), baseY * 0.99F, baseY * 1.01F)
     End Sub
 
     ''' <summary>

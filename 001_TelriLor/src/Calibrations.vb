@@ -830,18 +830,6 @@ Public Class Calibrations
         colorcal.ColorCalibrationIDs = ids.ToArray
     End Sub
 
-    Private Sub ReadColorCalibrationMultiArea(ByRef colorcal As SybeRio.MultiAreaColorCalibration)
-        Using points As New PMSystem_MasterDataSetTableAdapters.MultiAreaColorCalPointsTableAdapter
-            For Each area As DataRow In points.GetDataByColorCalID(colorcal.ID).Rows
-                Dim id As Integer = CInt(area("Value"))
-                colorcal.ColorCalibrationIDs.Add(id)
-                colorcal.ColorCalPointDescriptions.Add("Area at " & CStr(area("X")) & ", " & CStr(area("Y")))
-                Dim member As SybeRio.ColorCalibration = TryCast(ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
-                If member IsNot Nothing Then colorcal.Add(member)
-            Next
-        End Using
-    End Sub
-
     ''' <summary>
     ''' This takes a Long ID, while the name, delete and list routines use Integer. An Integer ID
     ''' widens to Long implicitly, but a Long from here passed back to those routines needs a
@@ -929,17 +917,6 @@ Public Class Calibrations
     End Sub
 
 #Region "MultiAreaColorCalibrations"
-
-    ''' <summary>
-    ''' Takes a multiarea color calibration and puts it into the database
-    ''' </summary>
-    ''' <param name="ColorCalibration">The multiarea calibration with all information</param>
-    ''' <param name="TempMeas">Necessary measurement to get the diameters of the spots from</param>
-    ''' <remarks></remarks>
-    Friend Sub WriteMultiAreaColorCalibrationToDatabase(ByRef ColorCalibration As SybeRio.MultiAreaColorCalibration, ByVal TempMeas As SybeRio.Measurement)
-
-    End Sub
-
 
     ''' <summary>
     ''' Displays a form that allows the user to create or select an existing true Color (multiarea) calibration.

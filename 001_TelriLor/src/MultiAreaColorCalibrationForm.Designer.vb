@@ -106,6 +106,7 @@ Partial Class MultiAreaColorCalibrationForm
         '
         'POIDataGridView
         '
+        Me.POIDataGridView.AllowUserToAddRows = False
         Me.POIDataGridView.AllowUserToDeleteRows = False
         Me.POIDataGridView.AllowUserToOrderColumns = True
         Me.POIDataGridView.BackgroundColor = System.Drawing.SystemColors.Control
@@ -245,6 +246,7 @@ Partial Class MultiAreaColorCalibrationForm
         '
         'RectangleToolStripButton
         '
+        Me.RectangleToolStripButton.CheckOnClick = True
         Me.RectangleToolStripButton.Image = CType(resources.GetObject("RectangleToolStripButton.Image"), System.Drawing.Image)
         Me.RectangleToolStripButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.RectangleToolStripButton.Name = "RectangleToolStripButton"

@@ -28,6 +28,8 @@ Class MultiAreaColorCalibrationForm
         DescriptionToolStripComboBox.ComboBox.DisplayMember = "Text"
         DescriptionToolStripComboBox.ComboBox.ValueMember = "Value"
         mLoadingDescriptComboBox = False
+        ' The grid shows the areas of the calibration shown; with none saved, a new one is started.
+        If ColorCalID = 0 Then MakeNewColorCal() Else LoadColorCal()
     End Sub
 
     Private Sub MultiAreaColorCalibrationForm_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
@@ -63,11 +65,15 @@ Class MultiAreaColorCalibrationForm
         ' through reflection with NonPublic. This cuts flicker when the grid repaints.
         Dim Property1 As Reflection.PropertyInfo = GetType(Windows.Forms.DataGridView).GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         Property1.SetValue(POIDataGridView, True, Nothing)
-        LoadDescriptionToolStripComboBox()
-        ' An area is calibrated by one of the color matrix calibrations, chosen by its ID.
+        ' An area is calibrated by one of the color matrix calibrations, chosen by its ID, and so is
+        ' the base, used outside every area (the first one until another is chosen).
         Dim colorCals() As SybeRio.ListItem = Nothing
         Calibrations.GetInstance.GetColorCalibrationList(colorCals, Calibrations.ColorCalibrationType.ColorMatrix, False)
         ColorCalColumn.Items.AddRange(colorCals.Select(Function(colorCal) CStr(colorCal.ID)).ToArray)
+        BaseToolStripComboBox.Items.Clear()
+        BaseToolStripComboBox.Items.AddRange(colorCals.Select(Function(colorCal) CStr(colorCal.ID)).ToArray)
+        If colorCals.Length > 0 Then BaseToolStripComboBox.SelectedIndex = 0
+        LoadDescriptionToolStripComboBox()
         mLookingtoMove = False
         Me.Text = "Multi-Area Color Calibration - " & mMeasurement.Description
         Me.KeyPreview = True
@@ -81,7 +87,18 @@ Class MultiAreaColorCalibrationForm
 
     Private Sub RiBitmapCtl1_RegionDrawn(sender As Object, e As SybeRio.RegionDrawnEventArg) Handles RiBitmapCtl1.RegionDrawn
 
-        If CrossHairsToolStripButton.Checked Then
+        If CreatingPoint Then
+            ' A rectangle drawn with the Rectangle tool is a new area, the last row, calibrated by
+            ' the first color calibration offered until another is chosen.
+            If Not TypeOf e.Region Is SybeRio.ROIRectangle Then Exit Sub
+            GridFilling = True
+            CurrentRow = Calibrations.AddAreaRow(POIDataGridView, New SybeRio.POIGeomR(CType(e.Region, SybeRio.ROIRectangle), mMeasurement), "Area " & CStr(POIDataGridView.Rows.Count + 1),
+                                                 CInt(Val(ColorCalColumn.Items.Cast(Of Object).FirstOrDefault)))
+            GridFilling = False
+            ChangesMade = True
+            RefreshGrid()
+            SetROIArray()
+        ElseIf CrossHairsToolStripButton.Checked Then
             Dim Measurementindex As Integer = IsPointInsideofPOI(Point.Round(e.Region.Location), mMeasurement)
             Dim POIs As List(Of SybeRio.PointOfInterest) = mMeasurement.POIs
             'Point Change Happened
@@ -145,19 +162,8 @@ Class MultiAreaColorCalibrationForm
     End Sub
 
     Private Sub RiBitmapCtl1_RiMouseUp(sender As System.Object, e As SybeRio.RiMouseMoveEventArg) Handles RiBitmapCtl1.RiMouseUp
-        If CreatingPoint Then
-            'Need to find the Point Location
-            Dim I As Integer = IsPointInsideofPOI(PointC(PointB(FormGhostImage.PointToClientimage(Cursor.Position.X, Cursor.Position.Y), HorizontalMagnification), VerticalMagnification), HistoricMeasurements)
-            SetROIArray()
-
-            Dim ColorMatrices(0) As SybeRio.ListItem
-            ColorMatrices(0) = AreasListView.Items(I)
-            ColorMatrices(0).Measurement1 = LoadMeasurement(ColorMatrices(0), 0)
-            ColorMatrices(0).Measurement2 = LoadMeasurement(ColorMatrices(0), 1)
-
-            RefreshGrid()
-
-        ElseIf mMoving Then
+        ' An area drawn is added by RegionDrawn, raised before this.
+        If mMoving Then
             ' mMoving is cleared before SetROIArray, so the move ends even if the refresh does not
             ' complete.
             mMoving = False
@@ -182,11 +188,21 @@ Class MultiAreaColorCalibrationForm
 #End Region
 
 #Region "Set The Items"
+    ''' <summary>
+    ''' Row CurrentRow (kept within the rows) is the grid's current row, and its area is the one
+    ''' marked on the image.
+    ''' </summary>
     Private Sub RefreshGrid()
+        CurrentRow = Math.Min(CurrentRow, POIDataGridView.Rows.Count - 1)
+        If CurrentRow >= 0 Then POIDataGridView.CurrentCell = POIDataGridView.Rows(CurrentRow).Cells(CurrentColumn)
+        RiBitmapCtl1.ROISelectedIndex = CurrentRow
     End Sub
 
+    ''' <summary>
+    ''' The image shows the area of each row.
+    ''' </summary>
     Private Sub SetROIArray()
-
+        RiBitmapCtl1.ROIArray = POIDataGridView.Rows.Cast(Of DataGridViewRow).Select(Function(row) Calibrations.AreaOfRow(row).ROI(mMeasurement)).ToArray
     End Sub
 #End Region
 
@@ -199,6 +215,7 @@ Class MultiAreaColorCalibrationForm
 
         ' Add any initialization after the InitializeComponent() call.
         mMeasurement = Measurement
+        RiBitmapCtl1.Measurement = Measurement
     End Sub
 
 #Region "Save Configuration"
@@ -213,7 +230,7 @@ Class MultiAreaColorCalibrationForm
 
         Dim Description As String = DescriptionToolStripComboBox.Text
         ' The returned ID replaces the current one, so later saves pass this ID back.
-        ColorCalID = Calibrations.SaveIntensityCalibrations(ColorCalID, Description, POIDataGridView)
+        ColorCalID = Calibrations.SaveIntensityCalibrations(ColorCalID, Description, POIDataGridView, CInt(Val(BaseToolStripComboBox.Text)))
         ChangesMade = False
         Return True
     End Function
@@ -222,8 +239,16 @@ Class MultiAreaColorCalibrationForm
         SaveTheCalibration()
     End Sub
 
+    ''' <summary>
+    ''' Deletes the area of the current row.
+    ''' </summary>
     Private Sub DeleteToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles DeleteToolStripButton.Click
-
+        If POIDataGridView.CurrentCell Is Nothing Then Exit Sub
+        CurrentRow = POIDataGridView.CurrentCell.RowIndex
+        POIDataGridView.Rows.RemoveAt(CurrentRow)
+        ChangesMade = True
+        RefreshGrid()
+        SetROIArray()
     End Sub
 
     Private Sub POIDataGridView_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles POIDataGridView.CellContentClick
@@ -245,8 +270,18 @@ Class MultiAreaColorCalibrationForm
     End Sub
 
 
+    ''' <summary>
+    ''' Adds a copy of the current row's area as the last row.
+    ''' </summary>
     Private Sub CopyToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles CopyToolStripButton.Click
-
+        If POIDataGridView.CurrentCell Is Nothing Then Exit Sub
+        Dim source As DataGridViewRow = POIDataGridView.Rows(POIDataGridView.CurrentCell.RowIndex)
+        GridFilling = True
+        CurrentRow = Calibrations.AddAreaRow(POIDataGridView, Calibrations.AreaOfRow(source), CStr(source.Cells(DescriptionColumn.Index).Value), CInt(Val(source.Cells(ColorCalColumn.Index).Value)))
+        GridFilling = False
+        ChangesMade = True
+        RefreshGrid()
+        SetROIArray()
     End Sub
     Private Sub CrossHairsToolStripButton_Click(sender As System.Object, e As System.EventArgs)
 
@@ -259,7 +294,11 @@ Class MultiAreaColorCalibrationForm
 
 #End Region
 
+    ''' <summary>
+    ''' The image follows the areas edited in the grid.
+    ''' </summary>
     Private Sub POIDataGridView_CellValueChanged(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles POIDataGridView.CellValueChanged
+        If Not GridFilling AndAlso Not mLoadingColorCal AndAlso e.RowIndex >= 0 Then SetROIArray()
     End Sub
 
     ''' <summary>
@@ -282,12 +321,20 @@ Class MultiAreaColorCalibrationForm
     End Sub
 
     Private Sub BaseToolStripComboBox_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles BaseToolStripComboBox.SelectedIndexChanged
-
+        If Not mLoadingColorCal Then ChangesMade = True
     End Sub
 
 
 #Region "ColorCal Interactions"
+    ''' <summary>
+    ''' With the Rectangle tool checked, each rectangle drawn on the image is a new area; unchecked,
+    ''' the image is back to the cross hairs.
+    ''' </summary>
     Private Sub RectangleToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles RectangleToolStripButton.Click
+        CreatingPoint = RectangleToolStripButton.Checked
+        CrossHairsToolStripButton.Checked = Not CreatingPoint
+        MoveToolStripButton.Checked = False
+        RiBitmapCtl1.DragMode = If(CreatingPoint, SybeRio.RiBitmapDragModeType.RectangleDraw, SybeRio.RiBitmapDragModeType.Normal)
     End Sub
 
     Private Sub MoveToolStripButton_CheckedChanged(sender As System.Object, e As System.EventArgs)
@@ -364,15 +411,22 @@ Class MultiAreaColorCalibrationForm
     ''' </summary>
     Private Sub LoadColorCal()
         mLoadingColorCal = True
-        Calibrations.LoadColorCal(DescriptionToolStripComboBox.Text, POIDataGridView, GeometryColumn)
+        ' Save then goes to the calibration loaded, with its base.
+        Dim loaded As SybeRio.MultiAreaColorCalibration = Calibrations.LoadColorCal(DescriptionToolStripComboBox.Text, POIDataGridView, GeometryColumn)
+        If loaded IsNot Nothing Then
+            ColorCalID = loaded.ID
+            BaseToolStripComboBox.Text = CStr(loaded.BaseColorCalID)
+        End If
+        SetROIArray()
         ChangesMade = False
         mLoadingColorCal = False
     End Sub
 
     Private Sub MakeNewColorCal()
-        ' An ID of zero is passed to the next save in place of an existing calibration ID.
-        ColorCalID = 0
         Calibrations.MakeNewColorCal(DescriptionToolStripComboBox)
+        ' An ID of zero is passed to the next save in place of an existing calibration ID (set after
+        ' the list is emptied, which may load the calibration last shown).
+        ColorCalID = 0
         ChangesMade = False
     End Sub
 

@@ -14,12 +14,13 @@ Namespace My
             End Get
         End Property
 
-        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
-         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),
-         Global.System.Configuration.DefaultSettingValueAttribute("Max Database Size=4090;Data Source=|DataDirectory|\Data\PMCalibration_Master.sdf")>
+        ''' <summary>
+        ''' The system master database under the name the multi-area adapters give it: the
+        ''' calibration database the engine opened.
+        ''' </summary>
         Public ReadOnly Property ProgramLocal() As String
             Get
-                Return CType(Me("ProgramLocal"), String)
+                Return PMSystem_MasterConnectionString
             End Get
         End Property
 
