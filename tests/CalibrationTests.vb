@@ -162,6 +162,20 @@ Public Class CalibrationTests
         Return Calibrations.ShowMultiColorCalibration(CentreSetup())
     End Function
 
+    ''' <summary>
+    ''' The one-color form, once shown, refreshes its image, takes the reference values entered (x
+    ''' 0.3127, y 0.329, luminance 100) and creates its calibration.
+    ''' </summary>
+    Private Sub CreateOnTheReference()
+        WhenShown(Of OneColorCalibrationForm)(Sub(form)
+                                                  Click(form, "RefreshImageButton")
+                                                  form.CxRiDouble.Text = "0.3127"
+                                                  form.CyRiDouble.Text = "0.329"
+                                                  form.BrightnessRiDouble.Text = "100"
+                                                  Click(form, "CreateCalibrationButton")
+                                              End Sub)
+    End Sub
+
 #Region "One short test a calibration job"
 
     ''' <summary>
@@ -175,13 +189,7 @@ Public Class CalibrationTests
     <InlineData(True)>
     Public Sub OneColorCalibrationMapsTheReadingsOntoTheReference(ByVal UsePixelSum As Boolean)
         Dim setup As MeasurementSetup = CentreSetup()
-        WhenShown(Of OneColorCalibrationForm)(Sub(form)
-                                                  Click(form, "RefreshImageButton")
-                                                  form.CxRiDouble.Text = "0.3127"
-                                                  form.CyRiDouble.Text = "0.329"
-                                                  form.BrightnessRiDouble.Text = "100"
-                                                  Click(form, "CreateCalibrationButton")
-                                              End Sub)
+        CreateOnTheReference()
         Dim id As Integer = Calibrations.ShowOneColorCalibration(setup, UsePixelSum)
 
         Dim list() As SybeRio.ListItem = Nothing
@@ -200,13 +208,7 @@ Public Class CalibrationTests
     ''' </summary>
     <Fact>
     Public Sub FourColorCalibrationKeepsAMatrixForEachFilter()
-        WhenShown(Of OneColorCalibrationForm)(Sub(form)
-                                                  Click(form, "RefreshImageButton")
-                                                  form.CxRiDouble.Text = "0.3127"
-                                                  form.CyRiDouble.Text = "0.329"
-                                                  form.BrightnessRiDouble.Text = "100"
-                                                  Click(form, "CreateCalibrationButton")
-                                              End Sub)
+        CreateOnTheReference()
         Dim id As Integer = Calibrations.ShowFourColorCalibration(CentreSetup())
 
         Dim saved As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(id), SybeRio.ColorCalibration)
