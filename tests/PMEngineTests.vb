@@ -284,11 +284,12 @@ Public Class PMEngineTests
 
     ''' <summary>
     ''' A measurement written to a new measurement database is listed, reads back with the same
-    ''' images, information and image statistics, and is gone once deleted.
+    ''' images, information, luminance, total flux and image statistics, and is gone once deleted.
     ''' </summary>
     <Fact>
     Public Sub MeasurementDatabaseWritesListsReadsAndDeletes()
         NewDatabase("Lamps.pmx")
+        mEngine.MeasurementSetup.DUTDistance = 0.1F
         Dim m As PMMeasurement = mEngine.TakeMeasurement(mEngine.MeasurementSetup, "Lamp 1", 12, 1, "Ann", "first")
         m.ModelNumber = "H7"
 
@@ -305,6 +306,8 @@ Public Class PMEngineTests
         Next
         Assert.Equal({"Lamp 1", "Ann", "first", "H7"}, {back.Description, back.Technician, back.Notes, back.ModelNumber})
         Assert.Equal(12.0F, back.Voltage)
+        Assert.Equal(m.GetAverageColor.Lv, back.GetAverageColor.Lv)
+        Assert.Equal(PMEngineFunctions.TotalIntegratedFlux(New PMMeasurement(m), 0), PMEngineFunctions.TotalIntegratedFlux(New PMMeasurement(back), 0))
         Assert.Equal(m.ImageStats(2).ExposureMS, back.ImageStats(2).ExposureMS)
         Assert.Equal(54000, back.ImageStats(3).MaxGray)
         Assert.Same(Nothing, mEngine.ReadMeasurementByDescription("Lamp 2"))

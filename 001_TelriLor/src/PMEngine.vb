@@ -623,7 +623,10 @@ Public Class PMEngine
             New XAttribute("ColorCalibrationName", If(Measurement.ColorCalibrationName, "")), New XAttribute("FlatFieldCalibrationName", If(Measurement.FlatFieldCalibrationName, "")),
             New XAttribute("DigitizingSpeed", CInt(Measurement.DigitizingSpeed)), New XAttribute("DUTDistance", Measurement.DUTDistance),
             New XAttribute("BinLevelCol", Measurement.BinLevelCol), New XAttribute("BinLevelRow", Measurement.BinLevelRow),
-            New XAttribute("PhotometricUnit", CInt(Measurement.PhotometricUnit)), New XAttribute("CCDTemperature", Measurement.CCDTemperature)).ToString
+            New XAttribute("PhotometricUnit", CInt(Measurement.PhotometricUnit)), New XAttribute("CCDTemperature", Measurement.CCDTemperature),
+            New XAttribute("PhotometricTerm", CInt(Measurement.PhotometricTerm)), New XAttribute("SpectralResponse", CInt(Measurement.SpectralResponse)),
+            New XAttribute("DistanceUnit", CInt(Measurement.DistanceUnit)), New XAttribute("ScaleFactorCol", Measurement.ScaleFactorCol),
+            New XAttribute("ScaleFactorRow", Measurement.ScaleFactorRow), New XAttribute("CenterCol", Measurement.CenterColF), New XAttribute("CenterRow", Measurement.CenterRowF)).ToString
     End Function
 
     Private Shared Sub ReadInformationXml(ByVal Information As String, ByVal Measurement As PMMeasurement)
@@ -644,6 +647,14 @@ Public Class PMEngine
             .BinLevelRow = CShort(CInt(info.Attribute("BinLevelRow")))
             .PhotometricUnit = CType(CInt(info.Attribute("PhotometricUnit")), PhotometricUnitType)
             .CCDTemperature = CSng(info.Attribute("CCDTemperature"))
+            If info.Attribute("PhotometricTerm") Is Nothing Then Return
+            .PhotometricTerm = CType(CInt(info.Attribute("PhotometricTerm")), PhotometricTermType)
+            .SpectralResponse = CType(CInt(info.Attribute("SpectralResponse")), SpectralResponseType)
+            .DistanceUnit = CType(CInt(info.Attribute("DistanceUnit")), DistanceUnitType)
+            .ScaleFactorCol = CSng(info.Attribute("ScaleFactorCol"))
+            .ScaleFactorRow = CSng(info.Attribute("ScaleFactorRow"))
+            .CenterColF = CSng(info.Attribute("CenterCol"))
+            .CenterRowF = CSng(info.Attribute("CenterRow"))
         End With
     End Sub
 
