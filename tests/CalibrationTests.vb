@@ -204,7 +204,8 @@ Public Class CalibrationTests
     ''' <summary>
     ''' The four-color calibration keeps a matrix for each of the green, red, blue and XB filters
     ''' alone (Y from green, X from red, Z from blue, X from XB), each mapping its reading onto the
-    ''' reference; a measurement through any one of the filters finds its matrix.
+    ''' reference; a measurement through any one of the filters alone reads the reference's
+    ''' luminance at the point.
     ''' </summary>
     <Fact>
     Public Sub FourColorCalibrationKeepsAMatrixForEachFilter()
@@ -221,7 +222,8 @@ Public Class CalibrationTests
         For filter As Integer = 0 To 3
             Dim through As New MeasurementSetup With {.ColorCalID = id, .AutoAdjustExposure = True}
             through.CaptureFilter(filter) = True
-            AssertAMeasurementFindsItsMatrix(through)
+            Dim y(,) As Single = mEngine.TakeMeasurement(through, "Calibrated", 0, 0, "", "").GetTristimulusArrayF(SybeRio.MeasurementBase.TristimlusType.TrisY)
+            Assert.InRange(y(320, 240), 99.0F, 101.0F)
         Next
     End Sub
 

@@ -116,10 +116,18 @@ Partial Public Class Calibrations
 
     ''' <summary>
     ''' The rows of the ColorMatrices table hold a matrix's key (colorMatrixName), its X, Y and Z
-    ''' rows (a1n to a3n) for filter positions 1 to 5 (n) and the calibration (pmccID).
+    ''' rows (a1n to a3n) and its row 0, the monochromatic coefficients (a4n), for filter positions 1
+    ''' to 5 (n) and the calibration (pmccID).
     ''' </summary>
     Private Const MatrixRows As Integer = 3
     Private Const MatrixColumns As Integer = 5
+
+    ''' <summary>
+    ''' The ColorMatrices column of a matrix's Row (0 to 3) and filter position.
+    ''' </summary>
+    Private Shared Function MatrixColumn(ByVal Row As Integer, ByVal Filter As Integer) As String
+        Return "a" & CStr(If(Row = 0, MatrixRows + 1, Row)) & CStr(Filter)
+    End Function
 
     ''' <summary>
     ''' The color calibration made by a calibration form (Nothing, or one without matrices, when none

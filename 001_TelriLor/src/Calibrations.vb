@@ -794,9 +794,9 @@ Public Class Calibrations
                 Dim matrixRow As DataRow = rows.NewRow
                 matrixRow("colorMatrixName") = matrix.Key
                 matrixRow("pmccID") = ColorCalibration.ID
-                For tristimulus As Integer = 1 To MatrixRows
+                For tristimulus As Integer = 0 To MatrixRows
                     For filter As Integer = 1 To MatrixColumns
-                        matrixRow("a" & CStr(tristimulus) & CStr(filter)) = If(filter <= values.GetUpperBound(1), values(tristimulus, filter), 0.0F)
+                        matrixRow(MatrixColumn(tristimulus, filter)) = If(filter <= values.GetUpperBound(1), values(tristimulus, filter), 0.0F)
                     Next
                 Next
                 rows.Rows.Add(matrixRow)
@@ -811,9 +811,9 @@ Public Class Calibrations
             For Each row As DataRow In matrices.GetColorMatricesByColorCalID(colorcal.ID).Rows
                 Dim key As String = CStr(row("colorMatrixName"))
                 Dim values(MatrixRows, Math.Max(key.Length, MatrixColumns)) As Single
-                For tristimulus As Integer = 1 To MatrixRows
+                For tristimulus As Integer = 0 To MatrixRows
                     For filter As Integer = 1 To MatrixColumns
-                        values(tristimulus, filter) = If(IsDBNull(row("a" & CStr(tristimulus) & CStr(filter))), 0.0F, CSng(row("a" & CStr(tristimulus) & CStr(filter))))
+                        values(tristimulus, filter) = If(IsDBNull(row(MatrixColumn(tristimulus, filter))), 0.0F, CSng(row(MatrixColumn(tristimulus, filter))))
                         If values(tristimulus, filter) <> 0 AndAlso filter <= colorcal.ColorFilters.GetUpperBound(0) Then colorcal.ColorFilters(filter) = True
                     Next
                 Next

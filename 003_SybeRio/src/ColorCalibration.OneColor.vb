@@ -74,6 +74,11 @@ Partial Public Class ColorCalibration
             If withRed Then matrix(1, RedColumn) = RefColor.X * X1 / xReading
             If withXB Then matrix(1, XBColumn) = RefColor.X * X2 / xReading
         End If
+        ' Row 0, the monochromatic coefficient of each filter, maps its reading alone onto Y.
+        If Used(usedFilters, GreenColumn) AndAlso green <> 0 Then matrix(0, GreenColumn) = RefColor.Y / green
+        If red <> 0 Then matrix(0, RedColumn) = RefColor.Y / red
+        If Used(usedFilters, BlueColumn) AndAlso blue <> 0 Then matrix(0, BlueColumn) = RefColor.Y / blue
+        If xb <> 0 Then matrix(0, XBColumn) = RefColor.Y / xb
 
         Add(New ColorMatrix(matrix, Setup.ColorMatrixKey))
         For i As Integer = 1 To Math.Min(usedFilters.GetUpperBound(0), ColorFilters.GetUpperBound(0))
@@ -106,7 +111,7 @@ Partial Public Class ColorCalibration
     Public Sub AddOneColorMeasurementData(ByVal RefPixSum As Double, ByVal PhotometerDistance As Single, ByVal ColorSpace As ColorSpace, ByVal LuminanceTerm As String, ByVal CameraType As String)
         For Each matrix As ColorMatrix In mMatrices.Values
             Dim values(,) As Single = matrix.Matrix
-            For row As Integer = 1 To values.GetUpperBound(0)
+            For row As Integer = 0 To values.GetUpperBound(0)
                 For column As Integer = 0 To values.GetUpperBound(1)
                     values(row, column) = CSng(values(row, column) * RefPixSum)
                 Next
