@@ -310,6 +310,34 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' A one-color calibration's row, double-clicked in the color calibrations list, opens the color
+    ''' matrix viewer, where each coefficient box stands on the form in the row of its channel (Ch1
+    ''' to Ch4) and the column of its label (Cx, Cy, Cz), and shows its coefficient (Y from green in
+    ''' Ch1, X from red in Ch2, Z from blue in Ch3, X from XB in Ch4).
+    ''' </summary>
+    <Fact>
+    Public Sub ColorMatrixViewerShowsEachCoefficientUnderItsLabel()
+        CreateOnTheReference()
+        Dim calibration As SybeRio.ColorCalibration = DirectCast(Calibrations.ReadColorCalibrationFromDatabase(Calibrations.ShowOneColorCalibration(CentreSetup())), SybeRio.ColorCalibration)
+        Dim expected As New List(Of String)
+        Dim shown As New List(Of String)
+        WhenShown(Of CalibrationListForm)(Sub(list) GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list.Controls.Find("CalibrationDataGridView", False).Single, {New DataGridViewCellEventArgs(1, 0)}))
+        WhenShown(Of ColorMatrixViewerForm)(Sub(viewer)
+                                                For row As Integer = 0 To 2
+                                                    For channel As Integer = 1 To 4
+                                                        Dim box As Control = viewer.Controls.Find("XYZ"(row) & channel & "RiDouble", False).Single
+                                                        expected.Add(String.Format("{0} {1} {2}", viewer.Controls.Find("XYZ"(row) & "Label", False).Single.Left, viewer.Controls.Find("Label" & channel, False).Single.Top, FormatNumber(calibration.Coeffs(row, channel - 1), 2)))
+                                                        shown.Add(String.Format("{0} {1} {2}", If(box.Visible, box.Left, -1), box.Top, box.Text))
+                                                    Next
+                                                Next
+                                            End Sub)
+        Calibrations.ShowLuminanceScalingCalibrationList()
+
+        Assert.Equal(12, shown.Count)
+        Assert.Equal(expected, shown)
+    End Sub
+
+    ''' <summary>
     ''' The stand-in licence grants no colors: the adaptive calibration stops at once and makes none.
     ''' </summary>
     <Fact>

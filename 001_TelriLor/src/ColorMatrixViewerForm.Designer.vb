@@ -55,38 +55,77 @@ Partial Class ColorMatrixViewerForm
         Me.NDFilterComboBox2.Name = "NDFilterComboBox2"
         Me.NDFilterComboBox2.Size = New System.Drawing.Size(121, 21)
         Me.NDFilterComboBox2.TabIndex = 39
+        '
+        'X2RiDouble
+        '
+        Me.X2RiDouble.Location = New System.Drawing.Point(200, 126)
+        Me.X2RiDouble.Name = "X2RiDouble"
+        Me.X2RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.X2RiDouble.TabIndex = 56
         Me.X2RiDouble.ToolTipFmt = Nothing
         '
         'X1RiDouble
         '
+        Me.X1RiDouble.Location = New System.Drawing.Point(200, 83)
+        Me.X1RiDouble.Name = "X1RiDouble"
+        Me.X1RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.X1RiDouble.TabIndex = 53
         Me.X1RiDouble.ToolTipFmt = Nothing
         '
         'Y1RiDouble
         '
+        Me.Y1RiDouble.Location = New System.Drawing.Point(266, 83)
+        Me.Y1RiDouble.Name = "Y1RiDouble"
+        Me.Y1RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Y1RiDouble.TabIndex = 54
         Me.Y1RiDouble.ToolTipFmt = Nothing
         '
         'Y2RiDouble
         '
+        Me.Y2RiDouble.Location = New System.Drawing.Point(266, 126)
+        Me.Y2RiDouble.Name = "Y2RiDouble"
+        Me.Y2RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Y2RiDouble.TabIndex = 57
         Me.Y2RiDouble.ToolTipFmt = Nothing
         '
         'Z1RiDouble
         '
+        Me.Z1RiDouble.Location = New System.Drawing.Point(332, 83)
+        Me.Z1RiDouble.Name = "Z1RiDouble"
+        Me.Z1RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Z1RiDouble.TabIndex = 55
         Me.Z1RiDouble.ToolTipFmt = Nothing
         '
         'Z2RiDouble
         '
+        Me.Z2RiDouble.Location = New System.Drawing.Point(332, 126)
+        Me.Z2RiDouble.Name = "Z2RiDouble"
+        Me.Z2RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Z2RiDouble.TabIndex = 58
         Me.Z2RiDouble.ToolTipFmt = Nothing
         '
         'Z3RiDouble
         '
+        Me.Z3RiDouble.Location = New System.Drawing.Point(332, 168)
+        Me.Z3RiDouble.Name = "Z3RiDouble"
+        Me.Z3RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Z3RiDouble.TabIndex = 61
         Me.Z3RiDouble.ToolTipFmt = Nothing
         '
         'Y3RiDouble
         '
+        Me.Y3RiDouble.Location = New System.Drawing.Point(266, 168)
+        Me.Y3RiDouble.Name = "Y3RiDouble"
+        Me.Y3RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Y3RiDouble.TabIndex = 60
         Me.Y3RiDouble.ToolTipFmt = Nothing
         '
         'X3RiDouble
         '
+        Me.X3RiDouble.Location = New System.Drawing.Point(200, 168)
+        Me.X3RiDouble.Name = "X3RiDouble"
+        Me.X3RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.X3RiDouble.TabIndex = 59
         Me.X3RiDouble.ToolTipFmt = Nothing
         '
         'Label1
@@ -140,7 +179,7 @@ Partial Class ColorMatrixViewerForm
         '
         Me.DescriptLabel.AutoSize = True
         Me.DescriptLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.DescriptLabel.Location = New System.Drawing.Point(20, 38)
+        Me.DescriptLabel.Location = New System.Drawing.Point(20, 9)
         Me.DescriptLabel.Name = "DescriptLabel"
         Me.DescriptLabel.Size = New System.Drawing.Size(245, 20)
         Me.DescriptLabel.TabIndex = 46
@@ -150,7 +189,7 @@ Partial Class ColorMatrixViewerForm
         '
         Me.CalDescriptionTextBox.BackColor = System.Drawing.Color.White
         Me.CalDescriptionTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CalDescriptionTextBox.Location = New System.Drawing.Point(20, 60)
+        Me.CalDescriptionTextBox.Location = New System.Drawing.Point(20, 31)
         Me.CalDescriptionTextBox.Name = "CalDescriptionTextBox"
         Me.CalDescriptionTextBox.ReadOnly = True
         Me.CalDescriptionTextBox.Size = New System.Drawing.Size(280, 20)
@@ -159,7 +198,7 @@ Partial Class ColorMatrixViewerForm
         'XLabel
         '
         Me.XLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.XLabel.Location = New System.Drawing.Point(242, 83)
+        Me.XLabel.Location = New System.Drawing.Point(200, 62)
         Me.XLabel.Name = "XLabel"
         Me.XLabel.Size = New System.Drawing.Size(34, 20)
         Me.XLabel.TabIndex = 48
@@ -169,7 +208,7 @@ Partial Class ColorMatrixViewerForm
         'YLabel
         '
         Me.YLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.YLabel.Location = New System.Drawing.Point(242, 126)
+        Me.YLabel.Location = New System.Drawing.Point(266, 62)
         Me.YLabel.Name = "YLabel"
         Me.YLabel.Size = New System.Drawing.Size(29, 20)
         Me.YLabel.TabIndex = 49
@@ -179,7 +218,7 @@ Partial Class ColorMatrixViewerForm
         'ZLabel
         '
         Me.ZLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ZLabel.Location = New System.Drawing.Point(242, 169)
+        Me.ZLabel.Location = New System.Drawing.Point(332, 62)
         Me.ZLabel.Name = "ZLabel"
         Me.ZLabel.Size = New System.Drawing.Size(29, 20)
         Me.ZLabel.TabIndex = 50
@@ -207,21 +246,45 @@ Partial Class ColorMatrixViewerForm
         '
         'Z4RiDouble
         '
+        Me.Z4RiDouble.Location = New System.Drawing.Point(332, 211)
+        Me.Z4RiDouble.Name = "Z4RiDouble"
+        Me.Z4RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Z4RiDouble.TabIndex = 64
         Me.Z4RiDouble.ToolTipFmt = Nothing
         '
         'Y4RiDouble
         '
+        Me.Y4RiDouble.Location = New System.Drawing.Point(266, 211)
+        Me.Y4RiDouble.Name = "Y4RiDouble"
+        Me.Y4RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.Y4RiDouble.TabIndex = 63
         Me.Y4RiDouble.ToolTipFmt = Nothing
         '
         'X4RiDouble
         '
+        Me.X4RiDouble.Location = New System.Drawing.Point(200, 211)
+        Me.X4RiDouble.Name = "X4RiDouble"
+        Me.X4RiDouble.Size = New System.Drawing.Size(60, 20)
+        Me.X4RiDouble.TabIndex = 62
         Me.X4RiDouble.ToolTipFmt = Nothing
         '
         'ColorMatrixViewerForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(318, 342)
+        Me.ClientSize = New System.Drawing.Size(410, 342)
+        Me.Controls.Add(Me.Z4RiDouble)
+        Me.Controls.Add(Me.Y4RiDouble)
+        Me.Controls.Add(Me.X4RiDouble)
+        Me.Controls.Add(Me.Z3RiDouble)
+        Me.Controls.Add(Me.Y3RiDouble)
+        Me.Controls.Add(Me.X3RiDouble)
+        Me.Controls.Add(Me.Z2RiDouble)
+        Me.Controls.Add(Me.Y2RiDouble)
+        Me.Controls.Add(Me.X2RiDouble)
+        Me.Controls.Add(Me.Z1RiDouble)
+        Me.Controls.Add(Me.Y1RiDouble)
+        Me.Controls.Add(Me.X1RiDouble)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.NDFilterComboBox4)
         Me.Controls.Add(Me.ZLabel)
