@@ -74,8 +74,9 @@ Partial Public Class ColorCalibration
             If withRed Then matrix(1, RedColumn) = RefColor.X * X1 / xReading
             If withXB Then matrix(1, XBColumn) = RefColor.X * X2 / xReading
         End If
-        ' Row 0, the monochromatic coefficient of each filter, maps its reading alone onto Y.
-        If Used(usedFilters, GreenColumn) AndAlso green <> 0 Then matrix(0, GreenColumn) = RefColor.Y / green
+        ' Row 0, the monochromatic coefficient of each filter, maps its reading alone onto Y (for
+        ' green, the Y row's own coefficient).
+        matrix(0, GreenColumn) = matrix(2, GreenColumn)
         If red <> 0 Then matrix(0, RedColumn) = RefColor.Y / red
         If Used(usedFilters, BlueColumn) AndAlso blue <> 0 Then matrix(0, BlueColumn) = RefColor.Y / blue
         If xb <> 0 Then matrix(0, XBColumn) = RefColor.Y / xb
