@@ -150,7 +150,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
       'Now we want to setup up the Appropraite Exposure here
       If Color = True Then
-        Call RefMeasurement.SetExposureTimeFromIntensity(ColorCalObj.ColorParameters(CInt(Globals.PMEngine.MeasurementSetup.ColorSpace), ColorDataGridView.Rows(SelectedColor).Cells(0).Value.ToString.IndexOf(ColorCalObj.ColorParameters(CInt(Globals.PMEngine.MeasurementSetup.ColorSpace), 0).Description)).IntensityFactor)
+        Call RefMeasurement.SetExposureTimeFromIntensity(ColorCalObj.ColorParameters(CInt(Globals.PMEngine.MeasurementSetup.ColorSpace), CType(ColorDataGridView.Rows(SelectedColor).Cells(0), DataGridViewComboBoxCell).Items.IndexOf(CStr(ColorDataGridView.Rows(SelectedColor).Cells(0).Value))).IntensityFactor)
       End If
 
     End If
@@ -240,10 +240,13 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
     'First check to see that all the colors uses a unique color filter
 
-    Call CheckColorFilters(NDs, ColorFilterNumber)
+    If CheckColorFilters(NDs, ColorFilterNumber) = False Then
+      Return False
+    End If
 
-    ' The upper bound is Rows.Count, so there is one slot more than there are rows.
-    ReDim ColorCalIDs(ColorDataGridView.Rows.Count)
+    ' The upper bound is at least Rows.Count, so there is one slot more than there are rows and
+    ' room for every filtered ID.
+    ReDim ColorCalIDs(Math.Max(ColorDataGridView.Rows.Count, ColorDataGridView.Rows.Count - 1 + ColorFilterNumber))
 
     For Indexer As Integer = 0 To NDs.Length - 1
 
@@ -285,8 +288,12 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
     Dim ColorCalIDs() As Integer
     Dim TempNewAdaptiveColorCal As SybeRio.AdaptiveColorCalibration
     Dim NDs() As Boolean
+    ReDim NDs(ColorDataGridView.Rows.Count - 1)
+    Array.Copy(ColorFilterArray, NDs, Math.Min(NDs.Length, ColorFilterArray.Length))
 
-    Call ReadDataFromGrid(ColorCalDescription, ColorCalIDs, NDs)
+    If ReadDataFromGrid(ColorCalDescription, ColorCalIDs, NDs) = False Then
+      Exit Sub
+    End If
 
     TempNewAdaptiveColorCal = New SybeRio.AdaptiveColorCalibration(DescriptionTextBox.Text, ColorCalIDs, Now(), mDetectorSize, mDetectorHeight, mDetectorWidth)
 
@@ -366,6 +373,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
   Private Sub RefreshColorButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshColorButton.Click
     'Refreshes measures only the color detector in the case that the wrong color detector is displayed
+    AfterFirstMeasured = True
     Call RefreshMeasurement(True)
   End Sub
 
@@ -475,7 +483,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
     PrimCalID = ColorCalObj.ColorParameters(CInt(Globals.PMEngine.MeasurementSetup.ColorSpace), ColorCalComboCell.Items.IndexOf(CStr(ColorCalComboCell.Value)))
 
 
-    With CurrentMeas
+    With RefMeasurement
       'In the case of a Test Measurement We do not want to set exposure time
       If ColorFilterArray(Primary) = True Then
         ' A new measurement sets exposure from the color's intensity factor; remeasuring keeps the
@@ -495,13 +503,13 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
         If CheckColorFilters(ColorFilterArray, CInt(NumberColorNumericUpDown.Value)) = True Then
 
           ' ReDim without Preserve drops every image from earlier measurements.
-          ReDim Images(CInt(NumberColorNumericUpDown.Value))
+          ReDim Images(Math.Max(CInt(NumberColorNumericUpDown.Value), mNumberColors))
           'Primary and secondary brightness of each color, in pairs
           ReDim Brightnesses(2 * mNumberColors - 1)
           'Need to set up the circlePoint here
           Call GetColorBrightnesses(ReferencePoint, mDetectorSize, mDetectorWidth, mDetectorHeight, CircleRadioButton.Checked, Images, Brightnesses)
           ' Starts at 1 to match that layout, so FBrightnesses row 0 is never written here.
-          For ColorCount As Integer = 1 To mNumberColors - 1
+          For ColorCount As Integer = 1 To Math.Min(mNumberColors - 1, FBrightnesses.GetUpperBound(0))
             FBrightnesses(ColorCount, 0) = Brightnesses(2 * ColorCount)
             FBrightnesses(ColorCount, 1) = Brightnesses(2 * ColorCount + 1)
           Next
@@ -680,7 +688,7 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
         ColorCalComboCol = CType(ColorDataGridView.Rows.Item(RowCount).Cells(0), DataGridViewComboBoxCell)
         If Found = False Then
           ' A cell whose value is not in the list gives -1, which throws on ColorCalSt; the Catch
-          ' then clears only the last flag and leaves the others as set.
+          ' then clears that row's flag and leaves the others as set.
           ColorCalFilterPos = ColorCalComboCol.Items.IndexOf(CStr(ColorCalComboCol.Value))
           If ColorCalSt(ColorCalFilterPos).NDPosFilter = FilterNumber Then
             ColorFilterArray(RowCount) = TempCheckBox.Checked
@@ -694,7 +702,9 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
 
     Catch
       'MOVE OUT OF RANGE 
-      ColorFilterArray(ColorFilterArray.Length - 1) = False
+      If RowCount < ColorFilterArray.Length Then
+        ColorFilterArray(RowCount) = False
+      End If
     End Try
 
   End Sub
@@ -722,9 +732,8 @@ Partial Friend Class AdaptiveSelectColorCalibrationForm
   End Sub
 
   Private Sub DescriptionTextBox_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DescriptionTextBox.KeyUp
-    If e.KeyCode = Keys.Enter Then
-      ' Calling the handler directly skips the button's Enabled state, so Enter creates a
-      ' calibration even before a reference point is clicked.
+    If e.KeyCode = Keys.Enter AndAlso CreateCalibrationButton.Enabled Then
+      ' The handler is called directly, so the button's Enabled state is checked here first.
       CreateCalibrationButton_Click(sender, e)
     End If
   End Sub
