@@ -425,7 +425,6 @@ Partial Class ColorShiftCorrectionForm
         Me.FiltersGroupBox.Controls.Add(Me.NDFilterComboBox1)
         Me.FiltersGroupBox.Controls.Add(Me.Label8)
         Me.FiltersGroupBox.Controls.Add(Me.Label9)
-        Me.FiltersGroupBox.Controls.Add(Me.RefreshColorButton)
         Me.FiltersGroupBox.Controls.Add(Me.CurrentExposureTimeFilter1RiDouble)
         Me.FiltersGroupBox.Controls.Add(Me.CurrentExposureTimeFilter2RiDouble)
         Me.FiltersGroupBox.Controls.Add(Me.CurrentExposureTimeFilter3RiDouble)
