@@ -91,10 +91,13 @@ Friend Class ColorShiftCorrectionForm
         Dim i As Integer
         For i = 0 To mMeasurementSetup.ImageList.Count - 1
 
+            Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i))
+            ImageArraySenv(i) = RiImageFToVBRiImage(Currimage, False)
+
             ImageArraySenv(i).ColorImage = GrayScale
             ImageArraySenv(i).Description = " "
 
-            Select Case GrayScale
+            Select Case True
 
 
                 Case mMeasurementSetup.ImageList(i).ColorType = PMEngineDLL.eColorType.cmGRAY
@@ -122,9 +125,6 @@ Friend Class ColorShiftCorrectionForm
                     Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i), 4)
 
             End Select
-
-            Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i))
-            ImageArraySenv(i) = RiImageFToVBRiImage(Currimage, False)
         Next
 
         Me.RiBitmapCtl1.DoImage(ImageArraySenv(mSelectedRefImage))
