@@ -254,6 +254,7 @@ Partial Class LensDistortionCalibrationForm
         '
         'RefreshColorButton
         '
+        resources.ApplyResources(Me.RefreshColorButton, "RefreshColorButton")
         Me.RefreshColorButton.Name = "RefreshColorButton"
         '
         'AdjustExposureButton
