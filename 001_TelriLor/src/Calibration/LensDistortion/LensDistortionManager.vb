@@ -45,19 +45,19 @@ Namespace Calibration.LensDistortion
             Dim Ynumber As Integer
             Dim HorizCrv()() As PointF 'create the horizontal curve array
 
-            ' Rows are capped at the smaller of the coefficient table's second bound and NumYdiv -
-            ' 1, so neither array is indexed past its end.
-            ReDim HorizCrv(0 To (Min(distCoef.GetUpperBound(1), NumYdiv - 1) + 1))
+            ' Rows run to NumYdiv - 1; HorizVertexPoints reuses the last coefficient row past the
+            ' end of the table, so neither array is indexed past its end.
+            ReDim HorizCrv(0 To NumYdiv)
             ' this is the section to make sure that we don't fall out of the DF array
-            For Ynumber = 0 To Min(distCoef.GetUpperBound(1), NumYdiv - 1)
+            For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 3, NumXdiv, Xstart, dx, Ynumber)
             Next
             'first derivatives
-            For Ynumber = 0 To Min(distCoef.GetUpperBound(1), NumYdiv - 1)
+            For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 5, NumXdiv, Xstart, dx, Ynumber)
             Next
             'Grid points
-            For Ynumber = 0 To Min(distCoef.GetUpperBound(1), NumYdiv - 1)
+            For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 8, NumXdiv, Xstart, dx, Ynumber)
             Next
 
@@ -65,16 +65,16 @@ Namespace Calibration.LensDistortion
             For r = 3 To 8
                 'Horizontal Interpolation
                 ReDim colRowDistortionArray(NumXdiv - 1, NumYdiv - 1)
-                For Ynumber = 0 To (Min(distCoef.GetUpperBound(1), NumYdiv - 1))
+                For Ynumber = 0 To (NumYdiv - 1)
                     For c = 0 To (NumXdiv - 1)
                         colRowDistortionArray(c, Ynumber).X = HorizCrv(Ynumber)(c).X
                     Next c
                 Next
-                For Ynumber = 0 To (Min(distCoef.GetUpperBound(1), NumYdiv - 1))
+                For Ynumber = 0 To (NumXdiv - 1)
 
                     CommonArray = VerticalVertexPoints(HorizCrv, NumYdiv, Ystart, dy, Ynumber)
                     For Xnumber = 0 To (NumYdiv - 1)
-                        colRowDistortionArray(Xnumber, Ynumber).Y = CommonArray(Xnumber).Y
+                        colRowDistortionArray(Ynumber, Xnumber).Y = CommonArray(Xnumber).Y
                     Next Xnumber
                 Next
             Next r
@@ -150,7 +150,8 @@ Namespace Calibration.LensDistortion
                 sum = 0
                 ' Only j = 0 and j = 3 add anything: sum = a*y*y + b*y, with a from row 0 and b
                 ' from row 3. Example: a 1, b 2, y 3 gives 9 + 6 = 15.
-                For j = 0 To 3
+                For j = 0 To Min(3, HorizCrv.GetUpperBound(0))
+                    If HorizCrv(j) Is Nothing Then Continue For
                     With HorizCrv(j)(ColNumber)
                         Select Case j
                             Case 0
