@@ -112,9 +112,13 @@ Namespace Calibration.Linearity
             ' a failure at the GetInt32 call below.
             System.Diagnostics.Debug.Assert(success)
 
-            Dim id As Integer = Convert.ToInt32(rdr.GetInt32(0))
+            Dim id As Integer
             ' Closed before the next SelectRead reuses the same variable for a new reader.
-            rdr.Close()
+            Try
+                id = Convert.ToInt32(rdr.GetInt32(0))
+            Finally
+                rdr.Close()
+            End Try
 
             '* Select Base Calibration into reader
             rdr = SQL_DBClass.SelectRead(SQL_DBClass.GenericTable.CalibrationBase.ToString, data, rnur.pmarr)
