@@ -75,7 +75,7 @@ Namespace Calibration.MultiPointCalibration
 
                 Dim slc As Double = CDbl(cameraObj.SLCTemperature)
 
-                Dim slcImage As RiImageF = Interpolation.Interpolate(temps, slcs.ToArray, slc)
+                Dim slcImage As RiImageF = Interpolation.Interpolate(temps, slcs.ToArray, slc, method)
 
                 Return slcImage
             End If
@@ -178,8 +178,8 @@ Namespace Calibration.MultiPointCalibration
                 End If
             Next
 
-            Dim masterSlc As New MeasurementF(cameraObj.SubFrame.Height * binning.X,
-                                              (cameraObj.SubFrame.Width * binning.Y))
+            Dim masterSlc As New MeasurementF(cameraObj.SubFrame.Height * binning.Y,
+                                              (cameraObj.SubFrame.Width * binning.X))
             masterSlc.MeasurementKind = MeasurementKindEnum.SLC
 
             Dim imageFilters As String = ""
@@ -244,7 +244,7 @@ Namespace Calibration.MultiPointCalibration
                 Dim default_digit_offset As Double = cameraObj.digiOffsetref(cameraObj.CurrentDigitizingSpeed)
                 Dim target_image As RiImageF = Database.SpecializedQueries.MultiPointCalibration.MPC.Algorithms.
                     mpc_background_precal_proc(masterSlc.ItemF(lFilterPosition),
-                                               masterSlc.Information.ImageFilterTypes(lFilterPosition),
+                                               masterSlc.Information.ImageFilterTypes.Split(","c)(lFilterPosition),
                                                CDbl(cameraObj.DarkTemperature),
                                                cameraObj.SLCDark,
                                                i_f,
@@ -334,10 +334,12 @@ Namespace Calibration.MultiPointCalibration
                     Dim imageIt As Single = CSng(pmMeasurement.Information.ExposureTime)
                     ' Scales the calibration by the exposure ratio. For example, a 200 image
                     ' exposure against a 100 standard integration time doubles it.
-                    corrImage *= (imageIt / corrIt)
+                    If corrImage IsNot Nothing Then
+                        corrImage *= (imageIt / corrIt)
 
-                    ' Apply SLC
-                    im /= corrImage
+                        ' Apply SLC
+                        im /= corrImage
+                    End If
 
                     ' Add back EM offset
                     im += slcMeasurement.Information.EmOffsetF
