@@ -657,7 +657,7 @@ Public Class CameraInformationCls
     Public Shared Sub GetExposureLimitTypeList(ByRef ExposureLimitTypes() As ListItem)
         ReDim ExposureLimitTypes(2)
 
-        ExposureLimitTypes(0).Label = GetExposureLimitLabel(False, ResourceString.PERCENT)
+        ExposureLimitTypes(0).Label = GetExposureLimitLabel(True, ResourceString.PERCENT)
         ExposureLimitTypes(0).Item = True
         ExposureLimitTypes(1).Label = GetExposureLimitLabel(False, ResourceString.PERCENT)
         ExposureLimitTypes(1).Item = True
@@ -735,8 +735,9 @@ Public Class CameraInformationCls
 
         'Check the resulting values and neggate unsupported values
         Dim retVal As Boolean = True
-        If SubFrameX + SubFrameWidth > subFrame.Width Then
-            SubFrameX = CInt(Math.Truncate(subFrame.Width - SubFrameWidth))
+        Dim width As Integer = If(Transpose, SubFrameHeight, SubFrameWidth)
+        If SubFrameX + width > subFrame.Width Then
+            SubFrameX = CInt(Math.Truncate(subFrame.Width - width))
             retVal = False
         End If
 
