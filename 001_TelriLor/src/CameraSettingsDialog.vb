@@ -186,8 +186,8 @@ Friend Class CameraSettingsDialog
 
             ' Flags the camera row so the dataset update records a switch change.
             PMSystem_MasterDataSet.Camera(mCamIndex).SwitchChange = True
-            Me.PMSystem_MasterDataSet.AcceptChanges()
             TableAdapterManager20.UpdateAll(Me.PMSystem_MasterDataSet)
+            Me.PMSystem_MasterDataSet.AcceptChanges()
 
             'Upload the new position to the Camera shift DB
             TheExec.SetCameraPosition(PMPosition, True)
@@ -350,9 +350,10 @@ Friend Class CameraSettingsDialog
         Dim specId As Integer = CInt(SpectrometerComboBox.SelectedValue)
         'Refill the combo box
         sender_.FillSpectrometerCalSerNumComboBox(specId)
-        ' Selects the first calibration entry. If the refilled list is empty, setting
-        ' SelectedIndex to 0 throws.
-        SpectrometerInstallComboBox.SelectedIndex = 0
+        ' Selects the first calibration entry when the refilled list has any.
+        If SpectrometerInstallComboBox.Items.Count > 0 Then
+            SpectrometerInstallComboBox.SelectedIndex = 0
+        End If
 
 
     End Sub
