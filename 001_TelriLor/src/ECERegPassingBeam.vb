@@ -218,17 +218,17 @@ Public Class ECERegPassingBeam
         middleRowPOI.Add(pPOISet.POIs(pPOISet.POIs.Count - 1))
 
         ' Elbow group
-        addPOIGroup(bottomRowPOI, pPOISet, 0.1, 1.6, "Zone 3")
+        addPOIGroup(bottomRowPOI, pPOISet, 1.6, 0.1, "Zone 3")
 
         ' ZED group
-        addPOIGroup(topRowPOI, pPOISet, 0.1, 1.6, "Zone 2")
+        addPOIGroup(topRowPOI, pPOISet, 1.6, 0.1, "Zone 2")
 
-        addPOIGroup(middleRowPOI, pPOISet, 3.5, 80.0, "Zone 1")
+        addPOIGroup(middleRowPOI, pPOISet, 80.0, 3.5, "Zone 1")
 
         ' The 50L group takes the _Left halves of 50L and 50R, and the 50R group takes the _Right
         ' halves. It is split by side, not by point name.
-        addPOIGroup(point50LLPOI, pPOISet, 0.7, 1.5, "Zone 3:50L")
-        addPOIGroup(point50LRPOI, pPOISet, 3.0, 120.0, "Zone 3:50R")
+        addPOIGroup(point50LLPOI, pPOISet, 1.5, 0.7, "Zone 3:50L")
+        addPOIGroup(point50LRPOI, pPOISet, 120.0, 3.0, "Zone 3:50R")
 
         Return pPOISet
     End Function
@@ -271,7 +271,7 @@ Public Class ECERegPassingBeam
         If r <= 0 Then
             origin_RH = New PointF(0, 0)
         Else
-            origin_RH = New PointF(ConvertForDistance(Math.Tan(-1.0 * Math.PI / 180.0) * m_RH_DUTDistance, m_RH_DUTDistance), Math.Tan(-1.0 * Math.PI / 180.0) * m_RH_DUTDistance)
+            origin_RH = New PointF(ConvertForDistance(Math.Tan(-1.0 * Math.PI / 180.0) * m_RH_DUTDistance, m_RH_DUTDistance), ConvertForDistance(Math.Tan(-1.0 * Math.PI / 180.0) * m_RH_DUTDistance, m_RH_DUTDistance))
         End If
 
         ' Elbow pattern, mirror of Zed pattern
