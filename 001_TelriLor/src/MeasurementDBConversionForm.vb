@@ -34,6 +34,8 @@ Friend Class MeasurementDBConversionForm
     ''' </summary>
     Private Sub BackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         DatabaseSizeWatcher.EnableRaisingEvents = False
+        RemoveHandler DatabaseSizeWatcher.Changed, AddressOf FileSizeChangedHandler
+        DatabaseSizeWatcher.Dispose()
         If e.Error IsNot Nothing Then
             MessageBox.Show(Me, "The database " & Database & " was not converted: " & e.Error.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             DialogResult = DialogResult.Abort
