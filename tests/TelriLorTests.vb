@@ -27,10 +27,10 @@ Public Class TelriLorTests
 #Region "Measurement setup"
 
     ''' <summary>
-    ''' A clone carries the setup's own settings but starts its per-filter arrays afresh.
+    ''' A clone carries the setup's own settings and a copy of its per-filter values.
     ''' </summary>
     <Fact>
-    Public Sub MeasurementSetupCloneCopiesSettingsButNotPerFilterValues()
+    Public Sub MeasurementSetupCloneCopiesSettingsAndPerFilterValues()
         Dim setup As New MeasurementSetup
         setup.Description = "Headlamp low beam"
         setup.BinningX = 2
@@ -46,8 +46,8 @@ Public Class TelriLorTests
         Assert.Equal(2, clone.BinningX)
         Assert.Equal(4, clone.BinningY)
         Assert.Equal(New Rectangle(10, 20, 300, 200), clone.SubFrameRegion)
-        Assert.Equal(0.0F, clone.ExposureTime(2))
-        Assert.False(clone(1))
+        Assert.Equal(50.0F, clone.ExposureTime(2))
+        Assert.True(clone(1))
     End Sub
 
     ''' <summary>

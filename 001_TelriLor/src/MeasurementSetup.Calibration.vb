@@ -174,7 +174,7 @@ Partial Public Class MeasurementSetup
     End Function
 
     ''' <summary>
-    ''' Copies the calibration settings into a clone (the per-filter values are not, as Clone says).
+    ''' Copies the calibration settings into a clone (Clone copies the per-filter values).
     ''' </summary>
     Private Sub CloneCalibrationMembers(ByVal MyClone As MeasurementSetup)
         MyClone.mDetector = mDetector.Clone

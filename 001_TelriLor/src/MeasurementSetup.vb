@@ -30,7 +30,7 @@ Public Class MeasurementSetup
     Private mDUTDistance As Single
     ''' <summary>
     ''' Indexed by filter number. It is allocated in Initialize with the other per-filter arrays and
-    ''' is not copied by Clone.
+    ''' is copied by Clone.
     ''' </summary>
     Private mExposureTime() As Single
     Private mExposureLimitMethod As CameraEnumerators.ExposureLimitType
@@ -252,8 +252,7 @@ Public Class MeasurementSetup
     End Enum
 
     ''' <summary>
-    ''' A private auto-property used as the backing store. Clone does not copy it, so a clone keeps
-    ''' FFCal.
+    ''' A private auto-property used as the backing store. Clone copies it.
     ''' </summary>
     Private Property mChosenLensSettingSource As LensSettingsByChoice
 
@@ -267,7 +266,7 @@ Public Class MeasurementSetup
     End Property
 
     ''' <summary>
-    ''' Like the f-stop below, this lens value is not copied by Clone.
+    ''' Like the f-stop below, this lens value is copied by Clone.
     ''' </summary>
     Private Property mLensDistance As Single
 
@@ -795,14 +794,23 @@ Public Class MeasurementSetup
 #Region "Public Methods"
 
     ''' <summary>
-    ''' The clone starts from New, with fresh zeroed per-filter arrays. It then gets only the
-    ''' properties listed in CloneBaseMembers. Per-filter values, the lens settings and
-    ''' SpectrometerMeasurementSetup keep their defaults.
+    ''' The clone starts from New. It then gets the properties listed in CloneBaseMembers, copies
+    ''' of the per-filter arrays, the lens settings and the same SpectrometerMeasurementSetup
+    ''' instance.
     ''' </summary>
     Public Function Clone() As MeasurementSetup
         Dim MsClone As New MeasurementSetup
 
         Call Me.CloneBaseMembers(MsClone, Me)
+        MsClone.mCaptureFilter = CType(Me.mCaptureFilter.Clone, Boolean())
+        MsClone.mNDFilterPosition = CType(Me.mNDFilterPosition.Clone, Integer())
+        MsClone.mThresholdFilter = CType(Me.mThresholdFilter.Clone, Single())
+        MsClone.mExposureTime = CType(Me.mExposureTime.Clone, Single())
+        MsClone.mFixedExposureTime = CType(Me.mFixedExposureTime.Clone, Single())
+        MsClone.ChosenLensSettingSource = Me.ChosenLensSettingSource
+        MsClone.LensDistance = Me.LensDistance
+        MsClone.LensfStop = Me.LensfStop
+        MsClone.SpectrometerMeasurementSetup = Me.SpectrometerMeasurementSetup
 
         Return MsClone
     End Function
@@ -889,7 +897,7 @@ Public Class MeasurementSetup
 
     ''' <summary>
     ''' Nothing until assigned, since neither constructor sets it. NbrCaptureFilters depends on it.
-    ''' Clone does not copy it.
+    ''' Clone shares the same instance with the copy.
     ''' </summary>
     Public Property SpectrometerMeasurementSetup As SpectrometerMeasurementSetup
         Get
