@@ -106,6 +106,8 @@ Friend Class MoirePropertiesManager
         Dim Members As List(Of MemberInfo) = GetTypeMembers(GetType(MoireParameters))
 
         DBSettings.ProcessPropertiesForResources(MoireParams, Members, DBSettings.GetDefaultDelegate, DBSettings.SetDefaultDelegate)
+        DBSettings.ProcessPropertiesForResources(MoireParams.MidInfo, GetTypeMembers(GetType(MoireMidLines)), DBSettings.GetDefaultDelegate, DBSettings.SetDefaultDelegate)
+        DBSettings.ProcessPropertiesForResources(MoireParams.NearInfo, GetTypeMembers(GetType(MoireNearLines)), DBSettings.GetDefaultDelegate, DBSettings.SetDefaultDelegate)
     End Sub
 
     ''' <summary>
