@@ -179,6 +179,11 @@ Partial Class MultiColorCalibrationForm
         Me.GroupBox3.Controls.Add(Me.YLocationLabel)
         Me.GroupBox3.Controls.Add(Me.GroupBox4)
         Me.GroupBox3.Controls.Add(Me.XLocationLabel)
+        Me.GroupBox3.Controls.Add(Me.YLocationRiDouble)
+        Me.GroupBox3.Controls.Add(Me.XLocationRiDouble)
+        Me.GroupBox3.Controls.Add(Me.WidthRiDouble)
+        Me.GroupBox3.Controls.Add(Me.HeightRiDouble)
+        Me.GroupBox3.Controls.Add(Me.SizeRiDouble)
         Me.GroupBox3.Location = New System.Drawing.Point(0, 117)
         Me.GroupBox3.Margin = New System.Windows.Forms.Padding(4)
         Me.GroupBox3.Name = "GroupBox3"
