@@ -452,6 +452,7 @@ Friend Class MultiColorCalibrationForm
         ' Only in circle mode do the location values set above survive. In rectangle mode they are
         ' overwritten by the stored width and height.
         If CircleRadioButton.Checked Then
+            mMeasurementSetup.Detector.Size = mDetectorSize
         Else
             mMeasurementSetup.Detector.Width = mDetectorWidth
             mMeasurementSetup.Detector.Height = mDetectorHeight
@@ -630,6 +631,7 @@ Friend Class MultiColorCalibrationForm
         Dim RetVal As Integer
 
         If CType(sender, RadioButton).Checked Then
+            mColorSpace = ColorSpace.xyY
             ' The camera is changed only when Tag is set; the designer sets no Tag on these
             ' buttons.
             If Not CType(sender, RadioButton).Tag Is Nothing Then
@@ -649,6 +651,7 @@ Friend Class MultiColorCalibrationForm
         Dim RetVal As Integer
 
         If CType(sender, RadioButton).Checked Then
+            mColorSpace = ColorSpace.uv
             If Not CType(sender, RadioButton).Tag Is Nothing Then
                 mMeasurementSetup.Camera.ColorSpace = ColorSpace.uv
                 RetVal = mMeasurementSetup.Camera.UpdateCamera()
@@ -745,10 +748,9 @@ Friend Class MultiColorCalibrationForm
         For i = 0 To MaxColorSteps - 1
             Dim ColorData As New ColorXYY
 
-            ' A cell holding 3 (as CellContentClick stores) compares unequal to True, because True
-            ' widens to -1 in a numeric comparison. Such rows take the remeasure branch. A Nothing
-            ' cell also reads as not measured.
-            If (CType(Me.ColorDataGridView.Item(MeasCompleteColumn.Index, i), DataGridViewCell).Value = True) Then
+            ' Any nonzero value, such as the 3 that CellContentClick stores, reads as measured. A
+            ' Nothing cell reads as not measured.
+            If CBool(CType(Me.ColorDataGridView.Item(MeasCompleteColumn.Index, i), DataGridViewCell).Value) Then
                 ' If the color was already measured, update the reference matrix
                 ' element with the data in the table.
                 ColorData.XBar = CSng(Me.ColorDataGridView.Item(CxColumn.Index, i).Value)
@@ -762,11 +764,10 @@ Friend Class MultiColorCalibrationForm
 
                 MeasureColor(CInt(Me.ColorDataGridView.Item(PrimaryColumn.Index, i).Value), True)
 
-                ' This reads GridRef by row index i, while the branch above and MeasCompleted key
-                ' on the Primary value. The two agree only when row i holds Primary i.
-                Me.ColorDataGridView.Item(CxColumn.Index, i).Value = CStr(NewColorCalibration.GridRef(i).XBar)
-                Me.ColorDataGridView.Item(CyColumn.Index, i).Value = CStr(NewColorCalibration.GridRef(i).YBar)
-                Me.ColorDataGridView.Item(LumColumn.Index, i).Value = CStr(NewColorCalibration.GridRef(i).ZBar)
+                ' GridRef is read by the row's Primary value, as in the branch above and MeasCompleted.
+                Me.ColorDataGridView.Item(CxColumn.Index, i).Value = CStr(NewColorCalibration.GridRef(CInt(Me.ColorDataGridView.Item(PrimaryColumn.Index, i).Value)).XBar)
+                Me.ColorDataGridView.Item(CyColumn.Index, i).Value = CStr(NewColorCalibration.GridRef(CInt(Me.ColorDataGridView.Item(PrimaryColumn.Index, i).Value)).YBar)
+                Me.ColorDataGridView.Item(LumColumn.Index, i).Value = CStr(NewColorCalibration.GridRef(CInt(Me.ColorDataGridView.Item(PrimaryColumn.Index, i).Value)).ZBar)
 
                 'update measured flag and cells
                 MeasCompleted(Me.ColorDataGridView.Item(PrimaryColumn.Index, i).Value) = True
@@ -829,6 +830,7 @@ Friend Class MultiColorCalibrationForm
             Me.ColorDataGridView.Item(CyColumn.Index, e.RowIndex).Value = NewColorCalibration.GridRef(CInt(Me.ColorDataGridView.Item(PrimaryColumn.Index, e.RowIndex).Value)).YBar
             Me.ColorDataGridView.Item(LumColumn.Index, e.RowIndex).Value = NewColorCalibration.GridRef(CInt(Me.ColorDataGridView.Item(PrimaryColumn.Index, e.RowIndex).Value)).ZBar
             ColorDataGridView.Rows(e.RowIndex).Cells(MeasCompleteColumn.Index).Value = True
+            AfterFirstMeasured = True
 
         Else
 
@@ -909,8 +911,10 @@ Friend Class MultiColorCalibrationForm
 
         i = 0
 
-        ' Adds one row per click, whatever the requested number.
-        Me.ColorDataGridView.Rows.Add()
+        ' Adds rows until the grid holds the requested number.
+        For i = Me.ColorDataGridView.Rows.Count To mNumberColors - 1
+            Me.ColorDataGridView.Rows.Add()
+        Next i
 
     End Sub
 
@@ -923,6 +927,7 @@ Friend Class MultiColorCalibrationForm
         ' Tag is only set by CheckCheckboxes. Until SetupControlsForFilters runs it is Nothing,
         ' and CInt gives 0.
         FilNum = CInt(CType(sender, CheckBox).Tag)
+        If Not CType(sender, CheckBox).Checked Then Exit Sub
 
         SwapColorWheel(mMeasurementSetup.Camera, FilNum)
 
@@ -940,7 +945,7 @@ Friend Class MultiColorCalibrationForm
         ' Check if there are new color, NDs even there is no new color.
         ' If there is any change in setup, camera exposure time will be reset. Detector needs ?
         ' Reload the measure setup data after changing
-        OriginalMeasurementSetup = mMeasurementSetup
+        OriginalMeasurementSetup = mMeasurementSetup.Clone
 
     End Sub
 
