@@ -23,9 +23,9 @@ Public Class PMEngineFunctions
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function IESFormat(ByVal AnyNumber As Double, ByVal FormatStr As String) As String
-		' Uses .NET custom numeric format with the current culture. "0.00" turns -180 into
-		' "-180.00", and the decimal separator follows the machine settings.
-		Return AnyNumber.ToString(FormatStr)
+		' Uses .NET custom numeric format with the invariant culture. "0.00" turns -180 into
+		' "-180.00", and the decimal separator is always a dot.
+		Return AnyNumber.ToString(FormatStr, System.Globalization.CultureInfo.InvariantCulture)
 	End Function
 
 	''' <summary>
@@ -79,7 +79,7 @@ Public Class PMEngineFunctions
 		Dim thetaAngles(2000) As Double
 		Dim fiAngles(2000) As Double
         Dim CDAngle As Double
-        Dim iOut As IO.StreamWriter
+        Dim iOut As IO.StreamWriter = Nothing
         Dim mRADAParams As New RADAParams
 
         mRADAParams = RADAPropertiesManager.GetRADAParamObj(SybeRio.DBSettings.SharedSettings)
@@ -161,6 +161,11 @@ Public Class PMEngineFunctions
 			All.RestoreFormattingErrorMode()
 
 		Catch OUTOFRANGEe As Exception
+
+			If iOut IsNot Nothing Then
+				iOut.Close()
+				All.RestoreFormattingErrorMode()
+			End If
 
 			' The error is shown to the user and not rethrown, so the caller cannot tell whether
 			' the file was written.
