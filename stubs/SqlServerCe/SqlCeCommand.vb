@@ -18,6 +18,11 @@ Namespace System.Data.SqlServerCe
         Public Sub New()
         End Sub
 
+        Public Sub New(ByVal commandText As String, ByVal connection As SqlCeConnection)
+            Me.CommandText = commandText
+            mConnection = connection
+        End Sub
+
         Public Overrides Property CommandText() As String
             Get
                 Return mCommandText

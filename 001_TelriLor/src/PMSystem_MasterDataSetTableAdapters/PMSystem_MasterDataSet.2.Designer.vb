@@ -153,8 +153,8 @@ Namespace PMSystem_MasterDataSetTableAdapters
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(0) {}
             Me._commandCollection(0) = New Global.System.Data.SqlServerCe.SqlCeCommand()
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
-            Me._commandCollection(0).CommandText = "SELECT TOP (1) ID, Binning, DigitizingSpeed, NumberOfSteps, Data, Revision, [Date]"& _ 
-                " [Modified] FROM Linearity ORDER BY ID DESC"
+            Me._commandCollection(0).CommandText = "SELECT TOP (1) ID, Binning, DigitizingSpeed, NumberOfSteps, Data, Revision, [Date "& _ 
+                "Modified] FROM Linearity ORDER BY ID DESC"
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -760,13 +760,14 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteAllRecords() As Integer
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = New Global.System.Data.SqlServerCe.SqlCeCommand("DELETE FROM [Map]", Me.Adapter.DeleteCommand.Connection)
             Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.DeleteCommand.Connection.State
             If ((Me.Adapter.DeleteCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
                 Me.Adapter.DeleteCommand.Connection.Open
             End If
             Try 
-                Dim returnValue As Integer = Me.Adapter.DeleteCommand.ExecuteNonQuery
+                Dim returnValue As Integer = command.ExecuteNonQuery
                 Return returnValue
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
