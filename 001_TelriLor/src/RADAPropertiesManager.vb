@@ -88,7 +88,7 @@ Class RADAPropertiesManager
 			If Not (pty.CanRead AndAlso pty.CanWrite) Then Continue For
 
 			Dim propertyName As String = pty.Name
-			Dim propertyCurrentValue As String = pty.GetValue(RADAParams, Nothing).ToString
+			Dim propertyCurrentValue As String = If(pty.PropertyType = GetType(Color), DirectCast(pty.GetValue(RADAParams, Nothing), Color).Name, pty.GetValue(RADAParams, Nothing).ToString)
 
 			DBSettings.SaveSetting(cat, propertyName, propertyCurrentValue)
 
