@@ -53,7 +53,8 @@ Friend Class cwRecordCalibrationImage
 
     Private Sub cwRecordCalibrationImage_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.VisibleChanged
         ' Runs on both show and hide, so the check box state reaches cwUserSettings when the step
-        ' is left. The first showing writes the designer default, which is checked.
+        ' is left. Each showing first loads the check box from cwUserSettings.
+        If Visible Then PauseCheckBox.Checked = cwUserSettings.PauseBetweenNDs
         cwUserSettings.PauseBetweenNDs = PauseCheckBox.Checked
         ResizeMe()
     End Sub
