@@ -212,9 +212,9 @@ Public Module ReflectionFunctions
 
     ''' <summary>
     ''' With IgnoreAllButCustomDLLNamesList True, only assemblies whose simple name contains one
-    ''' of the listed names are searched. Otherwise each listed name is checked on its own, so
-    ''' an assembly skipped for one name is still searched when the next name is tried. An empty
-    ''' name list returns Nothing without searching.
+    ''' of the listed names are searched. Otherwise assemblies whose simple name contains any of
+    ''' the listed names are skipped. In the first mode an empty name list returns Nothing
+    ''' without searching.
     ''' </summary>
     Public Function GetTypeByStringName(ByVal stringNameOfType As String, ByVal DLLnamesToIgnore As List(Of String), IgnoreAllButCustomDLLNamesList As Boolean) As Type
         'This function will usually be called by a subclass.
@@ -240,18 +240,15 @@ Public Module ReflectionFunctions
 
             Next
         Else
-            For Each DLLName As String In DLLnamesToIgnore
-                For Each obj As Assembly In AppDomain.CurrentDomain.GetAssemblies
-                    myDLL = SeparateString(SeparateString(System.Reflection.AssemblyName.GetAssemblyName(obj.Location).FullName, vbComma).First, vbEqualChar).Last
+            For Each obj As Assembly In AppDomain.CurrentDomain.GetAssemblies
+                myDLL = SeparateString(SeparateString(System.Reflection.AssemblyName.GetAssemblyName(obj.Location).FullName, vbComma).First, vbEqualChar).Last
 
-                    If myDLL.Contains(DLLName) = False Then
-                        Dim BaseType As Type = obj.GetType(stringNameOfType)
-                        If BaseType IsNot Nothing Then
-                            Return BaseType
-                        End If
+                If DLLnamesToIgnore.Any(Function(DLLName) myDLL.Contains(DLLName)) = False Then
+                    Dim BaseType As Type = obj.GetType(stringNameOfType)
+                    If BaseType IsNot Nothing Then
+                        Return BaseType
                     End If
-                Next
-
+                End If
             Next
         End If
 
@@ -357,6 +354,7 @@ Public Module ReflectionFunctions
         Dim myNode As Xml.XmlNode
         Dim myDoc As New Xml.XmlDocument()
         myNode = myDoc.ReadNode(reader)
+        myDoc.AppendChild(myNode)
 
         Return ReadXML(Of T)(myDoc)
 
@@ -448,7 +446,7 @@ Public Module ReflectionFunctions
 
                                     End If
 
-                                ElseIf myChildPropertyInfoList.Contains(myType.GetProperty(.ChildNodes(i).Name)) AndAlso FunctionsCS.IsKnownType(myType.GetProperty(.ChildNodes(i).Name).GetType) Then
+                                ElseIf myChildPropertyInfoList.Contains(myType.GetProperty(.ChildNodes(i).Name)) AndAlso FunctionsCS.IsKnownType(myType.GetProperty(.ChildNodes(i).Name).PropertyType) Then
 
                                     Select Case .ChildNodes(i).Attributes.Item(3).Value.ToLower
                                         Case "array"
@@ -459,20 +457,20 @@ Public Module ReflectionFunctions
                                     End Select
 
                                     myType.GetProperty(.ChildNodes(i).Name).SetValue(myReturnObject, myObject, Nothing)
-                                ElseIf myChildPropertyInfoList.Contains(myType.GetProperty(.ChildNodes(i).Name)) AndAlso .ChildNodes(i).Attributes.Item(2).Value = "PixelTypeEnum" Then
+                                ElseIf myChildPropertyInfoList.Contains(myType.GetProperty(.ChildNodes(i).Name)) AndAlso .ChildNodes(i).Attributes.Count > 2 AndAlso .ChildNodes(i).Attributes.Item(2).Value = "PixelTypeEnum" Then
 
                                     myEnumType = FunctionsCS.GetTypeFromInterfaceString("PixelTypeEnums", "PixelTypeEnum")
                                     myDefaultValueString = myType.GetProperty(.ChildNodes(i).Name).PropertyType.ToString
                                     myTypeValue = FunctionsCS.GetTypeFromInterfaceString(myEnumType.Name, myDefaultValueString)
                                     myTypeTC = New System.ComponentModel.EnumConverter(myEnumType)
-                                    myTypeValue = myTypeTC.ConvertFrom(.ChildNodes(i).Value)
+                                    myTypeValue = myTypeTC.ConvertFrom(.ChildNodes(i).InnerText)
                                     myType.GetProperty(.ChildNodes(i).Name).SetValue(myReturnObject, myTypeValue, Nothing)
 
 
                                 ' This match is case-insensitive, unlike the Array and List
                                 ' markers above. Attribute 0 holds the enum's full type name
                                 ' and attribute 1 the member name.
-                                ElseIf .ChildNodes(i).Attributes.Item(2).Value.ToLower = "enum" Then
+                                ElseIf .ChildNodes(i).Attributes.Count > 2 AndAlso .ChildNodes(i).Attributes.Item(2).Value.ToLower = "enum" Then
 
                                     myEnumType = GetTypeByStringName(.ChildNodes(i).Attributes.Item(0).Value)
                                     myDefaultValueString = .ChildNodes(i).Attributes.Item(1).Value
@@ -486,11 +484,12 @@ Public Module ReflectionFunctions
                                     ' under one culture may fail or change value under
                                     ' another.
                                     myTypeObject = GetTypeByStringName(.ChildNodes(i).Attributes.Item(0).Value)
-                                    myType.GetProperty(.ChildNodes(i).Name).SetValue(myReturnObject, Convert.ChangeType(.ChildNodes(i).Value, myTypeObject), Nothing)
+                                    myType.GetProperty(.ChildNodes(i).Name).SetValue(myReturnObject, Convert.ChangeType(.ChildNodes(i).InnerText, myTypeObject), Nothing)
                                 End If
                             Case Else
                                 myGenericType = myType.GetProperty(.ChildNodes(i).Name).PropertyType.UnderlyingSystemType
                                 myTypeValue = FunctionsCS.GetTypeFromInterfaceString(myGenericType.Name, .ChildNodes(i).FirstChild.Value)
+                                myType.GetProperty(.ChildNodes(i).Name).SetValue(myReturnObject, myTypeValue, Nothing)
 
 
                         End Select
@@ -568,8 +567,8 @@ Public Module ReflectionFunctions
     End Function
     ''' <summary>
     ''' The base class is CustomType itself when it derives directly from Object, and otherwise
-    ''' its immediate base. The result is the number of RZdefaultValue attributes on the public
-    ''' field named after that base class. A missing field throws.
+    ''' its immediate base. The result is the position of the type named ClassName in the list
+    ''' of that base class's children, or -1 when none matches.
     ''' </summary>
     Public Function GetIndexInChildTypeListByClassName(CustomType As Type, ClassName As String) As Integer
         Dim myBaseClasstype As Type
@@ -589,7 +588,7 @@ Public Module ReflectionFunctions
         Dim MyBaseClasstypeName As String = myBaseClasstype.Name
 
 
-        Dim MyIndex As Integer = CustomType.GetField(MyBaseClasstypeName).GetCustomAttributes(GetType(RZdefaultValue), False).Count
+        Dim MyIndex As Integer = myPTconstituents.FindIndex(Function(childType) childType.Name = ClassName)
 
         Return MyIndex
 
@@ -948,7 +947,7 @@ Public MustInherit Class RegionOfInterest
 
                     Next
 
-                    areaPointsList = potentialPointList
+                    areaPointsList = areaPointsList.Union(potentialPointList).ToList
 
                 Next i
 
@@ -1017,7 +1016,7 @@ Public MustInherit Class RegionOfInterest
 
                     Next
 
-                    areaPointsList = potentialPointList
+                    areaPointsList = areaPointsList.Union(potentialPointList).ToList
                 Next
 
             End If
