@@ -98,6 +98,7 @@ Public Class BlobContours
 				Next
 			End If
 		Next
+		GonPen.Dispose()
 		' The sort is ascending by Line.Length. List.Sort is not stable, so equal lengths keep no
 		' fixed order.
 		ContourList.Sort(Function(tt1, tt2) tt1.Line.Length.CompareTo(tt2.Line.Length))
