@@ -73,7 +73,8 @@ Friend Class CIEColorChartOptions
 
     Private Sub ShowColorGamutMaintButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowColorGamutMaintButton.Click
         ' The definer gets this form's own list and chart objects, not copies made here.
-        Dim newFrmCIEColorGamutDefiner As frmCIEGamutDefiner = New frmCIEGamutDefiner(Me.mColorGamutList, Me.CIEChart)
-        newFrmCIEColorGamutDefiner.ShowDialog()
+        Using newFrmCIEColorGamutDefiner As frmCIEGamutDefiner = New frmCIEGamutDefiner(Me.mColorGamutList, Me.CIEChart)
+            newFrmCIEColorGamutDefiner.ShowDialog()
+        End Using
     End Sub
 End Class
