@@ -140,14 +140,14 @@ Public Class ContourLines
 		' With no transition the list is left unchanged.
 		If Not Found Then Exit Sub
 
-		AddLineSegment(1)
 		cx = CSng(mCurrentX) + 0.5
 		cy = CSng(mCurrentY)
-		If cx = 0.5 Then Exit Sub
+		AddLineSegment(1)
+		If mCurrentX = 0 Then Exit Sub
 		' A start in the last column stops after one segment instead of walking from the array
 		' edge.
-		If cx = CSng(NumCols) - 0.5 Then Exit Sub
-		If cy = 0.5 Then Exit Sub
+		If mCurrentX = NumCols - 1 Then Exit Sub
+		If cy = 0 Then Exit Sub
 		If cy = CSng(NumRows) Then Exit Sub
 
 		Select Case mDirection
@@ -172,7 +172,7 @@ Public Class ContourLines
 
 			Select Case mDirection
 				Case Direction.Right
-					If mPosArray(mCurrentX, mCurrentY - 1) = 0 Then
+					If mCurrentY = 0 OrElse mPosArray(mCurrentX, mCurrentY - 1) = 0 Then
 						mDirection = Direction.Up
 						If mCurrentY > 0 Then mCurrentY -= 1
 					Else
