@@ -147,7 +147,7 @@ Partial Public Class ContourLines2
 		' A start in the last column stops after one segment instead of walking from the array
 		' edge.
 		If cx = CSng(NumCols) - 0.5 Then Exit Sub
-		If cy = 0.5 Then Exit Sub
+		If cy = 0 Then Exit Sub
 		If cy = CSng(NumRows) Then Exit Sub
 
 		' The first move turns the walk off the starting edge before the loop begins.
