@@ -44,7 +44,7 @@ Public Class DataGridViewDisableButtonCell
         End Set
     End Property
     Public Overrides Function Clone() As Object
-        Return Nothing
+        Return MyBase.Clone()
     End Function
 
     Public Sub New()
@@ -68,7 +68,7 @@ Public Class DataGridViewDisableCheckBoxCell
         End Set
     End Property
     Public Overrides Function Clone() As Object
-        Return Nothing
+        Return MyBase.Clone()
     End Function
 
     Public Sub New()
