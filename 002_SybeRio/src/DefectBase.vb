@@ -112,19 +112,23 @@ Public MustInherit Class DefectBase
   ''' </summary>
   Protected Sub DrawIcon(ByVal g As Graphics, ByVal viewRect As Rectangle, ByVal scale As PointF, ByVal m As MeasurementBase)
     Dim screenPoint As Point = ImagePixelToDisplayPixelF(GetCCDLocationF(m, Centroid), viewRect, scale)
-    ' Each read of Icon can load a new icon from the resources, so this line may do that up to
-    ' three times.
-    g.DrawIcon(Icon, New Rectangle(screenPoint.X, screenPoint.Y, Icon.Width, Icon.Height))
+    ' Each read of Icon can load a new icon from the resources, so it is read once here and a
+    ' loaded icon is released after drawing.
+    Dim drawnIcon As Icon = Icon
+    g.DrawIcon(drawnIcon, New Rectangle(screenPoint.X, screenPoint.Y, drawnIcon.Width, drawnIcon.Height))
+    If drawnIcon IsNot mIcon Then drawnIcon.Dispose()
 
     '' Here's the centroid point.
     's/b in ImageSpace in center of Defect's rectangle
     Dim p As Point = ImagePixelToDisplayPixelF(GetCCDLocationF(m, Centroid), viewRect, scale)
     Dim points() As Point = {New Point(p.X - 12, p.Y), New Point(p.X + 12, p.Y)}
     's/b cross hairs
-    g.DrawLines(New Pen(Brushes.White, 3), points)
+    Using crossPen As New Pen(Brushes.White, 3)
+      g.DrawLines(crossPen, points)
 
-    points = {New Point(p.X, p.Y - 12), New Point(p.X, p.Y + 12)}
-    g.DrawLines(New Pen(Brushes.White, 3), points)
+      points = {New Point(p.X, p.Y - 12), New Point(p.X, p.Y + 12)}
+      g.DrawLines(crossPen, points)
+    End Using
 
   End Sub
 
@@ -147,11 +151,12 @@ Public MustInherit Class DefectBase
       If mIcon Is Nothing Then Return mIcon
 
       Dim resourceName As String = mIcon.ToString()
-      Dim stream As IO.Stream = System.Reflection.Assembly.GetAssembly(Me.GetType).GetManifestResourceStream(resourceName)
-      If stream Is Nothing Then Return mIcon
-      Dim resourceIcon = New Icon(stream, 24, 24)
+      Using stream As IO.Stream = System.Reflection.Assembly.GetAssembly(Me.GetType).GetManifestResourceStream(resourceName)
+        If stream Is Nothing Then Return mIcon
+        Dim resourceIcon = New Icon(stream, 24, 24)
 
-      Return resourceIcon
+        Return resourceIcon
+      End Using
     End Get
     Set(ByVal Value As System.Drawing.Icon)
       mIcon = Value
@@ -542,6 +547,8 @@ Public MustInherit Class DefectBase
     myClone.mDUTSerialNumber = mySource.DUTSerialNumber 'mDUTSerialNumber
     myClone.mNearestDefectMM = mySource.NearestDefectMM 'mNearestDefectMM
     myClone.mDiameterMM = mySource.DiameterMM 'mDiameterMM
+    myClone.mPhysicalLocationMM = mySource.PhysicalLocationMM 'mPhysicalLocationMM
+    myClone.mLocalContrast = mySource.mLocalContrast 'mLocalContrast
   End Sub
 
   Public Sub New()
@@ -567,9 +574,11 @@ Public Class GlobalDefect
   End Sub
   Public Sub New(ByVal UserDefectName As String)
     MyBase.new
+    mUserDefectName = UserDefectName
   End Sub
   Public Sub New(ByVal UserDefectName As String, ByVal ROI As RegionOfInterest)
     MyBase.new
+    mUserDefectName = UserDefectName
     mROI = ROI
   End Sub
 
@@ -585,6 +594,8 @@ Public Class GlobalDefect
 
   Public Overrides Function Clone() As DefectBase
     Dim myClone As New GlobalDefect
+    CloneBaseMembers(CType(myClone, DefectBase), Me)
+    myClone.mROI = mROI
 
     Clone = CType(myClone, DefectBase)
   End Function
