@@ -85,8 +85,8 @@ Public Class DownloadingFileForm
 
         ' Now if user cancel button was pressed we will exit here. 
         If Me.mCanceled Then
-            ' Cancel only sets a flag; the request is actually stopped here, on the next progress
-            ' event.
+            ' Cancel also stops the request; this handles a progress event that arrives before the
+            ' cancel completes.
             mWebClient.CancelAsync()
             Me.mUserCanceled = True
             Me.mCompleted = True
@@ -97,10 +97,10 @@ Public Class DownloadingFileForm
     End Sub
     Private Sub DownloadCompletedCallback(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
 
-        ' A cancel or silent mode reports nothing and leaves DownloadedOK False.
-        If e.Cancelled OrElse Me.mUserCanceled OrElse Me.mFailSilently Then
+        ' A cancel reports nothing and leaves DownloadedOK False; silent mode only hides the error.
+        If e.Cancelled OrElse Me.mUserCanceled Then
         ElseIf Not e.Error Is Nothing Then
-            MessageBox.Show("Error: " & e.Error.Message)
+            If Not Me.mFailSilently Then MessageBox.Show("Error: " & e.Error.Message)
         Else
             ' download completed without errors
             Me.mDownloadedOK = True
@@ -121,11 +121,21 @@ Public Class DownloadingFileForm
     Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         ' Triggers the cancel process
         Me.mCanceled = True
+        Me.mUserCanceled = True
+        mWebClient.CancelAsync()
     End Sub
     Private Sub DownloadingFileForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Once Cancel is pressed, closing is refused until a callback sets mCompleted.
         If Me.mCanceled AndAlso Not Me.mCompleted Then
             e.Cancel = True
+        End If
+    End Sub
+    Private Sub DownloadingFileForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If mWebClient IsNot Nothing Then
+            RemoveHandler mWebClient.DownloadProgressChanged, AddressOf Me.DownloadProgressCallback
+            RemoveHandler mWebClient.DownloadFileCompleted, AddressOf Me.DownloadCompletedCallback
+            mWebClient.CancelAsync()
+            mWebClient.Dispose()
         End If
     End Sub
 End Class
