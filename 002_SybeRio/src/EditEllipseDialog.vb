@@ -23,10 +23,30 @@ Public Class EditEllipseDialog
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Me.EllipseRegion.CenterX = Me.XLocationRiDouble.Value
-        Me.EllipseRegion.CenterY = Me.YLocationRiDouble.Value
-        Me.EllipseRegion.Width = Me.WidthRiDouble.Value
-        Me.EllipseRegion.Height = Me.HeightRiDouble.Value
+        Select Case Me.DistanceScaleTypeComboBox.SelectedItem
+            Case DistanceScaleType.Relative
+                Me.EllipseRegion.CenterX = Me.XLocationRiDouble.Value * Me.mMeasurement.Definition.Width
+                Me.EllipseRegion.CenterY = Me.YLocationRiDouble.Value * Me.mMeasurement.Definition.Height
+            Case DistanceScaleType.Absolute
+                If Me.mMeasurement.Definition.DistanceScale Is Nothing OrElse Me.mMeasurement.Definition.DistanceScale.Calibrated = False Then
+                    Me.EllipseRegion.CenterX = Me.XLocationRiDouble.Value
+                    Me.EllipseRegion.CenterY = Me.YLocationRiDouble.Value
+                Else
+                    Me.EllipseRegion.CenterX = Me.XLocationRiDouble.Value / Me.mMeasurement.Definition.DistanceScale.OrdinateScale
+                    Me.EllipseRegion.CenterY = Me.YLocationRiDouble.Value / Me.mMeasurement.Definition.DistanceScale.OrdinateScale
+                End If
+            Case Else
+                Me.EllipseRegion.CenterX = Me.XLocationRiDouble.Value
+                Me.EllipseRegion.CenterY = Me.YLocationRiDouble.Value
+        End Select
+        Select Case Me.GeometryDistanceScaleTypeComboBox.SelectedItem
+            Case DistanceScaleType.Relative
+                Me.EllipseRegion.Width = Me.WidthRiDouble.Value * Me.mMeasurement.Definition.Width
+                Me.EllipseRegion.Height = Me.HeightRiDouble.Value * Me.mMeasurement.Definition.Height
+            Case Else
+                Me.EllipseRegion.Width = Me.WidthRiDouble.Value
+                Me.EllipseRegion.Height = Me.HeightRiDouble.Value
+        End Select
         Me.ApplyToAllEllipses = Me.ApplyToAllEllipsesCheckBox.Checked
         ' Saved after the geometry, using the selection made in the list.
         Me.SavePOIDependency()
@@ -90,7 +110,11 @@ Public Class EditEllipseDialog
         DistanceScaleTypeComboBox.Items.Add(DistanceScaleType.Pixel)
         DistanceScaleTypeComboBox.Items.Add(DistanceScaleType.Relative)
         DistanceScaleTypeComboBox.Items.Add(DistanceScaleType.Absolute)
-        Me.CurrentDistanceScaleType = Me.mMeasurement.Definition.DistanceScale.DistanceScaleType
+        If Me.mMeasurement.Definition.DistanceScale Is Nothing Then
+            Me.CurrentDistanceScaleType = DistanceScaleType.Pixel
+        Else
+            Me.CurrentDistanceScaleType = Me.mMeasurement.Definition.DistanceScale.DistanceScaleType
+        End If
         ' Setting SelectedItem raises SelectedIndexChanged, so the location fields are filled here
         ' and again by LoadLocation below.
         Me.DistanceScaleTypeComboBox.SelectedItem = CurrentDistanceScaleType
@@ -98,7 +122,8 @@ Public Class EditEllipseDialog
         Me.CurrentGeomDistanceScaleType = CType(Me.mMeasurement.GeometricData.DistanceScale.DistanceScaleType, DistanceScaleType)
         GeometryDistanceScaleTypeComboBox.Items.Add(DistanceScaleType.Pixel)
         GeometryDistanceScaleTypeComboBox.Items.Add(DistanceScaleType.Relative)
-        ' Only Pixel and Relative are listed, so any other stored type matches no item, nothing is
+        GeometryDistanceScaleTypeComboBox.Items.Add(DistanceScaleType.Absolute)
+        ' Pixel, Relative and Absolute are listed; any other stored type matches no item, nothing is
         ' selected and LoadGeometry fills no size fields.
         GeometryDistanceScaleTypeComboBox.SelectedItem = Me.CurrentGeomDistanceScaleType
 
@@ -213,9 +238,9 @@ Public Class EditEllipseDialog
                         ' The +1 skips "None" at index 0, so a stored type of 0 selects index 1
                         ' and 1 selects index 2; SavePOIDependency maps the index back.
                         Me.cmbDependencyType.SelectedIndex = CType(Item.DerivedDependencyType, Integer) + 1
-                        ' The box is checked only when the stored type is nonzero, and this runs
+                        ' The box is checked whenever a type is stored, and this runs
                         ' after the index is set.
-                        Me.chkUseDependency.Checked = CBool(Item.DerivedDependencyType)
+                        Me.chkUseDependency.Checked = True
 
                         If Me.chkUseDependency.Checked = False Then
                             'Grayed
