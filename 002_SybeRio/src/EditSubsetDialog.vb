@@ -203,10 +203,9 @@ Public Class EditSubsetDialog
         'remove from listbox limit to one subset
         For i As Integer = selInd.Length - 1 To 0 Step -1
             index = selInd(i)
-            ' The guard tests the count of all parameters in the set's definition, not in the
-            ' subset. That count does not change in this loop, so it lets every selected item
-            ' through or none.
-            If _currentPOI.CurrentPOISet.Definition.Parameters.Count > 1 Then
+            ' The guard tests the count of parameters left in the subset list, which drops as
+            ' items are removed, so at least one parameter always remains.
+            If Me.listBoxContains.Items.Count > 1 Then
                 'remove from listboxcontains and add to listboxdoesnotcontain
                 'get the parameter
                 Dim aParam As ParameterType = _currentPOI.CurrentPOISet.Definition.GetParameter(Me.listBoxContains.Items(index).ToString)
