@@ -133,6 +133,7 @@ Partial Class EditZhagaDialog
         Me.Cancel_Button.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.Cancel_Button.Location = New System.Drawing.Point(231, 3)
         Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Cancel_Button.Size = New System.Drawing.Size(100, 23)
         Me.Cancel_Button.TabIndex = 1
         Me.Cancel_Button.Text = "Cancel"
