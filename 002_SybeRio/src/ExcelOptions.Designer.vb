@@ -231,7 +231,7 @@ Partial Class ExcelOptions
         'CheckBox3
         '
         Me.CheckBox3.AutoSize = True
-        Me.CheckBox3.Location = New System.Drawing.Point(129, 229)
+        Me.CheckBox3.Location = New System.Drawing.Point(129, 134)
         Me.CheckBox3.Name = "CheckBox3"
         Me.CheckBox3.Size = New System.Drawing.Size(70, 17)
         Me.CheckBox3.TabIndex = 10
