@@ -65,8 +65,8 @@ Public Class GridPointsForm
             ' Integer division, floored at 5: a 640 px wide image gives 64 and a 30 px one gives
             ' 5. The spinner keeps the default NumericUpDown range of 0 to 100, and the value must
             ' fit that range.
-            Me.HorizontalNumericUpDown.Value = Math.Max(mMeasurement.DiagnosticScreen.ImageData.MainImage.Image.Width \ 10, 5)
-            Me.VerticalNumericUpDown.Value = Math.Max(mMeasurement.DiagnosticScreen.ImageData.MainImage.Image.Height \ 10, 5)
+            Me.HorizontalNumericUpDown.Value = Math.Min(Math.Max(mMeasurement.DiagnosticScreen.ImageData.MainImage.Image.Width \ 10, 5), CInt(Me.HorizontalNumericUpDown.Maximum))
+            Me.VerticalNumericUpDown.Value = Math.Min(Math.Max(mMeasurement.DiagnosticScreen.ImageData.MainImage.Image.Height \ 10, 5), CInt(Me.VerticalNumericUpDown.Maximum))
             Loading = False
         End If
         ' Turns on the overlap by default since this seems most useful.
@@ -353,8 +353,8 @@ Public Class GridPointsForm
                 Dim TempList As List(Of EvaluationCriteria)
                 ' Produces Horizontal x Vertical points, e.g. 3 x 4 = 12. A zero in either spinner
                 ' makes the loop run 0 To -1, so no points are added.
-                For i As Integer = 0 To CInt(Me.HorizontalNumericUpDown.Value - 1)
-                    For j As Integer = 0 To CInt(Me.VerticalNumericUpDown.Value - 1)
+                For i As Integer = 0 To CInt(Me.VerticalNumericUpDown.Value - 1)
+                    For j As Integer = 0 To CInt(Me.HorizontalNumericUpDown.Value - 1)
                         ' Create a new point and get the three point geometries associated with it.
                         newPOIGeom = CreateNewPoint()
                         newPOI = New POI()
@@ -366,8 +366,8 @@ Public Class GridPointsForm
                         ' Set the center of the rectangle or each of the rotated ellipses.
 
                         Numerator = CSng(i / Me.VerticalNumericUpDown.Value)
-                        ' Y = Top + Height * i / V. With Top 0, Height 400, H = 3 and V = 4, i
-                        ' runs 0..2, giving Y values 0, 100 and 200.
+                        ' Y = Top + Height * i / V. With Top 0, Height 400 and V = 4, i runs 0..3,
+                        ' giving Y values 0, 100, 200 and 300.
                         newPOIGeom.CenterLocation = New PointF(theImageExtents.Center.X, CSng((theImageExtents.Height * Numerator) + theImageExtents.Top))
 
                         '--NOTE: The horizontal rowspacing and vertical numericupdown is intentional and not a bug, careful as
@@ -389,6 +389,7 @@ Public Class GridPointsForm
                 newPOI.EvaluationCriterions = CopyEvaluationCriterias(TempList)
                 ' Set the center of the geometry; same for Ellipse or Rectangle
                 newPOIGeom.CenterLocation = New PointF(theImageExtents.Center.X, theImageExtents.Center.Y)
+                Dim CenterPOIGeom As POIGeom = newPOIGeom
 
                 ' The center point is added first, and the row loops place every other point
                 ' relative to the image center.
@@ -400,19 +401,19 @@ Public Class GridPointsForm
                 ' ColumnSpacingRiDouble steps Y and RowSpacingRiDouble steps X throughout this
                 ' branch. Rows start one column spacing past the center and stop before center +
                 ' Height / 2. With center Y 256, height 512 and spacing 100, rows fall at 356 and
-                ' 456, and 556 ends the loop. Both spacings must be above zero for these loops to
-                ' end.
+                ' 456, and 556 ends the loop. Rows are built only when both spacings are above
+                ' zero.
                 Dim CurrentPixelX As Single
 
                 ' Pixel and Lines (Columns)
                 CurrentCenterY = newPOIGeom.CenterPenY + ColumnSpacingRiDouble.ValueLogicalDouble
 
                 ' Create the circle or the rectangle, one of the repeated types. It will be autosized relative to the strockwidth.
-                While CurrentCenterY < (theImageExtents.Center.Y + (theImageExtents.Height / 2))
+                While ColumnSpacingRiDouble.ValueLogicalDouble > 0 AndAlso RowSpacingRiDouble.ValueLogicalDouble > 0 AndAlso CurrentCenterY < (theImageExtents.Center.Y + (theImageExtents.Height / 2))
 
                     ' Pixel and Dots (Rows)
                     ' Center of the Dot array is the position.
-                    CurrentCenterX = CSng(newPOIGeom.CenterPenX + (RowSpacingRiDouble.ValueLogicalDouble))
+                    CurrentCenterX = CSng(CenterPOIGeom.CenterPenX + (RowSpacingRiDouble.ValueLogicalDouble))
 
                     ' Middle the dot array.
                     If Me.OverlapRadioButton.Checked = False Then
@@ -495,17 +496,17 @@ Public Class GridPointsForm
                     End If
                 End If
 
-                ' Bottom Half of the array, using the last nonoverlaped half point array y-axe as the center
+                ' Bottom Half of the array, stepping away from the center on the other side
                 Dim CurrentPixelY As Single
 
                 ' Dot Transversals are Pixels and Dot Lines are Columns
-                CurrentPixelY = CSng(newPOIGeom.CenterPenY + ColumnSpacingRiDouble.ValueLogicalDouble)
+                CurrentPixelY = CSng(CenterPOIGeom.CenterPenY - ColumnSpacingRiDouble.ValueLogicalDouble)
 
                 ' Create the half point array above the pixel line
-                While CurrentPixelY < theImageExtents.Center.Y + theImageExtents.Height / 2.0
+                While ColumnSpacingRiDouble.ValueLogicalDouble > 0 AndAlso RowSpacingRiDouble.ValueLogicalDouble > 0 AndAlso CurrentPixelY > theImageExtents.Center.Y - theImageExtents.Height / 2.0
 
                     ' Start with the x at the center
-                    CurrentPixelX = CSng(newPOIGeom.CenterPenX)
+                    CurrentPixelX = CSng(CenterPOIGeom.CenterPenX)
 
                     'Middle the dot array.
                     If OverlapRadioButton.Checked = False Then
@@ -526,6 +527,8 @@ Public Class GridPointsForm
                     newPOI.EvaluationCriterions = CopyEvaluationCriterias(TempList)
                     newPOIGeom.Center = New Point(CInt(CurrentPixelX), CInt(CurrentPixelY))
                     rc.Add(newPOI)
+                    CurrentCenterX = CurrentPixelX
+                    CurrentPixelX = CSng(CurrentPixelX - RowSpacingRiDouble.ValueLogicalDouble)
 
                     'Generate x-pixel space until edge is reached
                     While CurrentPixelX > theImageExtents.Center.X - theImageExtents.Width / 2.0
@@ -541,9 +544,9 @@ Public Class GridPointsForm
 
                     End While
 
-                    ' After the left walk, X sits at or past the left edge, and one spacing steps
-                    ' it back before the right walk begins.
-                    CurrentPixelX = CSng(CurrentPixelX + RowSpacingRiDouble.ValueLogicalDouble)
+                    ' After the left walk, the right walk begins one spacing right of the row
+                    ' start.
+                    CurrentPixelX = CSng(CurrentCenterX + RowSpacingRiDouble.ValueLogicalDouble)
 
                     'Generate pixel 
                     While CurrentPixelX < theImageExtents.Center.X + theImageExtents.Width / 2.0
@@ -560,9 +563,9 @@ Public Class GridPointsForm
 
                     End While
 
-                    ' Each bottom-half row moves one column spacing further down and stops before
-                    ' center + Height / 2.
-                    CurrentPixelY = CSng(CurrentPixelY + ColumnSpacingRiDouble.ValueLogicalDouble)
+                    ' Each bottom-half row moves one column spacing further up and stops at
+                    ' center - Height / 2.
+                    CurrentPixelY = CSng(CurrentPixelY - ColumnSpacingRiDouble.ValueLogicalDouble)
                 End While
 
             End If
