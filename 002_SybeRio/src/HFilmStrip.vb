@@ -55,11 +55,15 @@ Public Class HFilmStrip
         If SplitContainer1.Panel1.Controls.Count < 4 Then
             SetSelectionBox(CType(Me.SplitContainer1.Panel1.Controls(Me.SplitContainer1.Panel1.Controls.Count - 1), FilmStripPictureBox))
         Else
+            Me.HScrollBar1.Maximum = Me.SplitContainer1.Panel1.Controls.Count - 4
             SelectPicture((Me.SplitContainer1.Panel1.Controls.Count - 4))
         End If
     End Sub
     ''' <summary>Removes all Items</summary>
     Public Sub Clear()
+        For i As Int32 = Me.SplitContainer1.Panel1.Controls.Count - 1 To 0 Step -1
+            Me.SplitContainer1.Panel1.Controls(i).Dispose()
+        Next
         Me.SplitContainer1.Panel1.Controls.Clear()
         mOriginalLocations.Clear()
         mSelectedIndex = 0
@@ -80,8 +84,8 @@ Public Class HFilmStrip
     End Sub
     ''' <summary>Moves the selection box to the picture on the right</summary>
     Public Sub MoveRight()
-        ' count - 4 is the first index of the last group of four.
-        Me.mSelectedIndex = Math.Min(Me.SplitContainer1.Panel1.Controls.Count - 4, Me.mSelectedIndex + 1)
+        ' count - 1 is the index of the last picture.
+        Me.mSelectedIndex = Math.Max(0, Math.Min(Me.SplitContainer1.Panel1.Controls.Count - 1, Me.mSelectedIndex + 1))
         SelectPicture(Me.mSelectedIndex)
     End Sub
 
