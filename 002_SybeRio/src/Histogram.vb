@@ -80,6 +80,9 @@ Public Class Histogram
     Private mInitialQuantity As Integer
     Private mUserXAxisTitle As String
 
+    Private mChartCursorIcon As IntPtr
+    Private mCrosshairsIcon As IntPtr
+
 #End Region
 
     Public Property Measurement() As MeasurementBase
@@ -187,10 +190,10 @@ Public Class Histogram
         Dim topTitle As Xceed.Chart.Standard.ChartLabel = CreateHeader(mTopTitle)
         Me.HistogramChartControl.Labels.Add(topTitle)
 
-        Dim rightTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mBottomTitle)
+        Dim rightTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mRightTitle)
         Me.HistogramChartControl.Labels.Add(rightTitle)
 
-        Dim leftTitle As Xceed.Chart.Standard.ChartLabel = CreateRightLabel(mLeftTitle)
+        Dim leftTitle As Xceed.Chart.Standard.ChartLabel = CreateChartLabel(mLeftTitle, System.Drawing.Color.White, 5)
         Me.HistogramChartControl.Labels.Add(leftTitle)
 
         ' The analysis' own labels (its statistics) follow below the header, 4 percent apart.
@@ -364,7 +367,9 @@ Public Class Histogram
         ' is built.
         myBitmap = New Bitmap(My.Resources.Crosshairs)
         myBitmap.MakeTransparent(Color.White)
-        myCursor = New System.Windows.Forms.Cursor(myBitmap.GetHicon())
+        mChartCursorIcon = myBitmap.GetHicon()
+        myBitmap.Dispose()
+        myCursor = New System.Windows.Forms.Cursor(mChartCursorIcon)
         Me.HistogramChartControl.Cursor = myCursor
 
         ' Add event handlers for the data cursor tool
@@ -395,7 +400,7 @@ Public Class Histogram
 
         ' The calculation below reads element 0 of all three arrays, so each one must hold at
         ' least one element before this runs.
-        If Not (Me.mRectWidth Is Nothing) OrElse Not (Me.mRectHeight Is Nothing) OrElse Not (Me.mRectBegX Is Nothing) Then
+        If Not (Me.mRectWidth Is Nothing) AndAlso Not (Me.mRectHeight Is Nothing) AndAlso Not (Me.mRectBegX Is Nothing) Then
             ' determine the cartesian line endpoints from the data cursor tool
             virtDetReg = CType(CalculateCartesianLineEndPoints(), ROIRectangle)
 
@@ -562,6 +567,8 @@ Public Class Histogram
                 mExportObj.Hide()
             End If
         End If
+        If mChartCursorIcon <> IntPtr.Zero Then DestroyIcon(mChartCursorIcon)
+        If mCrosshairsIcon <> IntPtr.Zero Then DestroyIcon(mCrosshairsIcon)
     End Sub
 
     Private Sub Histogram_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -584,7 +591,12 @@ Public Class Histogram
         ' toggle removes or re-adds them exactly once.
         If tsCrosshairs.Checked Then
             Me.m_DataCursorTool.Visibility = Xceed.Chart.Core.ToolVisibility.Visible
-            Cursor = New Cursor(My.Resources.Crosshairs.GetHicon)
+            If mCrosshairsIcon = IntPtr.Zero Then
+                Using crosshairsBitmap As Bitmap = My.Resources.Crosshairs
+                    mCrosshairsIcon = crosshairsBitmap.GetHicon
+                End Using
+            End If
+            Cursor = New Cursor(mCrosshairsIcon)
 
             Me.m_DataCursorTool.CanRectDrag = Xceed.Chart.Core.ToolState.Disabled
             Me.m_DataCursorTool.CanSetNewSnapLoc = Xceed.Chart.Core.ToolState.Disabled

@@ -1,6 +1,6 @@
 ' Stand-in for the Windows user32 functions SybeRio declares (GetSystemMenu, EnableMenuItem,
-' GetScrollInfo), written for this project: Mono on Linux has no user32, so each answers from the
-' state Windows Forms keeps of the window it is given.
+' GetScrollInfo, DestroyIcon), written for this project: Mono on Linux has no user32, so each answers
+' from the state Windows Forms keeps of the window it is given (DestroyIcon frees the icon in libgdiplus).
 Option Strict On
 
 Namespace User32
@@ -61,6 +61,16 @@ Namespace User32
             lpScrollInfo.nTrackPos = lpScrollInfo.nPos
             Return True
         End Function
+
+        ''' <summary>
+        ''' Frees an icon handle that Bitmap.GetHicon made: under Mono that handle is a GDI+ image of
+        ''' libgdiplus, which GdipDisposeImage frees.
+        ''' </summary>
+        Public Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+            Return GdipDisposeImage(hIcon) = 0
+        End Function
+
+        Private Declare Function GdipDisposeImage Lib "gdiplus.dll" (ByVal image As IntPtr) As Integer
 
     End Module
 
