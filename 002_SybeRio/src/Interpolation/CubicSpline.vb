@@ -165,7 +165,7 @@ Public Class CubicSpline
         ComColor.DebugMsg("Making Interpolation Grid")
         ' Orders the unordered points into a GridRows x GridCols array before splining.
         Grid = CommonInterpolationFunctions.MakeGrid(GridPts, GridCols, GridRows)
-        Oplane = CubicSplineInterpolateGrid(Grid, ImgCols, ImgRows, Qrect)
+        Oplane = CubicSplineInterpolateGrid(Grid, ImgCols, ImgRows, Rect)
         Return (Oplane)
     End Function
 
