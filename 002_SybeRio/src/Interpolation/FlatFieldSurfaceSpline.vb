@@ -195,7 +195,7 @@ Public Class FlatFieldSurfaceSpline
         For Ontrl_Col = 1 To ControlPointsX
             'Pass the ROW of the col-wise "flat" array to "splint"
             'Use NR splint ctrl_pts are 1 through y (use >)
-            Call Splint(xa, ya, y2a, ControlPointsX, Ontrl_Col, yTemp)
+            Call Splint(xa, ya, y2a, ControlPointsX, Ontrl_Col - 1, yTemp)
             ' The Single product is rounded to Integer. With a spacing of 26, control 3 lands on
             ' column 53.
             Col = (Ontrl_Col - 1) * (PIXELSPACINGX) + 1
@@ -203,13 +203,15 @@ Public Class FlatFieldSurfaceSpline
 
             ' Pixels between control columns are filled by linear steps only when the spacing
             ' exceeds one pixel.
-            If PIXELSPACINGX > 1 Then
+            If PIXELSPACINGX > 1 AndAlso Ontrl_Col < ControlPointsX Then
                 Dim xv, x1v, Delt_x As Single
+                Dim yNext As Double
                 x1v = PlaneA(Ro, Col)
+                Call Splint(xa, ya, y2a, ControlPointsX, Ontrl_Col, yNext)
                 'Find intervening values from x1 to x2, before next control value
-                For xv = Col + 1 To (PIXELSPACINGX * Ontrl_Col) - 1
+                For xv = Col + 1 To CInt(Ontrl_Col * PIXELSPACINGX + 1) - 1
                     'Trivial interpolation from x1 to x2
-                    Delt_x = PlaneA(Ro, PIXELSPACINGX * Ontrl_Col) - x1v
+                    Delt_x = yNext - x1v
                     ' Each pixel adds 1/PIXELSPACINGX of the difference to its left neighbour.
                     PlaneA(Ro, xv) = PlaneA(Ro, xv - 1) + Delt_x / PIXELSPACINGX
                 Next xv
@@ -245,8 +247,8 @@ Public Class FlatFieldSurfaceSpline
             ComColor.DebugMsg("Populating 1D Array with Column " + Co.ToString + " of 2D Array", True)
             For iRw As Integer = 1 To ControlPointsY
                 ya_Temp(iRw) = ya(iRw, Co)
-                y2a_Temp(iRw) = y2a(iRw, Co)
             Next iRw
+            Call Spline(x1p, ya_Temp, ControlPointsY, 1.0E+30, 1.0E+30, y2a_Temp)
 
             'Interpolate a column of the original to the output array
             ComColor.DebugMsg("Calling Col_Splint...", True)
@@ -272,17 +274,17 @@ Public Class FlatFieldSurfaceSpline
         For iCol As Integer = 1 To (ControlPointsX)
             ' X control coordinates run 0..ControlPointsX-1 with unit spacing.
             xa_Temp(iCol) = (iCol - 1)
-            'ya ctrl values in temporary array
-            For iRw As Integer = 1 To ControlPointsY
-                ya_Temp2(iCol) = NewPlane((iRw - 1) * (PIXELSPACINGY) + 1, iCol)
-                y2a_Temp2(iCol) = y2a(iRw, iCol)
-            Next iRw
         Next iCol
 
         'Find the spline values
         ComColor.DebugMsg("Calling Row_Splint...", True)
-        ' Only rows 1, 1 + spacing, and so on are filled by the row pass.
-        For Ro = 1 To Max_Rows Step PIXELSPACINGY
+        ' Every image row is filled by the row pass.
+        For Ro = 1 To Max_Rows
+            'ya ctrl values in temporary array
+            For iCol As Integer = 1 To (ControlPointsX)
+                ya_Temp2(iCol) = NewPlane(Ro, iCol)
+            Next iCol
+            Call Spline(xa_Temp, ya_Temp2, ControlPointsX, 1.0E+30, 1.0E+30, y2a_Temp2)
             Call Row_Splint(xa_Temp, ya_Temp2, y2a_Temp2, Ro, NewPlane)
         Next Ro
 
@@ -326,12 +328,12 @@ Public Class FlatFieldSurfaceSpline
 
         'Store a global variable
         PIXELSPACING = nPixSpacing
-        ' With 101 columns and 5 control points this gives 100 / 4 + 1 = 26. Single division keeps
+        ' With 101 columns and 5 control points this gives 100 / 4 = 25. Single division keeps
         ' the fraction.
-        PIXELSPACINGX = CSng(Max_Cols - 1) / CSng(ControlPointsX - 1) + 1
+        PIXELSPACINGX = CSng(Max_Cols - 1) / CSng(ControlPointsX - 1)
         ' At least two control points are needed in each direction. With one, the division by zero
         ' yields infinity.
-        PIXELSPACINGY = CSng(Max_Rows - 1) / (ControlPointsY - 1) + 1
+        PIXELSPACINGY = CSng(Max_Rows - 1) / (ControlPointsY - 1)
 
         ' Index 0 is unused. Entries 1..N hold the control coordinates.
         ReDim xp(ControlPointsX)
@@ -451,12 +453,13 @@ Public Class FlatFieldSurfaceSpline
             Next j
         Next i
 
-        ' Xkt starts as a copy of Xk. The lines below reassign both, so their order matters.
-        Dim Xkt(,) As Double = Xk.Clone()
+        ' Xkt starts as the transpose of Xk. The lines below reassign both, so their order matters.
+        Dim Xkt(,) As Double = Transpose(Xk)
+        Dim XtY() As Double = MultiplyMatrixVector(Xkt, Yk)
 
         Xk = geoMath.MultiplyMatrix(Xkt, Xk)
         Xkt = geoMath.InverseOfMatrix(Xk)
-        c = geoMath.MultiplyMatrix(Xkt, geoMath.MultiplyMatrix(Yk, Xkt))
+        c = MultiplyMatrixVector(Xkt, XtY)
 
         For i = 0 To newGridPoints.GetUpperBound(0)
             For j = 0 To newGridPoints.GetUpperBound(1)
@@ -486,6 +489,26 @@ Public Class FlatFieldSurfaceSpline
         Dim Return_Value As Double
         Return_Value = Math.Pow(Value, Power)
         Return Return_Value
+    End Function
+
+    Private Function Transpose(ByVal A(,) As Double) As Double(,)
+        Dim T(A.GetUpperBound(1), A.GetUpperBound(0)) As Double
+        For r As Integer = 0 To A.GetUpperBound(0)
+            For s As Integer = 0 To A.GetUpperBound(1)
+                T(s, r) = A(r, s)
+            Next s
+        Next r
+        Return T
+    End Function
+
+    Private Function MultiplyMatrixVector(ByVal A(,) As Double, ByVal v() As Double) As Double()
+        Dim result(A.GetUpperBound(0)) As Double
+        For r As Integer = 0 To A.GetUpperBound(0)
+            For s As Integer = 0 To A.GetUpperBound(1)
+                result(r) += A(r, s) * v(s)
+            Next s
+        Next r
+        Return result
     End Function
 
     'Evaluate a polynomial to a given level.
