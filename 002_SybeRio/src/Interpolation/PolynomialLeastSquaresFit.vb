@@ -187,6 +187,7 @@ Namespace Interpolation
                 PtArr(Index).Y = CSng(y)
                 Index += 1
             Next
+            If Index < PtArr.Length Then ReDim Preserve PtArr(0 To Index - 1)
             Return PtArr
         End Function
 
@@ -196,13 +197,13 @@ Namespace Interpolation
         ''' <param name="x">The X value for which Y will be calculated.</param>
         ''' <param name="C">The array containing the least squares coefficients.</param>
         Private Function EvaluatePolynomial(ByVal x As Double, ByRef C() As Double) As Double
-            ' Using x and solving for y from the order in mdegree.
+            ' Using x and solving for y from the order of the coefficients in C.
             Dim y As Double
             Dim i As Integer
             Dim Term As Double
             ' C(1) is the constant term; C(0) is never read.
             y = C(1)
-            For i = 1 To Me.mDegree
+            For i = 1 To C.Length - 2
                 ' Term is set equal to x ^ i
                 Term = Math.Pow(x, i)
                 y += C(i + 1) * Term
@@ -300,8 +301,8 @@ Namespace Interpolation
             ScaleY = CSng(Math.Sqrt(2) / StepSize.Height)
             ' Example: 10 rows, block height 4 and step 3 give block starts 0, 3 and 6; with step
             ' 4 the starts are 0 and 4, so rows 8 and 9 stay untouched.
-            For RowID = 0 To (ImgArr.GetLength(0) - 1) - BlockSize.Height Step StepSize.Height
-                For ColID = 0 To (ImgArr.GetLength(1) - 1) - BlockSize.Width Step StepSize.Width
+            For RowID = 0 To ImgArr.GetLength(0) - BlockSize.Height Step StepSize.Height
+                For ColID = 0 To ImgArr.GetLength(1) - BlockSize.Width Step StepSize.Width
 
                     ' Get the current block
                     For vc = 0 To BlockSize.Height - 1
