@@ -46,6 +46,7 @@ Public Class PowerLawRegression
 			outPts(index) = outPt
 			index += 1
 		Next
+		ReDim Preserve outPts(index - 1)
 		Return outPts
 	End Function
 
@@ -63,6 +64,7 @@ Public Class PowerLawRegression
 			outPts(index) = outPt
 			index += 1
 		Next
+		ReDim Preserve outPts(index - 1)
 		Return outPts
 	End Function
 
@@ -83,6 +85,8 @@ Public Class PowerLawRegression
 		Dim sumY2s As Double
 		Dim Index As Integer
 		Dim nbrPoints As Integer
+		Dim firstX As Double
+		Dim sameX As Boolean = True
 		For Index = 0 To mDataPoints.Length - 1
 			' A zero X or Y has logarithm minus infinity, which would spoil every sum; negative
 			' values are not skipped.
@@ -94,16 +98,25 @@ Public Class PowerLawRegression
 			sumX2s += x * x
 			sumY2s += y * y
 			sumXY += x * y
+			If nbrPoints = 0 Then
+				firstX = x
+			ElseIf x <> firstX Then
+				sameX = False
+			End If
 			nbrPoints += 1
 		Next
 		Dim pow As Double = CDbl(nbrPoints)
-		' Example: points (1, 2) and (2, 8) give Exponent 2 and Scale 2. When sumX2s is 0, as when
-		' every X is 1, Exponent keeps its previous value.
-		If sumX2s > 0 Then mExponent = (pow * sumXY - (sumX * sumY)) / (pow * sumX2s - (sumX * sumX))
+		' Example: points (1, 2) and (2, 8) give Exponent 2 and Scale 2. When every X is the same,
+		' Exponent keeps its previous value.
+		If Not sameX Then mExponent = (pow * sumXY - (sumX * sumY)) / (pow * sumX2s - (sumX * sumX))
 
 		mScale = Exp((sumY - mExponent * sumX) / pow)
 		' R is the correlation coefficient of the logarithms, between -1 and 1.
-		mR = (pow * sumXY - (sumX * sumY)) / (Sqrt(pow * sumX2s - sumX * sumX) * Sqrt(pow * sumY2s - sumY * sumY))
+		If sameX Then
+			mR = Double.NaN
+		Else
+			mR = (pow * sumXY - (sumX * sumY)) / (Sqrt(pow * sumX2s - sumX * sumX) * Sqrt(pow * sumY2s - sumY * sumY))
+		End If
 	End Sub
 
 	Public Property DataPoints() As PointF()
