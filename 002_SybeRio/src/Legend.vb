@@ -17,7 +17,7 @@ Friend Class Legend
 		Items.Add(New LegendItem(LegendColor, LowerValue, UpperValue, "Value"))
     End Sub
     Public Sub AddItem(ByVal LegendColor As System.Drawing.Color, ByVal LowerValue As Single)
-        Items.Add(New LegendItem(LegendColor, LowerValue, Nothing, "Value"))
+        Items.Add(New LegendItem(LegendColor, LowerValue, Single.NaN, "Value"))
     End Sub
     Private mTitle As String
     Public Property Title() As String
@@ -238,7 +238,7 @@ Public Class LegendItem
     Public Sub New(ByVal Color As System.Drawing.Color, ByVal LowerValue As Single, ByVal UpperValue As Single, ByVal Text As String)
         MyBase.New()
         'Precondition
-        Precondition.Assert(LowerValue <= UpperValue, "The lower value exceeds the upper.", Signature:="sddds09e")
+        Precondition.Assert(LowerValue <= UpperValue OrElse Single.IsNaN(UpperValue), "The lower value exceeds the upper.", Signature:="sddds09e")
         Me.Color = Color
         Me.LowerValue = LowerValue
         Me.UpperValue = UpperValue
@@ -249,9 +249,9 @@ Public Class LegendItem
         Me.New(Color, LowerValue, UpperValue, "Value")
     End Sub
     Public Sub New(ByVal Color As System.Drawing.Color, ByVal LowerValue As Single, ByVal Text As String)
-        Me.New(Color, LowerValue, Nothing, Text)
+        Me.New(Color, LowerValue, Single.NaN, Text)
     End Sub
     Public Sub New(ByVal Color As System.Drawing.Color, ByVal LowerValue As Single)
-        Me.New(Color, LowerValue, Nothing, "Value")
+        Me.New(Color, LowerValue, Single.NaN, "Value")
     End Sub
 End Class
