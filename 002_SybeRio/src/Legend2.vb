@@ -36,9 +36,10 @@ Class Legend2
 
         Next
 
-        tBitmap = New Bitmap(myBitmap, CInt(myBitmap.Size.Width), CInt(myBitmap.Size.Height / 4))
-        myBitmap = tBitmap
+        tBitmap = myBitmap
+        myBitmap = New Bitmap(tBitmap, CInt(tBitmap.Size.Width), Math.Max(1, CInt(tBitmap.Size.Height / 4)))
         Me.PictureBox1.Image = myBitmap
+        tBitmap.Dispose()
 
 
     End Sub
