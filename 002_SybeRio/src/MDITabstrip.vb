@@ -135,6 +135,8 @@ Partial Public Class MDITabstrip
   ''' </summary>
   Private Sub SetVisibility()
 
+    If mMDIForm Is Nothing OrElse mDropDownList Is Nothing Then Exit Sub
+
     ' Check the number of open tabs.
     If IsNothing(mMDIForm.MdiChildren) Then
       mDropDownList.Visible = False
@@ -181,7 +183,7 @@ Partial Public Class MDITabstrip
       ' Create the MDI dropdown
       AddaTab(mMDIForm.ActiveMdiChild)
 
-      mDropDownList.PerformClick()
+      If mDropDownList IsNot Nothing Then mDropDownList.PerformClick()
 
       Exit Sub
 
@@ -225,7 +227,7 @@ Partial Public Class MDITabstrip
       Me.mDropDownList.DropDownItems.Add(Item)
       ' Matches by caption, so every child sharing the active child's Text is bolded.
       ' ActiveMdiChild must not be Nothing here.
-      If Item.Text = mMDIForm.ActiveMdiChild.Text Then
+      If mMDIForm.ActiveMdiChild IsNot Nothing AndAlso Item.Text = mMDIForm.ActiveMdiChild.Text Then
         Dim FontNew As New Font(Item.Font, FontStyle.Bold)
         Item.Font = FontNew
 
@@ -256,7 +258,8 @@ Partial Public Class MDITabstrip
 
   ''' <summary>
   ''' EnableMenuItem returns the item's previous state but also applies the flags. MF_BYCOMMAND
-  ''' alone equals MF_ENABLED, so this call leaves Close enabled. Reading Handle creates the
+  ''' alone equals MF_ENABLED, so the first call enables Close and the second restores its
+  ''' previous state. Reading Handle creates the
   ''' window handle if needed.
   ''' </summary>
   Private Function IsExitEnabled(ByRef formobj As Form) As Boolean
@@ -266,8 +269,9 @@ Partial Public Class MDITabstrip
 
     hSysMenu = MDITabstrip.GetSystemMenu(formobj.Handle, 0)
     bResult = MDITabstrip.EnableMenuItem(hSysMenu, SC_CLOSE, MF_BYCOMMAND)
+    If bResult <> -1 Then MDITabstrip.EnableMenuItem(hSysMenu, SC_CLOSE, MF_BYCOMMAND Or (bResult And (MF_GRAYED Or MF_DISABLED)))
 
-    If bResult = MF_GRAYED Or bResult = MF_DISABLED Then
+    If bResult <> -1 AndAlso (bResult And (MF_GRAYED Or MF_DISABLED)) <> 0 Then
       Return False
     Else
       Return True
@@ -292,7 +296,8 @@ Partial Class MDITabstrip
     Try
       ' A parent that is not a Form fails this conversion. A Nothing parent clears mMDIForm and
       ' then fails at AddHandler. The empty Catch swallows both. Each new Form parent gets
-      ' another handler, and the earlier form keeps its own.
+      ' a handler, and the earlier form's handler is removed.
+      If mMDIForm IsNot Nothing Then RemoveHandler mMDIForm.MdiChildActivate, AddressOf Me.Form1_MdiChildActivate
       AForm = Me.Parent
       mMDIForm = AForm
       AddHandler AForm.MdiChildActivate, New EventHandler(AddressOf Me.Form1_MdiChildActivate)
@@ -381,8 +386,8 @@ Partial Class MDITabstrip
     If FormObj IsNot Nothing Then FormObj.Close()
 
 
-    ' Kill it.
-    mDropDownList.Dispose()
+    ' Remove its tab.
+    If FormObj IsNot Nothing Then RemoveaTab(FormObj)
 
   End Sub
 
