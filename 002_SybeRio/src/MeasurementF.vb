@@ -63,21 +63,18 @@ Public Class MeasurementF
         NbrRows = mMeasurementHeader.mNbrRows
         NbrCols = mMeasurementHeader.mNbrCols
 
-        ' For Character content only the Y maximum goes to the header. The X and Z maxima are
-        ' written into the local MinValue, so the header keeps whatever X and Z maxima it had
-        ' before. Minima for all three are refreshed.
+        ' For Character content the X, Y and Z maxima and minima all go to the header.
         If mContentType = MeasurementContentType.Character Then
-            mTrisX.GetMaxMinInRect(MinValue, mMeasurementHeader.mMinTrisX)
+            mTrisX.GetMaxMinInRect(mMeasurementHeader.mMaxTrisX, mMeasurementHeader.mMinTrisX)
             mTrisY.GetMaxMinInRect(mMeasurementHeader.mMaxTrisY, mMeasurementHeader.mMinTrisY)
-            mTrisZ.GetMaxMinInRect(MinValue, mMeasurementHeader.mMinTrisZ)
+            mTrisZ.GetMaxMinInRect(mMeasurementHeader.mMaxTrisZ, mMeasurementHeader.mMinTrisZ)
         Else
             mTrisX.GetMaxMin(mMeasurementHeader.mMaxTrisX, mMeasurementHeader.mMinTrisX)
             mTrisY.GetMaxMin(mMeasurementHeader.mMaxTrisY, mMeasurementHeader.mMinTrisY)
             mTrisZ.GetMaxMin(mMeasurementHeader.mMaxTrisZ, mMeasurementHeader.mMinTrisZ)
         End If
         ' The header row and column counts are not touched here. The NbrRows and NbrCols
-        ' properties read the array sizes directly, but GetAverageColor reads the header
-        ' counts.
+        ' properties, which GetAverageColor uses, read the array sizes directly.
         mIsEmpty = False
 
     End Sub
@@ -182,14 +179,10 @@ Public Class MeasurementF
 
         End Select
 
-        ' The header's Y range is overwritten with the range of the derived quantity, not of
-        ' luminance. After a u_prime call, mMinTrisY and mMaxTrisY hold the u' range (roughly
-        ' 0 to 0.6), and every reader of the header sees that until the next refresh.
-        mMeasurementHeader.mMinTrisY = Arr.GetMin()
-        mMeasurementHeader.mMaxTrisY = Arr.GetMax()
-
-        MinValue = mMeasurementHeader.mMinTrisY
-        MaxValue = mMeasurementHeader.mMaxTrisY
+        ' The range of the derived quantity is returned through MinValue and MaxValue; the
+        ' header's Y range is left as it is.
+        MinValue = Arr.GetMin()
+        MaxValue = Arr.GetMax()
         Return Arr
 
     End Function
@@ -226,14 +219,11 @@ Public Class MeasurementF
             Next
         Next
 
-        ' X is replaced by its absolute value before rotating, so any negative X values are
-        ' lost after Rotate, and they are lost in this measurement as well as in the rotated
-        ' copy.
-        mTrisX = MultiAngleClass.Absolute(mTrisX)
-
         ' Still have a problem where the new center of rotation is not handled correctly
         TempImg = New RiImageF(mTrisX)
         TempImg.SetImage(RiImage.TristimlusType.X, mTrisX)
+        If mTrisY IsNot Nothing Then TempImg.SetImage(RiImage.TristimlusType.Y, mTrisY)
+        If mTrisZ IsNot Nothing Then TempImg.SetImage(RiImage.TristimlusType.Z, mTrisZ)
 
         TempImg.Rotate(RotationAngleDeg, CenterOfRotation)
 
@@ -424,17 +414,17 @@ Public Class MeasurementF
         Dim Dist As Single
         Dim Units As Single = 1 'pixel center spacing
 
-        ' Clamps the position into [0.5, size - 0.5] on each axis before the window is chosen.
+        ' Clamps the position into [0.5, size - 2.5] on each axis before the window is chosen.
         If Col < 0.5 Then
             Col = 0.5
-        ElseIf Col >= mTrisX.GetLength(1) - 0.5 Then
-            Col = mTrisX.GetLength(1) - 0.5
+        ElseIf Col >= mTrisX.GetLength(1) - 2.5 Then
+            Col = mTrisX.GetLength(1) - 2.5
         End If
 
         If Row < 0.5 Then
             Row = 0.5
-        ElseIf Row >= mTrisX.GetLength(0) - 0.5 Then
-            Row = mTrisX.GetLength(0) - 0.5
+        ElseIf Row >= mTrisX.GetLength(0) - 2.5 Then
+            Row = mTrisX.GetLength(0) - 2.5
         End If
 
         ' CInt rounds to the nearest integer, with halves going to even. Col = 2.7 gives
@@ -457,6 +447,7 @@ Public Class MeasurementF
                 ' Every DistancesFromPt entry is a divisor. A zero entry makes the Single sum
                 ' infinite rather than raising an error.
                 SumX += Arr(jj, ii) / DistancesFromPt(jj, ii)
+                Dist += 1.0! / DistancesFromPt(jj, ii)
             Next
         Next
 
@@ -487,7 +478,7 @@ Public Class MeasurementF
         Next
 
 
-        Return New CIEColor(SumX / 4.02645093885874, SumY / 4.02645093885874, SumZ / 4.02645093885874)
+        Return New CIEColor(SumX / Dist, SumY / Dist, SumZ / Dist)
 
     End Function
 
@@ -972,9 +963,8 @@ Public Class MeasurementF
 
     Public Overrides Function GetAverageColor() As CIEColor
 
-        ' Uses the header counts, not the array sizes. They agree after Crop, Bin and Rotate,
-        ' which refresh them.
-        GetAverageColor = GetColorInRectangle(New Rectangle(0, 0, mMeasurementHeader.mNbrCols, mMeasurementHeader.mNbrRows))
+        ' Uses the array sizes through NbrCols and NbrRows, not the header counts.
+        GetAverageColor = GetColorInRectangle(New Rectangle(0, 0, NbrCols, NbrRows))
 
     End Function
 
@@ -982,6 +972,8 @@ Public Class MeasurementF
 
     Public Overrides Sub ModifyOrientation(ByVal Mirror As Boolean, ByVal Flip As Boolean, ByVal Transpose As Boolean)
         Dim TempImg As New RiImageF(mTrisX)
+        If mTrisY IsNot Nothing Then TempImg.SetImage(RiImage.TristimlusType.Y, mTrisY)
+        If mTrisZ IsNot Nothing Then TempImg.SetImage(RiImage.TristimlusType.Z, mTrisZ)
 
 
         TempImg.ModifyOrientation(Mirror, Flip, Transpose)
@@ -990,6 +982,8 @@ Public Class MeasurementF
         mTrisX = TempImg.GetTristimulusArrayF(RiImage.TristimlusType.X)
         mTrisY = TempImg.GetTristimulusArrayF(RiImage.TristimlusType.Y)
         mTrisZ = TempImg.GetTristimulusArrayF(RiImage.TristimlusType.Z)
+        mMeasurementHeader.mNbrRows = mTrisX.GetLength(0)
+        mMeasurementHeader.mNbrCols = mTrisX.GetLength(1)
 
     End Sub
 
