@@ -52,6 +52,8 @@ Public Class MoireParameters
         ' and global thresholds stay at their defaults, while AxisThresholdPct is overwritten
         ' here.
         Me.New()
+        Me.DilateBlockPctX = dilate
+        Me.DilateBlockPctY = dilate
         Me.PolynomialDegree = degree
         Me.PolyFitLCThreshold = threshold
         Me.AxisThresholdPct = axisThreshold
