@@ -128,13 +128,13 @@ Public Class MoireTestCtl
     Private mLPFapplied As Boolean
 
     ''' <summary>
-    ''' The grid's handler returns at once. RefreshBitmapsUIThread marshals itself back to the UI
+    ''' The grid's handler refreshes the bitmaps before it returns. RefreshBitmapsUIThread marshals itself back to the UI
     ''' thread.
     ''' </summary>
     Private Sub PropertyGrid1_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles PropertyGrid1.PropertyValueChanged
-        System.Threading.ThreadPool.QueueUserWorkItem(AddressOf DisableButtons)
-        System.Threading.ThreadPool.QueueUserWorkItem(AddressOf RefreshBitmapsUIThread)
-        System.Threading.ThreadPool.QueueUserWorkItem(AddressOf EnableButtons)
+        DisableButtons()
+        RefreshBitmapsUIThread()
+        EnableButtons()
     End Sub
 
     ''' <summary>
@@ -232,9 +232,9 @@ Public Class MoireTestCtl
 
     Private Sub InverseFFTButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InverseFFTButton.Click
         DisableButtons()
-        Threading.ThreadPool.QueueUserWorkItem(AddressOf EnableButtons)
-
         UpdateMeasBitmap()
+
+        EnableButtons()
 
     End Sub
 
@@ -420,7 +420,8 @@ Public Class MoireTestCtl
     End Sub
 
     Private Sub ErasePixels(ByVal mcf As MeasurementComplexF, ByVal Rect As Rectangle)
-        Dim rit As RectI = RectI.NewBySize(Rect.X, Rect.Y)
+        If mcf Is Nothing Then Return
+        Dim rit As RectI = RectI.NewBySize(Rect.X, Rect.Y, Rect.Width, Rect.Height)
         mcf.CopyInPixelValue(0, 0, rit)
 
         RefreshFreqButton_Click(Nothing, Nothing)
@@ -448,9 +449,9 @@ Public Class MoireTestCtl
 
     Private Sub RemoveMoirePolyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveMoirePolyButton.Click
 
-        System.Threading.ThreadPool.QueueUserWorkItem(AddressOf DisableButtons)
-        System.Threading.ThreadPool.QueueUserWorkItem(AddressOf UpdateFreqBitmap)
-        System.Threading.ThreadPool.QueueUserWorkItem(AddressOf EnableButtons)
+        DisableButtons()
+        UpdateFreqBitmap()
+        EnableButtons()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
