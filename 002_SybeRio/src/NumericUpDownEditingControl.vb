@@ -68,11 +68,11 @@ Class NumericUpDownEditingControl
 
     Public Property EditingControlDataGridView() As System.Windows.Forms.DataGridView Implements System.Windows.Forms.IDataGridViewEditingControl.EditingControlDataGridView
         Get
-            ' Always Nothing; the assigned grid is not stored.
+            ' Always Nothing; the assigned grid is kept only for internal use.
             Return Nothing
         End Get
         Set(ByVal value As System.Windows.Forms.DataGridView)
-
+            dataGridViewControl = value
         End Set
     End Property
 
@@ -95,9 +95,12 @@ Class NumericUpDownEditingControl
     ' Handle the valueChanged event of the NumericUpDown control.
     Protected Overrides Sub OnValueChanged(ByVal eventargs As System.EventArgs)
 
-        ' MyBase.OnValueChanged is not called, so ValueChanged handlers on this control are not
-        ' raised.
+        ' Record the change, tell the grid the cell is dirty and raise ValueChanged.
         valueIsChanged = True
+        If dataGridViewControl IsNot Nothing Then
+            dataGridViewControl.NotifyCurrentCellDirty(True)
+        End If
+        MyBase.OnValueChanged(eventargs)
 
     End Sub 'ValueChanged
 
