@@ -224,6 +224,7 @@ Public Class POI
     ''' a POI read back from XML has no parent until one is assigned.
     ''' </summary>
     Public Sub New(ByRef POISetObj As POISet)
+        Me.New()
         Me.POISetObj = POISetObj
 
     End Sub
