@@ -59,17 +59,17 @@ Public Class POIGeomSubset
     Private _weighted As Boolean
     Public Property weighted() As Boolean
         Get
-            Return True
+            Return _weighted
         End Get
         Set(ByVal value As Boolean)
             _weighted = value
         End Set
     End Property
 
-    Private _showLabels As Boolean
+    Private _showLabels As Boolean = True
     Public Property showLabels() As Boolean
         Get
-            Return True
+            Return _showLabels
         End Get
         Set(ByVal value As Boolean)
             _showLabels = value
