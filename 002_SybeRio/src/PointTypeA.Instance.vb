@@ -51,10 +51,10 @@ Partial Public Class PointTypeA
     Public Property VertAngleDeg() As Double
         Get
             If Double.IsNaN(mVertAngleDeg) Then
-                ' E.g. a vector along +Z gives 90 - 0 = 90. Modulo keeps 90 and the shift yields
-                ' -90.
+                ' E.g. a vector along +Z gives 90 - 0 = 90. Modulo(90 + 180, 360) = 270 and the shift
+                ' yields 90.
                 mVertAngleDeg = 90.0 - (System.Math.Atan2(VectorMath.Mag(mDirection.X, mDirection.Y), mDirection.Z) * DegreesPerRadian)
-                mVertAngleDeg = Modulo(mVertAngleDeg, 360)
+                mVertAngleDeg = Modulo(mVertAngleDeg + 180, 360)
                 mVertAngleDeg -= 180
             End If
             Return mVertAngleDeg
