@@ -54,7 +54,10 @@ Partial Public Class PointTypeB
     End Property
 
     Public Function Clone() As PointTypeB
-        Return New PointTypeB(Vector.Clone)
+        Dim Copy As New PointTypeB(Vector.Clone)
+        Copy.mHorizAngleDeg = mHorizAngleDeg
+        Copy.mVertAngleDeg = mVertAngleDeg
+        Return Copy
     End Function
 
 End Class
