@@ -20,11 +20,12 @@ Partial Public Class PointTypeB
         Dim HorizDegrees As Double = HorizAngleDeg Mod 360
         ' Exactly ±90 takes the rotation branch below.
         If VertAngleDegrees <> 90 AndAlso VertAngleDegrees <> -90 Then
-            ' A vertical angle beyond ±90 is brought into -180..180 and the horizontal angle is
-            ' turned by 180. E.g. vert 300 with horiz 30 becomes vert -60 with horiz 210.
+            ' A vertical angle beyond ±90 is brought into -180..180, then negated while the horizontal
+            ' angle is turned by 180. E.g. vert 300 with horiz 30 becomes vert 60 with horiz 210.
             If VertAngleDegrees > 90 OrElse VertAngleDegrees < -90 Then
                 If VertAngleDegrees > 180 Then VertAngleDegrees -= 360
                 If VertAngleDegrees < -180 Then VertAngleDegrees += 360
+                VertAngleDegrees = -VertAngleDegrees
                 HorizDegrees += 180
             End If
 
