@@ -61,7 +61,7 @@ Public Class QueueWithEvents(Of T)
         SyncLock SynclockQueue
             Dequeue = mQueue.TryDequeue(nextItem)
         End SyncLock
-        RaiseEvent QueueItemRemoved()
+        If Dequeue Then RaiseEvent QueueItemRemoved()
     End Function
 
     Public Event QueueItemRemoved()
@@ -92,12 +92,13 @@ Public Class QueueWithEvents(Of T)
     ''' <remarks></remarks>
     Public Sub CopyToArray(ByRef destinationArray() As T)
         'Allocate the destination array from the current count of the queue
-        ReDim destinationArray(0 To mQueue.Count() - 1)
+        Dim snapshot() As T = mQueue.ToArray()
+        ReDim destinationArray(0 To snapshot.Length - 1)
 
         Dim tmp As T
 
-        For indx As Integer = 0 To mQueue.Count - 1 Step 1
-            Dequeue(tmp)
+        For indx As Integer = 0 To snapshot.Length - 1 Step 1
+            tmp = snapshot(indx)
             destinationArray(indx) = tmp
         Next
     End Sub
