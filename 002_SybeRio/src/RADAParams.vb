@@ -42,6 +42,11 @@ Public Class AdditionalClipping
     While vnums.Count < 4
       vnums.Add(0)
     End While
+    If Not AllowNegativeValues Then
+      For i As Integer = 0 To 3
+        vnums(i) = Math.Max(0, vnums(i))
+      Next
+    End If
 
     Left = vnums(0)
     Right = vnums(1)
