@@ -63,7 +63,7 @@ Friend Class RIPrintDialog
     ''' <summary>
     ''' The A alias passes printer names as ANSI strings.
     ''' </summary>
-    Private Declare Function DocumentProperties Lib "winspool.drv" Alias "DocumentPropertiesA" (ByVal hwnd As IntPtr, ByVal hPrinter As Integer, ByVal pPrinterName As String, ByRef pDevModeOut As IntPtr, ByVal pDevModeIn As IntPtr, ByVal Mode As DocumentPropertiesModes) As Integer
+    Private Declare Function DocumentProperties Lib "winspool.drv" Alias "DocumentPropertiesA" (ByVal hwnd As IntPtr, ByVal hPrinter As Integer, ByVal pPrinterName As String, ByVal pDevModeOut As IntPtr, ByVal pDevModeIn As IntPtr, ByVal Mode As DocumentPropertiesModes) As Integer
 
     ''' <summary>
     ''' Takes a handle from OpenPrinter, not a printer name.
