@@ -40,11 +40,13 @@ Public Class ROIDefect : Inherits DefectBase
     Public Sub New(ByVal Defect As SybeRioCS.Defect, ByVal m As MeasurementBase)
         MyBase.New()
         mContourList = New List(Of ContourLineF)
+        mPixelList = GetPixelListInMeters(Defect.PixelList, m)
         FillInMissingPixels(m)
     End Sub
     Public Sub New(ByVal PixelList As List(Of System.Drawing.Point), ByVal m As MeasurementBase)
         MyBase.New()
         mContourList = New List(Of ContourLineF)
+        mPixelList = GetPixelListInMeters(PixelList, m)
         FillInMissingPixels(m)
     End Sub
     Public Property ROIEllipse As ROIEllipse
@@ -130,7 +132,7 @@ Public Class ROIDefect : Inherits DefectBase
     End Property
     Public Property EllipseAlwaysHidden() As Boolean
         Get
-            Return True
+            Return mEllipseAlwaysHidden
         End Get
         Set(ByVal value As Boolean)
             mEllipseAlwaysHidden = value
@@ -263,9 +265,10 @@ Public Class ROIDefect : Inherits DefectBase
         If Defect.PixelList Is Nothing Then
             Debugger.Break()
         End If
-        lx = GetPixelListInMeters(Defect.GetPixelListInPixelUnits(m), m).Max(Function(pt) pt.X) : ly = GetPixelListInMeters(Defect.GetPixelListInPixelUnits(m), m).Max(Function(pt) pt.Y)
+        Dim pts As List(Of PointF) = GetPixelListInMeters(Defect.GetPixelListInPixelUnits(m), m)
+        lx = pts.Max(Function(pt) pt.X) - pts.Min(Function(pt) pt.X) : ly = pts.Max(Function(pt) pt.Y) - pts.Min(Function(pt) pt.Y)
         ' Taking the larger ratio makes the result at least 1 whichever side is longer: lx = 2 and
-        ' ly = 4 give 2. A zero maximum gives infinity or NaN.
+        ' ly = 4 give 2. A zero extent gives infinity or NaN.
         Return Math.Max(lx / ly, ly / lx)
     End Function
 
@@ -382,7 +385,7 @@ Public Class ROIDefect : Inherits DefectBase
         ' Create new pixel list and add the contours if any of the old pixel list are outside pixel list.
         mPixelList = Nothing
         ' Only pixels carrying LabeledImageValue survive into the rebuilt list.
-        mPixelList = GetPixelListInMeters(GetPixels(mLabeledImageData, LabeledImage.LabeledImageValue), m)
+        mPixelList = GetPixelListInMeters(OffsetPixels(GetPixels(mLabeledImageData, LabeledImage.LabeledImageValue), BBoxPixels.Location), m)
         mBoundingBoxPhysical = New Rectangle(mBoundingBoxPixels.X, mBoundingBoxPixels.Y, mBoundingBoxPixels.Width - 1, mBoundingBoxPixels.Height - 1)
         ' This flag stays set on the shared measurement, so later calls with the same m will also
         ' pad.
@@ -476,6 +479,13 @@ Public Class ROIDefect : Inherits DefectBase
             ' Positions are stored relative to the measurement centre and converted from mm per
             ' pixel to meters. For example, 10 pixels right of CenterCol at 0.1 mm give 0.001.
             l.Add(New System.Drawing.PointF((PixelList.Item(x).X - m.CenterCol) * m.XResolutionMM / 1000.0F, (PixelList.Item(x).Y - m.CenterRow) * m.YResolutionMM / 1000.0F))
+        Next
+        Return l
+    End Function
+    Private Function OffsetPixels(ByVal PixelList As List(Of System.Drawing.Point), ByVal Offset As System.Drawing.Point) As List(Of System.Drawing.Point)
+        Dim l As New List(Of System.Drawing.Point)
+        For x As Integer = 0 To PixelList.Count - 1
+            l.Add(New System.Drawing.Point(PixelList.Item(x).X + Offset.X, PixelList.Item(x).Y + Offset.Y))
         Next
         Return l
     End Function
@@ -594,10 +604,6 @@ Public Class ROIDefect : Inherits DefectBase
         CalcLocalContrast = m.CalcLocalContrast(SubDefectPixelDataList, SubDefectPixelCIEL0ataList, BBoxSD, BackgroundPixelData, BackgroundPixelCIEL0ataList, IsBackgroundValue, TristimlusType, Me.SumValue, Me.SumCIEL0Value, Me.AreaMeters, Me.IsBright)
 
         Me.Contrast = CalcLocalContrast
-        Me.SumValue = CalcLocalContrast
-        Me.LengthMM = CalcLocalContrast
-        Me.WidthMM = CalcLocalContrast
-        Me.AreaMM2 = CalcLocalContrast
 
 
     End Function
@@ -670,7 +676,7 @@ Public Class ROIDefect : Inherits DefectBase
     Private Function FindBoundingBox(ByVal m As MeasurementBase, Optional ByVal PixelList As List(Of System.Drawing.Point) = Nothing) As Rectangle
         Dim MinX, MinY, MaxX, MaxY As Integer
         If PixelList Is Nothing Then
-            FindMinAndMaxPoint(mPixelList, MinX, MinY, MaxX, MaxY)
+            FindMinAndMaxPoint(GetPixelListInPixelUnits(m), MinX, MinY, MaxX, MaxY)
         Else
             FindMinAndMaxPoint(PixelList, MinX, MinY, MaxX, MaxY)
         End If
@@ -696,7 +702,7 @@ Public Class ROIDefect : Inherits DefectBase
     End Function
 
     Public Function IsPointInside(ByVal PixelLocation As System.Drawing.Point, ByVal m As MeasurementBase) As Boolean
-        Return mPixelList.Contains(PixelLocation)
+        Return GetPixelListInPixelUnits(m).Contains(PixelLocation)
     End Function
 
     Public Sub GetMaxAndAvgValues(ByVal m As MeasurementBase)
