@@ -41,7 +41,7 @@ Public Class ROIDotDefect
         End If
         ' AreaMM2 is only set when m is given; without m it stays 0.
         If m IsNot Nothing Then
-            mAreaMM2 = pixelArea / Math.Pow(m.SizeMMToSizePixels(1), 2)
+            mAreaMM2 = pixelArea
         End If
         ' SEMU comes straight from SEW, whether or not m is given.
         mSEMU = Defect.SEW
@@ -145,6 +145,7 @@ Public Class ROIDotDefect
         ' Everything after this needs ROICircle. The pixel list above is still drawn without
         ' it.
         If Me.ROICircle Is Nothing Then        'If the offsets are nothing, return. This means that the autodefects haven't been run.
+            lp.Dispose()
             Return
         End If
         Dim Cx As Single = Me.ROICircle.Center.X
@@ -236,17 +237,17 @@ Public Class ROIDotDefect
     End Function
     'Overloaded function with m
     Function IsInsideROILineDefect(ByVal ROILineDefect As ROILineDefect, ByVal m As MeasurementBase) As Boolean
-        Return Me.PosX <= ROILineDefect.Rect.Left OrElse _
-               Me.PosY <= ROILineDefect.Rect.Top OrElse _
-               Me.PosX >= ROILineDefect.Rect.Right OrElse _
-               Me.PosY >= ROILineDefect.Rect.Bottom
+        Return Me.PosX > ROILineDefect.Rect.Left AndAlso _
+               Me.PosY > ROILineDefect.Rect.Top AndAlso _
+               Me.PosX < ROILineDefect.Rect.Right AndAlso _
+               Me.PosY < ROILineDefect.Rect.Bottom
     End Function
 
     Function IsInsideROIDefect(ByVal ROIDefect As ROIDefect, ByVal m As MeasurementBase) As Boolean
-        Return PosX <= 0 OrElse _
-               PosY <= 0 OrElse _
-               PosX >= ROIDefect.PixDataW OrElse _
-               PosY >= ROIDefect.PixDataH
+        Return PosX > 0 AndAlso _
+               PosY > 0 AndAlso _
+               PosX < ROIDefect.PixDataW AndAlso _
+               PosY < ROIDefect.PixDataH
     End Function
 
     ''' <summary>
