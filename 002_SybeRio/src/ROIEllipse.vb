@@ -38,11 +38,11 @@ Public Class ROIEllipse
     End Sub
 
     Public Overrides Function Clone(Optional includeLabels As Boolean = True) As RegionOfInterest
-        ' The label is cleared whatever includeLabels says; every other field, the crosshair flag
+        ' The label is cleared only when includeLabels is False; every other field, the crosshair flag
         ' included, comes across from MemberwiseClone.
         Dim ROIClone As ROIEllipse = Me.MemberwiseClone()
         ROIClone.DrawCircleCrosshairs = Me.DrawCircleCrosshairs
-        ROIClone._Label = ""
+        If Not includeLabels Then ROIClone._Label = ""
         Return ROIClone
     End Function
 
