@@ -41,7 +41,7 @@ Public Class ROILineDefect
     ''' </summary>
     Public Sub New(ByVal ROIDefect As ROIDefect, ByVal m As MeasurementBase)
         MyBase.New()
-        Dim r As Rectangle = New Rectangle(IPosX, IPosY, IWidth, IHeight)
+        Dim r As Rectangle = New Rectangle(ROIDefect.IPosX, ROIDefect.IPosY, ROIDefect.IWidth, ROIDefect.IHeight)
 
         NewROILineDefect(r, m)
         Me.mBlobList = New List(Of ROIDefect)
@@ -49,6 +49,7 @@ Public Class ROILineDefect
     End Sub
 
     Private Sub NewROILineDefect(ByVal Rect As Rectangle, ByVal m As MeasurementBase)
+        Me.mRect = Rect
         'Convert rectangle to polygon
         Dim p1, p2, p3, p4 As Point
         p1 = New Point(Rect.Left, Rect.Top)
@@ -139,20 +140,20 @@ Public Class ROILineDefect
     End Sub
 
     ''' <summary>
-    ''' Joins the corners of both rectangles, in the units that Rect(m) returns, into one box
+    ''' Joins the corners of both rectangles, in pixels, into one box
     ''' and stores it on Me. The object returned is the argument, not the merged defect.
     ''' </summary>
     Function Merge(ByVal NewROILineDefect As ROILineDefect, ByVal m As Measurement) As ROILineDefect
         Try
             Dim pointList As New List(Of Point)
-            pointList.Add(New Point(Rect(m).Left, Rect(m).Top))
-            pointList.Add(New Point(Rect(m).Right, Rect(m).Top))
-            pointList.Add(New Point(Rect(m).Right, Rect(m).Bottom))
-            pointList.Add(New Point(Rect(m).Left, Rect(m).Bottom))
-            pointList.Add(New Point(NewROILineDefect.Rect(m).Left, NewROILineDefect.Rect(m).Top))
-            pointList.Add(New Point(NewROILineDefect.Rect(m).Right, NewROILineDefect.Rect(m).Top))
-            pointList.Add(New Point(NewROILineDefect.Rect(m).Right, NewROILineDefect.Rect(m).Bottom))
-            pointList.Add(New Point(NewROILineDefect.Rect(m).Left, NewROILineDefect.Rect(m).Bottom))
+            pointList.Add(New Point(mRect.Left, mRect.Top))
+            pointList.Add(New Point(mRect.Right - 1, mRect.Top))
+            pointList.Add(New Point(mRect.Right - 1, mRect.Bottom - 1))
+            pointList.Add(New Point(mRect.Left, mRect.Bottom - 1))
+            pointList.Add(New Point(NewROILineDefect.Rect.Left, NewROILineDefect.Rect.Top))
+            pointList.Add(New Point(NewROILineDefect.Rect.Right - 1, NewROILineDefect.Rect.Top))
+            pointList.Add(New Point(NewROILineDefect.Rect.Right - 1, NewROILineDefect.Rect.Bottom - 1))
+            pointList.Add(New Point(NewROILineDefect.Rect.Left, NewROILineDefect.Rect.Bottom - 1))
             Dim boundingRect As Rectangle = CreateBoundingBox(pointList)
 
             ' A box from 10 to 14 becomes Width 5 after this step.
@@ -165,13 +166,13 @@ Public Class ROILineDefect
         Return NewROILineDefect
     End Function
     ''' <summary>
-    ''' m must not be Nothing. Without a polygon contour the result is just the ratio of the
-    ''' scales: 10 / 5 px/mm gives 2.
+    ''' m must not be Nothing. Without a polygon contour the result is the width of mRect in mm
+    ''' over its height in mm.
     ''' </summary>
     Public Overrides Function CalcAspectRatio(ByVal m As MeasurementBase) As Single
         If ROIPolygon Is Nothing OrElse
            ROIPolygon.ContourLineList Is Nothing Then
-            Return m.PixelsPerMMw / m.PixelsPerMMh
+            Return CSng((mRect.Width / m.PixelsPerMMw) / (mRect.Height / m.PixelsPerMMh))
         Else
             Dim contourList As New List(Of ContourLineF)
             Dim cl As ContourLineF
@@ -258,7 +259,7 @@ Public Class ROILineDefect
         'Some of these values are located in MeasurementBase and some are here because 
         'they are only useful for the ROI.
         Dim ROIContrast As Single = MyBase.CalcLocalContrast(m, TristimlusType)
-        Me.NeighborContrast = Nothing
+        Me.NeighborContrast = ROIContrast
 
         Return Me.NeighborContrast
     End Function
