@@ -64,9 +64,11 @@ Public Class ROIMarker
 
 #Region "Methods"
     Public Overrides Function Clone(Optional ByVal includeLabels As Boolean = True) As RegionOfInterest
-        ' The copy starts from the default constructor, so its distance scale is VDScale and its
-        ' center is not copied below. Only the listed properties and the notes carry over.
+        ' The copy starts from the default constructor; its distance scale and center are copied
+        ' below along with the listed properties and the notes.
         Dim r As New ROIMarker
+        r._DistanceScale = _DistanceScale
+        r._Center = _Center
         'Return the Cloned ROI
         r.Name = Name
         r.PageNumber = PageNumber
@@ -166,7 +168,7 @@ Public Class ROIMarker
 
     ''' <summary>
     ''' CInt rounds each value to the nearest integer, with ties going to the even one, so 44.5
-    ''' becomes 44 and 45.5 becomes 46. The size comes from CrossSize alone, not MarkerSize.
+    ''' becomes 44 and 45.5 becomes 46. The size is the larger of CrossSize and MarkerSize.
     ''' </summary>
     Public Overrides ReadOnly Property Rectangle(ByVal m As MeasurementBase) As Rectangle
         Get
@@ -174,9 +176,10 @@ Public Class ROIMarker
             ' Note that this rectangle is used for dirty region calculations
             ' so that it should also take into the width of the pen used to draw
             ' the outline of the region
-            Return New Rectangle(CInt(DefiningRectangle(m).X),
-                                 CInt(DefiningRectangle(m).Y),
-                                   CInt(DefiningRectangle(m).Width), CInt(DefiningRectangle(m).Height))
+            Dim s As Single = Math.Max(CrossSize, MarkerSize)
+            Return New Rectangle(CInt(Center(m).X - s / 2),
+                                 CInt(Center(m).Y - s / 2),
+                                   CInt(s), CInt(s))
         End Get
     End Property
     ''' <summary>
