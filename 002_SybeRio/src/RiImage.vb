@@ -201,6 +201,13 @@ Public Class RiImage
             Next
         End If
         If Transpose Then
+            ImageIn = CType(Me.mImageArray.Clone(), Short(,))
+            ReDim Me.mImageArray(ImageIn.GetUpperBound(1), ImageIn.GetUpperBound(0))
+            For RowBeg = 0 To Me.NbrRows - 1
+                For ColBeg = 0 To Me.NbrCols - 1
+                    Me.mImageArray(ColBeg, RowBeg) = ImageIn(RowBeg, ColBeg)
+                Next
+            Next
             'Swap CenterCol and CenterRow
             Me.CenterCol = Me.CenterCol + Me.CenterRow
             Me.CenterRow = Me.CenterCol - Me.CenterRow
