@@ -394,17 +394,17 @@ Public Class RiImageF
 
         Dim ColStart, ColEnd, RowStart, RowEnd As Integer
         Dim IA As New ImageArrayManipulation
-        ' Dividing with / gives a Double, which is rounded half-to-even when stored in an Integer.
-        ' CenterCol = 10 with NbrCols = 5 gives 7.5, rounded to 8, so columns 8 to 12. NbrCols = 4
+        ' Integer division with \ truncates half the width.
+        ' CenterCol = 10 with NbrCols = 5 gives 10 - 2 = 8, so columns 8 to 12. NbrCols = 4
         ' gives columns 8 to 11.
-        ColStart = CenterCol - (NbrCols / 2)
+        ColStart = CenterCol - (NbrCols \ 2)
         ' The start is clamped before the end is derived from it. Near the left or top edge the
         ' block slides inward and keeps its full size; near the right or bottom edge the end is
         ' clipped and the block shrinks. CenterCol = 1, NbrCols = 5 gives columns 0 to 4.
         ColStart = Max(ColStart, 0)
         ColEnd = ColStart + NbrCols - 1
         ColEnd = Min(ColEnd, Me.NbrCols - 1)
-        RowStart = CenterRow - (NbrRows / 2)
+        RowStart = CenterRow - (NbrRows \ 2)
         RowStart = Max(RowStart, 0)
         RowEnd = RowStart + NbrRows - 1
         RowEnd = Min(RowEnd, Me.NbrRows - 1)
@@ -588,11 +588,11 @@ Public Class RiImageF
         Dim IA As New ImageArrayManipulation
         ColStart = CenterCol - (NbrCols / 2)
         ColStart = Max(ColStart, 0)
-        ColEnd = ColStart + NbrCols
+        ColEnd = ColStart + NbrCols - 1
         ColEnd = Min(ColEnd, Me.NbrCols - 1)
         RowStart = CenterRow - (NbrRows / 2)
         RowStart = Max(RowStart, 0)
-        RowEnd = RowStart + NbrRows
+        RowEnd = RowStart + NbrRows - 1
         RowEnd = Min(RowEnd, Me.NbrRows - 1)
         Return CType(IA.ArraySum(mImageArray, ColStart, ColEnd, RowStart, RowEnd), Single)
 
@@ -852,7 +852,7 @@ Public Class RiImageF
 
         Dim ColBeg, ColEnd, RowBeg, RowEnd As Integer
         Call Me.FindBoundingBox(Floor, ColBeg, ColEnd, RowBeg, RowEnd)
-        Me.Crop(ColBeg, RowBeg, Me.NbrCols - 1 - ColEnd, Me.NbrRows - 1 - RowEnd)
+        Me.Crop(ColBeg, RowBeg, ColEnd, RowEnd)
 
     End Sub
 
