@@ -237,7 +237,7 @@ Public Class SerializeHelper
                 Return True
             Else
                 Select Case type.FullName
-                    Case "System.Double", "System.UInt16", "System.Int16", "System.Int32", "System.UInt32", "System.String", "System.Boolean", "System.Drawing.Color"
+                    Case "System.Double", "System.UInt16", "System.Int16", "System.Int32", "System.UInt32", "System.String", "System.Boolean", "System.Drawing.Color", "System.Int64", "System.UInt64", "System.Decimal", "System.Single", "System.Byte", "System.SByte", "System.Char", "System.DateTime"
                         Dim kvp As KeyValuePair(Of String, String)
                         kvp = New KeyValuePair(Of String, String)(objName, obj.ToString())
                         nameValueList.Add(kvp)
@@ -250,8 +250,8 @@ Public Class SerializeHelper
                             '------------------------------------------------------------------
                             Dim i As Integer = 0
 
-                            If TypeOf obj Is IList Then
-                                Dim list As List(Of String) = TryCast(obj, List(Of String))
+                            If TypeOf obj Is IList AndAlso Not TypeOf obj Is Array Then
+                                Dim list As IList = TryCast(obj, IList)
 
                                 If list Is Nothing OrElse list.Count = 0 Then
                                     Dim kvp As KeyValuePair(Of String, String)
@@ -260,7 +260,7 @@ Public Class SerializeHelper
                                     Return True
                                 End If
 
-                                For Each element As String In list
+                                For Each element As Object In list
                                     Dim key As String = objName & "[" & String.Format("{0}", i) & "]".ToString()
 
                                     If internalObjectToListOfNamesAndValues(element, key, nameValueList, True) = False Then
@@ -286,6 +286,24 @@ Public Class SerializeHelper
                                         Return False
                                     End If
                                 Next
+
+                            ElseIf TypeOf obj Is System.Collections.IDictionary Then
+                                Dim dictionary As System.Collections.IDictionary = TryCast(obj, System.Collections.IDictionary)
+
+                                If dictionary.Count = 0 Then
+                                    Dim kvp As KeyValuePair(Of String, String)
+                                    kvp = New KeyValuePair(Of String, String)(objName, "Empty dictionary")
+                                    nameValueList.Add(kvp)
+                                    Return True
+                                End If
+
+                                For Each entry As System.Collections.DictionaryEntry In dictionary
+                                    Dim key As String = objName & "[" & String.Format("{0}", entry.Key) & "]"
+
+                                    If internalObjectToListOfNamesAndValues(entry.Value, key, nameValueList, True) = False Then
+                                        Return False
+                                    End If
+                                Next
                             End If
 
                         Else
@@ -300,6 +318,10 @@ Public Class SerializeHelper
                                     ElseIf prop.CanWrite = False OrElse prop.GetSetMethod(True) IsNot Nothing AndAlso prop.GetSetMethod(True).IsPublic = False Then
                                         Continue For
                                     End If
+                                End If
+
+                                If prop.GetIndexParameters().Length > 0 Then
+                                    Continue For
                                 End If
 
                                 Dim value As Object = prop.GetValue(obj, Nothing)
