@@ -222,7 +222,7 @@ Public Class SpectrometerMeasurement
         SM = Me.Clone
         ' CutoffIndex4 / 3 is a Double that is narrowed to Integer with round-half-to-even. For
         ' CutoffIndex4 = 200 the inner cutoffs become 67 (from 66.67) and 133 (from 133.33).
-        SM = SM.AdjustSpectrumByIteration(TargetColor, CutoffIndex1, CutoffIndex4 / 3, 2 * CutoffIndex4 / 3, CutoffIndex4, 1.0, MaxDUV, MaxIterations)
+        SM = Me.AdjustSpectrumByIteration(TargetColor, CutoffIndex1, CutoffIndex4 / 3, 2 * CutoffIndex4 / 3, CutoffIndex4, 1.0, MaxDUV, MaxIterations)
         Return SM
 
     End Function
@@ -366,21 +366,20 @@ Public Class SpectrometerMeasurement
             SumIrradiance += ir(i).Y
         Next i
 
-        ' If every irradiance in the range is zero, the centroid is NaN, and converting it to an
-        ' Integer index below throws OverflowException.
+        ' If every irradiance in the range is zero, the centroid is NaN, no X value matches it,
+        ' and the search below runs past EndIndex.
         WeightedCentroidWavelength = SumWavelengthWeightedIrradiance / SumIrradiance
 
         Dim LowIndex As Integer
 
-        ' The centroid wavelength value is rounded and used directly as an index into ir. The
-        ' search then steps +i and −i from it until an X value falls on the right side of the
-        ' centroid.
+        ' The search steps up from StartIndex and down from EndIndex until an X value falls on
+        ' the right side of the centroid.
         For i = 0 To EndIndex - StartIndex + 1
-            LowIndex = WeightedCentroidWavelength + i
+            LowIndex = StartIndex + i
             If ir(LowIndex).X >= WeightedCentroidWavelength Then
                 Exit For
             End If
-            LowIndex = WeightedCentroidWavelength - i
+            LowIndex = EndIndex - i
             If ir(LowIndex).X <= WeightedCentroidWavelength Then
                 Exit For
             End If
@@ -400,6 +399,9 @@ Public Class SpectrometerMeasurement
 
         CentroidWavlengthB = FindCentroid(ir, Cutoff1, Cutoff4)
         CentroidWavlengthA = FindCentroid(ir, Cutoff1, CentroidWavlengthB)
+        CentroidWavlengthC = FindCentroid(ir, CentroidWavlengthB, Cutoff4)
+        Cutoff2 = CentroidWavlengthA
+        Cutoff3 = CentroidWavlengthC
 
         ' The edge walk only runs when the sample at Cutoff1 is above 1% of the sample at A. For a
         ' value of 50 at A, the threshold is 0.5.
@@ -686,9 +688,11 @@ Public Class SpectrometerMeasurement
         'Given a spectrometer measurement and a new irradiance intialized to the original irradiance, interpolate the new
         'irradiance based on the step size of the spectrometer measurement.
 
-        Dim a As Integer
+        Dim a As Single
         Dim NewNbrWavelengths As Integer
         Dim mda() As PointF
+        Dim OldWavelengthBeg As Single
+        Dim OldNbrWavelengths As Integer
 
         mda = mIrradiance
         With Me
@@ -696,31 +700,32 @@ Public Class SpectrometerMeasurement
             ' WavelengthEnd read mIrradiance. For 380 to 780 nm at a step of 0.5 it is 400 / 0.5 +
             ' 1 = 801 points.
             NewNbrWavelengths = CInt(Math.Floor((.WavelengthEnd - .WavelengthBeg) / NewStepSize)) + 1
+            OldWavelengthBeg = .WavelengthBeg
+            OldNbrWavelengths = .NbrWavelengths
 
             ReDim .mIrradiance(NewNbrWavelengths - 1)
             ' From here on, NbrWavelengths reports the new grid size, because it reads
             ' mIrradiance.Length. Also, WavelengthBeg now reads the new array's first X, which is
-            ' 0 until that slot is written.
-            For i = 0 To .NbrWavelengths - 1
-                ' a is an Integer, so every a += NewStepSize result is rounded back to a whole
-                ' number, with ties to even.
+            ' 0 until that slot is written. The old start and count were saved above.
+            For i = 0 To OldNbrWavelengths - 2
+                ' a is a Single, so each a += NewStepSize keeps fractional steps.
                 a = Math.Floor(mda(i).X)
 
 
                 While a < mda(i + 1).X
-                    .mIrradiance(CInt((a - .WavelengthBeg) / NewStepSize)) = New PointF(a, mda(i).Y)
+                    .mIrradiance(CInt((a - OldWavelengthBeg) / NewStepSize)) = New PointF(a, mda(i).Y)
                     a += NewStepSize
                 End While
             Next
 
-            While a <= mda(.NbrWavelengths - 1).X
-                .mIrradiance(CInt((a - .WavelengthBeg) / NewStepSize)) = New PointF(a, mda(.NbrWavelengths - 1).Y)
+            While a <= mda(OldNbrWavelengths - 1).X
+                .mIrradiance(CInt((a - OldWavelengthBeg) / NewStepSize)) = New PointF(a, mda(OldNbrWavelengths - 1).Y)
                 a += NewStepSize
             End While
 
             ReDim mda(.mIrradiance.Length - 1)
             ' A grid that is coarser or the same size keeps the held values from the first pass.
-            If .mIrradiance.Length > .NbrWavelengths Then
+            If .mIrradiance.Length > OldNbrWavelengths Then
                 For i = 0 To .NbrWavelengths - 2
                     a = Math.Floor(.mIrradiance(i).X)
                     While a < .mIrradiance(i + 1).X
@@ -1161,7 +1166,7 @@ Public Class SpectrometerMeasurement
 
 
     ''' <summary>
-    ''' Averages seven entries, indices 0 to 5 and index 7. Returning Nothing from a Single function
+    ''' Averages eight entries, indices 0 to 7. Returning Nothing from a Single function
     ''' yields 0, so a missing set of special indices reads as a CRI of 0.
     ''' </summary>
     Private Function CalculateCRI() As Single
@@ -1172,7 +1177,7 @@ Public Class SpectrometerMeasurement
         If SpecialCRI Is Nothing Then
             Return Nothing
         Else
-            Return (SpecialCRI(0) + SpecialCRI(1) + SpecialCRI(2) + SpecialCRI(3) + SpecialCRI(4) + SpecialCRI(5) + SpecialCRI(7)) / 7
+            Return (SpecialCRI(0) + SpecialCRI(1) + SpecialCRI(2) + SpecialCRI(3) + SpecialCRI(4) + SpecialCRI(5) + SpecialCRI(6) + SpecialCRI(7)) / 8
         End If
 
     End Function
@@ -1923,6 +1928,8 @@ Public Class SpectrometerMeasurement
             mroot = aroot.Item("measurement")
             sensor = mroot.Item("sensor")
             mroot.RemoveAll()
+            sensor.RemoveAll()
+            mroot.AppendChild(sensor)
             akroot.SetAttribute("version", "1.9")
 
             aroot.SetAttribute("id", "AKROOT")
@@ -1930,6 +1937,7 @@ Public Class SpectrometerMeasurement
         Else
 
             akroot = doc.CreateElement("akroot")
+            doc.AppendChild(akroot)
             aroot = doc.CreateElement("root")
             mroot = doc.CreateElement("measurement")
             sensor = doc.CreateElement("sensor")
