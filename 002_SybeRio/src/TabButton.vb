@@ -82,6 +82,7 @@ Public Class TabButton
     Private Sub CalcAreas()
         Dim m As Integer
         Dim i As Integer
+        Dim b As Rectangle = New Rectangle(Point.Empty, Me.Size)
 
         m = 6
         ' Four corners for the close button and its X, and five outline points for the tab. ReDim
@@ -91,9 +92,9 @@ Public Class TabButton
         ReDim mTabArea(4)
 
         ' With m = 6 the close button is a 6-pixel square whose left edge sits 17 pixels in from
-        ' the right of Bounds and which is centred vertically. For Right = 100, Top = 0 and Height
+        ' the right of the item and which is centred vertically. For Right = 100, Top = 0 and Height
         ' = 24 the corners run from (83, 9) to (89, 15).
-        mCloseButtonArea(0) = New Point(Me.Bounds.Right - (m * 3) + 1, Me.Bounds.Top + ((Me.Bounds.Height - m) \ 2))
+        mCloseButtonArea(0) = New Point(b.Right - (m * 3) + 1, b.Top + ((b.Height - m) \ 2))
         mCloseButtonArea(1) = New Point(mCloseButtonArea(0).X + m, mCloseButtonArea(0).Y)
         mCloseButtonArea(2) = New Point(mCloseButtonArea(0).X + m, mCloseButtonArea(0).Y + m)
         mCloseButtonArea(3) = New Point(mCloseButtonArea(0).X, mCloseButtonArea(0).Y + m)
@@ -107,11 +108,11 @@ Public Class TabButton
         ' The tab shape rises 3 pixels inward on the left and narrows by m + 3 on the right before
         ' dropping to the bottom. For Left = 0, Right = 100 and Bottom = 24 the points are (0,24),
         ' (3,0), (91,0), (92,23) and (99,24).
-        mTabArea(0) = New Point(Me.Bounds.Left, Me.Bounds.Bottom)
-        mTabArea(1) = New Point(Me.Bounds.Left + 3, Me.Bounds.Top)
-        mTabArea(2) = New Point(Me.Bounds.Right - 3 - m, Me.Bounds.Top)
-        mTabArea(3) = New Point(Me.Bounds.Right - 2 - m, Me.Bounds.Bottom - 1)
-        mTabArea(4) = New Point(Me.Bounds.Right - 1, Me.Bounds.Bottom)
+        mTabArea(0) = New Point(b.Left, b.Bottom)
+        mTabArea(1) = New Point(b.Left + 3, b.Top)
+        mTabArea(2) = New Point(b.Right - 3 - m, b.Top)
+        mTabArea(3) = New Point(b.Right - 2 - m, b.Bottom - 1)
+        mTabArea(4) = New Point(b.Right - 1, b.Bottom)
     End Sub
 
     Public Property CloseButtonVisible As Boolean
@@ -131,9 +132,11 @@ Public Class TabButton
     Private Sub DrawCloseButton(ByVal g As Graphics)
 
         'close button
-        g.FillRectangle(New SolidBrush(mTabColor), CType(mCloseButtonArea(0).X, Integer), CType(mCloseButtonArea(0).Y, Integer), CType(mCloseButtonArea(1).X - mCloseButtonArea(0).X, Integer), CType(mCloseButtonArea(2).Y - mCloseButtonArea(0).Y, Integer))
-        g.DrawLine(New Pen(Me.ForeColor), CType(mCloseButtonXArea(0).X, Integer), CType(mCloseButtonXArea(0).Y, Integer), CType(mCloseButtonXArea(2).X, Integer), CType(mCloseButtonXArea(2).Y, Integer))
-        g.DrawLine(New Pen(Me.ForeColor), CType(mCloseButtonXArea(1).X, Integer), CType(mCloseButtonXArea(1).Y, Integer), CType(mCloseButtonXArea(3).X, Integer), CType(mCloseButtonXArea(3).Y, Integer))
+        Using CloseBrush As New SolidBrush(mTabColor), XPen As New Pen(Me.ForeColor)
+            g.FillRectangle(CloseBrush, CType(mCloseButtonArea(0).X, Integer), CType(mCloseButtonArea(0).Y, Integer), CType(mCloseButtonArea(1).X - mCloseButtonArea(0).X, Integer), CType(mCloseButtonArea(2).Y - mCloseButtonArea(0).Y, Integer))
+            g.DrawLine(XPen, CType(mCloseButtonXArea(0).X, Integer), CType(mCloseButtonXArea(0).Y, Integer), CType(mCloseButtonXArea(2).X, Integer), CType(mCloseButtonXArea(2).Y, Integer))
+            g.DrawLine(XPen, CType(mCloseButtonXArea(1).X, Integer), CType(mCloseButtonXArea(1).Y, Integer), CType(mCloseButtonXArea(3).X, Integer), CType(mCloseButtonXArea(3).Y, Integer))
+        End Using
 
     End Sub
 
@@ -143,8 +146,8 @@ Public Class TabButton
         Dim DrawPen As Pen
 
         If mTabGradient Then
-            ' The gradient runs from TabColor at the top of Bounds to white at the bottom.
-            DrawBrush = New LinearGradientBrush(Me.Bounds, mTabColor, Color.White, LinearGradientMode.Vertical)
+            ' The gradient runs from TabColor at the top of the item to white at the bottom.
+            DrawBrush = New LinearGradientBrush(New Rectangle(Point.Empty, Me.Size), mTabColor, Color.White, LinearGradientMode.Vertical)
         Else
             DrawBrush = New SolidBrush(mTabColor)
         End If
@@ -155,6 +158,8 @@ Public Class TabButton
         ' DrawLines does not close the figure, so this base line joins the first and last points.
         ' It runs one pixel past the last point.
         g.DrawLine(DrawPen, New Point(mTabArea(0).X, mTabArea(0).Y), New Point(mTabArea(4).X + 1, mTabArea(4).Y))
+        DrawPen.Dispose()
+        DrawBrush.Dispose()
 
     End Sub
 
@@ -222,10 +227,10 @@ Public Class TabButton
             End If
         Else
             'active tab, check the settings before the tab is drawn
+            DrawTab(e.Graphics)
             If CloseButtonVisible Then
                 DrawCloseButton(e.Graphics)
             End If
-            DrawTab(e.Graphics)
         End If
         DrawTabText(e.Graphics)
 
@@ -234,7 +239,10 @@ Public Class TabButton
 
     Private Sub DrawTabText(ByVal g As Graphics)
 
-        g.DrawString(Text, New Font(Font.Name, Font.SizeInPoints, FontStyle.Regular, GraphicsUnit.Pixel), New SolidBrush(ForeColor), ((Me.Bounds.Left + Me.Bounds.Right) / 2) - (g.MeasureString(Text, Font).Width / 2), (Me.Height \ 2) - (g.MeasureString(Text, Font).Height / 2))
+        Using TextFont As New Font(Font.Name, Font.SizeInPoints, FontStyle.Regular, GraphicsUnit.Pixel), TextBrush As New SolidBrush(ForeColor)
+            Dim TextSize As SizeF = g.MeasureString(Text, TextFont)
+            g.DrawString(Text, TextFont, TextBrush, (Me.Width / 2) - (TextSize.Width / 2), (Me.Height \ 2) - (TextSize.Height / 2))
+        End Using
     End Sub
 
 #End Region
