@@ -107,9 +107,11 @@ Public Class Geodesic(Of T)
             Dim zangle As Double = System.Math.PI / 180 * (60 * i)
             Dim d As New Vector(System.Math.Cos(zangle), System.Math.Sin(zangle), 0)
             ' Six 60° steps about Z give 12 vertices: even slots hold v + d and odd slots hold w -
-            ' d. The sums are stored as they are.
+            ' d. The sums are normalized onto the unit sphere.
             vertices0(i * 2) = New Vertice(Of T)(v + d)
+            vertices0(i * 2).Normalize()
             vertices0(i * 2 + 1) = New Vertice(Of T)(w - d)
+            vertices0(i * 2 + 1).Normalize()
         Next
 
         ' create edges
@@ -195,13 +197,13 @@ Public Class Geodesic(Of T)
         tri0(18) = New Triangle(Of T)(edges0(11), edges0(19), edges0(20))
         tri0(19) = New Triangle(Of T)(edges0(0), edges0(18), edges0(17))
 
-        ' This overrides the constructor's PointC (EdgeBC.PointB) with EdgeBC.PointA.
+        ' This sets PointC from EdgeBC.PointB, as the constructor does.
         For Each t_ As Triangle(Of T) In tri0
             With t_
                 ' triangle.EdgeAB is the first three edges definition
                 .PointA = .EdgeAB.PointA
                 .PointB = .EdgeAB.PointB
-                .PointC = .EdgeBC.PointA
+                .PointC = .EdgeBC.PointB
             End With
         Next
 
