@@ -264,7 +264,7 @@ Public Class Triangle(Of T)
         Dim SMALL_NUM As Double = 0.00000001 'anything that avoids division overflow
 
         Dim u As Vector = EdgeAB.PointB - EdgeAB.PointA 'sides of the triangle
-        Dim v As Vector = EdgeCA.PointB - EdgeCA.PointA
+        Dim v As Vector = PointC - PointA
         ' n is used as the plane normal. Its dot products with w0 and Dir give the ray parameter.
         Dim n As Vector = u / v 'triangle vector
         Dim w0 As Vector = Origin - PointA
@@ -353,9 +353,9 @@ Public Class Triangle(Of T)
         ' this product will be divided by the sum of the three preceding numbers whose sign has been adapted
         ' to obtain a total that will be located at the left of the scale on numbers
         Dim oABC As Double = oAoBoC _
-                            + (oA * oB * (PointA * PointB)) _
-                            + (oA * oC * (PointA * PointC)) _
-                            + (oB * oC * (PointB * PointC))
+                            + (oC * (PointA * PointB)) _
+                            + (oB * (PointA * PointC)) _
+                            + (oA * (PointB * PointC))
         '——————————————————————————————————————————————
 
         ' calculate the value of c/2
