@@ -388,9 +388,9 @@ Public Class ThresholdF
                 Case Global.SybeRioCS.TristimType.Irradiance
                     m.powerData = ImageProcess.Functions.SetRegion(m.powerData, m.Measinfo.Width, ThresholdImage(m.powerArr, Me.ThresholdValue, Me.ReplacementValue, Rect), Region)
                 Case Global.SybeRioCS.TristimType.Luminance
-                    m.powerData = ImageProcess.Functions.SetRegion(m.powerData, m.Measinfo.Width, ThresholdImage(m.yArr, Me.ThresholdValue, Me.ReplacementValue, Rect), Region)
+                    m.yData = ImageProcess.Functions.SetRegion(m.yData, m.Measinfo.Width, ThresholdImage(m.yArr, Me.ThresholdValue, Me.ReplacementValue, Rect), Region)
                 Case Global.SybeRioCS.TristimType.Radiance
-                    m.powerData = ImageProcess.Functions.SetRegion(m.powerData, m.Measinfo.Width, ThresholdImage(m.yArr, Me.ThresholdValue, Me.ReplacementValue, Rect), Region)
+                    m.yData = ImageProcess.Functions.SetRegion(m.yData, m.Measinfo.Width, ThresholdImage(m.yArr, Me.ThresholdValue, Me.ReplacementValue, Rect), Region)
             End Select
         End If
         'Return a reference to the same measurement
