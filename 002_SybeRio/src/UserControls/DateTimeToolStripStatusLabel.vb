@@ -50,6 +50,19 @@ Public Class DateTimeToolStripStatusLabel
   ''' The timer has expired.
   ''' </summary>
   Private Sub Timer_Tick(ByVal state As Object)
+    Dim owner As ToolStrip = Me.Owner
+    If owner Is Nothing OrElse Not owner.IsHandleCreated OrElse owner.IsDisposed Then Return
+    Try
+      owner.BeginInvoke(New MethodInvoker(AddressOf UpdateText))
+    Catch ex As InvalidOperationException
+      ' The owner's handle went away between the check and the call.
+    End Try
+  End Sub
+
+  ''' <summary>
+  ''' Updates the text; runs on the UI thread.
+  ''' </summary>
+  Private Sub UpdateText()
     Me.Text = GetLocalDateTimeString(DefaultDateTimeFormat, Now, Nothing)
   End Sub
 
