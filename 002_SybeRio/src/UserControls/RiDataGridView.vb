@@ -43,8 +43,8 @@ Public Class RiDataGridView
             Dim shift_key_detected As Boolean = (Control.ModifierKeys = Keys.Shift) Or (Control.ModifierKeys = Keys.ShiftKey)
 
             ' Raised only when the released key is V with e.Control set, while ModifierKeys at
-            ' key-up is neither exactly Ctrl nor exactly Shift.
-            If (Not (ctrl_key_detected) AndAlso Not (shift_key_detected)) Then
+            ' key-up is exactly Ctrl and not exactly Shift.
+            If (ctrl_key_detected AndAlso Not (shift_key_detected)) Then
 
                 'check for ctrl + v after key up
                 If e.KeyValue = Keys.V AndAlso e.Control Then
