@@ -57,10 +57,7 @@ Class UserLevelSet
             mUserLevelSetTA.Fill(UserDefinitions.UserLevelSet)
         End If
 
-        ReDim UserLevelSets(0 To UserDefinitions.UserLevelSet.Count)
-        UserLevelSets(0) = New ListItem
-        UserLevelSets(0).Description = "None"
-        UserLevelSets(0).ID = 0
+        ReDim UserLevelSets(0 To UserDefinitions.UserLevelSet.Count - 1)
 
         While i < UserDefinitions.UserLevelSet.Count
             UserLevelSets(i + 0) = New ListItem
@@ -99,10 +96,10 @@ Class UserLevelSet
 
         i = 0
         For Each row As UserDefinitions.UserLevelSetRow In Rows
-            UserLevelSets(i + 0) = New ListItem
+            UserLevelSets(i + 1) = New ListItem
 
-            UserLevelSets(i + 0).Description = row.Description
-            UserLevelSets(i + 0).ID = row.UserLevelSetID
+            UserLevelSets(i + 1).Description = row.Description
+            UserLevelSets(i + 1).ID = row.UserLevelSetID
             i += 1
         Next
 
