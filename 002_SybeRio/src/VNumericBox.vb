@@ -229,8 +229,8 @@ Partial Public Class NumericCell
             ctl.Text = Nothing
         Else
             ' Format "0." plus DecimalPlaces zeros, with no group separator: 1234.5 with
-            ' DecimalPlaces 2 gives "1234.50". Uses the current culture's decimal separator.
-            ctl.Text = CType(Me.Value, Double).ToString("0." & StrDup(Me.DecimalPlaces, "0"))
+            ' DecimalPlaces 2 gives "1234.50". Uses the invariant culture's decimal separator.
+            ctl.Text = CType(Me.Value, Double).ToString("0." & StrDup(Me.DecimalPlaces, "0"), NumberFormatInfo.InvariantInfo)
         End If
 
     End Sub
@@ -487,7 +487,7 @@ Public Class NumericUpDownColumn
             ' Nothing is accepted here, unlike NumericColumn; the property setters then skip
             ' the template.
             If value IsNot Nothing AndAlso _
-                Not value.GetType().IsAssignableFrom(GetType(NumericUpDownCell)) Then
+                Not GetType(NumericUpDownCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be a NumericUpDownCell")
             End If
             MyBase.CellTemplate = value
