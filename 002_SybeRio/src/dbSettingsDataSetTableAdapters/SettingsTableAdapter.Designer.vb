@@ -295,10 +295,12 @@ Namespace dbSettingsDataSetTableAdapters
      Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
      Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Update, true)>  _
     Public Overloads Overridable Function Update(ByVal p3 As String, ByVal p4 As Date, ByVal p5 As String, ByVal p6 As String) As Integer
-      Me.Adapter.UpdateCommand.Parameters(0).Value = CType(p3,String)
-      Me.Adapter.UpdateCommand.Parameters(1).Value = CType(p4,Date)
-      Me.Adapter.UpdateCommand.Parameters(2).Value = CType(p5,String)
-      Me.Adapter.UpdateCommand.Parameters(3).Value = CType(p6,String)
+      Me.Adapter.UpdateCommand.Parameters(0).Value = CType(p5,String)
+      Me.Adapter.UpdateCommand.Parameters(1).Value = CType(p6,String)
+      Me.Adapter.UpdateCommand.Parameters(2).Value = CType(p3,String)
+      Me.Adapter.UpdateCommand.Parameters(3).Value = CType(p4,Date)
+      Me.Adapter.UpdateCommand.Parameters(4).Value = CType(p5,String)
+      Me.Adapter.UpdateCommand.Parameters(5).Value = CType(p6,String)
       Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.UpdateCommand.Connection.State
       If ((Me.Adapter.UpdateCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
             <> Global.System.Data.ConnectionState.Open) Then
