@@ -181,7 +181,7 @@ Public Class RiDouble
             End If
         End If
 
-        Me.SelectionStart = savedSelStart
+        Me.SelectionStart = Math.Max(0, savedSelStart)
         Me.SelectionLength = savedSelLength
 
     End Sub
@@ -324,10 +324,10 @@ Public Class RiDouble
         Dim i As Integer
 
         'remove any default grouping symbols ...(12,345,998.33 == 12345998.33)
-        text = text.Replace(",", "")
+        text = text.Replace(System.Globalization.NumberFormatInfo.CurrentInfo.NumberGroupSeparator, "")
         Dim negative As Boolean
         ' Scans up to the first digit or "."; a "-" found before that point marks the number
-        ' negative. Commas were already removed, whatever the culture.
+        ' negative. Group separators of the current culture were already removed.
         For i = 0 To text.Length - 1
             If (IsNumeric(text.Substring(i, 1)) Or text.Substring(i, 1) = ".") Then
                 'a number, so we start from here, and keep adding..
@@ -377,9 +377,13 @@ Public Class RiDouble
             End If
         End If
 
-        'First, convert this string to a double using standard number formatting
-        'using "system.double.parse" which takes into acount regional settings
-        v = Double.Parse(text)
+        'First, convert this string to a double using CDbl, which accepts what IsNumeric
+        'accepts and takes into acount regional settings
+        v = CDbl(text)
+
+        ' The sign is applied before ValidateValue, so a negated value is still checked against
+        ' Minimum.
+        If negative AndAlso v > 0 Then v *= -1.0#
 
         'Now, we validate the number using the defined properties to acomplish this.
         'this will take into acount minimum, maximum, decimal places, etc...
@@ -388,9 +392,6 @@ Public Class RiDouble
         'Now,  return the new formatted value
         mAllowInvalidValues = False
         updating = False
-        ' The sign is applied after ValidateValue, so a value negated here is not checked against
-        ' Minimum.
-        If negative AndAlso v > 0 Then v *= -1.0#
         Return v
 
 
