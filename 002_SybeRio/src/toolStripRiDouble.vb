@@ -235,8 +235,8 @@ Public Class ToolStripRiDouble
         End If
 
         'First, convert this string to a double using standard number formatting
-        'using "system.double.parse" which takes into acount regional settings
-        v = Double.Parse(text)
+        'using "CDbl" which takes into acount regional settings
+        v = CDbl(text)
 
         'Now, we validate the number using the defined properties to acomplish this.
         'this will take into acount minimum, maximum, decimal places, etc...
@@ -280,7 +280,7 @@ Public Class ToolStripRiDouble
         Timer1.Enabled = False
         Dim d As Double
         d = Validate(Me.Text)
-        If d <> Value Then
+        If CStr(d) <> Me.Text Then
             Value = d
         End If
 
