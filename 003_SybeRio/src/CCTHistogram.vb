@@ -82,9 +82,9 @@ Friend Class CCTHistogram
         ReDim x(CInt(mRect.Width * mRect.Height - 1))
         ' i..height0 are X columns and j..width0 are Y rows.
         i = CInt(mRectCenter.X - (mRect.Width / 2))
-        Dim height0 As Integer = CInt(mRectCenter.X + (mRect.Width / 2)) - 1
+        Dim height0 As Integer = i + CInt(mRect.Width) - 1
         j = CInt(mRectCenter.Y - (mRect.Height / 2))
-        Dim width0 As Integer = CInt(mRectCenter.Y + (mRect.Height / 2)) - 1
+        Dim width0 As Integer = j + CInt(mRect.Height) - 1
         ChangeLocationsifOutsideofMeas(mMeasurement, i, height0, j, width0)
 
         Dim iPt As Integer
