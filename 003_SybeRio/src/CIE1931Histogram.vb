@@ -88,10 +88,10 @@ Friend Class CIE1931Histogram
 
         ' i..height0 runs over X and j..width0 over Y, whatever the names say. For example, centre
         ' X 50 and width 10 give columns 45 to 54.
-        i = CInt(mRectCenter.X - (mRect.Width / 2))
-        Dim height0 As Integer = CInt(mRectCenter.X + (mRect.Width / 2)) - 1
-        j = CInt(mRectCenter.Y - (mRect.Height / 2))
-        Dim width0 As Integer = CInt(mRectCenter.Y + (mRect.Height / 2)) - 1
+        i = CInt(Math.Floor(mRectCenter.X - (mRect.Width / 2) + 0.5))
+        Dim height0 As Integer = CInt(Math.Floor(mRectCenter.X + (mRect.Width / 2) + 0.5)) - 1
+        j = CInt(Math.Floor(mRectCenter.Y - (mRect.Height / 2) + 0.5))
+        Dim width0 As Integer = CInt(Math.Floor(mRectCenter.Y + (mRect.Height / 2) + 0.5)) - 1
         ChangeLocationsifOutsideofMeas(mMeasurement, i, height0, j, width0)
         ReDim x(CInt(mRect.Width * mRect.Height - 1))
 
