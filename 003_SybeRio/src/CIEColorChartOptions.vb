@@ -83,6 +83,7 @@ Friend Class CIEColorChartOptions
     ''' The chart is left untouched.
     ''' </summary>
     Private Sub butCancel_Click(sender As System.Object, e As System.EventArgs) Handles Cancel_Button.Click
+        frmCIEChartOptions_Load(Me, System.EventArgs.Empty)
         Me.Hide()
     End Sub
 
@@ -100,6 +101,7 @@ Friend Class CIEColorChartOptions
     Private Sub ShowColorGamutMaintButton_Click(sender As System.Object, e As System.EventArgs) Handles ShowColorGamutMaintButton.Click
         Dim frmColorGamutMaint = New SybeRio.ColorGamutMaintForm
         frmColorGamutMaint.ShowDialog()
+        frmColorGamutMaint.Dispose()
 
         ' The maintenance form may change the gamuts, so the list is rebuilt from the chart.
         ' Checks changed here but not yet confirmed with OK are lost.
