@@ -234,12 +234,12 @@ Public Class PanelRegistration
                 End If
 
                 If StartY < 0 Then
-                    TmpSize = New Size(PanelRectWithGap.Width, PanelRectWithGap.Height + StartY)
+                    TmpSize = New Size(TmpSize.Width, TmpSize.Height + StartY)
                     StartY = 0
                 End If
 
                 'Crop the measuremnet to detect the panel edge
-                PanelRect = New Rectangle(New Point(StartX, StartY), PanelRectWithGap)
+                PanelRect = New Rectangle(New Point(StartX, StartY), TmpSize)
                 PanelWithGap = Measurement.CropOut(PanelRect)
 
                 'Find the panel size with gap 
