@@ -1,5 +1,7 @@
 Public Class ColorGamutMaintForm
 
+    Private saveFailed As Boolean
+
 
     Private Sub RefreshData()
         ColorGamutTableAdapter.Fill(Me.UserDefinitions.ColorGamut)
@@ -31,6 +33,7 @@ Public Class ColorGamutMaintForm
 
     Private Sub Save()
 
+        saveFailed = False
         ColorGamutComboBox.EndUpdate()
         ' Commits pending edits in the combo and grid so GetChanges below sees them.
         ColorGamutBindingSource.EndEdit()
@@ -67,6 +70,8 @@ Public Class ColorGamutMaintForm
             ' Runs only when every update succeeded, so failed rows keep their pending state.
             Me.UserDefinitions.AcceptChanges()
         Catch updateException As System.Exception
+            saveFailed = True
+            MessageBox.Show("The changes could not be saved: " & updateException.Message, "Save", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.DoEvents()
 
         Finally
@@ -80,7 +85,7 @@ Public Class ColorGamutMaintForm
 
     Private Sub SaveButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
         Save()
-        Close()
+        If Not saveFailed Then Close()
     End Sub
 
     Private Sub BindingNavigatorDeleteItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BindingNavigatorDeleteItem.Click
@@ -95,7 +100,7 @@ Public Class ColorGamutMaintForm
         Next
         currentColorGamut.Delete()
         Save()
-        RefreshData()
+        If Not saveFailed Then RefreshData()
     End Sub
 
     Private Sub BindingNavigatorAddNewItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BindingNavigatorAddNewItem.Click
@@ -106,7 +111,7 @@ Public Class ColorGamutMaintForm
         ' Saves and refills at once, then moves to the last row again because the refill resets
         ' the position.
         Save()
-        RefreshData()
+        If Not saveFailed Then RefreshData()
         Me.ColorGamutBindingSource.MoveLast()
     End Sub
 
