@@ -52,6 +52,7 @@ Public Class ColorErrorParams
 
         ma = a
         mb = b
+        mtheta = theta
 
         mBlockSize = BlockSize
     End Sub
