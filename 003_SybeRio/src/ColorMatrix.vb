@@ -11,7 +11,7 @@ Public Class ColorMatrix
 	Private mKey As String
 	Public ReadOnly Property NbrFilters() As Integer
 		Get
-			Return mMatrix.GetUpperBound(0)
+			Return mMatrix.GetUpperBound(1)
 		End Get
 	End Property
 
