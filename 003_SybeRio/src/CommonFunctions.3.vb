@@ -30,10 +30,10 @@ Partial Public Class CommonFunctions
             Else
                 ComboBox.Items.Add(ListItemArray(i))
                 If ListItemArray(i).ID = SelectedItem Then
-                    ' The array index is used as the combo index, so this matches the intended
-                    ' item only while no earlier entry was Nothing. If several IDs match, the last
+                    ' The combo index of the item just added is used, so entries that are Nothing
+                    ' do not shift it. If several IDs match, the last
                     ' one is selected.
-                    ComboBox.SelectedIndex = i
+                    ComboBox.SelectedIndex = ComboBox.Items.Count - 1
                 End If
             End If
         Next i
@@ -53,7 +53,7 @@ Partial Public Class CommonFunctions
                 ComboBox.Items.Add(ListItemArray(i))
                 If ListItemArray(i).Description = SelectedDescription Then
                     ' Same index rule as the ID overload; the description comparison is exact.
-                    ComboBox.SelectedIndex = i
+                    ComboBox.SelectedIndex = ComboBox.Items.Count - 1
                 End If
             End If
         Next i
@@ -62,8 +62,8 @@ Partial Public Class CommonFunctions
 
     Public Shared Sub LoadComboBox(ByRef ComboBox As ComboBox, ByVal ListItemArray() As ListItem, ByVal SelectedItem As Integer)
         CommonFunctions.LoadComboBoxCommonWithSelect(ComboBox, ListItemArray, SelectedItem)
-        ' On an empty list, setting index 0 throws.
-        If ComboBox.SelectedIndex = -1 Then ComboBox.SelectedIndex = 0  ' Set default if it does not exist in the current list.
+        ' On an empty list no default is set, since setting index 0 would throw.
+        If ComboBox.SelectedIndex = -1 AndAlso ComboBox.Items.Count > 0 Then ComboBox.SelectedIndex = 0  ' Set default if it does not exist in the current list.
 
     End Sub
 
@@ -116,7 +116,7 @@ Partial Public Class CommonFunctions
             Else
                 ToolStripComboBox.Items.Add(ListItemArray(i))
                 If ListItemArray(i).ID = SelectedItem Then
-                    ToolStripComboBox.SelectedIndex = i
+                    ToolStripComboBox.SelectedIndex = ToolStripComboBox.Items.Count - 1
                 End If
             End If
         Next i
