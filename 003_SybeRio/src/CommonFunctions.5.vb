@@ -29,17 +29,24 @@ Partial Public Class CommonFunctions
                 Runtime.Remoting.RemotingConfiguration.RegisterWellKnownClientType(GetType(RiOleDbEngine.OleDbManager), "ipc://MelroLia/RiDbService")
             End If
 
+            ' Set once the status is read, so the service exists and only its start can fail.
+            Dim ServiceFound As Boolean = False
             Try
                 ' Ensure that required services are running.
                 Dim ServiceController As New ServiceController("Radiant Database Service")
-                ' Start only requests the start and does not wait for Running, so the first call
-                ' can reach a service that is still starting.
-                If ServiceController.Status <> ServiceProcess.ServiceControllerStatus.Running Then ServiceController.Start()
+                ' Start only requests the start, so wait for Running before the first call
+                ' reaches the service.
+                If ServiceController.Status <> ServiceProcess.ServiceControllerStatus.Running Then
+                    ServiceFound = True
+                    ServiceController.Start()
+                    ServiceController.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                End If
                 ServiceController.Dispose()
             Catch ex As Exception
-                ' Any failure, including lack of rights to start the service, is reported with
-                ' this one message and the original exception is dropped.
-                Throw New Exception("Could not find Radiant Database Service.")
+                ' A missing service and one that fails to start, e.g. for lack of rights, get
+                ' their own message; the original exception is kept as the inner exception.
+                If ServiceFound Then Throw New Exception("Could not start Radiant Database Service.", ex)
+                Throw New Exception("Could not find Radiant Database Service.", ex)
             End Try
             ' The flag is set only after the service check succeeds, so a failed attempt is
             ' retried on the next call.
@@ -218,10 +225,10 @@ Partial Public Class CommonFunctions
     Public Shared Function CheckIfFileIsInProgramFiles(ByVal filePath As String) As Boolean
         Dim programFiles As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
         Dim programFiles86 As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86)
-        ' AndAlso binds tighter than OrElse, giving two separate folder tests. Contains is a
-        ' case-sensitive substring test, not a path-prefix check.
-        If (Not String.IsNullOrEmpty(programFiles)) AndAlso (filePath.Contains(programFiles)) _
-        OrElse (Not String.IsNullOrEmpty(programFiles86)) AndAlso (filePath.Contains(programFiles86)) Then
+        ' AndAlso binds tighter than OrElse, giving two separate folder tests. IndexOf is a
+        ' case-insensitive substring test, not a path-prefix check.
+        If (Not String.IsNullOrEmpty(programFiles)) AndAlso (filePath.IndexOf(programFiles, StringComparison.OrdinalIgnoreCase) >= 0) _
+        OrElse (Not String.IsNullOrEmpty(programFiles86)) AndAlso (filePath.IndexOf(programFiles86, StringComparison.OrdinalIgnoreCase) >= 0) Then
             Return True
         End If
         Return False
@@ -441,6 +448,9 @@ Partial Public Class CommonFunctions
         While azimuthDeg < azimuthRangeBeginDeg
             azimuthDeg = azimuthDeg + 360
         End While
+        While azimuthDeg - 360 >= azimuthRangeBeginDeg
+            azimuthDeg = azimuthDeg - 360
+        End While
 
         If inclinationDeg >= inclinationRangeBeginDeg And inclinationDeg <= inclinationRangeEndDeg _
             And azimuthDeg >= azimuthRangeBeginDeg And azimuthDeg <= azimuthRangeEndDeg Then
@@ -459,6 +469,9 @@ Partial Public Class CommonFunctions
         End While
         While azimuthRad < azimuthRangeBeginRad
             azimuthRad = azimuthRad + 2 * Math.PI
+        End While
+        While azimuthRad - 2 * Math.PI >= azimuthRangeBeginRad
+            azimuthRad = azimuthRad - 2 * Math.PI
         End While
 
         If inclinationRad >= inclinationRangeBeginRad And inclinationRad <= inclinationRangeEndRad _
@@ -481,17 +494,18 @@ Partial Public Class CommonFunctions
         ' result is infinite. Points (0,1), (1,0), (0,-1) give m0 = -1, m1 = 1, centre (0,0) and
         ' radius 1.
         Dim m1 As Double = (point3.Y - point2.Y) / (point3.X - point2.X)
+        Dim d As Double = 2 * (point1.X * (point2.Y - point3.Y) + point2.X * (point3.Y - point1.Y) + point3.X * (point1.Y - point2.Y))
 
         ' Points on one line do not define a circle
-        If m0 = m1 Then
+        If m0 = m1 OrElse d = 0 Then
             Return Double.PositiveInfinity
         Else
 
             ' Calculate the value of Xc
-            xc = (m0 * m1 * (point1.Y - point3.Y) + m1 * (point1.X + point2.X) - m0 * (point2.X + point3.X)) / (2 * (m1 - m0))
+            xc = ((point1.X ^ 2 + point1.Y ^ 2) * (point2.Y - point3.Y) + (point2.X ^ 2 + point2.Y ^ 2) * (point3.Y - point1.Y) + (point3.X ^ 2 + point3.Y ^ 2) * (point1.Y - point2.Y)) / d
 
             ' Calculate the value of Yc
-            yc = -1 / m0 * (xc - (point1.X + point2.X) / 2) + (point1.Y + point2.Y) / 2
+            yc = ((point1.X ^ 2 + point1.Y ^ 2) * (point3.X - point2.X) + (point2.X ^ 2 + point2.Y ^ 2) * (point1.X - point3.X) + (point3.X ^ 2 + point3.Y ^ 2) * (point2.X - point1.X)) / d
 
             ' Calculate the radius
             Return Math.Sqrt((point2.X - xc) ^ 2 + (point2.Y - yc) ^ 2)
