@@ -64,6 +64,8 @@ Public Class CommonFunctions
             MessageBox.Show(My.Resources.CompactRepairSuccess & vbNewLine & sFileName, My.Resources.CompactRepairDatabase)
         Catch ex As Exception
             MessageBox.Show(My.Resources.CompactRepairError & vbNewLine & ex.Message & vbNewLine & vbNewLine & My.Resources.CompactRepairDatabase)
+        Finally
+            ce.Dispose()
         End Try
 
     End Sub
@@ -464,10 +466,10 @@ Public Class CommonFunctions
                 ' csv data being pasted
 
                 If allowAddCols Then
-                    If values.GetUpperBound(0) > grid.ColumnCount - topLeft.ColumnIndex Then
-                        grid.Rows.Add(values.GetUpperBound(0) - (grid.ColumnCount - topLeft.ColumnIndex))
+                    Do While values.GetUpperBound(0) >= grid.ColumnCount - topLeft.ColumnIndex
+                        grid.Columns.Add("", "")
 
-                    End If
+                    Loop
                 End If
 
                 ' store value in appropriate cell

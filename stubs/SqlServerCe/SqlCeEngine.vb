@@ -8,6 +8,7 @@ Namespace System.Data.SqlServerCe
     End Enum
 
     Public NotInheritable Class SqlCeEngine
+        Implements IDisposable
         Private mLocalConnectionString As String = ""
 
         Public Sub New()
@@ -36,6 +37,10 @@ Namespace System.Data.SqlServerCe
         ''' <summary>Writes the database anew from the rows SQLite can read.</summary>
         Public Sub Repair(ByVal connectionString As String, ByVal options As RepairOption)
             Rewrite(connectionString)
+        End Sub
+
+        ''' <summary>Holds no connection between calls, so there is nothing to release.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
 
         Public Sub Compact(ByVal connectionString As String)
