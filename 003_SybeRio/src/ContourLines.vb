@@ -219,7 +219,7 @@ Public Class ContourLines
         End If
 
         If Not (tmpDirection_ = Direction.Right Or (Backgnd(tmpX, tmpY) And CByte(2)) <> 0) Then
-            If (mLevel < mDataArray(tmpX, tmpY) Xor mLevel < mDataArray(tmpX, tmpY + 1)) And tmpX > 0 Then
+            If mLevel < mDataArray(tmpX, tmpY) Xor mLevel < mDataArray(tmpX, tmpY + 1) Then
                 tmpDirection_ = Direction.Left
                 AddLineSegment(3)
                 If tmpX < 0 Or tmpY < 0 Or tmpX >= mDataArray.GetUpperBound(0) Or tmpY >= mDataArray.GetUpperBound(1) Then Exit Sub
@@ -229,7 +229,7 @@ Public Class ContourLines
         ' The bottom edge lies at y + 1. Moving Down shifts the cell reference onto it before
         ' recursing.
         If Not (tmpDirection_ = Direction.Up Or (Backgnd(tmpX, tmpY + 1) And CByte(1)) <> 0) Then
-            If (mLevel < mDataArray(tmpX, tmpY + 1) Xor mLevel < mDataArray(tmpX + 1, tmpY + 1)) And tmpY < mDataArray.GetUpperBound(1) - 1 Then
+            If mLevel < mDataArray(tmpX, tmpY + 1) Xor mLevel < mDataArray(tmpX + 1, tmpY + 1) Then
                 tmpDirection_ = Direction.Down
                 tmpY = tmpY + 1
                 AddLineSegment(1)
@@ -238,7 +238,7 @@ Public Class ContourLines
         End If
 
         ' The right edge is the vertical edge at x + 1.
-        If (tmpDirection_ = Direction.Left Or (Backgnd(tmpX + 1, tmpY) And CByte(2)) = 0) And tmpY < mDataArray.GetUpperBound(1) - 1 Then
+        If Not (tmpDirection_ = Direction.Left Or (Backgnd(tmpX + 1, tmpY) And CByte(2)) <> 0) And tmpY < mDataArray.GetUpperBound(1) - 1 Then
             If mLevel < mDataArray(tmpX + 1, tmpY) Xor mLevel < mDataArray(tmpX + 1, tmpY + 1) Then
                 tmpDirection_ = Direction.Right
                 tmpX = tmpX + 1
