@@ -351,16 +351,18 @@ Public Class FileBrowserUITypeEditor
             ' FileBrowserFilterAttribute.
             dialog.Filter = "All files (*.*)|*.*"
             ' The current value preselects the file name shown in the dialog.
-            dialog.FileName = value.ToString
+            dialog.FileName = If(value Is Nothing, String.Empty, value.ToString)
             Dim att As Attribute = context.PropertyDescriptor.Attributes(GetType(FileBrowserFilterAttribute))
             If Not (att Is Nothing) Then
                 dialog.Filter = CType(att, FileBrowserFilterAttribute).Filter
             End If
             If dialog.ShowDialog.Equals(DialogResult.OK) Then
                 value = dialog.FileName
+                dialog.Dispose()
                 Return value
             End If
             ' Cancelling returns the incoming value, so the property keeps its previous path.
+            dialog.Dispose()
             Return value
         Else
             Return MyBase.EditValue(context, provider, value)
