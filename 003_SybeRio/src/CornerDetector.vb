@@ -82,6 +82,7 @@ Public Class CornerDetector
         ' minimum to maximum.
         Dim bmp32 As Bitmap = m.CreateBitmapFalseColor(False, False, False, MeasurementBase.FalseColorOptions.MinToMax, 0, 0, 0, 0, QuantityEnum.Luminance, False, Nothing)
         Dim corners() As Point = mSusanCornersDetector.ProcessImage(bmp32)
+        bmp32.Dispose()
 
         Dim corners2 As New List(Of PointF)
         For i As Integer = 0 To corners.GetUpperBound(0)
@@ -94,9 +95,10 @@ Public Class CornerDetector
             If corners2.Count > 1 Then
                 Dim distance As Double
                 For i As Integer = 0 To corners2.Count - 1
+                    If corners2(i) = Nothing Then Continue For
                     Dim p1 As PointF
-                    ' Distances below are measured from p1, the position corners2(i) had before
-                    ' this run over j.
+                    ' Distances below are measured from p1, the current position of corners2(i)
+                    ' during this run over j.
                     p1 = corners2(i)
                     For j As Integer = 0 To corners2.Count - 1
                         If i = j Then Continue For
@@ -114,6 +116,7 @@ Public Class CornerDetector
                         If distance <= mMergeDistance Then
                             'merge
                             corners2(i) = New PointF(CSng((p1.X + p2.X) / 2), CSng((p1.Y + p2.Y) / 2))
+                            p1 = corners2(i)
                             corners2(j) = Nothing
                         End If
                     Next
@@ -196,8 +199,8 @@ Public Class PointComparer
     End Sub
 
     ''' <summary>
-    ''' Both arguments must be boxed Point values. The Boolean result converts to -1 when the first
-    ''' value is smaller and to 0 otherwise.
+    ''' Both arguments must be boxed Point values. The result is negative, zero or positive when the
+    ''' first value is smaller, equal or larger.
     ''' </summary>
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
         Dim Point1 As Point = CType(x, Point)
@@ -205,9 +208,9 @@ Public Class PointComparer
 
         Select Case mCompareMethod
             Case PointCompareMethod.x
-                Return (Point1.X < Point2.X)
+                Return Point1.X.CompareTo(Point2.X)
             Case PointCompareMethod.y
-                Return (Point1.Y < Point2.Y)
+                Return Point1.Y.CompareTo(Point2.Y)
         End Select
     End Function
 End Class
@@ -234,9 +237,9 @@ Public Class PointFComparer
 
         Select Case mCompareMethod
             Case PointCompareMethod.x
-                Return (Point1.X < Point2.X)
+                Return Point1.X.CompareTo(Point2.X)
             Case PointCompareMethod.y
-                Return (Point1.Y < Point2.Y)
+                Return Point1.Y.CompareTo(Point2.Y)
         End Select
     End Function
 
