@@ -362,7 +362,7 @@ ErrMsg:
         'From: Numerical Recipes, Using VB, V3
 
         Dim d As Double, ff As Double, sum As Double
-        Dim indx(6) As Short
+        Dim indx(7) As Short
         Dim ja(7, 7) As Double
         Dim b(7) As Double
         Dim j, k, imj, mm As Short
@@ -371,7 +371,7 @@ ErrMsg:
 
         ReDim C(np)
         ' np must cover the window, which keeps (np - k) Mod np below non-negative.
-        If ((np < nl + nr + 1) Or (nl < 0) Or (nr < 0) Or (ld > m) Or (m > 6)) Then
+        If ((np < nl + nr + 1) Or (nl < 0) Or (nr < 0) Or (ld > m) Or (m > 6) Or (nl + nr < m)) Then
             MsgBox("Bad arguments in savgol.")
             savgol = -2
             Exit Function
@@ -403,7 +403,7 @@ ErrMsg:
             Next mm
         Next k
 
-        Call ludcmp(ja, m + 1, 7, indx, d)
+        If ludcmp(ja, m + 1, 7, indx, d) <> 0 Then GoTo er2
 
         For j = 1 To m + 1
             b(j) = 0.0
@@ -412,7 +412,7 @@ ErrMsg:
         ' Solving with unit vector e(ld+1) yields column ld+1 of the inverse normal matrix.
         b(ld + 1) = 1.0
 
-        Call lubksb(ja, m + 1, 7, indx, b)
+        If lubksb(ja, m + 1, 7, indx, b) <> 0 Then GoTo er2
 
         For ff = 1 To np
             C(ff) = 0.0
@@ -764,7 +764,7 @@ er2:
         'code to avoid zero spline evaluations; applies to both x = xa(1) and 
         ' x = xa(n); other x values are covered by the last case.
 
-        If (X = xa(1)) Then
+        If (X <= xa(1)) Then
             klo = 1 : khi = 2
         ElseIf (X = xa(N)) Then
             ' X = xa(N) would also leave klo = N, so the last real segment is used instead.
