@@ -52,7 +52,7 @@ Public Class DBSettings
         Dim rows As dbSettingsDataSet.SettingsRow()
         rows = CType(ds.Settings.Select("Category='" + category + "' and Setting='" + setting + "'"), dbSettingsDataSet.SettingsRow())
         If rows IsNot Nothing AndAlso (rows.Length > 0) Then
-            Return CommonFunctions.dbCSng(rows(0).Value)
+            Return CommonFunctions.dbCDbl(rows(0).Value)
         End If
 
         Return [default]
