@@ -64,9 +64,9 @@ Implements IDataExport
     '''</example></remarks>
     Public Sub Close() Implements IDataExport.Close
 
-        ' Copies everything added since construction. With no AddLine call sText is still Nothing
-        ' and Clipboard.SetText throws ArgumentNullException. Clipboard calls need an STA thread.
-        Clipboard.SetText(sText)
+        ' Copies everything added since Open. With no AddLine call there is nothing to copy and the
+        ' clipboard stays cleared. Clipboard calls need an STA thread.
+        If Not String.IsNullOrEmpty(sText) Then Clipboard.SetText(sText)
 
     End Sub
 
@@ -89,9 +89,10 @@ Implements IDataExport
     ''' </remarks>
     Public Sub Open() Implements IDataExport.Open
 
-        ' Clears the clipboard at once, before any text is collected. sText is not reset here, so
-        ' a second Open/Close cycle on the same object copies the earlier lines again.
+        ' Clears the clipboard at once, before any text is collected, and resets sText so that
+        ' each Open/Close cycle on the same object copies only its own lines.
         Clipboard.Clear()
+        sText = Nothing
 
 
     End Sub
