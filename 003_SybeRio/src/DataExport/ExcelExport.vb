@@ -28,8 +28,8 @@ Public Class ExcelExport
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
             If disposing Then
-                ' Dispose runs Close, which needs a workbook from Open.
-                Me.Close()
+                ' Dispose runs Close only while a workbook from Open is still held.
+                If mExcelBookObj IsNot Nothing Then Me.Close()
             End If
         End If
         Me.disposedValue = True
@@ -80,11 +80,12 @@ Public Class ExcelExport
 
     Public Sub Close() Implements IDataExport.Close
         mExcelSheetObj = Nothing
-        ' Close(False) discards unsaved changes, so Save must run first. Unlike ExcelExport12, the
-        ' Excel application gets no Quit call here.
+        ' Close(False) discards unsaved changes, so Save must run first. The Excel application is
+        ' then told to quit.
         mExcelBookObj.Close(False)
         mExcelBookObj = Nothing
         mExcelBooksObj = Nothing
+        mExcelAppObj.Quit()
         mExcelAppObj = Nothing
         ' The first collection finalizes the released interop wrappers, which drops their COM
         ' references. Waiting and collecting again reclaims what those finalizers freed.
@@ -161,12 +162,13 @@ Public Class ExcelExport
         'might be more difficult in future version of excel but lets try it
         mExcelAppObj.DisplayAlerts = False
 
-        ' With alerts off, SaveAs overwrites an existing file without asking. Any save failure is
-        ' swallowed, so alerts are switched back on and the caller gets no error.
+        ' With alerts off, SaveAs overwrites an existing file without asking. On a save failure,
+        ' alerts are switched back on and the error is passed to the caller.
         Try
             mExcelBookObj.SaveAs(mFilename, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Ri.Excel9.Interop.XlSaveAsAccessMode.xlNoChange, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value)
         Catch ex As Exception
-
+            mExcelAppObj.DisplayAlerts = True
+            Throw
         End Try
 
         mExcelAppObj.DisplayAlerts = True
