@@ -55,6 +55,7 @@ Implements IDataExport
 
     Public Sub Open(ByVal filename As String) Implements IDataExport.Open
         ' Each Open starts its own Excel instance, so close the previous one first.
+        If mExcelAppObj IsNot Nothing Then Me.Close()
         mExcelAppObj = New Excel.Application
         mExcelBooksObj = mExcelAppObj.Workbooks
         If My.Computer.FileSystem.FileExists(filename) Then
@@ -73,7 +74,7 @@ Implements IDataExport
     Public Sub Close() Implements IDataExport.Close
         ' Quit ends the Excel application. Call Save first, since with alerts on Excel may stop to
         ' ask about unsaved work.
-        mExcelAppObj.Quit()
+        If mExcelAppObj IsNot Nothing Then mExcelAppObj.Quit()
         mExcelSheetObj = Nothing
         mExcelBookObj = Nothing
         mExcelBooksObj = Nothing
@@ -206,7 +207,7 @@ Implements IDataExport
                 Else
                     sourceWorkbook = mExcelBooksObj.Open(sourceWorkbookName, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, _
                                                 Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, _
-                                                Reflection.Missing.Value, Reflection.Missing.Value)
+                                                Reflection.Missing.Value)
                 End If
             Else
                 sourceWorkbook = mExcelBookObj
