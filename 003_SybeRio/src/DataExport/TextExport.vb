@@ -20,8 +20,9 @@ Implements IDataExport
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
-            ' Dispose does not close mSW, so the file stays open until Close or Save.
+            ' Dispose closes mSW if it is still open.
             If disposing Then
+                If mSW IsNot Nothing Then mSW.Close()
             End If
         End If
         Me.disposedValue = True
