@@ -39,26 +39,28 @@ Namespace DatabaseUpdate
         End Sub
 
         Private Shared Sub UpdateVersion(version As Integer, connection As SqlCeConnection)
-            Dim command As SqlCeCommand = connection.CreateCommand()
-            command.CommandText = "ALTER TABLE DatabaseInfo ALTER COLUMN DatabaseVer SET DEFAULT " & version.ToString()
-            command.ExecuteNonQuery()
-            command.CommandText = "UPDATE DatabaseInfo SET DatabaseVer = " & version.ToString()
-            command.ExecuteNonQuery()
+            Using command As SqlCeCommand = connection.CreateCommand()
+                command.CommandText = "ALTER TABLE DatabaseInfo ALTER COLUMN DatabaseVer SET DEFAULT " & version.ToString()
+                command.ExecuteNonQuery()
+                command.CommandText = "UPDATE DatabaseInfo SET DatabaseVer = " & version.ToString()
+                command.ExecuteNonQuery()
+            End Using
         End Sub
 
         Private Shared Function CheckDatabaseStatus(connection As SqlCeConnection, ByRef version As Integer) As DatabaseStatus
             Dim dbVer As Integer = 0
-            Dim cmd As SqlCeCommand = connection.CreateCommand()
-            cmd.CommandText = "SELECT column_default FROM information_schema.columns WHERE TABLE_NAME = 'DatabaseInfo' AND COLUMN_NAME = 'DatabaseVer' "
-            Try
-                Dim defaultvalue As String = CStr(cmd.ExecuteScalar())
-                defaultvalue = defaultvalue.Replace("(", "")
-                defaultvalue = defaultvalue.Replace(")", "")
-                dbVer = Convert.ToInt32(defaultvalue)
-            Catch e As Exception
-                version = 0
-                Return DatabaseStatus.NeedsUpdate
-            End Try
+            Using cmd As SqlCeCommand = connection.CreateCommand()
+                cmd.CommandText = "SELECT column_default FROM information_schema.columns WHERE TABLE_NAME = 'DatabaseInfo' AND COLUMN_NAME = 'DatabaseVer' "
+                Try
+                    Dim defaultvalue As String = CStr(cmd.ExecuteScalar())
+                    defaultvalue = defaultvalue.Replace("(", "")
+                    defaultvalue = defaultvalue.Replace(")", "")
+                    dbVer = Convert.ToInt32(defaultvalue)
+                Catch e As Exception
+                    version = 0
+                    Return DatabaseStatus.NeedsUpdate
+                End Try
+            End Using
             version = dbVer
             If dbVer <> 0 Then
                 If dbVer < SYSTEM_DBVERSION Then
