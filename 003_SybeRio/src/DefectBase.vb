@@ -205,8 +205,8 @@ Partial Public MustInherit Class DefectBase
         ' This pixel definition uses the lower left of pixel 0,0 as its origin
         ' shift to the center of the pixel then scale for the zoom factor
         Return New Point With {
-            .X = Math.Round(scale.X * (measurementPixel.X + 4.5 + viewRect.X)),
-            .Y = Math.Round(scale.Y * (measurementPixel.Y - 4.5 + viewRect.Y))
+            .X = Math.Round(scale.X * (measurementPixel.X + 0.5 + viewRect.X)),
+            .Y = Math.Round(scale.Y * (measurementPixel.Y - 0.5 + viewRect.Y))
         }
     End Function
 
