@@ -99,8 +99,10 @@ Friend Class EditEllipseDialog
         RegionUnitLabel2.Text = UOM.GetDistanceUOMLabel(EllipseRegion.GeometryDistanceUnit, PhotoTerm, True, True)
         If EllipseRegion.GeometryDistanceScale = DistanceScaleType.Physical Then
             RegionUnitLabel.Visible = True
+            RegionUnitLabel2.Visible = True
         Else
             RegionUnitLabel.Visible = False
+            RegionUnitLabel2.Visible = False
 
         End If
     End Sub
