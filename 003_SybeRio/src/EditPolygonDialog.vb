@@ -83,7 +83,10 @@ Friend Class EditPolygonDialog
         ' Loading stays True until Load finishes, so filling and presetting this combo box does
         ' not trigger a scale conversion.
         If Not Loading Then
+            PolygonRegion.Location = New PointF(CSng(Me.XLocationRiDouble.Value), CSng(Me.YLocationRiDouble.Value))
             PolygonRegion.ChangeLocationDistanceScaleType(CommonFunctions.GetListItemIDfromComboBox(Me.DistanceScaleTypeComboBox), mMeasurement)
+            Me.XLocationRiDouble.Value = PolygonRegion.Location.X
+            Me.YLocationRiDouble.Value = PolygonRegion.Location.Y
             LoadLocation()
         End If
 
