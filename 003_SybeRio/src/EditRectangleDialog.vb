@@ -86,6 +86,8 @@ Friend Class EditRectangleDialog
         If Loading = False Then
             ' This converts the region itself right away, and the controls are then reloaded from
             ' it.
+            RectangleRegion.CenterLocationX = XLocationRiDouble.Value
+            RectangleRegion.CenterLocationY = YLocationRiDouble.Value
             RectangleRegion.ChangeLocationDistanceScaleType(CommonFunctions.GetListItemIDfromComboBox(DistanceScaleTypeComboBox), mMeasurement)
             LoadLocation()
         End If
@@ -94,6 +96,8 @@ Friend Class EditRectangleDialog
 
     Private Sub GeometryDistanceScaleTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeometryDistanceScaleTypeComboBox.SelectedIndexChanged
         If Loading = False Then
+            RectangleRegion.Width = WidthRiDouble.Value
+            RectangleRegion.Height = HeightRiDouble.Value
             RectangleRegion.ChangeGeometryDistanceScaleType(CommonFunctions.GetListItemIDfromComboBox(GeometryDistanceScaleTypeComboBox), mMeasurement)
             LoadGeometry()
         End If
