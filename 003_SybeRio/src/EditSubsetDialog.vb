@@ -17,7 +17,8 @@ Public Class EditSubsetDialog
             poiL.Add(CType(poiObjO, POI))
         Next
         geometry.POIlist = poiL
-        geometry.groupType = CType(cmbSubsetType.SelectedItem, Tuple(Of String, SubsetType)).Item2
+        Dim selectedType As Tuple(Of String, SubsetType) = TryCast(cmbSubsetType.SelectedItem, Tuple(Of String, SubsetType))
+        If selectedType IsNot Nothing Then geometry.groupType = selectedType.Item2
         geometry.showLabels = chkShowLabels.Checked
 
         SavePOIDependency()
