@@ -50,7 +50,9 @@ Public Class FourierTransform
                 Me.mData = Fourier.ForwardFFT(ImgArr, w, h)
                 Me.mIsComplete = True
             Catch ex As Exception
+                Me.mData = Nothing
                 Me.mIsComplete = True
+                Throw
             End Try
         End If
     End Sub
@@ -127,7 +129,9 @@ Public Class InverseFourierTransform
 
                 Me.mIsComplete = True
             Catch ex As Exception
+                Me.mImgArr = Nothing
                 Me.mIsComplete = True
+                Throw
             End Try
         End If
     End Sub
