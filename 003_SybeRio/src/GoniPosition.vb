@@ -96,7 +96,7 @@ Public Class GoniPosition
     Public Function Clone() As GoniPosition
         ' The clone is a plain GoniPosition built through the vector constructor. It is normalized
         ' again and keeps none of a subclass's angle fields.
-        Dim Pos As New GoniPosition(mDirection)
+        Dim Pos As New GoniPosition(mDirection.Clone)
         Return Pos
     End Function
 
@@ -283,7 +283,7 @@ Public Class PointTypeA
         Dim Pos As New PointTypeA()
         Pos.mHorizAngleDeg = mHorizAngleDeg
         Pos.mVertAngleDeg = mVertAngleDeg
-        Pos.mDirection = mDirection
+        Pos.mDirection = mDirection.Clone
         Return Pos
     End Function
 
@@ -614,7 +614,7 @@ Public Class PointTypeC
             Gamma = (.PixelToAngle(New Point(Col, Row))).X * 0.017453292F
 
             ' handle center pixel special case
-            If Gamma = 0.0# Then Return 0.0#
+            If Gamma = 0.0# Then Return 2.0# * (m.ScaleFactorCol * 0.017453292F) * Math.Sin((m.ScaleFactorCol * 0.017453292F) / 2.0#)
             ' calculate the angle in radians of a single pixel
             PhiRad = m.ScaleFactorCol * 0.017453292F
 
