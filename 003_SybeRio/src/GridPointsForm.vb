@@ -350,9 +350,9 @@ Partial Public Class GridPointsForm
             ' Pulls the start bound in by half a point, so the first centre lies at least half a
             ' point inside.
             BaseY = -ROIHeight + mSpecifiedRectangle.Location.Y + SizeHeight / 2.0F
-            ROIy = mMeasurement.NbrRows - (ROIHeight - mSpecifiedRectangle.Location.Y) - (SizeHeight / 2.0F)
+            ROIy = mSpecifiedRectangle.Height - (ROIHeight - mSpecifiedRectangle.Location.Y) - (SizeHeight / 2.0F)
             BaseX = -ROIWidth + mSpecifiedRectangle.Location.X + SizeWidth / 2.0F
-            ROIX = mMeasurement.NbrCols - (ROIWidth - mSpecifiedRectangle.Location.X) - (SizeWidth / 2.0F)
+            ROIX = mSpecifiedRectangle.Width - (ROIWidth - mSpecifiedRectangle.Location.X) - (SizeWidth / 2.0F)
         End If
 
         Dim Offset As Single
@@ -379,17 +379,17 @@ Partial Public Class GridPointsForm
                 NewGeom.CenterLocationX = CType(col * SizeInPixels.Width, Single) + ROIWidth
                 NewGeom.CenterLocationY = CType(row * SizeInPixels.Height, Single) + ROIHeight
 
-                ' Pushes each point back so its extent lies between 0 and the rectangle's width
-                ' and height. A point 10 wide centred at 2 moves to 5. Clamped points can land on
+                ' Pushes each point back so its extent lies within the rectangle's edges. A point
+                ' 10 wide centred 2 inside the left edge moves to 5 inside. Clamped points can land on
                 ' top of neighbours.
                 If Inwards Then
-                    Offset = -(NewGeom.CenterLocationX - SizeWidth / 2.0F)                    'move left beyond left edge - neg value
+                    Offset = mSpecifiedRectangle.Location.X - (NewGeom.CenterLocationX - SizeWidth / 2.0F)                    'move left beyond left edge - neg value
                     If (Offset > 0) Then NewGeom.CenterLocationX += Offset
-                    Offset = mSpecifiedRectangle.Width - (NewGeom.CenterLocationX + SizeWidth / 2.0F)
+                    Offset = mSpecifiedRectangle.Location.X + mSpecifiedRectangle.Width - (NewGeom.CenterLocationX + SizeWidth / 2.0F)
                     If (Offset < 0) Then NewGeom.CenterLocationX += Offset
-                    Offset = -(NewGeom.CenterLocationY - SizeHeight / 2.0F)                   'move up beyond top edge - neg value
+                    Offset = mSpecifiedRectangle.Location.Y - (NewGeom.CenterLocationY - SizeHeight / 2.0F)                   'move up beyond top edge - neg value
                     If (Offset > 0) Then NewGeom.CenterLocationY += Offset
-                    Offset = mSpecifiedRectangle.Height - (NewGeom.CenterLocationY + SizeHeight / 2.0F)
+                    Offset = mSpecifiedRectangle.Location.Y + mSpecifiedRectangle.Height - (NewGeom.CenterLocationY + SizeHeight / 2.0F)
                     If (Offset < 0) Then NewGeom.CenterLocationY += Offset
                 End If
                 ' Must follow the Inwards clamping, which works in pixels.
