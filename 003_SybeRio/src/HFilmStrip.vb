@@ -33,10 +33,12 @@ Public Class HFilmStrip
     ' 132.
     newPictureBox.Width = newPictureBox.Height / image.Height * image.Width
 
+    Dim scrollOffset As Integer = 0
     If SplitContainer1.Panel1.Controls.Count > 0 AndAlso TypeOf (SplitContainer1.Panel1.Controls(SplitContainer1.Panel1.Controls.Count - 1)) Is FilmStripPictureBox Then
       'Now figure out where the last image ends and then set the next boxes location to something sensible.
       Dim lastLabel As PictureBox = SplitContainer1.Panel1.Controls(SplitContainer1.Panel1.Controls.Count - 1)
-      newPictureBox.Location = New Point(lastLabel.Left + lastLabel.Width + 10, 0)
+      scrollOffset = lastLabel.Left - mOriginalLocations(mOriginalLocations.Count - 1).X
+      newPictureBox.Location = New Point(mOriginalLocations(mOriginalLocations.Count - 1).X + lastLabel.Width + 10, 0)
     Else
       newPictureBox.Location = New Point(0, 0)
       ' Set only for the first picture: the count of frame labels ahead of it.
@@ -61,6 +63,9 @@ Public Class HFilmStrip
     ' The scrollbar range is in pixels, up to the right edge of the last picture.
     HScrollBar1.Maximum = newPictureBox.Left + newPictureBox.Width
 
+    newPictureBox.Left += scrollOffset
+    newLabel.Left = newPictureBox.Left
+
     SplitContainer1.Panel1.Controls.Add(newPictureBox)
     SplitContainer1.Panel2.Controls.Add(newLabel)
 
@@ -81,12 +86,15 @@ Public Class HFilmStrip
       Dim p As Control = SplitContainer1.Panel1.Controls(SplitContainer1.Panel1.Controls.Count - 1)
       If TypeOf p Is FilmStripPictureBox Then
         SplitContainer1.Panel1.Controls.Remove(p)
+        p.Dispose()
       Else
         Exit Do
       End If
     Loop
     mOriginalLocations.Clear()
-    SplitContainer1.Panel2.Controls.Clear()
+    Do While SplitContainer1.Panel2.Controls.Count <> 0
+      SplitContainer1.Panel2.Controls(0).Dispose()
+    Loop
     ' Zero is below mFirstIndex once a picture has been added, so the next selection won't try to
     ' restore a removed caption.
     mSelectedIndex = 0
@@ -133,6 +141,7 @@ Public Class HFilmStrip
 
     ' The lower bound keeps the frame labels from being selected.
     If Index < mFirstIndex OrElse Index > SplitContainer1.Panel1.Controls.Count - 1 Then Return
+    If Not TypeOf SplitContainer1.Panel1.Controls(Index) Is FilmStripPictureBox Then Return
 
     Dim selected As FilmStripPictureBox = SplitContainer1.Panel1.Controls(Index)
 
@@ -144,7 +153,7 @@ Public Class HFilmStrip
 
       ScrollLeft(selected.Index)
 
-    ElseIf selected.Right > Right Then
+    ElseIf selected.Right > SplitContainer1.Panel1.Width Then
 
       ScrollRight(selected.Index)
 
@@ -206,9 +215,9 @@ Public Class HFilmStrip
 
     Dim pic As FilmStripPictureBox = SplitContainer1.Panel1.Controls(Index)
     For i As Integer = SplitContainer1.Panel1.Controls.Count - 1 To mFirstIndex Step -1
-      ' Puts the right edge of the picture at Index at Right.
-      SplitContainer1.Panel1.Controls(i).Left = mOriginalLocations(i - mFirstIndex).X - mOriginalLocations(Index - mFirstIndex).X + Right - pic.Width
-      SplitContainer1.Panel2.Controls(i - mFirstIndex).Left = mOriginalLocations(i - mFirstIndex).X - mOriginalLocations(Index - mFirstIndex).X + Right - pic.Width
+      ' Puts the right edge of the picture at Index at the right edge of the panel.
+      SplitContainer1.Panel1.Controls(i).Left = mOriginalLocations(i - mFirstIndex).X - mOriginalLocations(Index - mFirstIndex).X + SplitContainer1.Panel1.Width - pic.Width
+      SplitContainer1.Panel2.Controls(i - mFirstIndex).Left = mOriginalLocations(i - mFirstIndex).X - mOriginalLocations(Index - mFirstIndex).X + SplitContainer1.Panel1.Width - pic.Width
     Next
 
   End Sub
@@ -341,6 +350,10 @@ Public Class HFilmStrip
 
     ' Raised from the timer after stepping ends, with the control as sender rather than the
     ' picture.
+    If Not TypeOf SplitContainer1.Panel1.Controls(mSelectedIndex) Is FilmStripPictureBox Then
+      FilmStripTimer1.Enabled = False
+      Return
+    End If
     Dim selected As FilmStripPictureBox = SplitContainer1.Panel1.Controls(mSelectedIndex)
     mSelectedMeasurementID = selected.MeasurementID
     SetSelectionBox(selected)
