@@ -376,14 +376,14 @@ Friend Class ImageHistogram
     End Function
 
     Private Function CalculateCheckedChannelsMinValue() As Integer
-        ' Zero stands for "no occupied grey value found yet". Each channel's scan stops at its
+        ' Minus one stands for "no occupied grey value found yet". Each channel's scan stops at its
         ' first non-empty bin.
-        Dim minTmp As Integer = 0
+        Dim minTmp As Integer = -1
 
         For imagechannel As Short = 1 To 6
             If mImageChecked(imagechannel) Then
                 For i As Integer = 0 To mMeasurement(imagechannel).MaxGray
-                    If mMeasurement(imagechannel).GetHistogram()(i) > 0 And minTmp = 0 Then
+                    If mMeasurement(imagechannel).GetHistogram()(i) > 0 And minTmp = -1 Then
                         minTmp = i
                         Exit For
                     End If
@@ -394,6 +394,8 @@ Friend Class ImageHistogram
                 Next
             End If
         Next
+
+        If minTmp = -1 Then minTmp = 0
 
         If mMeasurement.CoordinateSystem = MeasurementBase.CoordinateSystemType.Polar Then
             ' mMinValue still holds the value given at construction here, because Analyze assigns
