@@ -32,13 +32,13 @@ Partial Public Class ImageProcess
         Else
             ' Interpolators are given the target size minus one in each dimension, the same
             ' convention the resolution-factor overloads use with NewNbrCols - 1. The scale
-            ' factors below are taken from this reduced size, not from the requested one.
+            ' factors below are taken from the requested size, not from this reduced one.
             NewSize = New Size(NewSize.Width - 1, NewSize.Height - 1)
         End If
         ' VB "/" divides in floating point, so no integer truncation happens here. Example:
-        ' 100 source columns resized to width 201 gives 200 / 100 = 2.0.
-        Dim ScaleFactorCol As Single = NewSize.Width / Measurement.NbrCols
-        Dim ScaleFactorRow As Single = NewSize.Height / Measurement.NbrRows
+        ' 100 source columns resized to width 200 gives 200 / 100 = 2.0.
+        Dim ScaleFactorCol As Single = ActualSize.Width / Measurement.NbrCols
+        Dim ScaleFactorRow As Single = ActualSize.Height / Measurement.NbrRows
         Dim X(,) As Single = Nothing, Y(,) As Single = Nothing, Z(,) As Single = Nothing
         Dim LinearInterp As Linear, SplineInterp As CubicSpline, BezierInterp As Bezier
         Select Case InterpolationMethod
