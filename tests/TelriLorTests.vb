@@ -76,6 +76,17 @@ Public Class TelriLorTests
         Assert.Throws(Of NullReferenceException)(Function() setup.NbrCaptureFilters)
     End Sub
 
+    ''' <summary>
+    ''' A clone of a setup with a spectrometer setup counts the same capture filters.
+    ''' </summary>
+    <Fact>
+    Public Sub MeasurementSetupCloneKeepsItsSpectrometerSetup()
+        Dim setup As New MeasurementSetup
+        setup.SpectrometerMeasurementSetup = New MelbeviaImaging.Spectrometer.SpectrometerMeasurementSetup With {.NbrCaptureFilters = 3}
+
+        Assert.Equal(3, setup.Clone.NbrCaptureFilters)
+    End Sub
+
 #End Region
 
 #Region "Linearity"
