@@ -100,6 +100,7 @@ Public Class Legend2
     Private Sub CreateBitmap()
         ' Create the bitmap for the falsecolor:
 
+        If myBitmap IsNot Nothing Then myBitmap.Dispose()
         myBitmap = New Bitmap(12, 256)
         Dim i As Integer
         Dim j As Integer
@@ -204,7 +205,9 @@ Public Class Legend2
             e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), Me.ClientRectangle)
             Application.DoEvents()
             ' The 256-row bar is stretched to the current picture box size on every paint.
+            Dim oldImage As Image = Me.PictureBox1.BackgroundImage
             Me.PictureBox1.BackgroundImage = New Bitmap(myBitmap, PictureBox1.Width, PictureBox1.Height)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             DrawLabels(e)
             Application.DoEvents()
         Catch ex As Exception
