@@ -37,10 +37,10 @@ Public Class ROIZhaga
     Public Overrides Function Clone(Optional includeLabels As Boolean = True) As RegionOfInterest
 
         ' MemberwiseClone copies every field, the crosshair flag included; the label is cleared
-        ' whatever includeLabels says.
+        ' only when includeLabels is False.
         Dim ROIClone As ROIZhaga = Me.MemberwiseClone()
         ROIClone.DrawCircleCrosshairs = Me.DrawCircleCrosshairs
-        ROIClone.mLabel = New ROILabel(String.Empty, Color.Transparent)
+        If Not includeLabels Then ROIClone.mLabel = New ROILabel(String.Empty, Color.Transparent)
 
         Return ROIClone
     End Function
