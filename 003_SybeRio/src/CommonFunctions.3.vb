@@ -69,7 +69,7 @@ Partial Public Class CommonFunctions
 
     Public Shared Sub LoadComboBox(ByRef ComboBox As ComboBox, ByVal ListItemArray() As ListItem, ByVal SelectedDescription As String)
         CommonFunctions.LoadComboBoxCommonWithSelect(ComboBox, ListItemArray, SelectedDescription)
-        If ComboBox.SelectedIndex = -1 Then ComboBox.SelectedIndex = 0  ' Set default if it does not exist in the current list.
+        If ComboBox.SelectedIndex = -1 AndAlso ComboBox.Items.Count > 0 Then ComboBox.SelectedIndex = 0  ' Set default if it does not exist in the current list.
 
     End Sub
 
@@ -92,7 +92,7 @@ Partial Public Class CommonFunctions
         CommonFunctions.LoadComboBoxCommonWithSelect(ComboBox, ListItemArray, SelectedItem)
         If SetDefault Then
             ' With SetDefault False, the selection stays -1 when no ID matches.
-            If ComboBox.SelectedIndex = -1 Then ComboBox.SelectedIndex = 0  ' Set default if it does not exist in the current list.
+            If ComboBox.SelectedIndex = -1 AndAlso ComboBox.Items.Count > 0 Then ComboBox.SelectedIndex = 0  ' Set default if it does not exist in the current list.
         End If
     End Sub
 
