@@ -91,9 +91,9 @@ Friend Class CIE1976Histogram
         ' i..height0 spans X columns and j..width0 spans Y rows. For example, centre Y 20 and
         ' height 8 give rows 16 to 23.
         i = CInt(mRectCenter.X - (mRect.Width / 2))
-        Dim height0 As Integer = CInt(mRectCenter.X + (mRect.Width / 2)) - 1
+        Dim height0 As Integer = i + CInt(mRect.Width) - 1
         j = CInt(mRectCenter.Y - (mRect.Height / 2))
-        Dim width0 As Integer = CInt(mRectCenter.Y + (mRect.Height / 2)) - 1
+        Dim width0 As Integer = j + CInt(mRect.Height) - 1
         ChangeLocationsifOutsideofMeas(mMeasurement, i, height0, j, width0)
         ReDim x(CInt(mRect.Width * mRect.Height - 1))
 
