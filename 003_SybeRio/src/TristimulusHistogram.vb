@@ -100,9 +100,9 @@ Friend Class TristimulusHistogram : Inherits HistogramAnalysisBase
         LeftX = CInt(mRectCenter.X - mRect.Width / 2)
         ' The right and bottom edges are inclusive, hence the -1: center 50 and width 10 give 45
         ' to 54.
-        RightY = CInt(mRectCenter.X + mRect.Width / 2) - 1
+        RightY = LeftX + CInt(mRect.Width) - 1
         TopX = CInt(mRectCenter.Y - mRect.Height / 2)
-        BottomY = CInt(mRectCenter.Y + mRect.Height / 2) - 1
+        BottomY = TopX + CInt(mRect.Height) - 1
 
         'Check to see if the measurement rectangle is outside of the measurement range.
         ChangeLocationsifOutsideofMeas(mMeasurement, LeftX, RightY, TopX, BottomY)
