@@ -100,7 +100,8 @@ Public Class ViewTests
     ''' Contours of 50.5 through the 3 x 3 grid (rows 46 43 10 / 77 35 64 / 65 94 2) reach the
     ''' border; each point lies on a cell edge where the level falls between its two pixels, e.g.
     ''' (0, 4.5 / 31) between 46 and 77, (26.5 / 42, 1) between 77 and 35, (2, 40.5 / 54) between 10
-    ''' and 64.
+    ''' and 64. A contour from the top border that leaves through the left border (rows 0 100 100 /
+    ''' 100 100 100 / 100 100 100) is one line from (0.505, 0) to (0, 0.505).
     ''' </summary>
     <Fact>
     Public Sub ContoursReachingTheBorderEndThere()
@@ -120,6 +121,18 @@ Public Class ViewTests
         Assert.Contains(points, Function(p) Math.Abs(p.X - 26.5F / 42) < 0.0001 AndAlso p.Y = 1)
         Assert.Contains(points, Function(p) p.X = 2 AndAlso Math.Abs(p.Y - 40.5F / 54) < 0.0001)
         Assert.All(points.Where(Function(p) p <> marker), Sub(p) Assert.InRange(p.X, 0, 2))
+
+        Dim corner(2, 2) As Byte
+        For y As Integer = 0 To 2
+            For x As Integer = 0 To 2
+                corner(x, y) = 100
+            Next
+        Next
+        corner(0, 0) = 0
+        Dim cornerPoints As New List(Of PointF)
+        Dim cornerContour As New ContourLines With {.DataArray = corner, .Level = 50.5F}
+        cornerContour.GetContourPoints(cornerPoints)
+        Assert.Equal(New PointF() {marker, New PointF(0.505F, 0), New PointF(0, 0.505F)}, cornerPoints.ToArray())
     End Sub
 
 End Class
