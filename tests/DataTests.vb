@@ -38,11 +38,13 @@ Public Class DataTests
         writer.SaveSetting("Camera", "Exposure", "12.5")
         writer.SaveSetting("Camera", "Gain", "2")
         writer.SaveSetting("Camera", "Exposure", "20")
+        writer.SaveSetting("RIXSection", "MaxValue", "0.1")
 
         Dim reader As New DBSettings()
         reader.Database = file
         Assert.Equal("20", reader.GetSetting("Camera", "Exposure"))
         Assert.Equal(20.0F, reader.GetSingleSetting("Camera", "Exposure", 0))
+        Assert.Equal(0.1, reader.GetDoubleSetting("RIXSection", "MaxValue", 0))
         Assert.Equal(New String() {"Exposure", "Gain"}, reader.GetSettings("Camera").OrderBy(Function(s) s).ToArray())
         Assert.Equal("none", reader.GetSetting("Camera", "Offset", "none"))
 
