@@ -43,6 +43,7 @@ Implements IDataExport
 #End Region
 
     Public Sub Open() Implements IDataExport.Open
+        If mExcelAppObj IsNot Nothing Then Me.Close()
         mExcelAppObj = New Excel.Application
         mExcelBooksObj = mExcelAppObj.Workbooks
         mExcelBookObj = mExcelBooksObj.Add
