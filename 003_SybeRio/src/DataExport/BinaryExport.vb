@@ -88,6 +88,7 @@ Namespace DataExport
         Protected Overridable Sub Dispose(ByVal disposing As Boolean)
             If Not Me.disposedValue Then
                 If disposing Then
+                    If mWriter IsNot Nothing Then mWriter.Close()
                 End If
 
             End If
