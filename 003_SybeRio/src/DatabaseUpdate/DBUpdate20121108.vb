@@ -16,6 +16,7 @@ Namespace DatabaseUpdate
                 trx.Rollback()
                 Throw New Exception("Convert RiPoints Database to 20121108: " & vbCrLf & e.Message)
             Finally
+                sqlCommand.Dispose()
                 trx.Dispose()
             End Try
         End Sub
