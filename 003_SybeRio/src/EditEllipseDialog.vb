@@ -79,6 +79,8 @@ Friend Class EditEllipseDialog
         If Not Loading Then
             ' The region's location is converted as soon as the scale changes, then reloaded so
             ' the fields and unit labels show the converted values.
+            EllipseRegion.CenterLocationX = XLocationRiDouble.Value
+            EllipseRegion.CenterLocationY = YLocationRiDouble.Value
             EllipseRegion.ChangeLocationDistanceScaleType(CType(CommonFunctions.GetListItemIDfromComboBox(DistanceScaleTypeComboBox), DistanceScaleType), mMeasurement)
             LoadLocation()
         End If
@@ -87,6 +89,8 @@ Friend Class EditEllipseDialog
     Private Sub GeometryDistanceScaleTypeComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GeometryDistanceScaleTypeComboBox.SelectedIndexChanged
         If Not Loading Then
             ' The width and height are converted immediately, then reloaded in the new scale.
+            EllipseRegion.Width = WidthRiDouble.Value
+            EllipseRegion.Height = HeightRiDouble.Value
             EllipseRegion.ChangeGeometryDistanceScaleType(CType(CommonFunctions.GetListItemIDfromComboBox(GeometryDistanceScaleTypeComboBox), DistanceScaleType), mMeasurement)
             LoadGeometry()
         End If
