@@ -85,14 +85,17 @@ Partial Class EditMarkerDialog
         ' Filling and selecting the combo boxes in Load raises SelectedIndexChanged, and this
         ' guard keeps that from converting the marker's scale during setup.
         If Loading = True Then Exit Sub
-        ' The scale change is applied to MarkerRegion at once, and LoadLocation then reloads X and
-        ' Y from it, so any values typed but not yet confirmed are replaced.
+        ' The typed X and Y are taken into MarkerRegion, the scale change is applied to it at once,
+        ' and LoadLocation then reloads X and Y from it in the new scale.
+        MarkerRegion.CenterLocationX = CSng(XLocationRiDouble.Value)
+        MarkerRegion.CenterLocationY = CSng(YLocationRiDouble.Value)
         MarkerRegion.ChangeLocationDistanceScaleType(CType(CommonFunctions.GetListItemIDfromComboBox(DistanceScaleTypeComboBox), DistanceScaleType), mMeasurement)
         LoadLocation()
     End Sub
 
     Private Sub GeometryDistanceScaleTypeComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GeometryDistanceScaleTypeComboBox.SelectedIndexChanged
         If Loading = True Then Exit Sub
+        MarkerRegion.MarkerSize = CSng(MarkerSizeRiDouble.Value)
         MarkerRegion.ChangeGeometryDistanceScaleType(CType(CommonFunctions.GetListItemIDfromComboBox(GeometryDistanceScaleTypeComboBox), DistanceScaleType), mMeasurement)
         LoadGeometry()
     End Sub
