@@ -93,6 +93,8 @@ Public Class EditCircleDialog
         If Not Loading Then
             ' The location is converted as soon as the scale changes, then reloaded so the fields
             ' and unit labels show the converted values.
+            CircleRegion.CenterLocationX = CSng(XLocationRiDouble.Value)
+            CircleRegion.CenterLocationY = CSng(YLocationRiDouble.Value)
             CircleRegion.ChangeLocationDistanceScaleType(CType(CommonFunctions.GetListItemIDfromComboBox(DistanceScaleTypeComboBox), DistanceScaleType), mMeasurement)
             LoadLocation()
         End If
@@ -101,6 +103,7 @@ Public Class EditCircleDialog
     Private Sub GeometryDistanceScaleTypeComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GeometryDistanceScaleTypeComboBox.SelectedIndexChanged
         If Not Loading Then
             ' The diameter is converted immediately, then reloaded in the new scale.
+            CircleRegion.Diameter = CSng(DiameterRiDouble.Value)
             CircleRegion.ChangeGeometryDistanceScaleType(CType(CommonFunctions.GetListItemIDfromComboBox(GeometryDistanceScaleTypeComboBox), DistanceScaleType), mMeasurement)
             LoadGeometry()
         End If
