@@ -429,7 +429,7 @@ Public Class PointTypeB
         Dim Pos As New PointTypeB()
         Pos.mHorizAngleDeg = mHorizAngleDeg
         Pos.mVertAngleDeg = mVertAngleDeg
-        Pos.mDirection = mDirection
+        Pos.mDirection = mDirection.Clone
         Return Pos
     End Function
 
@@ -572,7 +572,7 @@ Public Class PointTypeC
         Dim Pos As New PointTypeC()
         Pos.mInclinationAngleDeg = mInclinationAngleDeg
         Pos.mAzimuthAngleDeg = mAzimuthAngleDeg
-        Pos.mDirection = mDirection
+        Pos.mDirection = mDirection.Clone
         Return Pos
     End Function
 
@@ -721,7 +721,7 @@ Public Class PointTypeSIG
         Dim Pos As New PointTypeSIG()
         Pos.mAzimuthAngleDeg = mAzimuthAngleDeg
         Pos.mPolarAngleDeg = mPolarAngleDeg
-        Pos.mDirection = mDirection
+        Pos.mDirection = mDirection.Clone
         Return Pos
     End Function
 
@@ -859,7 +859,7 @@ Public Class ProjectedAngles
         Dim Pos As New ProjectedAngles()
         Pos.mHorizAngleDeg = mHorizAngleDeg
         Pos.mVertAngleDeg = mVertAngleDeg
-        Pos.mDirection = mDirection
+        Pos.mDirection = mDirection.Clone
         Return Pos
     End Function
 
