@@ -247,7 +247,7 @@ Public Class HFilmStrip
           If Not mScrolling Then
             If pic.Left < 0 Then
               ScrollLeft(pic.Index)
-            ElseIf pic.Right > Right Then
+            ElseIf pic.Right > SplitContainer1.Panel1.Width Then
               ScrollRight(pic.Index)
             End If
           End If
