@@ -69,7 +69,9 @@ Public Class VFilmStrip
         filmStripPictureBox.Index = FlowLayoutPanel1.Controls.Count - 1
     End Sub
     Public Sub Clear()
-        FlowLayoutPanel1.Controls.Clear()
+        Do While FlowLayoutPanel1.Controls.Count <> 0
+            FlowLayoutPanel1.Controls(0).Dispose()
+        Loop
     End Sub
     Public Sub MoveHome()
         SelectPicture(mFirstIndex)
