@@ -380,7 +380,7 @@ Partial Public Class ImageProcess
         ' An empty Rect means no zoom and gives an unzoomed copy rather than Nothing.
         If Rect = New Rectangle Then
             Return Measurement.Clone
-        ElseIf Rect.Width = 0 And Rect.Height = 0 Then
+        ElseIf Rect.Width = 0 Or Rect.Height = 0 Then
             Return Measurement.Clone
         End If
 
