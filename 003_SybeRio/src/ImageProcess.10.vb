@@ -491,10 +491,10 @@ Partial Public Class ImageProcess
         NewSize = New Size(NewSize.Width - 1, NewSize.Height - 1)
 
         ' Compute scale factor.
-        Dim ColScale As Single = NewSize.Width / Measurement.NbrCols
-        ' The scales compare the interval count with the source pixel count. For example, NewSize
-        ' 1281 over 640 columns gives 1280 / 640 = 2.0.
-        Dim RowScale As Single = NewSize.Height / Measurement.NbrRows
+        Dim ColScale As Single = (NewSize.Width + 1) / Measurement.NbrCols
+        ' The scales compare the requested size with the source pixel count. For example, NewSize
+        ' 1280 over 640 columns gives 1280 / 640 = 2.0.
+        Dim RowScale As Single = (NewSize.Height + 1) / Measurement.NbrRows
 
         Dim X As Short(,) = Nothing
         Dim Y As Short(,) = Nothing
