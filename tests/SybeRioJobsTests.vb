@@ -369,6 +369,34 @@ Public Class SybeRioJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The film strip of the open measurements: Home on a strip with no picture yet selects nothing,
+    ''' and after a Clear and a refill End selects and reports the new last picture.
+    ''' </summary>
+    <Fact>
+    Public Sub HorizontalFilmStripMovesHomeWhenEmptyAndRefillsAfterClear()
+        Using form As New Form With {.Size = New Size(600, 250)}
+            Dim strip As New HFilmStrip With {.Dock = DockStyle.Fill}
+            form.Controls.Add(strip)
+            form.Show()
+            strip.MoveHome()
+            Pump(1200)
+            For i As Integer = 1 To 3
+                strip.Add(New Bitmap(60, 40), "Picture " & i, i)
+            Next
+            strip.Clear()
+            For i As Integer = 4 To 5
+                strip.Add(New Bitmap(60, 40), "Picture " & i, i)
+            Next
+            Dim clicked As Object = Nothing
+            AddHandler strip.ImageClicked, Sub(s, e) clicked = e.Tag
+            strip.MoveEnd()
+            Pump(1500)
+            Assert.Equal(5, CInt(clicked))
+            Assert.Equal(5, strip.SelectedMeasurementID)
+        End Using
+    End Sub
+
     ''' <summary>The tab strip of an MDI window: a tab for each child shown, with its close button, gone when the child is hidden.</summary>
     <Fact>
     Public Sub WindowTabsFollowTheChildWindows()
