@@ -139,8 +139,8 @@ Public Class TelriLorTests
     ''' <summary>
     ''' On a 4 by 4 grid over 0..3: the horizontal curve of grid row r is the sum of c1 over the
     ''' eight coefficients of row r (rows past the table reuse its last row), here 8 for row 0 and
-    ''' 16 after; the vertical curve of column x is a y² + b y with a from curve 0 and b from curve
-    ''' 3, 8 x² + 16 x.
+    ''' 16 after; the vertical curve of each column is a y² + b y with a from curve 0 and b from
+    ''' curve 3, 8 y² + 16 y at grid row y.
     ''' </summary>
     <Fact>
     Public Sub LensDistortionArrayFollowsTheCoefficients()
@@ -157,7 +157,7 @@ Public Class TelriLorTests
         For c As Integer = 0 To 3
             For r As Integer = 0 To 3
                 Assert.Equal(If(r = 0, 8.0F, 16.0F), grid(c, r).X)
-                Assert.Equal(CSng(8 * c * c + 16 * c), grid(c, r).Y)
+                Assert.Equal(CSng(8 * r * r + 16 * r), grid(c, r).Y)
             Next
         Next
     End Sub
