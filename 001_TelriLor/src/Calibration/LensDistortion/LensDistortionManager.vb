@@ -200,33 +200,33 @@ Namespace Calibration.LensDistortion
             dx = (Xmax - Xmin) / (NumXdiv - 1)
             dy = (Ymax - Ymin) / (NumYdiv - 1)
 
-            ReDim HorizCrv(0 To (Min(distCoef.GetUpperBound(1), NumYdiv - 1) + 1))
+            ReDim HorizCrv(0 To NumYdiv)
             ' this is the section to make sure that we don't fall out of the DF array
-            For Ynumber = 0 To Min(distCoef.GetUpperBound(1), NumYdiv - 1)
+            For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 3, NumXdiv, Xstart, dx, Ynumber)
             Next
             'first derivatives
-            For Ynumber = 0 To Min(distCoef.GetUpperBound(1), NumYdiv - 1)
+            For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 5, NumXdiv, Xstart, dx, Ynumber)
             Next
             'Grid points
-            For Ynumber = 0 To Min(distCoef.GetUpperBound(1), NumYdiv - 1)
+            For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 8, NumXdiv, Xstart, dx, Ynumber)
             Next
 
             For r = 3 To 8
                 'Horizontal Interpolation
                 ReDim colRowDistortionArray(NumXdiv - 1, NumYdiv - 1)
-                For Ynumber = 0 To (Min(distCoef.GetUpperBound(1), NumYdiv - 1))
+                For Ynumber = 0 To (NumYdiv - 1)
                     For c = 0 To (NumXdiv - 1)
                         colRowDistortionArray(c, Ynumber).X = HorizCrv(Ynumber)(c).X
                     Next c
                 Next
-                For Ynumber = 0 To (Min(distCoef.GetUpperBound(1), NumYdiv - 1))
+                For Ynumber = 0 To (NumXdiv - 1)
 
                     CommonArray = VerticalVertexPoints(HorizCrv, NumYdiv, Ystart, dy, Ynumber)
                     For Xnumber = 0 To (NumYdiv - 1)
-                        colRowDistortionArray(Xnumber, Ynumber).Y = CommonArray(Xnumber).Y
+                        colRowDistortionArray(Ynumber, Xnumber).Y = CommonArray(Xnumber).Y
                     Next Xnumber
                 Next
             Next r
