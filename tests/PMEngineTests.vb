@@ -95,6 +95,34 @@ Public Class PMEngineTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A subframe checked as turned (its height across): 100 wide and 200 high, 150 from the camera
+    ''' frame's right edge, it reaches 50 past it, so it moves back to 200 from the edge.
+    ''' </summary>
+    <Fact>
+    Public Sub TurnedSubFrameIsKeptInsideTheCameraFrame()
+        Dim frame As Rectangle = mEngine.CameraInformation.Camera.SubFrame
+        Dim region As New Rectangle(frame.Width - 150, 0, 100, 200)
+
+        mEngine.CameraInformation.CheckSubFrameDimensions(region, True)
+
+        Assert.Equal(frame.Width - 200, region.X)
+        Assert.Equal(0, region.Y)
+    End Sub
+
+    ''' <summary>
+    ''' The multi-point calibration's sensitivity measurement at a binning of 2 across and 1 down is
+    ''' twice the camera's subframe across and once down.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiPointCalibrationMeasurementFollowsTheBinningAcrossAndDown()
+        Dim camera As RadiantImaging.Camera.CameraBase = mEngine.CameraInformation.Camera
+        Dim slc As MeasurementF = TelriLor.Calibration.MultiPointCalibration.MPCSLCManager.GetInstance.CreateCalibrationMeasurement(mEngine.CameraInformation.CameraID, camera, New Point(2, 1), True)
+
+        Assert.Equal(camera.SubFrame.Width * 2, slc.NbrCols)
+        Assert.Equal(camera.SubFrame.Height, slc.NbrRows)
+    End Sub
+
 #End Region
 
 #Region "Measure"
