@@ -258,7 +258,8 @@ Public Class TelriLorTests
 
     ''' <summary>
     ''' A sensitivity image at 25 °C from images at 20 °C (all 10) and 40 °C (all 30) is 15 in
-    ''' every pixel; below the first temperature the first image is taken.
+    ''' every pixel; below the first temperature the first image is taken. At 35 °C the method hold
+    ''' takes the 20 °C image (the lower one) and nearest the 40 °C image.
     ''' </summary>
     <Fact>
     Public Sub SensitivityImagesAreInterpolatedByTemperature()
@@ -270,6 +271,8 @@ Public Class TelriLorTests
 
         Assert.Equal(15.0F, between.GetPixel(1, 1), 4)
         Assert.Equal(10.0F, below.GetPixel(0, 0))
+        Assert.Equal(10.0F, SybeRio.Interpolation.Interpolate(New Double() {20, 40}, {cold, warm}, 35, SybeRio.Interpolation.InterpMethod.Hold).GetPixel(1, 1))
+        Assert.Equal(30.0F, SybeRio.Interpolation.Interpolate(New Double() {20, 40}, {cold, warm}, 35, SybeRio.Interpolation.InterpMethod.Nearest).GetPixel(1, 1))
     End Sub
 
 #End Region
