@@ -140,13 +140,13 @@ Partial Public Class ContourLines2
 		' With no transition the list is left unchanged.
 		If Not Found Then Exit Sub
 
-		AddLineSegment(1)
 		cx = CSng(mCurrentX) + 0.5
 		cy = CSng(mCurrentY)
-		If cx = 0.5 Then Exit Sub
+		AddLineSegment(1)
+		If mCurrentX = 0 Then Exit Sub
 		' A start in the last column stops after one segment instead of walking from the array
 		' edge.
-		If cx = CSng(NumCols) - 0.5 Then Exit Sub
+		If mCurrentX = NumCols - 1 Then Exit Sub
 		If cy = 0 Then Exit Sub
 		If cy = CSng(NumRows) Then Exit Sub
 
