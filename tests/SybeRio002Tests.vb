@@ -145,4 +145,17 @@ Public Class SybeRio002Tests
         Assert.Equal(New Point() {New Point(50, 40), New Point(149, 40), New Point(149, 109), New Point(50, 109)}, Corners.ToArray())
     End Sub
 
+    ' A grid with the disable-button column makes each new row's cell from the column's template,
+    ' so adding two rows gives two rows of that cell.
+    <Fact>
+    Public Sub GridWithTheDisableButtonColumnAddsRows()
+        Using Grid As New DataGridView
+            Grid.Columns.Add(New DataGridViewDisableButtonColumn With {.Name = "Run"})
+            Grid.AllowUserToAddRows = False
+            Grid.Rows.Add(2)
+            Assert.Equal(2, Grid.Rows.Count)
+            Assert.IsType(Of DataGridViewDisableButtonCell)(Grid.Rows(1).Cells(0))
+        End Using
+    End Sub
+
 End Class
