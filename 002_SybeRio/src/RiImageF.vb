@@ -586,11 +586,11 @@ Public Class RiImageF
 
         Dim ColStart, ColEnd, RowStart, RowEnd As Integer
         Dim IA As New ImageArrayManipulation
-        ColStart = CenterCol - (NbrCols / 2)
+        ColStart = CenterCol - (NbrCols \ 2)
         ColStart = Max(ColStart, 0)
         ColEnd = ColStart + NbrCols - 1
         ColEnd = Min(ColEnd, Me.NbrCols - 1)
-        RowStart = CenterRow - (NbrRows / 2)
+        RowStart = CenterRow - (NbrRows \ 2)
         RowStart = Max(RowStart, 0)
         RowEnd = RowStart + NbrRows - 1
         RowEnd = Min(RowEnd, Me.NbrRows - 1)
