@@ -259,12 +259,11 @@ Public Class RiImageF : Inherits RiImageBase
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overrides Function GetBlockAverage(ByVal CenterCol As Integer, ByVal CenterRow As Integer, ByVal NbrCols As Integer, ByVal NbrRows As Integer) As Single
-        ' Sizes below 1 are raised to 1. The start is CInt of a half-pixel value, rounded to
-        ' even. Center 100 with width 4 starts at 98 and covers 98 to 101. Center 100 with
-        ' width 5 starts at 98 (from 97.5), and center 101 with width 5 also starts at 98
-        ' (from 98.5).
+        ' Sizes below 1 are raised to 1. The start is the center less half the size, truncated.
+        ' Center 100 with width 4 starts at 98 and covers 98 to 101. Center 100 with width 5
+        ' starts at 98, and center 101 with width 5 starts at 99.
         NbrCols = Math.Max(1, NbrCols) : NbrRows = Math.Max(1, NbrRows)
-        Return UnSafe.GetBlockAvg(mImageArray, New Rectangle(CInt(CenterCol - (NbrCols / 2)), CInt(CenterRow - (NbrRows / 2)), NbrCols, NbrRows))
+        Return UnSafe.GetBlockAvg(mImageArray, New Rectangle(CenterCol - (NbrCols \ 2), CenterRow - (NbrRows \ 2), NbrCols, NbrRows))
     End Function
     ''' <summary>Safe version of GetBlockAverage. Fast Version is also available</summary>
     ''' <param name="Area">Area must be within limits. Not checked.</param>
@@ -293,7 +292,7 @@ Public Class RiImageF : Inherits RiImageBase
     End Function
     Public Overrides Function GetBlockSum(ByVal CenterCol As Integer, ByVal CenterRow As Integer, ByVal NbrCols As Integer, ByVal NbrRows As Integer) As Single
         NbrCols = Math.Max(1, NbrCols) : NbrRows = Math.Max(1, NbrRows)
-        Return UnSafe.GetBlockSum(mImageArray, New Rectangle(CInt(CenterCol - (NbrCols / 2)), CInt(CenterRow - (NbrRows / 2)), NbrCols, NbrRows), True)
+        Return UnSafe.GetBlockSum(mImageArray, New Rectangle(CenterCol - (NbrCols \ 2), CenterRow - (NbrRows \ 2), NbrCols, NbrRows), True)
     End Function
     Public Overrides Function GetBlockSum(ByVal Area As Rectangle) As Single
         Return UnSafe.GetBlockSum(mImageArray, Area, True)
