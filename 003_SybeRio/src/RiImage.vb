@@ -544,13 +544,14 @@ Public Class RiImage
 	End Sub
 
 	''' <summary>
-	''' Sizes below 1 become 1. The corner is CInt(centre - size/2) with halves rounded to even:
-	''' centre 10 with 5 columns gives 7.5, so columns 8 to 12; with 4 columns, 8 to 11.
+	''' Sizes below 1 become 1. The corner is centre - size \ 2, half the size truncated:
+	''' centre 10 with 5 columns gives columns 8 to 12; with 4 columns, 8 to 11; centre 11 with
+	''' 5 columns, 9 to 13.
 	''' </summary>
 	Public Overrides Function GetBlockAverage(ByVal CenterCol As Integer, ByVal CenterRow As Integer, ByVal NbrCols As Integer, ByVal NbrRows As Integer) As Single
 		NbrCols = Math.Max(1, NbrCols)
 		NbrRows = Math.Max(1, NbrRows)
-		Return GetBlockAvg(mImageArray, New Rectangle(CInt(CenterCol - (NbrCols / 2)), CInt(CenterRow - (NbrRows / 2)), NbrCols, NbrRows))
+		Return GetBlockAvg(mImageArray, New Rectangle(CenterCol - (NbrCols \ 2), CenterRow - (NbrRows \ 2), NbrCols, NbrRows))
 	End Function
 
 	Public Overrides Function GetBlockAverage(ByVal Area As Rectangle) As Single
@@ -573,7 +574,7 @@ Public Class RiImage
 	Public Overrides Function GetBlockSum(ByVal CenterCol As Integer, ByVal CenterRow As Integer, ByVal NbrCols As Integer, ByVal NbrRows As Integer) As Single
 		NbrCols = Math.Max(1, NbrCols)
 		NbrRows = Math.Max(1, NbrRows)
-		Return UnSafe.GetBlockSum(mImageArray, New Rectangle(CInt(CenterCol - (NbrCols / 2)), CInt(CenterRow - (NbrRows / 2)), NbrCols, NbrRows), True)
+		Return UnSafe.GetBlockSum(mImageArray, New Rectangle(CenterCol - (NbrCols \ 2), CenterRow - (NbrRows \ 2), NbrCols, NbrRows), True)
 	End Function
 
 	Public Overrides Function GetBlockSum(ByVal Area As Rectangle) As Single
