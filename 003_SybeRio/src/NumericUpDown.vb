@@ -26,7 +26,7 @@ Public Class NumericUpDownColumn : Inherits DataGridViewColumn
         End Get
         Set(ByVal Value As DataGridViewCell)
 
-            If Not (Value Is Nothing) AndAlso Not Value.GetType.IsAssignableFrom(GetType(NumericUpDownCell)) Then
+            If Not (Value Is Nothing) AndAlso Not GetType(NumericUpDownCell).IsAssignableFrom(Value.GetType) Then
 
                 Throw New InvalidCastException("Must be a NumericUpDownCell")
             End If
