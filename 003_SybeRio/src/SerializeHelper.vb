@@ -238,12 +238,12 @@ Public Class SerializeHelper
         For Each propInfo As System.Reflection.PropertyInfo In t.GetProperties()
 
             Dim pt As Type = propInfo.PropertyType
-            If (pt.IsValueType OrElse pt.Name = "String") AndAlso propInfo.CanRead Then
+            If (pt.IsValueType OrElse pt.Name = "String") AndAlso propInfo.CanRead AndAlso propInfo.GetIndexParameters().Length = 0 Then
                 Dim propName As String = propInfo.Name
                 Dim propValue As String = propInfo.GetValue(obj, Nothing).ToString()
                 Dim kvp As New KeyValuePair(Of String, String)(propName, propValue)
                 propertyNames.Add(kvp)
-            ElseIf pt.IsClass Then
+            ElseIf pt.IsClass AndAlso propInfo.GetIndexParameters().Length = 0 Then
                 Dim subList As List(Of System.Collections.Generic.KeyValuePair(Of String, String)) = Nothing
                 Dim po = propInfo.GetValue(obj, Nothing)
                 ObjectToListOfNamesAndValues(po, subList)
@@ -283,7 +283,7 @@ Public Class SerializeHelper
             For Each propInfo As System.Reflection.PropertyInfo In t.GetProperties()
 
                 Dim pt As Type = propInfo.PropertyType
-                If pt.IsPublic AndAlso propInfo.CanRead Then
+                If pt.IsPublic AndAlso propInfo.CanRead AndAlso propInfo.GetIndexParameters().Length = 0 Then
                     Dim propName As String = parentName & "." & propInfo.Name
                     If pt.IsValueType Then
                         Dim propValue As String = propInfo.GetValue(obj, Nothing).ToString()
