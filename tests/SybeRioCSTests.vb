@@ -59,6 +59,15 @@ Public Class SybeRioCSTests
         AssertImage(New Single(,) {{0.5F}, {2.5F}}, binned(MeasurementBase.TristimlusType.TrisY))
     End Sub
 
+    <Fact>
+    Public Sub BlockOfOddWidthIsCentredOnAnOddColumn()
+        ' Value = column: a 5 x 1 block centred on column 11, row 1 covers columns 9..13 of row 1,
+        ' so it averages 11 and sums 55.
+        Dim Image As New RiImageF(MakeImage(20, 3, Function(x, y) x))
+        Assert.Equal(11.0F, Image.GetBlockAverage(11, 1, 5, 1), 4)
+        Assert.Equal(55.0F, Image.GetBlockSum(11, 1, 5, 1), 4)
+    End Sub
+
 #End Region
 
 #Region " Median "
