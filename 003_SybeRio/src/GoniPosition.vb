@@ -613,10 +613,11 @@ Public Class PointTypeC
             ' get the angle in degrees of the column and row
             Gamma = (.PixelToAngle(New Point(Col, Row))).X * 0.017453292F
 
-            ' handle center pixel special case
-            If Gamma = 0.0# Then Return 2.0# * (m.ScaleFactorCol * 0.017453292F) * Math.Sin((m.ScaleFactorCol * 0.017453292F) / 2.0#)
             ' calculate the angle in radians of a single pixel
             PhiRad = m.ScaleFactorCol * 0.017453292F
+
+            ' handle center pixel special case: Sin(Gamma) / Gamma tends to 1
+            If Gamma = 0.0# Then Return 2.0# * PhiRad * Math.Sin(PhiRad / 2.0#)
 
             ' calculate the solid angle
             Return 2.0# * PhiRad * Math.Sin(PhiRad / 2.0#) * Math.Sin(Gamma) / Gamma

@@ -236,14 +236,17 @@ Public Class SerializeHelper
         Dim t As Type = obj.[GetType]()
         Dim propertyNames As New List(Of KeyValuePair(Of String, String))
         For Each propInfo As System.Reflection.PropertyInfo In t.GetProperties()
+            If propInfo.GetIndexParameters().Length > 0 Then
+                Continue For
+            End If
 
             Dim pt As Type = propInfo.PropertyType
-            If (pt.IsValueType OrElse pt.Name = "String") AndAlso propInfo.CanRead AndAlso propInfo.GetIndexParameters().Length = 0 Then
+            If (pt.IsValueType OrElse pt.Name = "String") AndAlso propInfo.CanRead Then
                 Dim propName As String = propInfo.Name
                 Dim propValue As String = propInfo.GetValue(obj, Nothing).ToString()
                 Dim kvp As New KeyValuePair(Of String, String)(propName, propValue)
                 propertyNames.Add(kvp)
-            ElseIf pt.IsClass AndAlso propInfo.GetIndexParameters().Length = 0 Then
+            ElseIf pt.IsClass Then
                 Dim subList As List(Of System.Collections.Generic.KeyValuePair(Of String, String)) = Nothing
                 Dim po = propInfo.GetValue(obj, Nothing)
                 ObjectToListOfNamesAndValues(po, subList)
