@@ -69,7 +69,9 @@ Partial Public Class ImageProcess
                                End If
                            End Sub)
 
-        Dim rect As New Rectangle(kWidth + 0, kHeight + 0, Measurement.NbrCols - 1, Measurement.NbrRows - 1)
+        ' Pixel (0, 0) lands at twice the padding; Width and Height are the last column and row
+        ' kept, so the result has the input size.
+        Dim rect As New Rectangle(2 * (kWidth \ 2), 2 * (kHeight \ 2), Measurement.NbrCols - 1, Measurement.NbrRows - 1)
         m3.Crop(rect)
         ' The crop moves the origin, so the centre is taken back from the input measurement.
         m3.CenterCol = Measurement.CenterCol
@@ -125,7 +127,7 @@ Partial Public Class ImageProcess
                                End If
                            End Sub)
 
-        Dim rect As New Rectangle(kWidth + 0, kHeight + 0, Measurement.NbrCols - 1, Measurement.NbrRows - 1)
+        Dim rect As New Rectangle(2 * (kWidth \ 2), 2 * (kHeight \ 2), Measurement.NbrCols - 1, Measurement.NbrRows - 1)
         m3.Crop(rect)
         m3.CenterCol = Measurement.CenterCol
         m3.CenterRow = Measurement.CenterRow
@@ -403,7 +405,7 @@ Partial Public Class ImageProcess
                                End If
                            End Sub)
 
-        Dim rect As New Rectangle(kWidth + 0, kHeight + 0, Measurement.NbrCols - 1, Measurement.NbrRows - 1)
+        Dim rect As New Rectangle(2 * (kWidth \ 2), 2 * (kHeight \ 2), Measurement.NbrCols - 1, Measurement.NbrRows - 1)
         m3.Crop(rect)
         m3.CenterCol = Measurement.CenterCol
         m3.CenterRow = Measurement.CenterRow
@@ -519,13 +521,13 @@ Partial Public Class ImageProcess
         Meas.DUTDistance = newDistance
         Dim stopwatch As Stopwatch = New Stopwatch
         stopwatch.Start()
-        ' Each task fills its own column, so no pixel is written twice. The position is (index
+        ' Each task fills its own column, so no pixel is written twice. The column position is (index
         ' - N/2 + 0.5) times the pixel size, so with 200 columns the first pixel centre is at
         ' -99.5 pixels.
         Parallel.For(0, Meas.NbrCols, Sub(ii)
                                           For k As Integer = 0 To Meas.NbrRows - 1
                                               Try
-                                                  Dim YY As Single = MeasurementImage.DeleteItGetIrradiance(m, ii * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, k * Meas.ScaleFactorRow - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDistance, False)
+                                                  Dim YY As Single = MeasurementImage.DeleteItGetIrradiance(m, ii * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, (Meas.NbrRows - 1 - k) * Meas.ScaleFactorRow - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDistance, False)
                                                   Meas(MeasurementBase.TristimlusType.TrisY, ii, k) = YY
                                                   If Meas.SpectralResponse = SpectralResponseType.Photometric Then
                                                       Dim color As CIEColor = m.GetColor(YY)
@@ -799,7 +801,7 @@ Partial Public Class ImageProcess
             Parallel.For(0, Meas(MeasurementF.TristimlusType.TrisY).GetUpperBound(1) + 1,
                          Sub(ii)
                              For k As Integer = 0 To Meas.NbrCols - 1
-                                 Dim YY As Single = MeasurementImage.DeleteItGetIrradiance(m, k * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, ((Meas.NbrRows - ii) * Meas.ScaleFactorRow) - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDUTDistance, applyDUTOffset)
+                                 Dim YY As Single = MeasurementImage.DeleteItGetIrradiance(m, k * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, ((Meas.NbrRows - 1 - ii) * Meas.ScaleFactorRow) - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDUTDistance, applyDUTOffset)
                                  Meas(MeasurementF.TristimlusType.TrisY, k, ii) = YY
                                  If Meas.SpectralResponse = SpectralResponseType.Photometric Then
                                      Dim color As CIEColor = m.GetColor(YY)
