@@ -887,8 +887,8 @@ Partial Public Class ImageProcess
         ' 30, 40) gives (9, 19, 32, 42).
         x = Math.Max(Rect.Left - 1, 0)
         y = Math.Max(Rect.Top - 1, 0)
-        width = Rect.Width + 2
-        height = Rect.Height + 2
+        width = Rect.Right + 1 - x
+        height = Rect.Bottom + 1 - y
 
         boxLB = New Rectangle(x, y, width, height)
 
@@ -969,8 +969,8 @@ Partial Public Class ImageProcess
         ' Same one-pixel growth with clamping as the dual-threshold overload.
         x = Math.Max(Rect.Left - 1, 0)
         y = Math.Max(Rect.Top - 1, 0)
-        width = Rect.Width + 2
-        height = Rect.Height + 2
+        width = Rect.Right + 1 - x
+        height = Rect.Bottom + 1 - y
 
         boxLB = New Rectangle(x, y, width, height)
 
