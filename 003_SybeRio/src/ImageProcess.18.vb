@@ -83,7 +83,7 @@ Partial Public Class ImageProcess
         ' This is the count-weighted mean of the bins from Q1 to Q3 inclusive. For counts of 2 at
         ' value 10 and 1 at value 12, the result is 32 / 3 = 10.67.
         For i As Int32 = Q1 To Q3
-            sum += i * histogram(i)
+            sum += CDbl(i) * histogram(i)
             studentScore = studentScore + histogram(i)
         Next
 
