@@ -502,8 +502,8 @@ Partial Public Class ImageProcess
       ColRight = Col + Radius
       RowTop = Row - Radius
       RowBot = Row + Radius
-      Col1 = Math.Max(ColLeft, 0)
-      Col2 = Math.Min(ColRight, MaxCol - 1)
+      Col1 = Math.Max(ColLeft + 1, 0)
+      Col2 = Math.Min(ColRight - 1, MaxCol - 1)
       Row1 = Math.Max(RowTop, 0)
       Row2 = Math.Min(RowBot, MaxRow - 1)
 
