@@ -145,7 +145,7 @@ Partial Public Class ImageProcess
                   ByVal MinSize As Integer, _
                   ByVal Rect As Rectangle, _
                   ByVal MaxDefectCount As Integer, _
-                  ByVal Objects As Measurement) As List(Of ROIDotDefect)
+                  ByRef Objects As Measurement) As List(Of ROIDotDefect)
         Dim DefectList As List(Of SybeRioCS.Defect) = Nothing
 
 
