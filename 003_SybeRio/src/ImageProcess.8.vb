@@ -546,8 +546,8 @@ Partial Public Class ImageProcess
     Public Shared Function CropToNonZeroPixels(ByVal Measurement As MeasurementF) As MeasurementF
 
         Dim Arr As Single(,) = Measurement.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY)
-        Dim MaxCol As Integer = Arr.GetUpperBound(0) - 1
-        Dim MaxRow As Integer = Arr.GetUpperBound(1) - 1
+        Dim MaxCol As Integer = Arr.GetUpperBound(0) + 1
+        Dim MaxRow As Integer = Arr.GetUpperBound(1) + 1
         Dim Found As Boolean = False
 
         Dim MinX As Integer = 0
@@ -564,8 +564,8 @@ Partial Public Class ImageProcess
 
         Found = False
         Dim MaxX As Integer = MaxCol - 1
-        ' The scan from the right stops just above MinX, so MaxX never falls below it.
-        For X As Integer = MaxCol - 1 To MinX + 1 Step -1
+        ' The scan from the right stops at MinX, so MaxX never falls below it.
+        For X As Integer = MaxCol - 1 To MinX Step -1
             For Y As Integer = 0 To MaxRow - 1
                 If Arr(X, Y) <> 0 Then
                     Found = True
@@ -592,8 +592,8 @@ Partial Public Class ImageProcess
         Found = False
         ' An all-zero image leaves every bound at its starting value.
         Dim MaxY As Integer = MaxRow - 1
-        ' The scan from the bottom stops just above MinY, so MaxY never falls below it.
-        For Y As Integer = MaxRow - 1 To MinY + 1 Step -1
+        ' The scan from the bottom stops at MinY, so MaxY never falls below it.
+        For Y As Integer = MaxRow - 1 To MinY Step -1
             For X As Integer = 0 To MaxCol - 1
                 If Arr(X, Y) <> 0 Then
                     Found = True
@@ -615,8 +615,8 @@ Partial Public Class ImageProcess
     Public Shared Function CropToNonZeroPixels(ByVal Measurement As Measurement) As Measurement
 
         Dim Arr As Short(,) = Measurement.GetTristimulusArray(MeasurementBase.TristimlusType.TrisY)
-        Dim MaxCol As Integer = Arr.GetUpperBound(0) - 1
-        Dim MaxRow As Integer = Arr.GetUpperBound(1) - 1
+        Dim MaxCol As Integer = Arr.GetUpperBound(0) + 1
+        Dim MaxRow As Integer = Arr.GetUpperBound(1) + 1
         Dim Found As Boolean = False
 
         Dim MinX As Integer = 0
@@ -633,7 +633,7 @@ Partial Public Class ImageProcess
 
         Found = False
         Dim MaxX As Integer = MaxCol - 1
-        For X As Integer = MaxCol - 1 To MinX + 1 Step -1
+        For X As Integer = MaxCol - 1 To MinX Step -1
             For Y As Integer = 0 To MaxRow - 1
                 If Arr(X, Y) <> 0 Then
                     Found = True
@@ -659,7 +659,7 @@ Partial Public Class ImageProcess
 
         Found = False
         Dim MaxY As Integer = MaxRow - 1
-        For Y As Integer = MaxRow - 1 To MinY + 1 Step -1
+        For Y As Integer = MaxRow - 1 To MinY Step -1
             For X As Integer = 0 To MaxCol - 1
                 If Arr(X, Y) <> 0 Then
                     Found = True
