@@ -231,7 +231,7 @@ Public Class Bezier
         Dim i2 As Integer = System.Math.Min(ImgRows - 1, Rect.Bottom)
         For i As Integer = i1 To i2
             For j As Integer = j1 To j2
-                OutImg(j, i) = HorizCrvs(i)(j).Y
+                OutImg(j, i) = HorizCrvs(i)(j - Rect.Left).Y
             Next
         Next
 
@@ -279,7 +279,7 @@ Public Class Bezier
                 ' Each grid column's X is read from row 0, so every point in a column must share
                 ' that X.
                 TempPts1(j).X = Grid(j, 0).Location.X
-                TempPts1(j).Y = SplineCrvs(j)(i).Y
+                TempPts1(j).Y = SplineCrvs(j)(i - i1).Y
             Next
             HorizCrvs(i) = BezierInterpolateCurve(TempPts1, Rect.Left, Rect.Right, 1)
         Next
@@ -592,11 +592,12 @@ Public Class Bezier
     ''' </summary>
     Private Function BezInt(ByRef P1 As Vector, ByRef C1 As Vector, ByRef C2 As Vector, ByRef P2 As Vector, ByVal Accuracy As Single, ByVal x As Double) As Double
         ' Use a binary search technique
-        Dim u As Double
+        Dim u, uprev As Double
         Dim ulow As Double = 0
         Dim uhigh As Double = 1
         Dim Bu, omu, omu1, omu2 As Double
         Do
+            uprev = u
             u = ulow + 0.5 * (uhigh - ulow)
 
             omu = 1 - u
@@ -611,7 +612,7 @@ Public Class Bezier
                 ulow = u
             End If
 
-        Loop While System.Math.Abs(x - Bu) >= Accuracy
+        Loop While System.Math.Abs(x - Bu) >= Accuracy AndAlso u <> uprev
 
         ' Get the bezier y value for the same u value
         omu1 = u * u
