@@ -381,8 +381,8 @@ Public Class CubicSpline
             Spln(row) = Spline(Crv(row), myp1, mypn)
         Next
 
-        Dim xstart As Integer = Rect.Left
-        Dim xstop As Integer = Rect.Right
+        Dim xstart As Integer = Math.Max(0, Rect.Left)
+        Dim xstop As Integer = Math.Min(ImgCols - 1, Rect.Right)
         Dim xtmp As Double
         Dim ktmp As Integer
         Dim Crv2((ImgCols - 1))() As PointF, Spln2()() As Double
@@ -400,6 +400,7 @@ Public Class CubicSpline
             xtmp = col
             ktmp = 0
             For row As Integer = 0 To GridRows - 1
+                ktmp = 0
                 ' Row positions come from column 0, so every grid row is taken to share one Y.
                 Crv2(col)(row).X = Grid(0, row).Location.Y
                 Crv2(col)(row).Y = Splint(Crv(row), Spln(row), xtmp, ktmp)
