@@ -436,7 +436,7 @@ Public Class FlatFieldSurfaceSpline
             For y = 0 To PadNumber - 1
                 Dim pos As New PointF(CSng(gridPoints(0, MaxPoint.Y).Location.X + ((x - PadNumber) * spacingX)), CSng(gridPoints(MaxPoint.X, 0).Location.Y + ((y - PadNumber) * spacingY)))
                 Dim val As Double
-                If x + PadNumber < MaxPoint.X Then
+                If x - PadNumber < MaxPoint.X Then
                     ' Math.Sqrt returns NaN where a padded position lies outside the ellipsoid,
                     ' and that NaN is stored.
                     val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aMinusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bMinusSquared)))
@@ -445,7 +445,7 @@ Public Class FlatFieldSurfaceSpline
                 End If
                 newGridPoints(x, y) = New InterpolationPoint(pos, CSng(val))
                 pos = New PointF(pos.X, CSng(gridPoints(MaxPoint.X, gridPoints.GetUpperBound(1)).Location.Y + ((PadNumber - y) * spacingY)))
-                If x + PadNumber < MaxPoint.X Then
+                If x - PadNumber < MaxPoint.X Then
                     val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aMinusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bPlusSquared)))
                 Else
                     val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aPlusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bPlusSquared)))
@@ -458,17 +458,17 @@ Public Class FlatFieldSurfaceSpline
             For x = 0 To PadNumber - 1
                 Dim pos As New PointF(CSng(gridPoints(0, MaxPoint.Y).Location.X + ((x - PadNumber) * spacingX)), CSng(gridPoints(MaxPoint.X, 0).Location.Y + ((y - PadNumber) * spacingY)))
                 Dim val As Double
-                If y + PadNumber < MaxPoint.Y Then
-                    val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aMinusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bPlusSquared)))
-                Else
+                If y - PadNumber < MaxPoint.Y Then
                     val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aMinusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bMinusSquared)))
+                Else
+                    val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aMinusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bPlusSquared)))
                 End If
                 newGridPoints(x, y) = New InterpolationPoint(pos, CSng(val))
                 pos = New PointF(CSng(gridPoints(gridPoints.GetUpperBound(0), MaxPoint.Y).Location.X + ((PadNumber - x) * spacingX)), pos.Y)
-                If y + PadNumber < MaxPoint.Y Then
-                    val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aPlusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bPlusSquared)))
-                Else
+                If y - PadNumber < MaxPoint.Y Then
                     val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aPlusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bMinusSquared)))
+                Else
+                    val = Math.Sqrt(originValueSquared * (1 - (Math.Pow(pos.X - originPos.X, 2) / aPlusSquared) - (Math.Pow(pos.Y - originPos.Y, 2) / bPlusSquared)))
                 End If
                 newGridPoints(gridPoints.GetUpperBound(0) + (PadNumber * 2) - x, y) = New InterpolationPoint(pos, CSng(val))
             Next
