@@ -147,7 +147,7 @@ Namespace Interpolation
             ' Sizing uses the absolute span, so it holds before the swap below. The tolerance
             ' keeps rounding error from losing the last sample: xbeg 0, xend 1 and xstep 0.25 give
             ' 4 as the upper bound, which is five samples from 0 to 1. xstep must be positive.
-            ReDim ReturnCrv(CInt((Math.Abs(xend - xbeg) + tol) / xstep))
+            ReDim ReturnCrv(CInt(Int((Math.Abs(xend - xbeg) + tol) / xstep)))
 
             'Swap if out of order
             If (xbeg > xend) Then
