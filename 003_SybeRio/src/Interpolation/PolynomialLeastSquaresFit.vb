@@ -155,7 +155,7 @@ Public Class PolynomialLeastSquaresFit
         Dim Temp As Double
         Dim Tol As Double = 0.00001 * xstep
 
-        NumPts = CType((Math.Abs(xend - xbeg) + Tol) / xstep, Integer) + 1
+        NumPts = CType(Math.Floor((Math.Abs(xend - xbeg) + Tol) / xstep), Integer) + 1
         ReDim CurvePts(NumPts - 1)
         If xbeg > xend Then
             Temp = xbeg
