@@ -51,10 +51,10 @@ Public Class PowerLawRegression
         Dim Temp As Double
         Dim Tol As Double = 0.00001 * xStep
 
-        ' The count includes both ends. Tol keeps rounding from dropping the last point, and CType
-        ' rounds to nearest. From 0 to 1 with step 0.25 this gives 5 points. xStep must be
+        ' The count includes both ends. Tol keeps rounding from dropping the last point, and
+        ' Math.Floor drops any partial step. From 0 to 1 with step 0.25 this gives 5 points. xStep must be
         ' positive.
-        NumPts = CType((Math.Abs(xEnd - xBeg) + Tol) / xStep, Integer) + 1
+        NumPts = CType(Math.Floor((Math.Abs(xEnd - xBeg) + Tol) / xStep), Integer) + 1
         ReDim Crv(NumPts - 1)
         ' The swap comes after counting, which used the absolute span, so the curve always
         ' ascends.
@@ -99,8 +99,9 @@ Public Class PowerLawRegression
         '
         mScale = 0
         mExponent = 0
+        mR = 0
 
-        ' R is not reset, so an early exit keeps the R of the previous fit.
+        ' R is reset too, so an early exit leaves R at 0.
         If mDataPoints Is Nothing Then Exit Sub
         If mDataPoints.Length < 2 Then Exit Sub
         'Temporarily Translate the coordinates by subtracking the avg values from all points
@@ -148,7 +149,7 @@ Public Class PowerLawRegression
         Dim RSQR As Double
         Dim SumRSQR As Double = 0
         For Each Pt As PointF In mDataPoints
-            RDiff = Pt.Y - mScale * Pt.X ^ mExponent
+            RDiff = Math.Log(Pt.Y) - Math.Log(mScale) - mExponent * Math.Log(Pt.X)
             RSQR = RDiff * RDiff
             SumRSQR += RSQR
         Next
@@ -230,7 +231,7 @@ Public Class PowerLawRegression
         Dim SumRSQR As Double = 0
         For Each Pt As PointF In mDataPoints
             If IgnoreZeros AndAlso Pt.Y = 0 Then Continue For
-            RDiff = Pt.Y - mScale * Pt.X ^ mExponent
+            RDiff = Math.Log(Pt.Y) - Math.Log(mScale) - mExponent * Math.Log(Pt.X)
             RSQR = RDiff * RDiff
             SumRSQR += RSQR
         Next
