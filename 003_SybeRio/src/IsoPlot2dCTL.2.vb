@@ -293,18 +293,19 @@ Partial Public Class IsoPlot2dCtl
         Dim mLeftRoadLine As Single = mDBSettings.GetSingleSetting("RiBitmapCTL", "LeftRoadLine", -5)
         Dim mCenterRoadLine As Single = mDBSettings.GetSingleSetting("RiBitmapCTL", "CenterRoadLine", 0)
         Dim mRightRoadLine As Single = mDBSettings.GetSingleSetting("RiBitmapCTL", "RightRoadLine", 5)
-        Dim mRoadDialog As New RoadDialog(mLeftRoadLine, mCenterRoadLine, mRightRoadLine)
-        ' On Cancel, neither the image nor the store changes.
-        If mRoadDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim mRoadLinesType As New RiBitmapCtl.RoadLinesType
-            mRoadLinesType.LeftLine = mRoadDialog.LeftLine
-            mRoadLinesType.CenterLine = mRoadDialog.CenterLine
-            mRoadLinesType.RightLine = mRoadDialog.RightLine
-            ImageCtl.RoadLines = mRoadLinesType
-            mDBSettings.SaveSetting("RiBitmapCTL", "LeftRoadLine", mRoadLinesType.LeftLine.ToString)
-            mDBSettings.SaveSetting("RiBitmapCTL", "CenterRoadLine", mRoadLinesType.CenterLine.ToString)
-            mDBSettings.SaveSetting("RiBitmapCTL", "RightRoadLine", mRoadLinesType.RightLine.ToString)
-        End If
+        Using mRoadDialog As New RoadDialog(mLeftRoadLine, mCenterRoadLine, mRightRoadLine)
+            ' On Cancel, neither the image nor the store changes.
+            If mRoadDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim mRoadLinesType As New RiBitmapCtl.RoadLinesType
+                mRoadLinesType.LeftLine = mRoadDialog.LeftLine
+                mRoadLinesType.CenterLine = mRoadDialog.CenterLine
+                mRoadLinesType.RightLine = mRoadDialog.RightLine
+                ImageCtl.RoadLines = mRoadLinesType
+                mDBSettings.SaveSetting("RiBitmapCTL", "LeftRoadLine", mRoadLinesType.LeftLine.ToString)
+                mDBSettings.SaveSetting("RiBitmapCTL", "CenterRoadLine", mRoadLinesType.CenterLine.ToString)
+                mDBSettings.SaveSetting("RiBitmapCTL", "RightRoadLine", mRoadLinesType.RightLine.ToString)
+            End If
+        End Using
     End Sub
 
     Private Sub RoadDisplayCheckBox_CheckedChanged(sender As Object, e As System.EventArgs) Handles RoadDisplayCheckBox.CheckedChanged
