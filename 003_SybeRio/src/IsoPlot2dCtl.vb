@@ -274,6 +274,7 @@ Partial Public Class IsoPlot2dCtl
         MyGraphics.FillRectangle(System.Drawing.Brushes.LightSteelBlue, New Rectangle(0, 0, ImageCtl.Width + Panel4.Width, ImageCtl.Height))
         ImageCtl.DrawToBitmap(bm, New Rectangle(0, 0, ImageCtl.Width, ImageCtl.Height))
         Legend.DrawToBitmap(bm, New Rectangle(ImageCtl.Width + Legend.Location.X, Legend.Location.Y, Legend.Width, Legend.Height))
+        MyGraphics.Dispose()
         ' PrintSize is used only when UseControlSize is False. Otherwise the bitmap keeps the
         ' on-screen size.
         If UseControlSize = False Then
@@ -314,6 +315,7 @@ Partial Public Class IsoPlot2dCtl
             End Select
 
             PrintImage.Save(SaveFileDialog1.FileName, ImageFormat)
+            PrintImage.Dispose()
 
         End If
     End Sub
@@ -326,6 +328,7 @@ Partial Public Class IsoPlot2dCtl
     Private Sub UserLevelButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UserLevelButton.Click
         Dim UserLevelForm As New UserLevelsForm(mMeasurement)
         UserLevelForm.ShowDialog()
+        UserLevelForm.Dispose()
         ' The dialog may have added or removed level sets, so the list is reloaded before
         ' redrawing.
         LoadCustomLevels()  'reload list of custom levels just in case new levels have been set
@@ -645,7 +648,7 @@ Partial Public Class IsoPlot2dCtl
             Clipboard.SetText(ClipboardText.ToString)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
 
