@@ -75,6 +75,8 @@ Partial Class Legend
     Public Sub Clear()
         mItems.Clear()
         LegendDataGridView.Rows.Clear()
+        TotalHeight = LegendDataGridView.ColumnHeadersHeight
+        CheckSize()
     End Sub
 
     Private Sub Legend_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -182,6 +184,8 @@ Partial Class Legend
         If NbrAreaBetween = 0 Then
             LegendItem.FluxBetween = 0
             LegendItem.AvgValueBetween = 0
+            Col2 = Col1
+            Row2 = Row1
         Else
             ' Flux is the sum of raw counts times the area of one pixel. For example, a sum of
             ' 1000 with scales 0.01 and 0.01 gives 0.1.
@@ -333,6 +337,8 @@ Partial Class Legend
         If NbrAreaBetween = 0 Then
             LegendItem.FluxBetween = 0
             LegendItem.AvgValueBetween = 0
+            Col2 = Col1
+            Row2 = Row1
         Else
             LegendItem.AvgValueBetween = CSng(FluxBetween_Candelas / NbrAreaBetween) * (UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit))
             LegendItem.FluxBetween = FluxBetween_Lumens
