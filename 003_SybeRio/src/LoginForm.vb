@@ -91,6 +91,7 @@ Friend Class LoginForm
                 End If
 
                 SaveUser()
+                mSuccessful = True
         End Select
 
         Close()
