@@ -45,11 +45,14 @@ Public Class MDITabstrip
                 myBlend.Positions = New Single() {0.0F, 0.2F, 0.5F, 0.8F, 1.0F}
                 CType(myBrush, Drawing2D.LinearGradientBrush).Blend = myBlend
                 e.Graphics.FillPath(myBrush, cpath)
+                myBrush.Dispose()
             End Using
         End If
         ' The line runs from the right end of the last tab to the drop-down's right edge,
         ' continuing the outline past the tabs.
-        e.Graphics.DrawLine(New Pen(tabOutlineColor), nLastTab, nChildTabBottom, mDropDownList.Bounds.Right, nChildTabBottom)
+        Using outlinePen As New Pen(tabOutlineColor)
+            e.Graphics.DrawLine(outlinePen, nLastTab, nChildTabBottom, mDropDownList.Bounds.Right, nChildTabBottom)
+        End Using
     End Sub
     Public Sub New()
         MyBase.New()
@@ -418,6 +421,9 @@ Public Class MDITabstrip
                     ' Removing during the For Each is allowed only because Exit Sub follows before
                     ' the next iteration.
                     Items.Remove(mButton)
+                    RemoveHandler FormObj.Resize, AddressOf Form_Resize
+                    RemoveHandler FormObj.ParentChanged, AddressOf Form_ParentChanged
+                    RemoveHandler FormObj.VisibleChanged, AddressOf Form_VisibleChanged
                     mButton.Tag = Nothing
                     mButton = Nothing
                     For Each subitem As ToolStripMenuItem In mDropDownList.DropDownItems
