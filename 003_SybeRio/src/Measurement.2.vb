@@ -662,7 +662,7 @@ Partial Public Class Measurement
         Select Case ThresholdType
 
             Case ROIThresholdTypeEnum.None
-                UStdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), VDValuesList, 0)
+                UStdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), LValuesTemp, 0)
                 ' Standard deviation scales linearly with a positive factor, so raw 40 with scale
                 ' 0.5 and conversion 2 becomes 40.
                 StdDevValue = UStdDev * mTrisScaleFactor * Conversion
@@ -672,12 +672,12 @@ Partial Public Class Measurement
                 Else
                     UThreshold = CShort(ThresholdValue / mTrisScaleFactor / Conversion)
                 End If
-                UStdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), VDValuesList, UThreshold)
+                UStdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), LValuesTemp, UThreshold)
                 StdDevValue = UStdDev * mTrisScaleFactor * Conversion
             Case ROIThresholdTypeEnum.Relative
                 MaxY = UnSafe.GetMaxValueInCircle(mTrisY, Region, 0)
                 UThreshold = CShort(MaxY * ThresholdValue)
-                UStdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), VDValuesList, UThreshold)
+                UStdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), LValuesTemp, UThreshold)
                 StdDevValue = UStdDev * mTrisScaleFactor * Conversion
 
         End Select
@@ -733,7 +733,7 @@ Partial Public Class Measurement
         Select Case ThresholdType
 
             Case ROIThresholdTypeEnum.None
-                UStdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), VDValuesList, 0)
+                UStdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), LValuesTemp, 0)
                 StdDevValue = UStdDev * mTrisScaleFactor * Conversion
             Case ROIThresholdTypeEnum.Fixed
                 If (mTrisScaleFactor = 0 Or Conversion = 0) Then
@@ -741,12 +741,12 @@ Partial Public Class Measurement
                 Else
                     UThreshold = CShort(ThresholdValue / mTrisScaleFactor / Conversion)
                 End If
-                UStdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), VDValuesList, UThreshold)
+                UStdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), LValuesTemp, UThreshold)
                 StdDevValue = UStdDev * mTrisScaleFactor * Conversion
             Case ROIThresholdTypeEnum.Relative
                 MaxY = UnSafe.GetMaxValueEllipse(mTrisY, Region, 0)
                 UThreshold = CShort(MaxY * ThresholdValue)
-                UStdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), VDValuesList, UThreshold)
+                UStdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), LValuesTemp, UThreshold)
                 StdDevValue = UStdDev * mTrisScaleFactor * Conversion
 
         End Select
