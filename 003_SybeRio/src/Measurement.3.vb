@@ -325,7 +325,7 @@ Partial Public Class Measurement
                 If tlx <= (mTrisY.GetUpperBound(0)) And brx >= 0 Then
                     'restrict pixels to bounding rect
                     If tlx < 0 Then tlx = 0
-                    If brx >= (mTrisY.GetUpperBound(0)) Then brx = (mTrisY.GetUpperBound(0)) - 1
+                    If brx > (mTrisY.GetUpperBound(0)) Then brx = (mTrisY.GetUpperBound(0))
                     For ix = tlx To brx
                         ' Sums are Long because at 32767 per pixel, more than 65,538 pixels
                         ' already pass Int32.MaxValue.
@@ -544,7 +544,7 @@ Partial Public Class Measurement
                 If tlx <= (mTrisY.GetUpperBound(0)) And brx >= 0 Then
                     'restrict pixels to bounding rect
                     If tlx < 0 Then tlx = 0
-                    If brx >= (mTrisY.GetUpperBound(0)) Then brx = (mTrisY.GetUpperBound(0)) - 1
+                    If brx > (mTrisY.GetUpperBound(0)) Then brx = (mTrisY.GetUpperBound(0))
                     For ix = tlx To brx
                         ' Math.Abs on a Short throws OverflowException for -32768.
                         Sum += Math.Abs(mTrisY(ix, iy))
@@ -772,7 +772,7 @@ Partial Public Class Measurement
                 If tlx <= (mTrisY.GetUpperBound(0)) And brx >= 0 Then
                     'restrict pixels to bounding rect
                     If tlx < 0 Then tlx = 0
-                    If brx >= (mTrisY.GetUpperBound(0)) Then brx = (mTrisY.GetUpperBound(0)) - 1
+                    If brx > (mTrisY.GetUpperBound(0)) Then brx = (mTrisY.GetUpperBound(0))
                     For ix = tlx To brx
                         ' Pixels equal to the threshold are kept.
                         If (mTrisY(ix, iy) >= ActualThreshold) Then
