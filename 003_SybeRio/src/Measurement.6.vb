@@ -335,10 +335,10 @@ Partial Public Class Measurement
                         Measurement2(MeasurementBase.TristimlusType.TrisY), Measurement2.CenterCol - Measurement1.CenterCol, _
                         Measurement2.CenterRow - Measurement1.CenterRow)
                 VX = ArrayMultiplySingleShort(Measurement1.mTrisX, Measurement1.mTrisScaleFactor, _
-                        Measurement2(MeasurementBase.TristimlusType.TrisX), Measurement2.CenterCol - Measurement1.CenterCol, _
+                        Measurement2(MeasurementBase.TristimlusType.TrisY), Measurement2.CenterCol - Measurement1.CenterCol, _
                         Measurement2.CenterRow - Measurement1.CenterRow)
                 VZ = ArrayMultiplySingleShort(Measurement1.mTrisZ, Measurement1.mTrisScaleFactor, _
-                        Measurement2(MeasurementBase.TristimlusType.TrisZ), Measurement2.CenterCol - Measurement1.CenterCol, _
+                        Measurement2(MeasurementBase.TristimlusType.TrisY), Measurement2.CenterCol - Measurement1.CenterCol, _
                         Measurement2.CenterRow - Measurement1.CenterRow)
                 ReDim SX(0, 0)
                 ReDim SY(0, 0)
