@@ -79,7 +79,9 @@ Partial Public Class Measurement
                     ' Each row holds the fraction of total brightness per filter for one measured
                     ' point. For example, brightnesses 30, 50 and 20 become 0.3, 0.5 and 0.2. If
                     ' the sum is zero, the row stays all zeros.
-                    ColorMatrices(i, Filter) = calBrightnesses(Filter, i) / BrightnessSum
+                    If Not Images(Filter) Is Nothing Then
+                        ColorMatrices(i, Filter) = calBrightnesses(Filter, i) / BrightnessSum
+                    End If
                 Next
             End If
         Next
@@ -132,6 +134,7 @@ Partial Public Class Measurement
                             Else
                                 'Process pixel blocks
                                 BlockAverage(Filter) = Images(Filter).GetBlockAverage(PixelX, PixelY, BlockSize, BlockSize)
+                                PixelValue(Filter) = Images(Filter).GetPixel(PixelX, PixelY)
                                 PixelSum += BlockAverage(Filter)
                             End If
                         End If
@@ -271,11 +274,11 @@ Partial Public Class Measurement
                 ' the image bounds.
                 ImageStartY = Math.Max(0, Region.Top)
                 ImageStartY = Math.Min(ImageStartY, Images(LeadImageIdx).NbrRows - 1)
-                ImageEndY = Math.Max(0, Region.Bottom)
+                ImageEndY = Math.Max(0, Region.Bottom - 1)
                 ImageEndY = Math.Min(ImageEndY, Images(LeadImageIdx).NbrRows - 1)
                 ImageStartX = Math.Max(0, Region.Left)
                 ImageStartX = Math.Min(ImageStartX, Images(LeadImageIdx).NbrCols - 1)
-                ImageEndX = Math.Max(0, Region.Right)
+                ImageEndX = Math.Max(0, Region.Right - 1)
                 ImageEndX = Math.Min(ImageEndX, Images(LeadImageIdx).NbrCols - 1)
 
                 ' Create a color matrix (ColorIDs can repeat, so basically
@@ -562,8 +565,11 @@ Partial Public Class Measurement
                 Resl = RiImage20NoLead.riGetImageInfo(ImageInfo, hImage)
                 If Resl = 0 Then
                     ' Every call overwrites the shared scale factor, so the handle set last
-                    ' decides it for all three channels. Negative LuxPerGray values are stored
-                    ' unchanged here.
+                    ' decides it for all three channels. Negative LuxPerGray values are made
+                    ' positive and divided by 1000, as in CreateMeasurement.
+                    If ImageInfo.LuxPerGray < 0 Then
+                        ImageInfo.LuxPerGray = -ImageInfo.LuxPerGray / 1000.0F
+                    End If
                     mTrisScaleFactor = ImageInfo.LuxPerGray
                     Select Case TristimlusIndex
                         Case TristimlusType.TrisX
@@ -673,7 +679,7 @@ Partial Public Class Measurement
 
         ' Truncating the binning factor can leave the thumbnail larger than Size. For example,
         ' 1000×750 at Size 300 bins 3×3 to about 333×250.
-        Dim BinningFactor As New Size(CInt(Math.Truncate(NbrCols / ThumbNailColumns)), CInt(Math.Truncate(NbrRows / ThumbNailRows)))
+        Dim BinningFactor As New Size(Math.Max(1, CInt(Math.Truncate(NbrCols / ThumbNailColumns))), Math.Max(1, CInt(Math.Truncate(NbrRows / ThumbNailRows))))
 
         Dim ThumbNailY, ThumbNailX, ThumbNailZ As Short(,)
         Dim ThumbNailMeasurement As Measurement
