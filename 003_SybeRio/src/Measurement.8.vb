@@ -188,10 +188,12 @@ Partial Public Class Measurement
                         ' caller put in it.
                         cX(iX, iY) = CoColor.CCTemp
                     Case Else
+                        SpectralResponse = SRT
                         Return -1
                 End Select
             Next
         Next
+        SpectralResponse = SRT
         Return 0
     End Function
 
