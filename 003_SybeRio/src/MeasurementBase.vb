@@ -1046,8 +1046,8 @@ Public MustInherit Class MeasurementBase
 
         Dim j As Integer
         For j = 0 To 2
-            ' Turns each sum into the mean per pixel, which CInt rounds to an integer.
-            Lm(j) = CInt((Lm(j) / ((TrisY.GetUpperBound(0) + 1) * (TrisY.GetUpperBound(1) + 1))))
+            ' Turns each sum into the mean per pixel.
+            Lm(j) = Lm(j) / ((TrisY.GetUpperBound(0) + 1) * (TrisY.GetUpperBound(1) + 1))
         Next
         ' The average share of X is Lm(0) / TotalLumens, and likewise for Y and Z.
         TotalLumens = Lm(0) + Lm(1) + Lm(2)
@@ -1362,7 +1362,7 @@ Public MustInherit Class MeasurementBase
                                                  ' gamma 1/2.2, a value of 25 gives 255 ×
                                                  ' 0.25^0.4545, about 136.
                                                  If (gamma <> 1.0F) And (UserMinValue1 >= 0) Then
-                                                     tmpValue = 255.0F * CType((Math.Max(0.0F, ArrayData(ix, iy1) - UserMinValue1) / UserMaxValue1) ^ gamma, Single)
+                                                     tmpValue = 255.0F * CType((Math.Max(0.0F, ArrayData(ix, iy1) - UserMinValue1) / (UserMaxValue1 - UserMinValue1)) ^ gamma, Single)
                                                  Else
                                                      tmpValue = Math.Max(0.0F, ArrayData(ix, iy1) - UserMinValue1) * MeanValue
                                                  End If
@@ -2179,7 +2179,7 @@ Public MustInherit Class MeasurementBase
 
         ' Each worker starts from the initial extremes and keeps its own tuple. The tuples are
         ' merged under SyncLock in the final delegate.
-        Parallel.For(0, CInt(Math.Floor(NbrCols - IBS) / slice) + 1,
+        Parallel.For(0, CInt(Math.Floor((NbrCols - IBS) / slice)) + 1,
                          Function() Tuple.Create(pmin, pmax, pMinP, pMaxP),
                          Function(i, loopstate, minMaxMinPMaxP)
 
@@ -2768,16 +2768,16 @@ Public MustInherit Class MeasurementBase
         IlluminanceMeasurement.ScaleFactorRow = PlaneHeight / ResolutionY
         IlluminanceMeasurement.CenterCol = ResolutionX \ 2
         IlluminanceMeasurement.CenterRow = ResolutionY \ 2
-        Dim DummyIlluminanceY(ResolutionX, ResolutionY) As Single
+        Dim DummyIlluminanceY(ResolutionX - 1, ResolutionY - 1) As Single
 
         If Me.Content = MeasurementContentType.Monochromatic Then
-            Parallel.For(0, DummyIlluminanceY.GetUpperBound(0),
+            Parallel.For(0, DummyIlluminanceY.GetUpperBound(0) + 1,
                                Sub(x)
                                    Dim CirclePY, CirclePosZ, CirclePhi, ThetaAngleDegrees As Single
                                    ' Each worker column creates its own ROI because Location
                                    ' changes for every sample.
                                    Dim aCircle As New ROICircle(DistanceScaleType.Pixels, 3)
-                                   For Row As Integer = 0 To (DummyIlluminanceY.GetUpperBound(1) - 1)
+                                   For Row As Integer = 0 To (DummyIlluminanceY.GetUpperBound(1))
                                        CirclePY = CType(Math.Sqrt((IlluminanceMeasurement.PixelToPhysical(New Point(x, Row)).X ^ 2) + (IlluminanceMeasurement.PixelToPhysical(New Point(x, Row)).Y ^ 2)), Single)
                                        CirclePosZ = CType(Math.Sqrt((CirclePY ^ 2) + (DistanceFromSourceToPlane ^ 2)), Single)
                                        If CirclePosZ = 0 Then
@@ -2798,13 +2798,13 @@ Public MustInherit Class MeasurementBase
             ' Monochromatic input fills only Y, and X and Z are passed as Nothing.
             IlluminanceMeasurement.SetTristimulusArrays(Nothing, DummyIlluminanceY, Nothing)
         Else
-            Dim DummyIlluminanceXZ(ResolutionX, ResolutionY) As Single
-            Dim DummyIlluminanceZ(ResolutionX, ResolutionY) As Single
-            Parallel.For(0, DummyIlluminanceY.GetUpperBound(0),
+            Dim DummyIlluminanceXZ(ResolutionX - 1, ResolutionY - 1) As Single
+            Dim DummyIlluminanceZ(ResolutionX - 1, ResolutionY - 1) As Single
+            Parallel.For(0, DummyIlluminanceY.GetUpperBound(0) + 1,
                                Sub(x)
                                    Dim CirclePY, CirclePosZ, CirclePhi, ThetaAngleDegrees As Single
                                    Dim aCircle As New ROICircle(DistanceScaleType.Pixels, 3)
-                                   For Row As Integer = 0 To (DummyIlluminanceY.GetUpperBound(1) - 1)
+                                   For Row As Integer = 0 To (DummyIlluminanceY.GetUpperBound(1))
                                        CirclePY = CType(Math.Sqrt((IlluminanceMeasurement.PixelToPhysical(New Point(x, Row)).X ^ 2) + (IlluminanceMeasurement.PixelToPhysical(New Point(x, Row)).Y ^ 2)), Single)
                                        CirclePosZ = CType(Math.Sqrt((CirclePY ^ 2) + (DistanceFromSourceToPlane ^ 2)), Single)
                                        If CirclePosZ = 0 Then
