@@ -1258,7 +1258,7 @@ Public Class MeasurementF
                 Else
                     Thresh = ThresholdValue / Factor
                 End If
-                StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, ThresholdValue)
+                StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, Thresh)
 
             Case ROIThresholdTypeEnum.MaxPercent
                 Dim tMax As Single
@@ -1357,7 +1357,7 @@ Public Class MeasurementF
                 Else
                     Thresh = ThresholdValue / Factor
                 End If
-                StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, ThresholdValue)
+                StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, Thresh)
 
             Case ROIThresholdTypeEnum.MaxPercent
                 Dim tMax As Single
@@ -1455,7 +1455,7 @@ Public Class MeasurementF
                 Else
                     Thresh = ThresholdValue / Factor
                 End If
-                StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, ThresholdValue)
+                StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, Thresh)
 
             Case ROIThresholdTypeEnum.MaxPercent
                 Dim tMax As Single
@@ -3701,8 +3701,8 @@ Public Class MeasurementF
             ' Perform a dot product with the 3x1 matrix for X, Y, Z and colormatrix
             For RefImageIndex = 1 To 6
                 ' Rows 1 to 3 of ColorMatrix weight this image into X, Y and Z. An image is
-                ' skipped when its three weights sum to zero, for example (0.5, -0.5, 0).
-                If Not (Images(RefImageIndex) Is Nothing) And (ColorMatrix(1, RefImageIndex) + ColorMatrix(2, RefImageIndex) + ColorMatrix(3, RefImageIndex) <> 0) Then
+                ' skipped when all three of its weights are zero.
+                If Not (Images(RefImageIndex) Is Nothing) And (ColorMatrix(1, RefImageIndex) <> 0 Or ColorMatrix(2, RefImageIndex) <> 0 Or ColorMatrix(3, RefImageIndex) <> 0) Then
                     img = Images(RefImageIndex).GetImageArray()
                     For Jj As Integer = 0 To img.GetUpperBound(0)
                         For Ii As Integer = 0 To img.GetUpperBound(1)
@@ -4044,8 +4044,8 @@ Public Class MeasurementF
     'Applies Double Symmetry to Radar Image Plots. Creates mirrors in the opposite direction in both x and y-Directions.
     Public Sub ApplyDoubleSymmetryToRadarPlot(ByVal quadToCopy As eDoubleSymmetryQuadrant)
 
-        Dim centerOfrow As Integer = (NbrRows - 1) / 2
-        Dim centerOfcol As Integer = (NbrCols - 1) / 2
+        Dim centerOfrow As Integer = (NbrRows - 1) \ 2
+        Dim centerOfcol As Integer = (NbrCols - 1) \ 2
 
 
         ' Quad1 is right of and above the centre (larger column, smaller row). Quad2 is left and
