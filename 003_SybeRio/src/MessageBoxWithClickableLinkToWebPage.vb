@@ -22,7 +22,7 @@ Public Class MessageBoxWithClickableLinkToWebPage
         End If
 
         Me.MessageTextBox.Text = mMsgText
-        ' The scroll bar is on only while measuring and is removed once the height is set.
+        ' The scroll bar is on while measuring and is removed once the height is set, unless the text is over 20 lines.
         Me.MessageTextBox.ScrollBars = ScrollBars.Vertical
         Sinfo.cbSize = Marshal.SizeOf(Sinfo)
         Sinfo.fMask = (SIF_DISABLENOSCROLL Or SIF_RANGE Or SIF_PAGE Or SIF_POS Or SIF_TRACKPOS)
@@ -40,7 +40,9 @@ Public Class MessageBoxWithClickableLinkToWebPage
                 Me.Height += (HideLines * MessageTextBox.Font.Height)
             End If
         End If
-        MessageTextBox.ScrollBars = ScrollBars.None
+        If (Sinfo.nMax <= 20) Then
+            MessageTextBox.ScrollBars = ScrollBars.None
+        End If
         Me.CenterToScreen()
     End Sub
 
