@@ -225,8 +225,8 @@ Public Module MoireFunctions
                     If value = 0.0 Then StillZero = True
 
                     If m.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-                        FilteredArrR(Col, Row) = CShort(PreGradient)
-                        FilteredArrB(Col, Row) = CShort(PostGradient)
+                        FilteredArrR(Col, Row) = PreGradient
+                        FilteredArrB(Col, Row) = PostGradient
                         If PreGradient = 0.0 Or PostGradient = 0.0 Then StillZero = True
                     End If
                 Next
@@ -237,7 +237,7 @@ Public Module MoireFunctions
             ItPassCount = ItPassCount + 1
 
             If StillZero Then
-                MsgBox("Again!")
+                System.Diagnostics.Debug.WriteLine("Again!")
                 ' At this point since we may not have generated a full set of complex values
                 ' for all frequencies, we go back and re-run this algorithm on the image 
                 ' obtained so far
@@ -745,8 +745,7 @@ Public Module MoireFunctions
         Dim LeftUpperImagePoint As New Point(quadLeftImgArr.GetUpperBound(0) * 0.97, quadLeftImgArr.GetUpperBound(1) * 0.97)
         ' The windows sit next to the zero-frequency corner of each crop. Point(Double, Double)
         ' rounds, so an upper bound of 255 gives left X 247 and right X 8, and offsetX = 3. Each
-        ' crop needs upper bounds of at least 51 so that offsetX and offsetY are not 0, because
-        ' the averages below divide by them.
+        ' window spans offsetX + 1 by offsetY + 1 pixels, which the averages below divide by.
         Dim RightUpperImagePoint As New Point(quadRightImgArr.GetUpperBound(0) * 0.03, quadRightImgArr.GetUpperBound(1) * 0.97)
 
         Dim offsetX As Integer = quadLeftImgArr.GetUpperBound(0) * 0.01
@@ -762,14 +761,14 @@ Public Module MoireFunctions
                 QuadLeftAverage = QuadLeftAverage + quadLeftImgArr(i, j)
             Next
         Next
-        QuadLeftContrast = 0.8F * QuadLeftAverage / (offsetX * offsetY)
+        QuadLeftContrast = 0.8F * QuadLeftAverage / ((offsetX + 1) * (offsetY + 1))
         QuadRightAverage = 0.0
         For j As Integer = RightUpperImagePoint.Y To RightUpperImagePoint.Y + offsetY
             For i As Integer = RightUpperImagePoint.X To RightUpperImagePoint.X + offsetX
                 QuadRightAverage = QuadRightAverage + quadRightImgArr(i, j)
             Next
         Next
-        QuadRightContrast = 0.8F * QuadRightAverage / (offsetX * offsetY)
+        QuadRightContrast = 0.8F * QuadRightAverage / ((offsetX + 1) * (offsetY + 1))
 
         ' Bound any local contrast so that local contrast  is at least no less than the set threshold
         ImageProcessUnSafe.CeilingImage(quadLeftImgArr, QuadLeftContrast, 0.0F, New Rectangle(0, 0, 0, 0))
@@ -1001,7 +1000,7 @@ Public Module MoireFunctions
 
             DeltaAbs = Math.Abs(spArray(i).Y - ipArray(i).Y)
             vals(i) = DeltaAbs / ipArray(i).Y
-            If DeltaAbs > AverageThreshold AndAlso vals(i) > MoireParameters.AxisThresholdPct / 100 Then
+            If j >= EndPos AndAlso DeltaAbs > AverageThreshold AndAlso vals(i) > MoireParameters.AxisThresholdPct / 100 Then
                 Dim x As Integer
                 Dim y As Integer
 
@@ -1454,7 +1453,7 @@ Public Module MoireFunctions
             If i <= CoreOffset Then
                 interpolatePoints(i).Y = SupposeMod * FilterArray(j, yCenter)
             End If
-            phase(i) = mcf.GetPhase(j, yCenter, trisType)
+            phase(j) = mcf.GetPhase(j, yCenter, trisType)
             If FilterArray(j, yCenter) = 0.0 Then
                 If Not StartCount Then
                     StartCount = True
@@ -1488,7 +1487,7 @@ Public Module MoireFunctions
                 ' cos θ + i·M sin θ. For M = 10 and θ = π/3, tan²θ = 3, so real = √(100/4) = 5 and
                 ' imaginary = √(100/(1 + 1/3)) ≈ 8.66. At θ = 0 the Double 1/tan² is infinite and
                 ' the imaginary part comes out 0.
-                val = phase(i)
+                val = phase(j)
                 ' Quadrants, as (real, imaginary) signs: below -π/2 gives (-, -), -π/2..0 gives
                 ' (+, -), 0..π/2 gives (+, +), and π/2 and above gives (-, +).
                 If val < -Math.PI / 2 Then
@@ -1545,7 +1544,7 @@ Public Module MoireFunctions
             If i <= CoreOffset Then
                 interpolatePoints2(i).Y = SupposeMod * FilterArray(xCenter, j)
             End If
-            phase2(i) = mcf.GetPhase(xCenter, j, trisType)
+            phase2(j) = mcf.GetPhase(xCenter, j, trisType)
             If FilterArray(xCenter, j) = 0.0 Then
                 If Not StartCount Then
                     StartCount = True
@@ -1572,7 +1571,7 @@ Public Module MoireFunctions
             If FilterArray(xCenter, j) = 0.0F Then
                 ' Same reconstruction as for the x axis, here on column xCenter, mirrored to row
                 ' 2*yCenter - j.
-                val = phase2(i)
+                val = phase2(j)
                 If val < -Math.PI / 2 Then
                     RightPhase = -1
                     LeftPhase = -1
@@ -1633,7 +1632,7 @@ Public Module MoireFunctions
         For i = EndPhase To PreviousZeroIndex + 1 Step -1
             PrePhase = PrePhase + PhaseArr(i)
         Next
-        PrePhase = PrePhase / (EndPhase - PreviousZeroIndex + 1)
+        PrePhase = PrePhase / Math.Max(EndPhase - PreviousZeroIndex, 1)
         PostPhase = 0.0
         For i = CurrentNonZeroIndex To StartPhase Step -1
             PostPhase = PostPhase + PhaseArr(i)
