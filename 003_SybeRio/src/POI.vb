@@ -577,6 +577,7 @@ Imports SybeRioCS
                             For Each value As Single In EvalColors
                                 EvalVal += value
                             Next
+                            EvalVal /= EvalColors.Count
                         Case SubsetType.C_AVERAGE
                             For Each value As Single In EvalColors
                                 EvalVal += value
@@ -641,7 +642,7 @@ Imports SybeRioCS
             ' with this value.
             Dim DependencyCalcValue As Single = getEvalValue(TestMeasurement, aPOI.POIGeometry.POIDependency, EvaluationCritera, pThresholdValue, pThresholdType, pUseAreaEntry, bAlwaysCalcEval)
 
-            Select Case mPOIGeom.POI_Dependency_Type
+            Select Case aPOI.POIGeometry.POI_Dependency_Type
                 Case POIDependencyType.Subtract
                     EvalVal -= DependencyCalcValue
                 Case POIDependencyType.Divide
@@ -790,8 +791,7 @@ Imports SybeRioCS
 
                 If bGetEvaluation Then GetEvalclass.FormattedValue = IIf(groupType = SubsetType.C_MIN_DIV_MAX, Format(EvalVal / 100, ".00%"), Format(EvalVal / 100, ".00%"))
 
-            Case POISets.EvaluationType.InFrameLv
-            Case POISets.EvaluationType.TotalExitantLum
+            Case POISets.EvaluationType.InFrameLv, POISets.EvaluationType.TotalExitantLum
 
                 If bCalcEvalVal <> CalcEvalVal.doNotCalcVal Then
                     photoConvFactor = UOM.GetPhotometricConversionFactor(mPoiSetObj.SpectralResponseType, mPoiSetObj.PhotometricTermType, mPoiSetObj.PhotometricUnitType) / _
