@@ -101,12 +101,14 @@ Public Class POIEvaluations
             If listOfGroup Is Nothing Then
                 flag = False
             Else
-                ' For subsets only member geometries are compared, flattened through nested
-                ' subsets in order. Threshold, area entry and reference colour are not checked
-                ' here.
+                ' For subsets the member geometries are compared, flattened through nested
+                ' subsets in order, together with threshold, area entry and reference colour.
                 Dim listOfGeom As New List(Of POIGeom)
                 listOfGeom.AddRange(getRangePOI(myPOI.POIGeometry, False))
-                If listOfGeom.Count <> listOfGroup.Count Then
+                If listOfGeom.Count <> listOfGroup.Count OrElse myAreaEntry <> pUseAreaEntry OrElse _
+                    myThresholdValue <> pThresholdValue OrElse myThresholdType <> pThresholdType OrElse _
+                    mLabRef.Lv <> labrefcolor.Lv OrElse mLabRef.Cx <> labrefcolor.Cx OrElse _
+                    mLabRef.Cy <> labrefcolor.Cy Then
                     flag = False
                 Else
                     For idx As Integer = 0 To listOfGeom.Count - 1
