@@ -54,6 +54,8 @@ Public Class POIGeomSubset
         ' affects both.
         Dim newGeometry As New POIGeomSubset(POIlist)
         newGeometry.groupType = groupType
+        newGeometry.weighted = weighted
+        newGeometry.showLabels = showLabels
         ClonePMMeasBaseMembers(newGeometry, Me)
         Return newGeometry
     End Function
