@@ -314,7 +314,7 @@ Public Class POIImportExportForm
 
         ' Selecting every row asks the delete-all question first and then the usual confirmation.
         ' Answering No to either cancels.
-        If SelectedRowCollection.Count = CurrentPOISetDataGrid.Rows.Count Then
+        If SelectedRowCollection.Count > 0 AndAlso SelectedRowCollection.Count = CurrentPOISetDataGrid.Rows.Count Then
             If MessageBox.Show(My.Resources.DeleteAllRowsMsg, My.Resources.DeleteAllRowsString, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
@@ -355,7 +355,7 @@ Public Class POIImportExportForm
 
         ' Selecting every row asks the delete-all question first and then the usual confirmation.
         ' Answering No to either cancels.
-        If SelectedRowCollection.Count = ImportPOISetDataGrid.Rows.Count Then
+        If SelectedRowCollection.Count > 0 AndAlso SelectedRowCollection.Count = ImportPOISetDataGrid.Rows.Count Then
             If MessageBox.Show(My.Resources.DeleteAllRowsMsg, My.Resources.DeleteAllRowsString, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
@@ -442,7 +442,9 @@ Public Class POIImportExportForm
     Private Sub CurrentPOISetDataGrid_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles CurrentPOISetDataGrid.CellClick
 
         'stops user from deselecting a row by clicking a second time
-        CurrentPOISetDataGrid.CurrentRow.Selected = True
+        If CurrentPOISetDataGrid.CurrentRow IsNot Nothing Then
+            CurrentPOISetDataGrid.CurrentRow.Selected = True
+        End If
 
     End Sub
 
@@ -458,7 +460,9 @@ Public Class POIImportExportForm
     Private Sub ImportPOISetDataGrid_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles ImportPOISetDataGrid.CellClick
 
         'stops user from deselecting a row by clicking a second time
-        ImportPOISetDataGrid.CurrentRow.Selected = True
+        If ImportPOISetDataGrid.CurrentRow IsNot Nothing Then
+            ImportPOISetDataGrid.CurrentRow.Selected = True
+        End If
 
     End Sub
 
