@@ -375,6 +375,7 @@ Public Class POISets
         Dim POISets(-1) As ListItem
         GetPOISetListSpectralPhotoType(POISets, False, SpectralType, PhotoType)
         LoadComboBoxNoSelect(ComboBox, POISets)
+        SetComboBoxtoListItemID(ComboBox, SelectedItem)
 
     End Sub
     ' ************************************************************************************************************
@@ -392,7 +393,7 @@ Public Class POISets
                                                ByVal PhotoType As PhotometricTermType, ByVal SelectedItem As Integer)
         Dim POISets(-1) As ListItem
         GetPOISetListSpectralPhotoType(POISets, True, SpectralType, PhotoType)
-        LoadComboBox(ComboBox, POISets, 0)
+        LoadComboBox(ComboBox, POISets, SelectedItem)
 
     End Sub
     ' ************************************************************************************************************
