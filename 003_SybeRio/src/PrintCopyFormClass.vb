@@ -22,6 +22,7 @@ Public Class PrintCopyFormClass
         If PrintPrev.ShowDialog = DialogResult.OK Then
             PrintDocument1.Print()
         End If
+        PrintPrev.Dispose()
     End Sub
     Shared Sub CopyAForm(ByRef f As Form)
         BuildFormImage(f)
@@ -44,9 +45,9 @@ Public Class PrintCopyFormClass
             Dim mybitmap As New Bitmap(CInt(memImage.Width * prPercent), CInt(memImage.Height * prPercent))
             Dim pbGraph As Graphics = Graphics.FromImage(mybitmap)
             pbGraph.DrawImage(memImage, 0, 0, CInt(memImage.Width * prPercent), CInt(memImage.Height * prPercent))
-            memImage.Dispose()
+            pbGraph.Dispose()
             .DrawImage(mybitmap, 0, 0)
-            memImage.Dispose()
+            mybitmap.Dispose()
             .Dispose()
         End With
         printWholeForm = False
@@ -66,6 +67,8 @@ Public Class PrintCopyFormClass
         ' Each GetHdc must be paired with ReleaseHdc before that Graphics is drawn on again.
         g.ReleaseHdc(dc1)
         memGraphics.ReleaseHdc(dc2)
+        memGraphics.Dispose()
+        g.Dispose()
     End Sub
     Private Shared Sub BuildControlImage(ByRef f As Control)
         Dim g As Graphics = f.CreateGraphics
@@ -79,6 +82,8 @@ Public Class PrintCopyFormClass
         BitBlt(dc2, 0, 0, s.Width, s.Height, dc1, 0, 0, &HCC0020)
         g.ReleaseHdc(dc1)
         memGraphics.ReleaseHdc(dc2)
+        memGraphics.Dispose()
+        g.Dispose()
     End Sub
 
 
