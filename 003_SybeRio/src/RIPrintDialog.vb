@@ -25,17 +25,20 @@ Friend Class RIPrintDialog
     Public pDesiredAccess As Long
   End Structure
 
-  Private Declare Function DocumentProperties Lib "winspool.drv" Alias "DocumentPropertiesA" ( _
-        ByVal hwnd As IntPtr, ByVal hPrinter As Integer, _
-        ByVal pPrinterName As String, ByRef pDevModeOut As IntPtr, _
+  Private Declare Unicode Function DocumentProperties Lib "winspool.drv" Alias "DocumentPropertiesW" ( _
+        ByVal hwnd As IntPtr, ByVal hPrinter As IntPtr, _
+        ByVal pPrinterName As String, ByVal pDevModeOut As IntPtr, _
         ByVal pDevModeIn As IntPtr, ByVal Mode As DocumentPropertiesModes) As Integer
   Private Declare Function PrinterProperties Lib "winspool.drv" _
     (ByVal hwnd As IntPtr, ByVal hPrinter As Integer) As Long
   Private Declare Function OpenPrinter Lib "winspool.drv" Alias "OpenPrinterA" _
-    (ByVal pPrinterName As String, ByRef phPrinter As Integer, _
-    ByVal pDefault As Integer) As Boolean
+    (ByVal pPrinterName As String, ByRef phPrinter As IntPtr, _
+    ByVal pDefault As IntPtr) As Boolean
   Private Declare Function ClosePrinter Lib "winspool.drv" _
-    (ByVal hPrinter As Integer) As Boolean
+    (ByVal hPrinter As IntPtr) As Boolean
+  Private Declare Function GlobalLock Lib "kernel32" (ByVal hMem As IntPtr) As IntPtr
+  Private Declare Function GlobalUnlock Lib "kernel32" (ByVal hMem As IntPtr) As Boolean
+  Private Declare Function GlobalFree Lib "kernel32" (ByVal hMem As IntPtr) As IntPtr
 
   Private Sub SetPrinterSettings()
     mPrinterSettings.PrinterName = Me.PrintersComboBox.Text
@@ -121,13 +124,22 @@ Friend Class RIPrintDialog
   End Sub
 
   Public Function ShowPrinterProperties() As Boolean
-    Dim hPrinter As Integer
+    Dim hPrinter As IntPtr
     Dim hDevMode As IntPtr
     ' The handle is valid only when OpenPrinter returns True, and it is closed right after use.
-    If OpenPrinter(Me.PrintersComboBox.Text, hPrinter, 0) Then
+    If OpenPrinter(Me.PrintersComboBox.Text, hPrinter, IntPtr.Zero) Then
       ' DM_PROMPT shows the printer driver's own preferences dialog.
-      DocumentProperties(Me.Handle, hPrinter, Me.PrintersComboBox.Text, _
-                         hDevMode, IntPtr.Zero, DocumentPropertiesModes.DM_PROMPT)
+      hDevMode = mPrinterSettings.GetHdevmode(mPrinterSettings.DefaultPageSettings)
+      Dim pDevMode As IntPtr = GlobalLock(hDevMode)
+      ShowPrinterProperties = (DocumentProperties(Me.Handle, hPrinter, Me.PrintersComboBox.Text, _
+                         pDevMode, pDevMode, DocumentPropertiesModes.DM_PROMPT Or _
+                         DocumentPropertiesModes.DM_MODIFY Or DocumentPropertiesModes.DM_COPY) = 1)
+      GlobalUnlock(hDevMode)
+      If ShowPrinterProperties Then
+        mPrinterSettings.SetHdevmode(hDevMode)
+        mPrinterSettings.DefaultPageSettings.SetHdevmode(hDevMode)
+      End If
+      GlobalFree(hDevMode)
       ClosePrinter(hPrinter)
     End If
     Return ShowPrinterProperties
