@@ -205,8 +205,8 @@ Partial Public Class RIXSection
 
         MinX = mChart.Axis(StandardAxis.PrimaryX).ConvertScaleToModelCoordinate(False, mAnalysisBase.MinValueX)
         MaxX = mChart.Axis(StandardAxis.PrimaryX).ConvertScaleToModelCoordinate(False, mAnalysisBase.MaxValueX)
-        MinY = mChart.Axis(StandardAxis.PrimaryX).ConvertScaleToModelCoordinate(False, mAnalysisBase.MinValueY)
-        MaxY = mChart.Axis(StandardAxis.PrimaryX).ConvertScaleToModelCoordinate(False, mAnalysisBase.MaxValueY)
+        MinY = mChart.Axis(StandardAxis.PrimaryY).ConvertScaleToModelCoordinate(False, mAnalysisBase.MinValueY)
+        MaxY = mChart.Axis(StandardAxis.PrimaryY).ConvertScaleToModelCoordinate(False, mAnalysisBase.MaxValueY)
         DimensionValue = New System.Drawing.PointF(MaxX - MinX, MaxY - MinY)
         Return DimensionValue
     End Function
@@ -450,8 +450,9 @@ Partial Public Class RIXSection
                     LineCoordX = CInt(LinesDataGridView.Rows(LinesGridIndex).Cells(PositionHorzColumn.Index).Value)
                     LineCoordY = CInt(LinesDataGridView.Rows(LinesGridIndex).Cells(PositionVertColumn.Index).Value)
 
-                    ' Any nonzero multiple of 90, including 180 and 270, is classed Vertical.
-                    If SectionAngle <> 0 Then
+                    ' Odd multiples of 90, such as 90 and 270, are classed Vertical; multiples of
+                    ' 180, such as 0, 180 and 360, are classed Horizontal.
+                    If SectionAngle Mod 180 <> 0 Then
                         'Only 0, 90, 180, 270 are valid
                         If SectionAngle Mod 90 <> 0 Then
                             'Linedraw line
