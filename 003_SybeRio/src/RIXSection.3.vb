@@ -245,9 +245,12 @@ Partial Public Class RIXSection
             Me.LinesDataGridView.DrawToBitmap(Bmp, New Rectangle(0, CtlImageHeight, Me.LinesDataGridView.Width, CtlImageHeight + Me.LinesDataGridView.Height))
             Me.OptionsSplitContainer.Panel2.DrawToBitmap(Bmp, New Rectangle(Me.LinesDataGridView.Width, CtlImageHeight, Me.LinesDataGridView.Width + Me.OptionsSplitContainer.Panel2.Width, CtlImageHeight + Me.LinesDataGridView.Height))
         End If
+        G.Dispose()
+        Im1.Dispose()
         If UseControlSize = False Then
             Dim Bmp2 As Bitmap
             Bmp2 = New Bitmap(Bmp, PrintSize.Width, PrintSize.Height)
+            Bmp.Dispose()
             Return Bmp2
         Else
             Return Bmp
