@@ -112,7 +112,7 @@ Public Class ROICircle
           ScaleFactor = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
           Size = mDiameter * ScaleFactor
         Case DistanceScaleType.Relative
-          Size = mDiameter * m.ScaleFactorCol / m.NbrCols
+          Size = mDiameter * m.ScaleFactorCol * m.NbrCols
       End Select
       ' The size is multiplied by 1000 unless the measurement unit is Degrees, e.g. 0.05 becomes
       ' 50.
@@ -350,14 +350,18 @@ Public Class ROICircle
           LabelY = DisplayPoint.Y - 20
         End If
       End If
-      g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush(mLabel.LabelColor), LabelX, LabelY)
+      Using LabelBrush As New SolidBrush(mLabel.LabelColor)
+        g.DrawString(mLabel.Label, mLabel.LabelFont, LabelBrush, LabelX, LabelY)
+      End Using
       ' Each further label line is placed 11 pixels lower. Label list entries are aligned to
       ' DisplayPoint.X, not to LabelX.
       LabelY = LabelY + 11
     End If
     If Not mLabelList Is Nothing AndAlso mLabelList.GetUpperBound(0) >= 0 AndAlso Not mLabelList(0) Is Nothing Then
       For Each Label As ROILabel In mLabelList
-        g.DrawString(Label.Label, Label.LabelFont, New SolidBrush(Label.LabelColor), CSng(DisplayPoint.X), LabelY)
+        Using LabelBrush As New SolidBrush(Label.LabelColor)
+          g.DrawString(Label.Label, Label.LabelFont, LabelBrush, CSng(DisplayPoint.X), LabelY)
+        End Using
         LabelY = LabelY + 11
       Next
     End If
@@ -411,9 +415,9 @@ Public Class ROICircle
   ''' <returns>Boolean</returns>
   ''' <remarks>For CCD bitmap region only. Points cannot be outside of the CCD bitmap (e.g. negative points).</remarks>
   Public Overrides Function IsPointInside(ByVal Point As System.Drawing.Point, ByVal m As MeasurementBase) As Boolean
-      ' Only the column is range-checked here. Column 0, or a column at or beyond NbrCols, returns
-      ' False without the circle test.
-      If ((Point.X > 0) And (Point.X < m.NbrCols)) Then
+      ' Only the column is range-checked here. A negative column, or a column at or beyond NbrCols,
+      ' returns False without the circle test.
+      If ((Point.X >= 0) And (Point.X < m.NbrCols)) Then
           Return m.IsPointInCircle(DefiningRectangle(m), Point)
       End If
       Return False
