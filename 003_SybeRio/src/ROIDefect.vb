@@ -249,7 +249,7 @@ Public Class ROIDefect
         Get
             ' The box spans pixel centres, so a filled 3×3 block gives 9/(2·2) = 2.25. A box with
             ' zero width or height gives 0.
-            If mBoundingBoxMeters.Width = 0! Or mBoundingBoxMeters.Height = 0! Then Return 0 Else Return mAreaM2 / (mBoundingBoxMeters.Width * mBoundingBoxMeters.Height)
+            If mBoundingBoxMeters.Width = 0! Or mBoundingBoxMeters.Height = 0! Then Return 0 Else Return Math.Abs(mAreaM2 / (mBoundingBoxMeters.Width * mBoundingBoxMeters.Height))
         End Get
     End Property
     Public ReadOnly Property MaxDimension() As Single
@@ -490,10 +490,10 @@ Public Class ROIDefect
         ' Turns the raw sums into central moments, for example VarianceX = E[x²] - MeanX². Defects
         ' with fewer than 3 pixels have already returned, with only the centre set.
         Covariance = Covariance / PixelCount - MeanX * MeanY : VarianceX = VarianceX / PixelCount - MeanX * MeanX : VarianceY = VarianceY / PixelCount - MeanY * MeanY
-        If VarianceX - VarianceY <> 0 Then
+        If VarianceX - VarianceY <> 0 Or Covariance <> 0 Then
             ' Gives the principal-axis angle ½·atan2(2·cov, varX - varY). It is negated because
             ' pixel rows grow downward while physical Y grows upward. When the two variances are
-            ' equal, the angle is 0 whatever the covariance.
+            ' equal and the covariance is 0, the angle is 0.
             Angle = -0.5R * Math.Atan2(2 * Covariance, VarianceX - VarianceY)
         Else
             Angle = 0
@@ -631,7 +631,12 @@ Public Class ROIDefect
             ' Use Bitmap based merge algorithm for large lists for faster merge
             Dim b1 As Short(,) = ImageProcessUnSafe.GetObjectImage(GetPixelListInPixelUnits(NewList, m), m.NbrCols, m.NbrRows, 1)
             Dim b2 As Short(,) = ImageProcessUnSafe.GetObjectImage(GetPixelListInPixelUnits(MasterList, m), m.NbrCols, m.NbrRows, 1)
-            Dim IntersectImage As Short(,) = ImageProcessUnSafe.Intersection(b1, b2)
+            For ix As Integer = 0 To Math.Min(b1.GetUpperBound(0), b2.GetUpperBound(0))
+                For iy As Integer = 0 To Math.Min(b1.GetUpperBound(1), b2.GetUpperBound(1))
+                    If b2(ix, iy) <> 0 Then b1(ix, iy) = 1
+                Next iy
+            Next ix
+            Dim IntersectImage As Short(,) = b1
             Dim IntersectPixelList As List(Of Point) = ImageProcessUnSafe.GetPixelList(IntersectImage)
             MasterList.Clear()
             ' MasterList is ByRef, so this reassignment replaces the caller's list.
