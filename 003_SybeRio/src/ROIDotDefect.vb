@@ -217,8 +217,14 @@ Public Class ROIDotDefect
     Public Overrides Function Clone() As DefectBase
         Dim dd As New ROIDotDefect
         Me.CloneBaseMembers(dd, Me)
-        ' Fields declared in this class other than the circle are not assigned here.
+        ' Fields declared in this class are copied here as well.
         dd.mROICircle = mROICircle.Clone(True)
+        dd.mPixelLocation = mPixelLocation
+        dd.mRelativeLocation = mRelativeLocation
+        dd.mLocationUnits = mLocationUnits
+        dd.mSEMU = mSEMU
+        dd.mDiameterMM = mDiameterMM
+        If mPixelList IsNot Nothing Then dd.mPixelList = New List(Of PointF)(mPixelList) Else dd.mPixelList = Nothing
         Return dd
     End Function
 
