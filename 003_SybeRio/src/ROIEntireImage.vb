@@ -63,9 +63,9 @@ Public Class ROIEntireImage
 
     Public Overrides ReadOnly Property Rectangle(ByVal m As MeasurementBase) As System.Drawing.Rectangle
         Get
-            ' Width and height are NbrCols - 1 and NbrRows - 1. GetMaxMinInRegion and
-            ' GetStdDevInRegion pass the full counts.
-            Dim ret As System.Drawing.Rectangle = New System.Drawing.Rectangle(0, 0, m.NbrCols - 1, m.NbrRows - 1)
+            ' Width and height are NbrCols and NbrRows, as in GetMaxMinInRegion and
+            ' GetStdDevInRegion.
+            Dim ret As System.Drawing.Rectangle = New System.Drawing.Rectangle(0, 0, m.NbrCols, m.NbrRows)
             Return ret
         End Get
     End Property
@@ -78,7 +78,7 @@ Public Class ROIEntireImage
     End Function
 
     Public Overrides Function GetThresholdedColor(ByVal m As MeasurementBase, ByVal Threshold As Single, Optional ByVal Absolute As Boolean = False) As CIEColor
-        Return m.GetThresholdedColorInRectangle(New System.Drawing.Rectangle(0, 0, m.NbrCols - 1, m.NbrRows - 1), Threshold, Absolute)
+        Return m.GetThresholdedColorInRectangle(New System.Drawing.Rectangle(0, 0, m.NbrCols, m.NbrRows), Threshold, Absolute)
     End Function
 
     ''' <summary>
@@ -106,9 +106,8 @@ Public Class ROIEntireImage
     End Function
 
     Public Overrides Function IsPointInside(ByVal Point As System.Drawing.Point, ByVal m As MeasurementBase) As Boolean
-        ' Only X is tested and Y is ignored. X must be strictly between 0 and NbrCols, so X = 0
-        ' returns False.
-        If Point.X > 0 And Point.X < m.NbrCols Then
+        ' X must be in 0 to NbrCols - 1 and Y must be in 0 to NbrRows - 1.
+        If Point.X >= 0 And Point.X < m.NbrCols And Point.Y >= 0 And Point.Y < m.NbrRows Then
             Return True
         Else
             Return False
