@@ -185,6 +185,7 @@ Partial Public Class ROILineDefect
         MergedDefect.ROIRectangle.Location = NewLocP
         MergedDefect.ROIRectangle.Width = NewSizeP.Width
         MergedDefect.ROIRectangle.Height = NewSizeP.Height
+        MergedDefect.Rect = New Rectangle(NewLoc, NewSize)
         ' Descriptions accumulate, joined by ", ", so repeated merges keep every source's text.
         MergedDefect.TestDescription = MergedDefect.TestDescription & ", " & NewROILineDefect.TestDescription
         MergedDefect.PatternDescription = MergedDefect.PatternDescription & ", " & NewROILineDefect.PatternDescription
@@ -533,12 +534,14 @@ Partial Public Class ROILineDefect
             ' Horizontal Line Defect
             Dim LineAbove As ROIRectangle = Nothing
             Dim LineBelow As ROIRectangle = Nothing
+            ' A strip clipped at the image edge to fewer than two rows is not used; a strip as thick
+            ' as the line is, so a one-row line keeps its neighbours.
             Dim R1 As New Rectangle(mRect.Left, Math.Max(mRect.Top - mRect.Height, 0), mRect.Width, Math.Min(mRect.Height, mRect.Top))
-            If R1.Width > 1 Then
+            If R1.Height > 1 Or R1.Height = mRect.Height Then
                 LineAbove = New ROIRectangle(R1)
             End If
             Dim R2 As New Rectangle(mRect.Left, mRect.Bottom, mRect.Width, Math.Min(mRect.Height, m.NbrRows - 1 - mRect.Bottom))
-            If R2.Width > 1 Then
+            If R2.Height > 1 Or R2.Height = mRect.Height Then
                 LineBelow = New ROIRectangle(R2)
             End If
             If LineAbove IsNot Nothing And LineBelow IsNot Nothing Then
