@@ -40,7 +40,7 @@ Public Class ROIMarker
 			' other.
 			mLocation.X = value.X - mCrossSize * VDScaleFactor.X / (2 * LocationScaleFactor.X)
 			If mLocationDistanceScale = DistanceScaleType.Physical Then
-				mLocation.Y = value.Y + mCrossSize * VDScaleFactor.X / (2 * LocationScaleFactor.Y)
+				mLocation.Y = value.Y + mCrossSize * VDScaleFactor.Y / (2 * LocationScaleFactor.Y)
 			Else
 				mLocation.Y = value.Y - mCrossSize * VDScaleFactor.Y / (2 * LocationScaleFactor.Y)
 			End If
@@ -203,7 +203,9 @@ Public Class ROIMarker
 				YLab = PY.X + 20
 				XLab = PY.Y - 20
 			End If
-			g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush(mLabel.LabelColor), YLab, XLab)
+			Using LabelBrush As New SolidBrush(mLabel.LabelColor)
+				g.DrawString(mLabel.Label, mLabel.LabelFont, LabelBrush, YLab, XLab)
+			End Using
 			' Each following label line is drawn 11 pixels lower.
 			XLab = XLab + 11
 		End If
@@ -212,7 +214,9 @@ Public Class ROIMarker
 						mLabelList.GetUpperBound(0) < 0 OrElse _
 						mLabelList(0) Is Nothing) Then
 			For Each Lab As ROILabel In mLabelList
-				g.DrawString(Lab.Label, Lab.LabelFont, New SolidBrush(Lab.LabelColor), PY.X, XLab)
+				Using LabBrush As New SolidBrush(Lab.LabelColor)
+					g.DrawString(Lab.Label, Lab.LabelFont, LabBrush, PY.X, XLab)
+				End Using
 				XLab = XLab + 11
 			Next
 		End If
