@@ -40,7 +40,9 @@ Public Class ROILine
 
         If Not mLabel Is Nothing Then
             ' The label sits 5 display pixels right of and below the start point.
-            g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush((mLabel.LabelColor)), BegPt.X + 5, BegPt.Y + 5)
+            Using LabelBrush As New SolidBrush(mLabel.LabelColor)
+                g.DrawString(mLabel.Label, mLabel.LabelFont, LabelBrush, BegPt.X + 5, BegPt.Y + 5)
+            End Using
         End If
 
     End Sub
@@ -358,9 +360,9 @@ Public Class ROIEllipse
 
 
     Public Overrides Function IsPointInside(ByVal Point As Point, ByVal m As MeasurementBase) As Boolean
-        ' Column 0 and columns at or past NbrCols are rejected before the ellipse test. The row
+        ' Negative columns and columns at or past NbrCols are rejected before the ellipse test. The row
         ' range is left to IsPointinEllipse.
-        If Point.X > 0 And Point.X < m.NbrCols Then
+        If Point.X >= 0 And Point.X < m.NbrCols Then
             Return m.IsPointinEllipse(DefiningRectangle(m), Point)
         Else
             Return False
@@ -518,7 +520,9 @@ Public Class ROIEllipse
                 End If
             End If
 
-            g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush((mLabel.LabelColor)), LabelX, LabelY)
+            Using LabelBrush As New SolidBrush(mLabel.LabelColor)
+                g.DrawString(mLabel.Label, mLabel.LabelFont, LabelBrush, LabelX, LabelY)
+            End Using
             ' Each line advances 11 display pixels so the list labels stack under the main label.
             LabelY += 11
         End If
@@ -527,7 +531,9 @@ Public Class ROIEllipse
         ' exists.
         If Not mLabelList Is Nothing AndAlso mLabelList.GetUpperBound(0) >= 0 AndAlso Not mLabelList(0) Is Nothing Then
             For Each Lbl As ROILabel In mLabelList
-                g.DrawString(Lbl.Label, New Font("Arial", 10), New SolidBrush(Lbl.LabelColor), BegPt.X, LabelY)
+                Using LblFont As New Font("Arial", 10), LblBrush As New SolidBrush(Lbl.LabelColor)
+                    g.DrawString(Lbl.Label, LblFont, LblBrush, BegPt.X, LabelY)
+                End Using
                 LabelY += 11
             Next
         End If
