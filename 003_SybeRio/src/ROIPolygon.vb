@@ -269,7 +269,7 @@ Public Class ROIPolygon
                 Dim PtF1 As PointF
                 Dim ScreenLoc As PointF
                 Dim vertices As Point() = PolyPoints(m)
-                ReDim PolyPointsF(vertices.Length)
+                ReDim PolyPointsF(vertices.GetUpperBound(0) - 1)
                 Dim I As Integer
                 p3 = GetCCDLocationF(m, mLocation)
                 ' The transform is applied about the image centre in scaled units with Y pointing
@@ -320,7 +320,9 @@ Public Class ROIPolygon
                     LabelY = DrawLabelLocation.Y
                 End If
 
-                g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush(mLabel.LabelColor), LabelX, LabelY)
+                Using LabelBrush As New SolidBrush(mLabel.LabelColor)
+                    g.DrawString(mLabel.Label, mLabel.LabelFont, LabelBrush, LabelX, LabelY)
+                End Using
                 ' Label lines are stacked 11 pixels apart.
                 LabelY += 11.0
             End If
@@ -330,7 +332,9 @@ Public Class ROIPolygon
                     mLabelList.GetUpperBound(0) >= 0 AndAlso
                     mLabelList(0) IsNot Nothing Then
                 For Each LabelItem In mLabelList
-                    g.DrawString(LabelItem.Label, New Font("Arial", 10), New SolidBrush(LabelItem.LabelColor), DrawLabelLocation.X, LabelY)
+                    Using LabelItemFont As New Font("Arial", 10), LabelItemBrush As New SolidBrush(LabelItem.LabelColor)
+                        g.DrawString(LabelItem.Label, LabelItemFont, LabelItemBrush, DrawLabelLocation.X, LabelY)
+                    End Using
                     LabelY += 11.0
                 Next
             End If
@@ -604,7 +608,7 @@ Public Class ROIPolygon
                     ' skipped, and spans that are partly outside are clipped.
                     If X <= Arr.GetUpperBound(0) And xmax >= 0 Then
                         If X < 0 Then X = 0
-                        If xmax >= Arr.GetUpperBound(0) Then xmax = Arr.GetUpperBound(0) - 1
+                        If xmax > Arr.GetUpperBound(0) Then xmax = Arr.GetUpperBound(0)
 
                         If ThresholdType = ImageProcess.ThresholdType.Floor Then
                             For col = X To xmax
