@@ -341,7 +341,9 @@ Public Class ROIRectangle
                 LabelLocationX = TopLeft.X
                 LabelLocationY = TopLeft.Y
             End If
-            g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush(mLabel.LabelColor), LabelLocationX, LabelLocationY)
+            Using MainLabelBrush As New SolidBrush(mLabel.LabelColor)
+                g.DrawString(mLabel.Label, mLabel.LabelFont, MainLabelBrush, LabelLocationX, LabelLocationY)
+            End Using
             ' Further labels are stacked 11 display pixels apart.
             LabelLocationY += 11
         End If
@@ -350,7 +352,9 @@ Public Class ROIRectangle
             If mLabelList.GetUpperBound(0) >= 0 Then
                 If mLabelList(0) IsNot Nothing Then
                     For Each Lbl As ROILabel In mLabelList
-                        g.DrawString(Lbl.Label, New Font("Arial", 10), New SolidBrush(Lbl.LabelColor), ViewBottomRight.X, LabelLocationY)
+                        Using ListFont As New Font("Arial", 10), ListBrush As New SolidBrush(Lbl.LabelColor)
+                            g.DrawString(Lbl.Label, ListFont, ListBrush, ViewBottomRight.X, LabelLocationY)
+                        End Using
                         LabelLocationY += 11
                     Next
                 End If
@@ -443,14 +447,18 @@ Public Class ROIRectangle
                     LabelLocationY = ViewBottomRight.Y + 5
                 End If
             End If
-            g.DrawString(mLabel.Label, mLabel.LabelFont, New SolidBrush(mLabel.LabelColor), LabelLocationX, LabelLocationY)
+            Using MainLabelBrush As New SolidBrush(mLabel.LabelColor)
+                g.DrawString(mLabel.Label, mLabel.LabelFont, MainLabelBrush, LabelLocationX, LabelLocationY)
+            End Using
             LabelLocationY += 11
         End If
         If Not mLabelList Is Nothing Then
             If mLabelList.GetUpperBound(0) >= 0 Then
                 If mLabelList(0) IsNot Nothing Then
                     For Each Lbl As ROILabel In mLabelList
-                        g.DrawString(Lbl.Label, New Font("Arial", 10), New SolidBrush(Lbl.LabelColor), ViewBottomRight.X, LabelLocationY)
+                        Using ListFont As New Font("Arial", 10), ListBrush As New SolidBrush(Lbl.LabelColor)
+                            g.DrawString(Lbl.Label, ListFont, ListBrush, ViewBottomRight.X, LabelLocationY)
+                        End Using
                         LabelLocationY += 11
                     Next
                 End If
@@ -515,8 +523,8 @@ Public Class ROIRectangle
     End Sub
 
     Overrides Function IsPointInside(Point As System.Drawing.Point, ByVal m As MeasurementBase) As Boolean
-        ' Only X is range-checked here, and column 0 is excluded. Y is left to IsPointinRectangle.
-        If Point.X > 0 And Point.X < m.NbrCols Then
+        ' Only X is range-checked here. Y is left to IsPointinRectangle.
+        If Point.X >= 0 And Point.X < m.NbrCols Then
             Return m.IsPointinRectangle(DefiningRectangle(m), Point)
         Else
             Return False
