@@ -141,8 +141,8 @@ Public Class ROISubset
     End Function
 
     ''' <summary>
-    ''' An empty list returns with MaxValue and MinValue unchanged. The values passed in also
-    ''' take part in the Math.Max calls below.
+    ''' An empty list returns with MaxValue and MinValue unchanged. The MaxValue passed in also
+    ''' takes part in the Math.Max calls below; MinValue is the smallest member minimum.
     ''' </summary>
     Friend Overrides Sub GetMaxMinInRegion(m As MeasurementBase, VDSize As ROICircle, ByRef MaxValue As Single, ByRef MinValue As Single, Optional ByVal ThresholdType As ROIThresholdTypeEnum = ROIThresholdTypeEnum.None, Optional ByVal ThresholdValue As Single = 0)
         If ROIList.Count = 0 Then
@@ -155,10 +155,11 @@ Public Class ROISubset
             Case ROIThresholdTypeEnum.None, ROIThresholdTypeEnum.Plus_Minus
                 Dim tmpMaxValue As Single
                 Dim tmpMinValue As Single
+                MinValue = Single.MaxValue
                 For i As Integer = 0 To (ROIList.Count - 1)
                     ROIList(i).GetMaxMinInRegion(m, VDSize, tmpMaxValue, tmpMinValue, ThresholdType, ThresholdValue)
                     MaxValue = Math.Max(MaxValue, tmpMaxValue)
-                    MinValue = Math.Max(MinValue, tmpMinValue)
+                    MinValue = Math.Min(MinValue, tmpMinValue)
                 Next
             ' Percent is worked in two passes. The first finds the overall peak without a
             ' threshold. Then each member is rerun with an absolute cut at peak times
@@ -170,18 +171,19 @@ Public Class ROISubset
                     For i As Integer = 0 To (ROIList.Count - 1)
                         ROIList(i).GetMaxMinInRegion(m, VDSize, tmpMaxValue, tmpMinValue)
                         MaxValue = Math.Max(MaxValue, tmpMaxValue)
-                        MinValue = Math.Max(MinValue, tmpMinValue)
+                        MinValue = Math.Min(MinValue, tmpMinValue)
                     Next
                 End If
                 Dim ThresholdLine As Single = MaxValue * ThresholdValue
                 Dim tmpMaxValue2 As Single
                 Dim tmpMinValue2 As Single
+                MinValue = Single.MaxValue
                 For i As Integer = 0 To (ROIList.Count - 1)
 
                     ROIList(i).GetMaxMinInRegion(m, VDSize, tmpMaxValue2, tmpMinValue2, ROIThresholdTypeEnum.Absolute, ThresholdLine)
 
                     MaxValue = Math.Max(MaxValue, tmpMaxValue2)
-                    MinValue = Math.Max(MinValue, tmpMinValue2)
+                    MinValue = Math.Min(MinValue, tmpMinValue2)
                 Next
         End Select
     End Sub
