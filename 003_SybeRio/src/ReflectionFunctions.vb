@@ -83,7 +83,7 @@ Public Module ReflectionFunctions
     End Function
 
     ''' <summary>
-    ''' A file is skipped when its full path contains any of these names. Names set through
+    ''' A file is skipped when its file name contains any of these names. Names set through
     ''' CustomDLLNamesToIgnore are appended at the end.
     ''' </summary>
     Public Function DLLNamesToIgnore() As List(Of String)
@@ -213,9 +213,9 @@ Public Module ReflectionFunctions
                 Try
                     Dim ignoreDLL As Boolean = False
                     For Each DLLname As String In DLLnamesToIgnore
-                        ' This is a substring test on the full path. A name therefore also matches
-                        ' a longer file name or a folder name anywhere in the path.
-                        If ECFile.Contains(DLLname) Then
+                        ' This is a substring test on the file name. A name therefore also matches
+                        ' a longer file name.
+                        If Path.GetFileName(ECFile).Contains(DLLname) Then
                             ignoreDLL = True
                             Exit For  ' No need to look in the rest of the names to ignore.
                         End If
@@ -341,7 +341,7 @@ Public Module ReflectionFunctions
                 Try
                     Dim ignoreDLL As Boolean = False
                     For Each DLLname As String In DLLnamesToIgnore
-                        If RIDllFile.Contains(DLLname) Then
+                        If Path.GetFileName(RIDllFile).Contains(DLLname) Then
                             ignoreDLL = True
                             Exit For  ' No need to look in the rest of the names to ignore.
                         End If
@@ -441,7 +441,7 @@ Public Module ReflectionFunctions
                 Try
                     Dim ignoreDLL As Boolean = False
                     For Each DLLname As String In DLLnamesToIgnore
-                        If RIDllFile.Contains(DLLname) Then
+                        If Path.GetFileName(RIDllFile).Contains(DLLname) Then
                             ignoreDLL = True
                             Exit For  ' No need to look in the rest of the names to ignore.
                         End If
@@ -724,13 +724,13 @@ Public Module ReflectionFunctions
                             Dim i As Integer
 
                             Dim valueStrings() As String = System.Enum.GetNames(EnumType)
-                            Dim valueInts() As Integer = DirectCast(System.Enum.GetValues(EnumType), Integer())
+                            Dim valueInts As Array = System.Enum.GetValues(EnumType)
 
                             ' Enum names are compared case-sensitively. If none matches,
                             ' valuesetobject stays Nothing.
                             For i = 0 To valueStrings.GetUpperBound(0)
                                 If propertyValue = valueStrings(i) Then
-                                    valuesetobject = valueInts(i)
+                                    valuesetobject = valueInts.GetValue(i)
                                 Else
                                     Continue For
                                 End If
@@ -739,6 +739,8 @@ Public Module ReflectionFunctions
                         End If
 
                 End Select
+
+                If valuesetobject Is Nothing Then Continue For
 
                 'Set the property
                 SingleProperty.SetValue(ChildInstance, valuesetobject, Nothing)
