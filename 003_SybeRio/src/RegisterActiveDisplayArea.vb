@@ -237,8 +237,8 @@ Partial Public Class RegisterActiveDisplayArea
                 ClipValue = CShort(Math.Min(MaxValue * mClipThreshold / 100.0F, Short.MaxValue))
                 BrightSpotThreshold = CShort(Math.Min(MaxValue * mBrightSpotCropThreshold / 100.0F, Short.MaxValue))
             Case CropModeEnum.AbsoluteValue
-                ClipValue = CShort(mClipThreshold / UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit) / m.TrisScaleFactor)
-                BrightSpotThreshold = CShort(mBrightSpotCropThreshold / UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit) / m.TrisScaleFactor)
+                ClipValue = CShort(Math.Min(mClipThreshold / UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit) / m.TrisScaleFactor, Short.MaxValue))
+                BrightSpotThreshold = CShort(Math.Min(mBrightSpotCropThreshold / UOM.GetPhotometricConversionFactor(m.SpectralResponse, m.PhotometricTerm, m.PhotometricUnit) / m.TrisScaleFactor, Short.MaxValue))
         End Select
 
         ' A positive BrightSpotThreshold is passed as a second bound; at zero, only ClipValue is
