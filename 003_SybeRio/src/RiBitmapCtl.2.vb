@@ -130,7 +130,7 @@ Partial Public Class RiBitmapCtl
         Me.MinTrackBar.LargeChange = 10
         Me.MinTrackBar.Maximum = 100
         Me.MinTrackBar.Name = "MinTrackBar"
-        Me.MinTrackBar.SmallChange = 500
+        Me.MinTrackBar.SmallChange = 1
         Me.MinTrackBar.TickFrequency = 10
         Me.MinTrackBar.TickStyle = System.Windows.Forms.TickStyle.Both
         '
