@@ -64,7 +64,7 @@ Public Class RiDouble
                 ' Empty text counts as 0, so the first assignment to an empty box compares against
                 ' zero.
                 Dim oldTextValue As String = Text
-                If oldTextValue = "" Then
+                If Not IsNumeric(oldTextValue) Then
                     oldTextValue = "0"
                 End If
 
@@ -109,7 +109,13 @@ Public Class RiDouble
         Set(ByVal value As Integer)
             mDecimalPlaces = value
             ' Reformats the current text right away, e.g. "3.14159" with 2 places becomes "3.14".
-            Text = FormatNumber(Text, value)
+            If IsNumeric(Text) Then
+                If NoCommaSeparators Then
+                    Text = FormatNumber(Text, value, , , TriState.False)
+                Else
+                    Text = FormatNumber(Text, value)
+                End If
+            End If
         End Set
     End Property
 
@@ -196,8 +202,10 @@ Public Class RiDouble
 
             ' IsNumeric is checked first, so the Value getter never rewrites non-numeric text
             ' here.
+            ' Non-negative values below Minimum may still be partial input, so they pass here and
+            ' the commit clamps them.
             If Not IsNumeric(Text) OrElse Value > Maximum OrElse _
-                    Value < Minimum Then
+                    (Value < Minimum AndAlso Value < 0) Then
                 If mAllowInvalidValues Then
                     isValueInvalid = True
                 Else
