@@ -61,8 +61,9 @@ Public Class RiImage
 			Dim ushortImage(cameraImage.UImageArray.GetUpperBound(0), cameraImage.UImageArray.GetUpperBound(1)) As UShort
 			image.UImageArray = ushortImage
 			Array.Copy(cameraImage.UImageArray, image.UImageArray, nbrPts)
+		Else
+			image.UImageArray = cameraImage.UImageArray
 		End If
-		image.UImageArray = cameraImage.UImageArray
 		Return image
 	End Function
 
@@ -455,8 +456,8 @@ Public Class RiImage
 	End Function
 
 	''' <summary>
-	''' The amount is clamped to the Short range first. Results are clamped below at
-	''' Short.MinValue and CShort rounds halves to even, e.g. 100 - 0.5 gives 99.5, stored as
+	''' The amount is clamped to the Short range first. Results are clamped to the Short
+	''' range and CShort rounds halves to even, e.g. 100 - 0.5 gives 99.5, stored as
 	''' 100.
 	''' </summary>
 	Public Overrides Sub SubtractValue(ByVal ValueToSubtract As Single)
@@ -467,7 +468,7 @@ Public Class RiImage
 		For Col = 0 To mImageArray.GetUpperBound(0)
 			For Row = 0 To mImageArray.GetUpperBound(1)
 				NewValue = mImageArray(Col, Row) - ValueToSubtract
-				mImageArray(Col, Row) = CShort(Math.Max(Short.MinValue, NewValue))
+				mImageArray(Col, Row) = CShort(Math.Min(Short.MaxValue, Math.Max(Short.MinValue, NewValue)))
 			Next
 		Next
 		mMaxValue = 0
