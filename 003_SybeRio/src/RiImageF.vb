@@ -169,8 +169,7 @@ Public Class RiImageF : Inherits RiImageBase
     Public Overrides ReadOnly Property PixelSum() As Double
         Get
             ' Statistics are computed once and then cached. SubtractValue and Threshhold
-            ' change pixels without clearing mImageStats, so the sum reflects the pixels as of
-            ' the last statistics computation.
+            ' clear mImageStats when they change pixels, so the sum is rebuilt after them.
             If mImageStats Is Nothing Then mImageStats = New RiImageStats(mImageArray)
             Return mImageStats.TotalGray
         End Get
@@ -232,7 +231,8 @@ Public Class RiImageF : Inherits RiImageBase
                                                                   End If
                                                               Next
                                                           End Sub)
-        ' These are cleared along with the pixel change, but mImageStats is not touched here.
+        ' These are cleared along with the pixel change, including mImageStats.
+        mImageStats = Nothing
         mMaxValue = 0
         mPixelSum = 0
     End Sub
@@ -243,6 +243,7 @@ Public Class RiImageF : Inherits RiImageBase
                 If mImageArray(iCol, iRow) < GrayLevel Then mImageArray(iCol, iRow) = 0
             Next
         Next
+        mImageStats = Nothing
         mMaxValue = 0
         mPixelSum = 0
     End Sub
@@ -385,10 +386,12 @@ Public Class RiImageF : Inherits RiImageBase
                 BytesOverlap = BitConverter.GetBytes(mImageArray(iCol, iRow))
                 ' Pixels are divided by 256 and capped at 255, e.g. 25600 gives 100, and 70000
                 ' gives 273, which is capped to 255. Values below -128 round to a negative
-                ' number, and CByte then throws OverflowException.
+                ' number, which is floored at 0.
                 IntValue = CInt(mImageArray(iCol, iRow) / 256)
                 If IntValue > 255 Then
                     ByteValue = 255
+                ElseIf IntValue < 0 Then
+                    ByteValue = 0
                 Else
                     ByteValue = CByte(IntValue)
                 End If
