@@ -184,7 +184,7 @@ Public Class RiImageStats
                 Dim Index As Integer
 
                 For Index = 0 To mHistogram.GetUpperBound(0)
-                    mTotalGray += mHistogram(Index)
+                    mTotalGray += CDbl(Index) * mHistogram(Index)
                 Next
             End If
 
