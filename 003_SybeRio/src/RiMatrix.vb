@@ -11,11 +11,11 @@ Public Class RiMatrix
     Public C(,) As Double
 
     ''' <summary>
-    ''' The array constructor keeps the array it is given, so the clone shares C with this
-    ''' matrix and edits to one show in the other.
+    ''' The array constructor keeps the array it is given, so the clone is given a copy of C
+    ''' and edits to one do not show in the other.
     ''' </summary>
     Public Function Clone() As RiMatrix
-        Return New RiMatrix(C)
+        Return New RiMatrix(CType(C.Clone(), Double(,)))
     End Function
 
 #End Region
