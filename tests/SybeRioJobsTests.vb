@@ -234,14 +234,15 @@ Public Class SybeRioJobsTests
         Assert.Equal(200S, equalized(63, 0))
     End Sub
 
-    ''' <summary>The Gaussian filter keeps the light of a bright pixel and spreads it; the result loses the border it could not filter.</summary>
+    ''' <summary>The Gaussian filter keeps the light of a bright pixel and spreads it around the same pixel; the result keeps the input's size.</summary>
     <Fact>
     Public Sub GaussianFilterSpreadsAPixelKeepingItsLight()
         Dim y(40, 40) As Single
         y(20, 20) = 1000
         Dim filtered As MeasurementF = New GaussianFilter(New Size(9, 9), New SizeF(4, 4), True) * New MeasurementF(Nothing, y, Nothing)
         Dim result(,) As Single = filtered.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)
-        Assert.Equal(41 - 9, filtered.NbrCols)
+        Assert.Equal(41, filtered.NbrCols)
+        Assert.Equal(result.Cast(Of Single)().Max(), result(20, 20))
         Assert.Equal(1000.0F, result.Cast(Of Single)().Sum(), 0)
         Assert.True(result.Cast(Of Single)().Max() < 200)
     End Sub

@@ -122,7 +122,7 @@ Public Class SpatialFilter
       ReturnMeasurement.SetTristimulusArrays(T1, T2, T3)
       ReturnMeasurement.CenterCol += KernelWidth \ 2
       ReturnMeasurement.CenterRow += KernelHeight \ 2
-      ReturnRectangle = New Rectangle(KernelWidth, KernelHeight, Measurement.NbrCols - 1 - KernelWidth, Measurement.NbrRows - 1 - KernelHeight)
+      ReturnRectangle = New Rectangle(KernelWidth \ 2, KernelHeight \ 2, Measurement.NbrCols - 1, Measurement.NbrRows - 1)
     End If
 
     SpatialMeasurement = ImageProcess.Convolution(ReturnMeasurement, CType(3, SybeRioCS.TristimType), Filter.Kernel)
