@@ -66,7 +66,7 @@ Partial Public Class SpectrometerMeasurement
 	''' An index outside the accepted range yields 0 instead of an exception.
 	''' </summary>
 	Public Function Wavelength(ByVal index As Integer) As Single
-		If index < 0 Or index >= Me.mIrradiance.GetUpperBound(0) Then
+		If index < 0 Or index > Me.mIrradiance.GetUpperBound(0) Then
 			Return 0
 		Else
 			Return Me.mIrradiance(index).X
