@@ -876,7 +876,7 @@ Partial Public Class SpectrometerMeasurement
 
    End Sub
    ''' <summary>
-   ''' Four-colour LED table of 63 values passed with the 380 to 700 range. Its four maxima are at
+   ''' Four-colour LED table of 63 values passed with the 390 to 700 range. Its four maxima are at
    ''' indices 13, 23, 35 and 47. The largest is 2.7307472 at index 47.
    ''' </summary>
    Private Sub GenerateLED4_NoYellow()
@@ -884,7 +884,7 @@ Partial Public Class SpectrometerMeasurement
       mMeasurementDateTime = Now
       mExposureTime = 100
       ' An upper bound of 62 gives 63 values, which go to ConvertSingleSPDtoPointF together with
-      ' 380 and 700.
+      ' 390 and 700.
       Dim SingleArray(62) As Single
 
 
@@ -958,7 +958,7 @@ Partial Public Class SpectrometerMeasurement
       SingleArray(62) = 0.0000015456326
 
 
-      ConvertSingleSPDtoPointF(SingleArray, 380F, 700F)
+      ConvertSingleSPDtoPointF(SingleArray, 390F, 700F)
       CalculateCIEColor()
 
    End Sub
