@@ -392,7 +392,7 @@ Partial Public Class SpectrometerMeasurement
    ''' </summary>
    Public Function PeakWavelength() As Double
       'This assumes the spectrometer was sampled at uniform wavelengths
-      Dim Step1 As Double = (Me.WavelengthEnd - Me.WavelengthBeg) / Me.NbrWavelengths
+      Dim Step1 As Double = (Me.WavelengthEnd - Me.WavelengthBeg) / Math.Max(1, Me.NbrWavelengths - 1)
 
       Dim wavelength As Double
       Dim radiance As Single
