@@ -77,11 +77,11 @@ Public Class SurfaceCylinderX
         ' missed.
         If A = 0 Then Return Surface.IntersectionResult.MissedSurface
 
-        D = (RayObj.Coordinate.C(0) - mCenter.C(0)) * RayObj.Direction.C(0) + (RayObj.Coordinate.C(2) - mCenter.C(2) - mRadius) * RayObj.Direction.C(2)
+        D = (RayObj.Coordinate.C(1) - mCenter.C(1)) * RayObj.Direction.C(1) + (RayObj.Coordinate.C(2) - mCenter.C(2) - mRadius) * RayObj.Direction.C(2)
 
         B = -D / A
 
-        C = SQR(RayObj.Coordinate.C(0) - mCenter.C(0)) + SQR(RayObj.Coordinate.C(2) - mCenter.C(1) - mRadius) - SQR(mRadius)
+        C = SQR(RayObj.Coordinate.C(1) - mCenter.C(1)) + SQR(RayObj.Coordinate.C(2) - mCenter.C(2) - mRadius) - SQR(mRadius)
 
         D = C / A
 
