@@ -158,6 +158,7 @@ Partial Public Class TabButton
             ' Shadow is the cross shape moved 1 px right and down, in black at alpha 30 of 255.
             myMatrix.Translate(1, 1)
             shadowShape.Transform(myMatrix)
+            myMatrix.Dispose()
 
             Using shadowBrush As New SolidBrush(shadowColor)
                 g.FillPath(shadowBrush, shadowShape)
@@ -219,9 +220,15 @@ Partial Public Class TabButton
                 DirectCast(brush, LinearGradientBrush).Blend = blend
             Else
                 brush = New SolidBrush(mTabColor)
+                If mActiveTab Then
+                    tabShape.AddLines(mTabArea)
+                Else
+                    tabShape.AddLines(mInactiveTabArea)
+                End If
             End If
 
             g.FillPath(brush, tabShape)
+            brush.Dispose()
             Using outlinePen As New Pen(mTabOutlineColor)
                 ' Antialiasing set here stays on the Graphics for the text and close button drawn
                 ' after.
