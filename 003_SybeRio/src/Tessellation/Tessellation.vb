@@ -545,7 +545,7 @@ Public Class Triangle(Of T)
 
         End If
 
-        vector_I = Dir * r
+        vector_I = Origin - Dir * (-r)
 
         Dim vector_W As Vector = vector_I - PointA
 
