@@ -8,6 +8,7 @@ Public MustInherit Class TestPoints
     Protected mMeasurement As MeasurementBase
     Protected mROIArray() As RegionOfInterest
     Private mCIEColorList As List(Of CIEColor) = Nothing
+    Private mColorListSource As RegionOfInterest() = Nothing
 
 #End Region
 
@@ -24,12 +25,12 @@ Public MustInherit Class TestPoints
 
 #Region "Public Methods"
     ''' <summary>
-    ''' The list is built on the first call and reused afterwards, so later changes to ROIArray are
-    ''' not picked up.
+    ''' The list is built on the first call and reused until a new ROI array is assigned.
     ''' </summary>
     Public Function GetColorList() As List(Of CIEColor)
-        If mCIEColorList Is Nothing Then
+        If mCIEColorList Is Nothing OrElse mColorListSource IsNot mROIArray Then
             mCIEColorList = New List(Of CIEColor)
+            mColorListSource = mROIArray
             '' Loop through all of the ROIs
             For Each ROI As RegionOfInterest In mROIArray
                 mCIEColorList.Add(ROI.GetColor(mMeasurement))
@@ -43,7 +44,7 @@ Public MustInherit Class TestPoints
         Dim i1 As Integer
 
 
-        If mCIEColorList Is Nothing Then
+        If mCIEColorList Is Nothing OrElse mColorListSource IsNot mROIArray Then
             GetColorList()
         End If
 
