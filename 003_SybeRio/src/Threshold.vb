@@ -229,6 +229,8 @@ Public Class Threshold
           mThresholdValue = SingleSave
         End If
       End If
+      ReplacementUse = ClampToShort(ReplacementUse)
+      ReplacementSave = ClampToShort(ReplacementSave)
 
       Select Case Region
         Case ImageProcess.ThresholdRegion.Inside_Rect
@@ -333,6 +335,15 @@ Public Class Threshold
     Return NewM
 
 
+  End Function
+  ''' <summary>
+  ''' Limits each component of c to the Short range.
+  ''' </summary>
+  Private Shared Function ClampToShort(ByVal c As CIEColor) As CIEColor
+    c.X = Math.Min(Math.Max(c.X, Short.MinValue), Short.MaxValue)
+    c.Y = Math.Min(Math.Max(c.Y, Short.MinValue), Short.MaxValue)
+    c.Z = Math.Min(Math.Max(c.Z, Short.MinValue), Short.MaxValue)
+    Return c
   End Function
 
 
