@@ -192,9 +192,9 @@ Public Class ToolStripRiDouble
             RestoreTextInfo()
 
         End If
-        ' A new NumberFormatInfo is culture-independent, so this counts digits after '.'. With
-        ' 2 places, "12.345" is rolled back.
-        Dim separatorchar As Char = New System.Globalization.NumberFormatInfo().NumberDecimalSeparator
+        ' Counts digits after the culture's decimal separator. With 2 places, "12.345" is
+        ' rolled back where the separator is '.'.
+        Dim separatorchar As Char = My.Application.Culture.NumberFormat.NumberDecimalSeparator
 
         If Me.Text.IndexOf(separatorchar) >= 0 Then
             If (Me.Text.Length - Me.Text.IndexOf(separatorchar) - 1) > Me.DecimalPlaces Then
