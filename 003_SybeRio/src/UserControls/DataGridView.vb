@@ -45,6 +45,9 @@ Public Class RiDataGridView
 
         ' get the current cell
         Dim current_cell As DataGridViewCell = Me.CurrentCell
+        If current_cell Is Nothing Then
+            Exit Sub
+        End If
         Dim clipboard_data As Object = lClipboard.GetData(DataFormats.CommaSeparatedValue)
         Dim row_index As Integer
         ' Mins start at Integer.MaxValue and maxes at Integer.MinValue, so the first written cell
@@ -115,8 +118,8 @@ Public Class RiDataGridView
 
             Try
 
-                ' Rows are split on the carriage return character only.
-                Dim rvals() As String = CStr(clipboard_data).Split(ControlChars.CrLf.Chars(0))
+                ' Rows are split on CR-LF or a lone carriage return; trailing line breaks are dropped.
+                Dim rvals() As String = CStr(clipboard_data).TrimEnd(ControlChars.Cr, ControlChars.Lf).Split(New String() {ControlChars.CrLf, ControlChars.Cr}, StringSplitOptions.None)
 
                 For r As Integer = 0 To rvals.Length - 1
 
@@ -124,7 +127,7 @@ Public Class RiDataGridView
 
                     For c As Integer = 0 To cells.Length - 1
                         ' check if cell is readonly - if it is then don't paste data
-                        If r + current_cell.RowIndex <= Me.RowCount AndAlso c + current_cell.ColumnIndex < Me.ColumnCount = True Then
+                        If r + current_cell.RowIndex < Me.RowCount AndAlso c + current_cell.ColumnIndex < Me.ColumnCount = True Then
                             ' check if the cell is readonly and skip it if it is
                             If Me.Rows(r + current_cell.RowIndex).Cells(c + current_cell.ColumnIndex).ReadOnly = True Then
 
