@@ -89,6 +89,7 @@ Friend Class UserMaintenanceForm
 
     Private Sub UsersDataGridView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles UsersDataGridView.DoubleClick, EditToolStripButton.Click
         Dim UserPermission As UserMaintenance.PermissionType
+        If Me.UsersBindingSource.Current Is Nothing Then Exit Sub
         ' The dialog saves to the database, so the grid is refilled afterwards.
         mUserMaintenanceObj.ShowEditUserForm(GetCurrentRowUserID(UserPermission))
         RefreshGrid()
