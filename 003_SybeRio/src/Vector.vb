@@ -248,7 +248,7 @@ Public Class Vector
         Else
             ' For anything but two 2D vectors the result is unsigned, in [0, π]. A zero-length
             ' vector gives NaN.
-            Return Math.Acos((v1 * v2) / (v1.Magnitude * v2.Magnitude))
+            Return Math.Acos(Math.Max(-1.0, Math.Min(1.0, (v1 * v2) / (v1.Magnitude * v2.Magnitude))))
         End If
     End Function
 
