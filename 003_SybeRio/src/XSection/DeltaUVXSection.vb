@@ -22,7 +22,7 @@ Friend Class DeltaUVXSection
         mVirtualDetector.Center(mMeasurement) = New PointF(mMeasurement.CenterCol, mMeasurement.CenterRow)
         centerColor = mVirtualDetector.GetColor(mMeasurement)
 
-        mCenterValue = 100.0
+        mCenterValue = 0.0
 
         mMaxValueY = Single.MinValue
         mMinValueY = Single.MaxValue
