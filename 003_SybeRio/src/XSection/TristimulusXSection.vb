@@ -81,7 +81,7 @@ Namespace XSection
                     ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Y"), TVPointValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.Green, L)))
                     ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Z"), TristimulusValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.FromArgb(0, 0, 128), L)))
                 End If
-                If (L = 0) Then
+                If (L = 0) AndAlso Not (ValuesX(L) Is Nothing) Then
                     mMinValueX = ValuesX(L)(0)
                     mMaxValueX = ValuesX(L)(ValuesX(L).Count - 1)
                 End If
