@@ -121,6 +121,10 @@ Namespace XSection
         ' to retrieve the next point in a particular scan line
         Private mLineIterator As Double = 0
         ''' <summary>
+        ''' Number of steps taken since InitLine; the iterator is this count times the step size.
+        ''' </summary>
+        Private mLineStepCount As Integer = 0
+        ''' <summary>
         ''' Fraction of the line per sample, set by InitLine.
         ''' </summary>
         Private mLineStepSize As Double
@@ -178,10 +182,10 @@ Namespace XSection
         ' Return the length of the first X-Section line
         Friend ReadOnly Property NbrOfPoints() As Integer
             Get
-                ' Before InitLine the step is 0 and CInt(1/0) throws OverflowException. The count
-                ' can differ from the points returned: step 0.3 gives 3 here, but points fall at
-                ' 0, 0.3, 0.6 and 0.9.
-                Return CInt(1 / mLineStepSize)
+                ' Before InitLine the step is 0 and CInt of infinity throws OverflowException. The
+                ' count includes the start point: step 0.3 gives 4, for points at 0, 0.3, 0.6
+                ' and 0.9.
+                Return CInt(Math.Floor(1 / mLineStepSize)) + 1
             End Get
         End Property
 
@@ -261,6 +265,7 @@ Namespace XSection
             ' Get the length of the line by using the absolute value of
             ' the larger of the horizontal and vertical components of the line
             mLineIterator = 0
+            mLineStepCount = 0
 
             ' Uses the larger component, not the straight-line length: (0,0) to (30,40) counts as
             ' 40 pixels.
@@ -289,7 +294,7 @@ Namespace XSection
             Dim y As Single
 
             ' The iterator is shared, so InitLine must precede each scan. The end point is sampled
-            ' only when the summed steps land at or below 1.
+            ' only when a whole number of steps reaches 1.
             If (mLineIterator <= 1) Then
 
                 ' Slope calculations for x and y using iterator
@@ -303,7 +308,8 @@ Namespace XSection
                 c = mVirtualDetector.GetColor(mMeasurement)
 
                 ' Increment iterator
-                mLineIterator += mLineStepSize
+                mLineStepCount += 1
+                mLineIterator = mLineStepCount * mLineStepSize
 
                 Return True
             Else
