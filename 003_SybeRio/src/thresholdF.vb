@@ -95,8 +95,8 @@ Public Class ThresholdF
 
         Select Case mMethod
             Case ImageProcess.ThresholdMethod.Constant
-                ' Only Y is set. The X and Z components of a constant threshold are 0.
-                ColorAverage = New CIEColor(0, mThresholdValue, 0)
+                ' The same constant is used for the X, Y and Z components.
+                ColorAverage = New CIEColor(mThresholdValue, mThresholdValue, mThresholdValue)
 
             Case ImageProcess.ThresholdMethod.PercentOfAverage
                 Dim RoiAvg As ROICircle
