@@ -211,6 +211,12 @@ Public Class FarFieldGenerator
         'Build the look up table and pass in the number of rays for illumination
         'If anything goes wrong building the lookup table, return the error.
         If Not buildOutgoingRayList(direction, sourceFlux, numberOfRays, numberOfSmooths, mFarFieldSettingsDialog.mSourceOffset, mFarFieldSettingsDialog.mNbrSmooths, mFarFieldSettingsDialog.mSourceFlux) Then
+            If showStatusForm Then
+                RemoveHandler Statusformobj.Cancelled, AddressOf Statusformobj_Cancelled
+                Statusformobj.Close()
+                Statusformobj.Dispose()
+            End If
+            RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
             Return False
         End If
 
@@ -237,6 +243,12 @@ Public Class FarFieldGenerator
             '
             If Not GenerateImageArrays(direction, False, ForwardMeas.mRiImage, RearwardMeas.mRiImage, _
                                        maxInclinationDegree, numberOfSmooths, ForwardMeas.CIEColor, sourceFlux) Then
+                If showStatusForm Then
+                    RemoveHandler Statusformobj.Cancelled, AddressOf Statusformobj_Cancelled
+                    Statusformobj.Close()
+                    Statusformobj.Dispose()
+                End If
+                RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
                 Return False
             End If
             If (maxInclinationDegree > 50 And RearwardMeas Is Nothing) Then
@@ -404,7 +416,7 @@ Public Class FarFieldGenerator
                 SmoothMeasurement(ForwardMeasurement, Nothing)
                 ErrorCode = Form1.CheckForSmoothErrors(ForwardMeasurement)
 
-                If CancelRequested Then Return Not CancelStatus
+                If CancelRequested Then Return False
 
 
                 UpdateStatus(New RayStatusEventArg("Smoothing...Backward Hemisphere", 50))
@@ -415,7 +427,7 @@ Public Class FarFieldGenerator
 
                 ErrorCode = Form1.CheckForSmoothErrors(RearwardMeasurement)
 
-                If CancelRequested Then Return Not CancelStatus
+                If CancelRequested Then Return False
             End If
 
 
@@ -702,7 +714,7 @@ Public Class FarFieldGenerator
         Dim newMeasurement As New SIGMeasurement
         Dim sqlCmd As SqlCeCommand
         Dim success As Boolean
-        Dim dbreader As SqlCeDataReader
+        Dim dbreader As SqlCeDataReader = Nothing
         Dim iOpenedTheConnection As Boolean
 
         Call opengSourceModelConnectionIfItsClosed(iOpenedTheConnection)
@@ -722,6 +734,7 @@ Public Class FarFieldGenerator
         sqlCmd.Parameters.Add("@measurementID", Data.SqlDbType.Int)
         sqlCmd.Parameters("@measurementID").Value = measurementID
 
+        Try
         'Actually run the command
         dbreader = sqlCmd.ExecuteReader()
 
@@ -742,7 +755,11 @@ Public Class FarFieldGenerator
 
         End If
 
-        If iOpenedTheConnection Then Form1.mDatabaseInfo.connection.Close()
+        Finally
+            If dbreader IsNot Nothing Then dbreader.Dispose()
+            sqlCmd.Dispose()
+            If iOpenedTheConnection Then Form1.mDatabaseInfo.connection.Close()
+        End Try
 
         Return newMeasurement
 
