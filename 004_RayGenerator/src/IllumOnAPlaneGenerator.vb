@@ -264,6 +264,7 @@ Public Class IllumOnAPlaneGenerator
 
 
         'Update the status for non-worker thread updates
+        RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
         AddHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
         mRayEngine.TakeAsMuchMemoryAsPossible = Preferences.maximizeMemoryLoadingViewLUT
 
