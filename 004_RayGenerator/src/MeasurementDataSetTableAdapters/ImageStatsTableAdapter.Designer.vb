@@ -295,12 +295,17 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, true)>  _
         Public Overloads Overridable Function Delete(ByVal p1 As Integer) As Integer
             Me.Adapter.DeleteCommand.Parameters(0).Value = CType(p1,Integer)
-            Me.Adapter.DeleteCommand.Connection.Open
+            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.DeleteCommand.Connection.State
+            If ((Me.Adapter.DeleteCommand.Connection.State And Global.System.Data.ConnectionState.Open) <> Global.System.Data.ConnectionState.Open) Then
+                Me.Adapter.DeleteCommand.Connection.Open
+            End If
             Dim returnValue As Integer
             Try 
                 returnValue = Me.Adapter.DeleteCommand.ExecuteNonQuery
             Finally
-                Me.Adapter.DeleteCommand.Connection.Close
+                If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
+                    Me.Adapter.DeleteCommand.Connection.Close
+                End If
             End Try
             Return returnValue
         End Function
@@ -350,12 +355,17 @@ Namespace MeasurementDataSetTableAdapters
             Else
                 Me.Adapter.InsertCommand.Parameters(7).Value = Global.System.DBNull.Value
             End If
-            Me.Adapter.InsertCommand.Connection.Open
+            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.InsertCommand.Connection.State
+            If ((Me.Adapter.InsertCommand.Connection.State And Global.System.Data.ConnectionState.Open) <> Global.System.Data.ConnectionState.Open) Then
+                Me.Adapter.InsertCommand.Connection.Open
+            End If
             Dim returnValue As Integer
             Try 
                 returnValue = Me.Adapter.InsertCommand.ExecuteNonQuery
             Finally
-                Me.Adapter.InsertCommand.Connection.Close
+                If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
+                    Me.Adapter.InsertCommand.Connection.Close
+                End If
             End Try
             Return returnValue
         End Function
@@ -406,12 +416,17 @@ Namespace MeasurementDataSetTableAdapters
                 Me.Adapter.UpdateCommand.Parameters(7).Value = Global.System.DBNull.Value
             End If
             Me.Adapter.UpdateCommand.Parameters(8).Value = CType(p9,Integer)
-            Me.Adapter.UpdateCommand.Connection.Open
+            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.UpdateCommand.Connection.State
+            If ((Me.Adapter.UpdateCommand.Connection.State And Global.System.Data.ConnectionState.Open) <> Global.System.Data.ConnectionState.Open) Then
+                Me.Adapter.UpdateCommand.Connection.Open
+            End If
             Dim returnValue As Integer
             Try 
                 returnValue = Me.Adapter.UpdateCommand.ExecuteNonQuery
             Finally
-                Me.Adapter.UpdateCommand.Connection.Close
+                If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
+                    Me.Adapter.UpdateCommand.Connection.Close
+                End If
             End Try
             Return returnValue
         End Function
@@ -427,12 +442,17 @@ Namespace MeasurementDataSetTableAdapters
             Else
                 command.Parameters(0).Value = Global.System.DBNull.Value
             End If
-            command.Connection.Open
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If ((command.Connection.State And Global.System.Data.ConnectionState.Open) <> Global.System.Data.ConnectionState.Open) Then
+                command.Connection.Open
+            End If
             Dim returnValue As Integer
             Try 
                 returnValue = command.ExecuteNonQuery
             Finally
-                command.Connection.Close
+                If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
+                    command.Connection.Close
+                End If
             End Try
             Return returnValue
         End Function
