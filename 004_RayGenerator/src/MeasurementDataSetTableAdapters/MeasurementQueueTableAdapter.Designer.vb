@@ -137,6 +137,29 @@ Namespace MeasurementDataSetTableAdapters
             tableMapping.ColumnMappings.Add("ErrorTotal", "ErrorTotal")
             tableMapping.ColumnMappings.Add("MeasurementQueueID", "MeasurementQueueID")
             Me._adapter.TableMappings.Add(tableMapping)
+            Dim columnNames() As String = New String() {"Polar", "PolarNum", "Azimuth", "AimAzimuth", "EstimatedFiberLength", "SrcDet", "ScanSortSeq", "AzimuthAngleDeg", "PolarBand", "CreationDate", "FilterBinCenterDeg", "FilterBinHalfWidthDeg", "FilterFWHMDeg", "FilterIntensity", "FilterIntensityError", "IntensityTotal", "ErrorTotal"}
+            Dim columnTypes() As Global.System.Data.SqlDbType = New Global.System.Data.SqlDbType() {Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.SmallInt, Global.System.Data.SqlDbType.Int, Global.System.Data.SqlDbType.Int, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Int, Global.System.Data.SqlDbType.DateTime, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real, Global.System.Data.SqlDbType.Real}
+            Dim valueNames(columnNames.Length - 1) As String
+            Dim setNames(columnNames.Length - 1) As String
+            Me._adapter.DeleteCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            Me._adapter.DeleteCommand.Connection = Me.Connection
+            Me._adapter.DeleteCommand.CommandText = "DELETE FROM MeasurementQueue WHERE (MeasurementQueueID = @p1)"
+            Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "MeasurementQueueID", Global.System.Data.DataRowVersion.Original, false, Nothing, "", "", ""))
+            Me._adapter.InsertCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            Me._adapter.InsertCommand.Connection = Me.Connection
+            Me._adapter.UpdateCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            Me._adapter.UpdateCommand.Connection = Me.Connection
+            Dim i As Integer = 0
+            Do While (i < columnNames.Length)
+                valueNames(i) = "@p" & (i + 1).ToString()
+                setNames(i) = columnNames(i) & " = " & valueNames(i)
+                Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter(valueNames(i), columnTypes(i), 0, Global.System.Data.ParameterDirection.Input, 0, 0, columnNames(i), Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+                Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter(valueNames(i), columnTypes(i), 0, Global.System.Data.ParameterDirection.Input, 0, 0, columnNames(i), Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+                i = (i + 1)
+            Loop
+            Me._adapter.InsertCommand.CommandText = "INSERT INTO MeasurementQueue (" & String.Join(", ", columnNames) & ") VALUES (" & String.Join(", ", valueNames) & ")"
+            Me._adapter.UpdateCommand.CommandText = "UPDATE MeasurementQueue SET " & String.Join(", ", setNames) & " WHERE (MeasurementQueueID = @p18)"
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@p18", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "MeasurementQueueID", Global.System.Data.DataRowVersion.Original, false, Nothing, "", "", ""))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -717,19 +740,25 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0"),  _
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter")>  _
         Public Overloads Overridable Function CheckForDuplicates(ByVal Param1 As Global.System.Nullable(Of Single), ByVal Param2 As Global.System.Nullable(Of Single)) As Global.System.Nullable(Of Integer)
-            Me.Adapter.InsertCommand.Parameters(0).Value = CType(Param1,Single)
-            Me.Adapter.InsertCommand.Parameters(1).Value = CType(Param2,Single)
-            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.InsertCommand.Connection.State
-            If ((Me.Adapter.InsertCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            command.Connection = Me.Connection
+            command.CommandText = "SELECT COUNT(*) FROM MeasurementQueue WHERE (Polar = @Polar) AND (Azimuth = @Azimuth)"
+            command.CommandType = Global.System.Data.CommandType.Text
+            command.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Polar", Global.System.Data.SqlDbType.Real, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Polar", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            command.Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Azimuth", Global.System.Data.SqlDbType.Real, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Azimuth", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            command.Parameters(0).Value = CType(Param1,Single)
+            command.Parameters(1).Value = CType(Param2,Single)
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If ((command.Connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
-                Me.Adapter.InsertCommand.Connection.Open
+                command.Connection.Open
             End If
             Dim returnValue As Global.System.Nullable(Of Integer)
             Try 
-                returnValue = CType(Me.Adapter.InsertCommand.ExecuteScalar,Global.System.Nullable(Of Integer))
+                returnValue = CType(command.ExecuteScalar,Integer)
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
-                    Me.Adapter.InsertCommand.Connection.Close
+                    command.Connection.Close
                 End If
             End Try
             Return returnValue
@@ -740,17 +769,21 @@ Namespace MeasurementDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteQueryAll() As Integer
-            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.DeleteCommand.Connection.State
-            If ((Me.Adapter.DeleteCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            command.Connection = Me.Connection
+            command.CommandText = "DELETE FROM MeasurementQueue"
+            command.CommandType = Global.System.Data.CommandType.Text
+            Dim previousConnectionState As Global.System.Data.ConnectionState = command.Connection.State
+            If ((command.Connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
-                Me.Adapter.DeleteCommand.Connection.Open
+                command.Connection.Open
             End If
             Dim returnValue As Integer
             Try 
-                returnValue = Me.Adapter.DeleteCommand.ExecuteNonQuery
+                returnValue = command.ExecuteNonQuery
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
-                    Me.Adapter.DeleteCommand.Connection.Close
+                    command.Connection.Close
                 End If
             End Try
             Return returnValue
