@@ -197,7 +197,17 @@ Namespace PS6DataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetDataByImageID(ByVal Param1 As Global.System.Nullable(Of Integer)) As PS6DataSet.SourceAlignmentImageDataTable
-            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            Dim command As Global.System.Data.SqlServerCe.SqlCeCommand = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            command.Connection = Me.Connection
+            command.Transaction = Me._transaction
+            command.CommandText = Me.CommandCollection(0).CommandText & " WHERE (SourceAlignmentImageID = @p1)"
+            command.CommandType = Global.System.Data.CommandType.Text
+            If Param1.HasValue Then
+                command.Parameters.AddWithValue("@p1", Param1.Value)
+            Else
+                command.Parameters.AddWithValue("@p1", Global.System.DBNull.Value)
+            End If
+            Me.Adapter.SelectCommand = command
             Dim dataTable As PS6DataSet.SourceAlignmentImageDataTable = New PS6DataSet.SourceAlignmentImageDataTable()
             Me.Adapter.Fill(dataTable)
             Return dataTable
