@@ -196,8 +196,8 @@ Public MustInherit Class RayWriterBase
 #Region "Reading the ray set"
     ''' <summary>
     ''' Reads the ray set to its end, handing each ray to writeRay, and stops early when a cancel
-    ''' is requested; the file counts as written when progress was made, as in the writers' own
-    ''' loops.
+    ''' is requested; the file counts as written when progress was made and no cancel came, as in
+    ''' the writers' own loops.
     ''' </summary>
     Protected Sub WriteEachRay(ByVal raySetSource As cGenericBinaryRaySetIO, ByVal writeRay As Action(Of Ray))
         Dim ProgressLoc As Integer
@@ -213,7 +213,7 @@ Public MustInherit Class RayWriterBase
             End If
             ProgressLoc = raySetSource.ProgressLocation
         Loop
-        mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+        mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not mCancelRequested 'If progress has been made then we will consider this successful
     End Sub
 #End Region
 
@@ -292,7 +292,7 @@ Public MustInherit Class RayWriterBase
                     ProgressLoc = raySetSource.ProgressLocation
 
                 Loop
-                mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not mCancelRequested 'If progress has been made then we will consider this successful
                 bw.Flush()
                 bw.Close()
             End Using
