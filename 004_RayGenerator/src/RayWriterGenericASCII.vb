@@ -34,7 +34,7 @@ Public Class RayWriterGenericASCII
                     ProgressLoc = raySetSource.ProgressLocation
 
                 Loop
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made without a cancel then we will consider this successful
                 ' Closing the writer flushes buffered text; disposing only fs would lose the
                 ' last lines.
                 sw.Close()
