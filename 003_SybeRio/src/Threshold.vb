@@ -105,8 +105,8 @@ Public Class Threshold
 
     Select Case mMethod
       Case ImageProcess.ThresholdMethod.AbsoluteValue
-        ' Only the Y component carries the value; X and Z come out as 0.
-        ReturnValue = New CIEColor(0.0F, mThresholdValue, 0.0F)
+        ' The same value is used for the X, Y and Z components.
+        ReturnValue = New CIEColor(mThresholdValue, mThresholdValue, mThresholdValue)
       Case ImageProcess.ThresholdMethod.PercentOfMeanNearCenter
         Dim Circ As New ROICircle(DistanceScaleType.Pixels, 10.0F)
         ' The circle size is in pixels but its centre is relative, so (0.5, 0.5) is the image
@@ -444,7 +444,7 @@ Public Class ThresholdComplexF
 
     Select Case mMethod
       Case ImageProcess.ThresholdMethod.AbsoluteValue
-        ReturnValue = New CIEColor(0.0F, mThresholdValue, 0.0F)
+        ReturnValue = New CIEColor(mThresholdValue, mThresholdValue, mThresholdValue)
       Case ImageProcess.ThresholdMethod.PercentOfMeanNearCenter
         Dim Circ As New ROICircle(DistanceScaleType.Pixels, 10.0F)
         Circ.LocationDistanceScale = DistanceScaleType.Relative
