@@ -247,6 +247,17 @@ Public Class SybeRioJobsTests
         Assert.True(result.Cast(Of Single)().Max() < 200)
     End Sub
 
+    ''' <summary>Filtered through the spectrum (the &amp; operator), the bright pixel stays where it was and the image keeps its size.</summary>
+    <Fact>
+    Public Sub GaussianFilterThroughTheSpectrumKeepsThePixelInPlace()
+        Dim y(40, 30) As Single
+        y(20, 15) = 1000
+        Dim filtered As MeasurementF = New GaussianFilter(New Size(9, 9), New SizeF(4, 4), True) & New MeasurementF(Nothing, y, Nothing)
+        Dim result(,) As Single = filtered.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)
+        Assert.Equal(New Size(41, 31), New Size(filtered.NbrCols, filtered.NbrRows))
+        Assert.Equal(result.Cast(Of Single)().Max(), result(20, 15))
+    End Sub
+
     <Fact>
     Public Sub PhotopicKeepsTheLuminanceOnly()
         Dim photopic As Measurement = ImageProcess.MakePhotopic(TwoDefects())
