@@ -106,7 +106,7 @@ Namespace Interpolation
             Dim ReturnCrv() As PointF
 
             ' Sized and swapped as in Linear: 0 to 1 in steps of 0.25 gives five samples.
-            ReDim ReturnCrv(CInt((Math.Abs(xend - xbeg) + tol) / xstep))
+            ReDim ReturnCrv(CInt(Int((Math.Abs(xend - xbeg) + tol) / xstep)))
 
             'Swap if out of order
             If (xbeg > xend) Then
