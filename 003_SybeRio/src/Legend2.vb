@@ -202,7 +202,9 @@ Public Class Legend2
             MyBase.OnPaint(e)
 
             e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
-            e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), Me.ClientRectangle)
+            Using BackBrush As New SolidBrush(Me.BackColor)
+                e.Graphics.FillRectangle(BackBrush, Me.ClientRectangle)
+            End Using
             Application.DoEvents()
             ' The 256-row bar is stretched to the current picture box size on every paint.
             Dim oldImage As Image = Me.PictureBox1.BackgroundImage
