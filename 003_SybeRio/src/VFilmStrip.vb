@@ -69,6 +69,7 @@ Public Class VFilmStrip
         filmStripPictureBox.Index = FlowLayoutPanel1.Controls.Count - 1
     End Sub
     Public Sub Clear()
+        FilmStripTimer1.Enabled = False
         Do While FlowLayoutPanel1.Controls.Count <> 0
             FlowLayoutPanel1.Controls(0).Dispose()
         Loop
@@ -188,6 +189,10 @@ Public Class VFilmStrip
     Private Sub FilmStripTimer2_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FilmStripTimer2.Tick
         mMoving = False
         FilmStripTimer2.Enabled = False
+    End Sub
+    Private Sub FilmStrip_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        FilmStripTimer1.Dispose()
+        FilmStripTimer2.Dispose()
     End Sub
     Private Sub LoadToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadToolStripButton.Click
         RaiseEvent ReloadRequested(sender, e)
