@@ -381,6 +381,19 @@ Public Class SybeRioJobsTests
         End Using
     End Sub
 
+    ''' <summary>A vertical film strip closed while a move to a picture is pending leaves nothing running.</summary>
+    <Fact>
+    Public Sub VerticalFilmStripClosedWhileMovingLeavesNothingRunning()
+        Using form As New Form With {.Size = New Size(250, 600)}
+            Dim strip As New VFilmStrip With {.Dock = DockStyle.Fill}
+            form.Controls.Add(strip)
+            form.Show()
+            strip.Add(New Bitmap(60, 40), "Picture 1", 1)
+            strip.MoveEnd()
+        End Using
+        Pump(1500)
+    End Sub
+
     ''' <summary>
     ''' The film strip of the open measurements: Home on a strip with no picture yet selects nothing,
     ''' and after a Clear and a refill End selects and reports the new last picture.
