@@ -370,4 +370,11 @@ Public Class HFilmStrip
 
   End Sub
 
+  Private Sub FilmStrip_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+
+    FilmStripTimer1.Dispose()
+    FilmStripTimer2.Dispose()
+
+  End Sub
+
 End Class
