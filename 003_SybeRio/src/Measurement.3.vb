@@ -25,7 +25,7 @@ Partial Public Class Measurement
 
         Select Case ThresholdType
             Case ROIThresholdTypeEnum.None
-                PReturn = SybeRioCS.UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), VDValuesList)
+                PReturn = SybeRioCS.UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), PixelList)
                 StdDevValue = PReturn * mTrisScaleFactor * UOMConversion
             Case ROIThresholdTypeEnum.RawValue
                 ' A zero factor gives a raw threshold of 0, rather than dividing by zero and
@@ -37,7 +37,7 @@ Partial Public Class Measurement
                     ' CShort rounds, and it throws OverflowException past 32767.
                     Threshold = CShort(ThresholdValue / mTrisScaleFactor / UOMConversion)
                 End If
-                SReturn = SybeRioCS.UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), VDValuesList, Threshold)
+                SReturn = SybeRioCS.UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), PixelList, Threshold)
                 StdDevValue = SReturn * mTrisScaleFactor * UOMConversion
             Case ROIThresholdTypeEnum.PercentOfMax
                 Dim MaxValue As Short
@@ -46,7 +46,7 @@ Partial Public Class Measurement
                 ' fraction: a maximum of 1000 with 0.25 gives a raw threshold of 250.
                 MaxValue = SybeRioCS.UnSafe.GetMaxValue(mTrisY, Region, ValueNum)
                 Threshold = CShort(MaxValue * ThresholdValue)
-                MReturn = SybeRioCS.UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), VDValuesList, Threshold)
+                MReturn = SybeRioCS.UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), PixelList, Threshold)
                 StdDevValue = MReturn * mTrisScaleFactor * UOMConversion
         End Select
         If Not PixelList Is Nothing AndAlso PixelList.Count > 0 Then
