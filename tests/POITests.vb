@@ -132,6 +132,21 @@ Public Class POITests
         End Using
     End Sub
 
+    ''' <summary>A polygon running past the image's right edge counts the last column, as one of its width inside the image counts its own.</summary>
+    <Fact>
+    Public Sub APolygonPastTheRightEdgeCountsTheLastColumn()
+        Dim m As Measurement = TwoLevelMeasurement()
+        Dim count = Function(left As Single, right As Single) As Integer
+                        Dim polygon As New ROIPolygon(DistanceScaleType.Pixels, New List(Of PointF) From {New PointF(left, 10), New PointF(right, 10), New PointF(right, 30), New PointF(left, 30)})
+                        polygon.LocationDistanceScale = DistanceScaleType.Pixels
+                        polygon.Location = New PointF(0, 0)
+                        Dim pixels As Integer
+                        polygon.GetPixelSum(m, pixels)
+                        Return pixels
+                    End Function
+        Assert.Equal(count(99, 118), count(100, 140))
+    End Sub
+
     ''' <summary>After switching to a new database, the first set saved there gets the new file's first ID.</summary>
     <Fact>
     Public Sub TheFirstSetSavedInANewDatabaseIsStored()
