@@ -1719,7 +1719,7 @@ Public Class MeasurementF
                 ' clamped.
                 If (Endpt >= 0) And (Startpt <= mTrisY.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0) - 1
+                    If Endpt > mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         tVoltage = tVoltage + Me.mTrisY(Ii, iScanLine)
                         PixelCount += 1
@@ -1918,7 +1918,7 @@ Public Class MeasurementF
 
                 If (Endpt >= 0) And (Startpt <= mTrisY.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0) - 1
+                    If Endpt > mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         tVoltage = tVoltage + Math.Abs(Me.mTrisY(Ii, iScanLine))
                         PixelCount += 1
@@ -2110,7 +2110,7 @@ Public Class MeasurementF
 
                 If (Endpt >= 0) And (Startpt <= ImgArr.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= ImgArr.GetUpperBound(0) Then Endpt = ImgArr.GetUpperBound(0) - 1
+                    If Endpt > ImgArr.GetUpperBound(0) Then Endpt = ImgArr.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         'Find the Max and Min of pixels
                         If ImgArr(Ii, iScanLine) > Value Then Value = ImgArr(Ii, iScanLine)
@@ -2294,7 +2294,7 @@ Public Class MeasurementF
 
                 If (Endpt >= 0) And (Startpt <= mTrisY.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0) - 1
+                    If Endpt > mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         'Find the VD color for each pixel sample
                         Dim CCol As CIEColor
@@ -2513,7 +2513,7 @@ Public Class MeasurementF
 
                 If (Endpt >= 0) And (Startpt <= mTrisY.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0) - 1
+                    If Endpt > mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         'Find the VD color for each pixel sample
                         Dim CCol As CIEColor
@@ -2756,7 +2756,7 @@ Public Class MeasurementF
 
                 If (Endpt >= 0) And (Startpt <= mTrisY.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0) - 1
+                    If Endpt > mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         ' Only Y decides whether a pixel passes; X and Z of passing pixels are
                         ' summed with it.
@@ -2974,7 +2974,7 @@ Public Class MeasurementF
 
                 If (Endpt >= 0) And (Startpt <= mTrisY.GetUpperBound(0)) Then 'Check for off screen and clip if needed
                     If Startpt < 0 Then Startpt = 0
-                    If Endpt >= mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0) - 1
+                    If Endpt > mTrisY.GetUpperBound(0) Then Endpt = mTrisY.GetUpperBound(0)
                     For Ii As Integer = Startpt To Endpt
                         If mTrisY(Ii, iScanLine) >= Thresh Then
                             SumY = SumY + mTrisY(Ii, iScanLine)  'Count this one
