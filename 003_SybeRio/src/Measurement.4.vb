@@ -333,14 +333,14 @@ Partial Public Class Measurement
 
 
                 ' Spans lying wholly left of column 0 or right of the last column are skipped. The
-                ' rest are clamped so that SXMax never exceeds UpperBound(0) - 1.
+                ' rest are clamped so that SXMax never exceeds UpperBound(0).
                 If SXMin <= mTrisY.GetUpperBound(0) And SXMax >= 0 Then
                     If SXMin < 0 Then
                         SXMin = 0
                     End If
 
-                    If SXMax >= mTrisY.GetUpperBound(0) Then
-                        SXMax = mTrisY.GetUpperBound(0) - 1
+                    If SXMax > mTrisY.GetUpperBound(0) Then
+                        SXMax = mTrisY.GetUpperBound(0)
                     End If
 
                     'Now for each segment found, if within the area of the polygon, loop through pixels along the segment while acumulating lumens and counts in all levels
@@ -674,8 +674,8 @@ Partial Public Class Measurement
                         SXMin = 0
                     End If
 
-                    If SXMax >= mTrisY.GetUpperBound(0) Then
-                        SXMax = mTrisY.GetUpperBound(0) - 1
+                    If SXMax > mTrisY.GetUpperBound(0) Then
+                        SXMax = mTrisY.GetUpperBound(0)
                     End If
 
                     For iP = SXMin To SXMax
@@ -1004,8 +1004,8 @@ Partial Public Class Measurement
                     If SXMin < 0 Then
                         SXMin = 0
                     End If
-                    If SXMax >= mTrisY.GetUpperBound(0) Then
-                        SXMax = mTrisY.GetUpperBound(0) - 1
+                    If SXMax > mTrisY.GetUpperBound(0) Then
+                        SXMax = mTrisY.GetUpperBound(0)
                     End If
                     ' Each pixel reuses VDSize1 by moving its center; the Pixels scale set above
                     ' lets the center be given as column and row.
