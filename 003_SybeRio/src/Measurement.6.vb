@@ -439,7 +439,7 @@ Partial Public Class Measurement
 
                 'Test for nonzero image value and valid Color Matrix
                 If Not Images(i) Is Nothing And _
-                   CBool(ColorMatrix(1, i) + ColorMatrix(2, i) + ColorMatrix(3, i)) Then
+                   (ColorMatrix(1, i) <> 0 Or ColorMatrix(2, i) <> 0 Or ColorMatrix(3, i) <> 0) Then
 
                     'Add to current sums
                     ig = Images(i).GetImageArray
@@ -533,7 +533,7 @@ Partial Public Class Measurement
 
                 'Test for nonzero image value and valid Color Matrix
                 If Not Images(i) Is Nothing And _
-                   CBool(ColorMatrix(1, i) + ColorMatrix(2, i) + ColorMatrix(3, i)) Then
+                   (ColorMatrix(1, i) <> 0 Or ColorMatrix(2, i) <> 0 Or ColorMatrix(3, i) <> 0) Then
 
                     'Add to current sums
                     ig = Images(i).GetImageArray
@@ -619,7 +619,7 @@ Partial Public Class Measurement
 
                 'Test for nonzero image value and valid Color Matrix
                 If Not Images(i) Is Nothing And _
-                   CBool(ColorMatrix(1, i) + ColorMatrix(2, i) + ColorMatrix(3, i)) Then
+                   (ColorMatrix(1, i) <> 0 Or ColorMatrix(2, i) <> 0 Or ColorMatrix(3, i) <> 0) Then
 
                     'Add to current sums
                     ig = Images(i).GetImageArray
