@@ -180,6 +180,18 @@ Public Class POITests
         Assert.Equal("46.30%", ratio.FormattedValue)
     End Sub
 
+    ''' <summary>Members at Lv 100 and 216: a group of type AVERAGE gives their mean, 158.</summary>
+    <Fact>
+    Public Sub AnAverageGroupGivesTheMeanOfItsMembers()
+        Dim m As Measurement = TwoLevelMeasurement()
+        Dim s As POISet = NewSet(m, "Group", New Point(30, 40), New Point(90, 40))
+        Dim group As New POI(s) With {.Description = "Group", .POIGeometry = New POIGeomSubset(s.POIs.ToList()) With {.groupType = SubsetType.AVERAGE}}
+        group.EvaluationTypes.Add(New EvaluationCriteria With {.EvaluationType = POISets.EvaluationType.Luminance})
+        s.POIs.Add(group)
+
+        Assert.Equal(158.0, group.GetEvaluations(m, True)(0).Value, 1)
+    End Sub
+
     ''' <summary>The definition grid shows a group's min, max and 100 x min/max.</summary>
     <Fact>
     Public Sub TheGridShowsTheGroupColumns()
