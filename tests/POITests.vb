@@ -192,6 +192,23 @@ Public Class POITests
         Assert.Equal(158.0, group.GetEvaluations(m, True)(0).Value, 1)
     End Sub
 
+    ''' <summary>A region made of circles at Lv 100 and 216 has its minimum at 100 and its maximum at 216.</summary>
+    <Fact>
+    Public Sub ARegionOfRegionsGivesTheSmallestMinimum()
+        Dim m As Measurement = TwoLevelMeasurement()
+        Dim circles As New List(Of RegionOfInterest)
+        For Each centre As PointF In {New PointF(30, 40), New PointF(90, 40)}
+            Dim circle As New ROICircle(DistanceScaleType.Pixels, 10)
+            circle.Center(m) = centre
+            circles.Add(circle)
+        Next
+        Dim region As New ROISubset(circles), max, min As Single
+
+        region.GetMaxMinInRegion(m, New ROICircle(DistanceScaleType.Pixels, 0), max, min)
+
+        Assert.Equal({216.0F, 100.0F}, {max, min})
+    End Sub
+
     ''' <summary>The definition grid shows a group's min, max and 100 x min/max.</summary>
     <Fact>
     Public Sub TheGridShowsTheGroupColumns()
