@@ -178,6 +178,20 @@ Public Class SybeRioJobsTests
         Assert.Empty(ImageProcess.FindColDefects(Lines(), TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BrightDefect, 0.05, 4, Rectangle.Empty))
     End Sub
 
+    ''' <summary>Dark rows (800) at row 20 and on the last row: both have a negative local contrast against their neighbour rows.</summary>
+    <Fact>
+    Public Sub DarkRowsInTheMiddleAndOnTheEdgeHaveANegativeContrast()
+        Dim m As Measurement = Flat(Sub(y)
+                                        For c As Integer = 0 To 63
+                                            y(c, 20) = 800
+                                            y(c, 47) = 800
+                                        Next
+                                    End Sub)
+        For Each row As Integer In {20, 47}
+            Assert.True(New ROILineDefect(New Rectangle(0, row, 64, 1), m).LocalContrast(m) < 0)
+        Next
+    End Sub
+
     ''' <summary>A soft bump of +10 % (Gaussian, sigma 8) on the flat 1000: mura there, none far from it.</summary>
     <Fact>
     Public Sub MuraIsTheDeviationFromTheLocalFit()
