@@ -178,6 +178,16 @@ Public Class SybeRioJobsTests
         Assert.Empty(ImageProcess.FindColDefects(Lines(), TristimType.Y, ImageProcessUnSafe.PixelDefectMode.BrightDefect, 0.05, 4, Rectangle.Empty))
     End Sub
 
+    ''' <summary>Two 40 x 40 defects of 1600 pixels each, overlapping by half: merged, they cover all 2400 pixels.</summary>
+    <Fact>
+    Public Sub MergedLargeDefectsKeepThePixelsOfBoth()
+        Dim m As Measurement = Flat()
+        Dim a As New ROIDefect((From c In Enumerable.Range(2, 40) From r In Enumerable.Range(4, 40) Select New Point(c, r)).ToList(), m)
+        Dim b As New ROIDefect((From c In Enumerable.Range(22, 40) From r In Enumerable.Range(4, 40) Select New Point(c, r)).ToList(), m)
+        Assert.True(a.Merge(b, m))
+        Assert.Equal(2400, a.PixelList.Count)
+    End Sub
+
     ''' <summary>Dark rows (800) at row 20 and on the last row: both have a negative local contrast against their neighbour rows.</summary>
     <Fact>
     Public Sub DarkRowsInTheMiddleAndOnTheEdgeHaveANegativeContrast()
