@@ -241,7 +241,7 @@ Public Class ROIEllipse
                     PtoLConversion = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
                     Sizemm = mWidth * PtoLConversion
                 Case DistanceScaleType.Relative
-                    Sizemm = mWidth * m.ScaleFactorCol / m.NbrCols
+                    Sizemm = mWidth * m.ScaleFactorCol * m.NbrCols
             End Select
 
             If m.DistanceUnit <> DistanceUnitType.Degrees Then
@@ -262,7 +262,7 @@ Public Class ROIEllipse
                     PtoLConversion = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
                     Widthmm = mWidth * PtoLConversion
                 Case DistanceScaleType.Relative
-                    Widthmm = mWidth * m.ScaleFactorCol / m.NbrCols
+                    Widthmm = mWidth * m.ScaleFactorCol * m.NbrCols
             End Select
 
             If m.DistanceUnit <> DistanceUnitType.Degrees Then
@@ -284,7 +284,7 @@ Public Class ROIEllipse
                     PtoLConversion = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
                     Heightmm = mHeight * PtoLConversion
                 Case DistanceScaleType.Relative
-                    Heightmm = mHeight * m.ScaleFactorRow / m.NbrRows
+                    Heightmm = mHeight * m.ScaleFactorRow * m.NbrRows
             End Select
 
             If m.DistanceUnit <> DistanceUnitType.Degrees Then
