@@ -127,7 +127,7 @@ Public Class ROIRectangle
                     Dim Factor As Single = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
                     Width = mWidth * Factor
                 Case DistanceScaleType.Relative
-                    Width = mWidth * m.ScaleFactorCol / m.NbrCols
+                    Width = mWidth * m.ScaleFactorCol * m.NbrCols
             End Select
 
             ' A measurement in Degrees returns the converted value unchanged. Every other
@@ -153,7 +153,7 @@ Public Class ROIRectangle
                     Dim Factor As Single = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
                     Width = mWidth * Factor
                 Case DistanceScaleType.Relative
-                    Width = mWidth * m.ScaleFactorCol / m.NbrCols
+                    Width = mWidth * m.ScaleFactorCol * m.NbrCols
             End Select
 
             If m.DistanceUnit = DistanceUnitType.Degrees Then
@@ -177,7 +177,7 @@ Public Class ROIRectangle
                     Dim Factor As Single = UOM.GetDistanceConversionFactor(DistanceUnitType.Meters) / UOM.GetDistanceConversionFactor(mRegionDistanceUnit)
                     Height = mHeight * Factor
                 Case DistanceScaleType.Relative
-                    Height = mHeight * m.ScaleFactorRow / m.NbrRows
+                    Height = mHeight * m.ScaleFactorRow * m.NbrRows
             End Select
             If m.DistanceUnit = DistanceUnitType.Degrees Then
                 Return Height
