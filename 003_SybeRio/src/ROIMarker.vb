@@ -237,8 +237,8 @@ Public Class ROIMarker
 	End Function
 
 	Public Overrides Function IsPointInside(Point As Point, m As MeasurementBase) As Boolean
-		' Points with X at or below 0, or at or past NbrCols, are outside before any circle test.
-		If Point.X > 0 And Point.X < m.NbrCols Then
+		' Points with X below 0, or at or past NbrCols, are outside before any circle test.
+		If Point.X >= 0 And Point.X < m.NbrCols Then
 			Return m.IsPointInCircle(DefiningRectangle(m), Point)
 		End If
 		Return False
