@@ -223,7 +223,7 @@ Public Class ROIPolygon
     End Function
 
     Public Overrides Function IsPointInside(ByVal Point As System.Drawing.Point, ByVal m As MeasurementBase) As Boolean
-        If Point.X > 0 And Point.X < m.NbrCols Then
+        If Point.X >= 0 And Point.X < m.NbrCols Then
             If mPoints(0) = mPoints(mPoints.GetUpperBound(0)) Then
                 Return m.IsPointinPolygon(PolyPoints(m), Point)
             Else
