@@ -53,12 +53,11 @@ Public Class SerializeHelper
             End If
 
 
-            Dim stream As Stream = New FileStream(sFile, FileMode.Create, FileAccess.Write, FileShare.None)
-            If stream Is Nothing Then Return False
+            Using stream As Stream = New FileStream(sFile, FileMode.Create, FileAccess.Write, FileShare.None)
+                If stream Is Nothing Then Return False
 
-            formatter.Serialize(stream, ParamObject)
-            stream.Close()
-            stream.Dispose()
+                formatter.Serialize(stream, ParamObject)
+            End Using
 
         Catch ex As Exception
             Console.WriteLine("*** Error *** {0}", ex.ToString())
@@ -105,16 +104,14 @@ Public Class SerializeHelper
         End If
 
         Try
-            Dim ioInput As Stream
-            ioInput = File.OpenRead(sParamFile)
-            If ioInput Is Nothing Then Return False
+            Using ioInput As Stream = File.OpenRead(sParamFile)
+                If ioInput Is Nothing Then Return False
 
-            Dim formatter As IFormatter = New BinaryFormatter()
-            If formatter Is Nothing Then Return False
+                Dim formatter As IFormatter = New BinaryFormatter()
+                If formatter Is Nothing Then Return False
 
-            ParamObject = CType(formatter.Deserialize(ioInput), T)
-            ioInput.Close()
-            ioInput.Dispose()
+                ParamObject = CType(formatter.Deserialize(ioInput), T)
+            End Using
 
         Catch ex As Exception
             Console.WriteLine("*** Error *** {0}", ex.ToString())
@@ -162,7 +159,7 @@ Public Class SerializeHelper
             If formatter Is Nothing Then
                 Return False
             End If
-            Using stream As MemoryStream = New MemoryStream(System.Text.Encoding.[Default].GetBytes(System.Text.Encoding.[Default].GetString(ParamByteArray)))
+            Using stream As MemoryStream = New MemoryStream(ParamByteArray)
                 If stream Is Nothing Then
                     Return False
                 End If
@@ -184,12 +181,12 @@ Public Class SerializeHelper
             If formatter Is Nothing Then
                 Return False
             End If
-            Dim stream = New StreamWriter(sParamFile)
-            If stream Is Nothing Then
-                Return False
-            End If
-            formatter.Serialize(stream, ParamObject)
-            stream.Close()
+            Using stream As New StreamWriter(sParamFile)
+                If stream Is Nothing Then
+                    Return False
+                End If
+                formatter.Serialize(stream, ParamObject)
+            End Using
 
         Catch ex As Exception
             Console.WriteLine("*** Error *** {0}", ex.ToString())
@@ -210,14 +207,13 @@ Public Class SerializeHelper
             If formatter Is Nothing Then
                 Return False
             End If
-            Dim stream As StreamReader = New StreamReader(sParamFile)
-            If stream Is Nothing Then
-                Return False
-            End If
-            '2008/03/07
-            ParamObject = formatter.Deserialize(stream)
-
-            stream.Close()
+            Using stream As StreamReader = New StreamReader(sParamFile)
+                If stream Is Nothing Then
+                    Return False
+                End If
+                '2008/03/07
+                ParamObject = formatter.Deserialize(stream)
+            End Using
         Catch ex As Exception
             Console.WriteLine("*** Error *** {0}", ex.ToString())
             Return False
@@ -243,22 +239,27 @@ Public Class SerializeHelper
             Dim pt As Type = propInfo.PropertyType
             If (pt.IsValueType OrElse pt.Name = "String") AndAlso propInfo.CanRead Then
                 Dim propName As String = propInfo.Name
-                Dim propValue As String = propInfo.GetValue(obj, Nothing).ToString()
+                Dim propValue As String = Convert.ToString(propInfo.GetValue(obj, Nothing))
                 Dim kvp As New KeyValuePair(Of String, String)(propName, propValue)
                 propertyNames.Add(kvp)
             ElseIf pt.IsClass Then
                 Dim subList As List(Of System.Collections.Generic.KeyValuePair(Of String, String)) = Nothing
                 Dim po = propInfo.GetValue(obj, Nothing)
-                ObjectToListOfNamesAndValues(po, subList)
-                propertyNames.AddRange(subList)
+                If po Is Nothing Then
+                    propertyNames.Add(New KeyValuePair(Of String, String)(propInfo.Name, "Nothing"))
+                Else
+                    ObjectToListOfNamesAndValues(po, subList)
+                    propertyNames.AddRange(subList)
+                End If
             End If
         Next
 
         nameValueList = propertyNames
+        Return True
     End Function
 
     Private Shared Function IsCollection(o As Object) As Boolean
-        Return GetType(System.Collections.ICollection).IsAssignableFrom(o.[GetType]()) OrElse GetType(System.Collections.Generic.ICollection(Of )).IsAssignableFrom(o.[GetType]())
+        Return GetType(System.Collections.ICollection).IsAssignableFrom(o.[GetType]()) OrElse Array.Exists(o.[GetType]().GetInterfaces(), Function(i) i.IsGenericType AndAlso i.GetGenericTypeDefinition() Is GetType(System.Collections.Generic.ICollection(Of )))
     End Function
 
     ''' <summary>
@@ -289,7 +290,7 @@ Public Class SerializeHelper
                 If pt.IsPublic AndAlso propInfo.CanRead AndAlso propInfo.GetIndexParameters().Length = 0 Then
                     Dim propName As String = parentName & "." & propInfo.Name
                     If pt.IsValueType Then
-                        Dim propValue As String = propInfo.GetValue(obj, Nothing).ToString()
+                        Dim propValue As String = Convert.ToString(propInfo.GetValue(obj, Nothing))
                         Dim kvp As New KeyValuePair(Of String, String)(propName, propValue)
                         nameValueList.Add(kvp)
                     ElseIf pt.Name = "String" Then
@@ -315,7 +316,7 @@ Public Class SerializeHelper
                 If ft.IsPublic Then
                     Dim fieldName As String = parentName & "." & fieldInfo.Name
                     If ft.IsValueType Then
-                        Dim fieldValue As String = fieldInfo.GetValue(obj).ToString()
+                        Dim fieldValue As String = Convert.ToString(fieldInfo.GetValue(obj))
                         Dim kvp As New KeyValuePair(Of String, String)(fieldName, fieldValue)
                         nameValueList.Add(kvp)
                     ElseIf ft.Name = "String" Then
@@ -333,14 +334,17 @@ Public Class SerializeHelper
                                 Dim iecount As Integer = 0
                                 For Each fieldValue As Object In array
                                     Dim fieldLabel As String = fieldName & "[" & iecount & "]"
-                                    Dim ft2 As Type = fieldValue.GetType()
-                                    If ft2.IsValueType Then
+                                    Dim ft2 As Type = If(fieldValue Is Nothing, Nothing, fieldValue.GetType())
+                                    If ft2 Is Nothing Then
+                                        Dim kvp As New KeyValuePair(Of String, String)(fieldLabel, "Nothing")
+                                        nameValueList.Add(kvp)
+                                    ElseIf ft2.IsValueType Then
                                         Dim fieldString As String = fieldValue.ToString()
                                         Dim kvp As New KeyValuePair(Of String, String)(fieldLabel, fieldString)
                                         nameValueList.Add(kvp)
                                     Else
                                         Dim subList As List(Of System.Collections.Generic.KeyValuePair(Of String, String)) = Nothing
-                                        ObjectToListOfNamesAndValues(fieldValue, fieldName, subList)
+                                        ObjectToListOfNamesAndValues(fieldValue, fieldLabel, subList)
                                         nameValueList.AddRange(subList)
                                     End If
                                     iecount += 1
@@ -380,7 +384,7 @@ Public Class SerializeHelper
                 ms.Write(lengthBytes, 0, 2)
                 For Each pair As KeyValuePair(Of String, String) In kvpList
                     ' Write length of key as 2 byte integer to support string up to 64K (see note below)
-                    Dim keyLength As Integer = pair.Key.Length
+                    Dim keyLength As Integer = utf8.GetByteCount(pair.Key)
                     lengthBytes(0) = CByte((keyLength >> 8) And &HFF) 'big endian format
                     lengthBytes(1) = CByte(keyLength And &HFF)
                     ms.Write(lengthBytes, 0, 2)
@@ -389,7 +393,7 @@ Public Class SerializeHelper
                     ms.Write(keyBytes, 0, keyBytes.Length)
                     ' Write length of value as 16 bit integer to support string up to 64K (see note below)
                     ' If strings greater 64K or more are needed different method must be used to determine string size. See MSDN for info on System.Runtime.Serialization 
-                    Dim valueLength As Integer = pair.Value.Length
+                    Dim valueLength As Integer = utf8.GetByteCount(pair.Value)
                     lengthBytes(0) = CByte((valueLength >> 8) And &HFF) 'big endian format HiByte
                     lengthBytes(1) = CByte(valueLength And &HFF) ' LoByte
                     ms.Write(lengthBytes, 0, 2)
@@ -423,15 +427,15 @@ Public Class SerializeHelper
                     ' Read key length and bytes
                     Dim keyLength As Integer = (ms.ReadByte() << 8)
                     keyLength += ms.ReadByte()
-                    ReDim keyBytes(keyLength)
+                    ReDim keyBytes(keyLength - 1)
                     ms.Read(keyBytes, 0, keyLength)
                     ' Read Value length and bytes
                     Dim valueLength As Integer = (ms.ReadByte() << 8)
                     valueLength += ms.ReadByte()
-                    ReDim valueBytes(valueLength)
+                    ReDim valueBytes(valueLength - 1)
                     ms.Read(valueBytes, 0, valueLength)
                     ' Convert to a key-value pair and add to the list
-                    Dim kvp As New KeyValuePair(Of String, String)(System.Text.Encoding.Default.GetString(keyBytes), System.Text.Encoding.Default.GetString(valueBytes))
+                    Dim kvp As New KeyValuePair(Of String, String)(utf8.GetString(keyBytes), utf8.GetString(valueBytes))
                     returnList.Add(kvp)
                 Next
             End Using
