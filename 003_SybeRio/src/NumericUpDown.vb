@@ -97,7 +97,7 @@ Public Class NumericUpDownCell : Inherits DataGridViewTextBoxCell
         ' The cell displays the same number of places as the editor; "N2" shows 1234.5 as
         ' "1,234.50".
         Me.Style.Format = "N" & col.DecimalPlaces
-        editingControl.Value = CDec(Me.Value)
+        If Not IsDBNull(Me.Value) Then editingControl.Value = CDec(Me.Value)
     End Sub
 
     Public Overrides ReadOnly Property EditType() As System.Type
