@@ -48,7 +48,7 @@ Public Class RayWriterASAP
                     ProgressLoc = raySetSource.ProgressLocation
 
                 Loop
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made then we will consider this successful
                 ' The header's ray count becomes the number of records written.
                 bw.Flush()
                 Dim written As Integer = CInt((fs.Length - HeaderLength) \ RecordLength)
