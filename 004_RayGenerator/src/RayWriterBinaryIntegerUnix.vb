@@ -51,7 +51,7 @@ Friend Class RayWriterBinaryIntegerUnix
 
                 Loop
                 ' After a cancel, the conversion below still runs on the rays written so far.
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0)
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested
                 ' The end marker the conversion's reader stops at.
                 bw.Write(Double.NaN)
                 bw.Flush()
