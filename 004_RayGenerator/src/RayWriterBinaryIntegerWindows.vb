@@ -40,7 +40,7 @@ Public Class RayWriterBinaryIntegerWindows
                     ProgressLoc = raySetSource.ProgressLocation
 
                 Loop
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0)
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested
                 ' The end marker the conversion's reader stops at.
                 bw.Write(Double.NaN)
                 bw.Flush()
