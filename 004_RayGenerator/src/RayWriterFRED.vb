@@ -34,7 +34,7 @@ Public Class RayWriterFRED
 
                 Loop
                 ' True only when the last ProgressLocation seen is above zero.
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made then we will consider this successful
                 sw.Close()
             End Using
         End With
