@@ -33,7 +33,7 @@ Public Class RayWriterLightTools62
                     ProgressLoc = raySetSource.ProgressLocation
 
                 Loop
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made then we will consider this successful
                 ' Closing the writer flushes buffered text before fs is disposed.
                 sw.Close()
             End Using
