@@ -34,7 +34,7 @@ Public Class RayWriterLightToolsBinary
                     ProgressLoc = raySetSource.ProgressLocation
 
                 Loop
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made then we will consider this successful
                 bw.Flush()
                 bw.Close()
             End Using
