@@ -34,7 +34,7 @@ Public Class RayWriterLucid
 
 
                 Loop
-                MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+                MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made then we will consider this successful
                 ' Closing bw also closes fs before the Using block disposes it.
                 bw.Close()
             End Using
