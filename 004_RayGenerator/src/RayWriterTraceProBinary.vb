@@ -87,7 +87,7 @@ Public Class RayWriterTraceProBinary
             End If
             ProgressLoc = raySetSource.ProgressLocation
           Loop
-          MyBase.mRayGenSuccessful = (ProgressLoc > 0) 'If progress has been made then we will consider this successful
+          MyBase.mRayGenSuccessful = (ProgressLoc > 0) AndAlso Not MyBase.mCancelRequested 'If progress has been made then we will consider this successful
 
           Do
             Dim shortest As tempfileInfo = Nothing
