@@ -49,7 +49,7 @@ Friend Class CCTXSection
                 ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("CCT"), data(i), locations(i), GetLineColor(Color.FromArgb(128, 0, 0), i)))
 
             End If
-            If i = 0 Then
+            If i = 0 AndAlso locations(i) IsNot Nothing Then
                 mMinValueX = locations(i)(0)
                 mMaxValueX = locations(i)(locations(i).Count - 1)
             End If
