@@ -63,7 +63,7 @@ Friend Class CIE1931XSection
                 ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Cy"), dataY(i), locations(i), GetLineColor(Color.Green, i)))
 
             End If
-            If i = 0 Then
+            If i = 0 AndAlso locations(i) IsNot Nothing Then
                 mMinValueX = locations(i)(0)
                 mMaxValueX = locations(i)(locations(i).Count - 1)
             End If
