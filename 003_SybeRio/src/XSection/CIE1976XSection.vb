@@ -52,7 +52,7 @@ Friend Class CIE1976XSection
                 ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("u'"), dataU(i), locations(i), GetLineColor(Color.FromArgb(128, 0, 0), i)))
                 ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("v'"), dataV(i), locations(i), GetLineColor(Color.Green, i)))
             End If
-            If i = 0 Then
+            If i = 0 AndAlso locations(i) IsNot Nothing Then
                 mMinValueX = locations(i)(0)
                 mMaxValueX = locations(i)(locations(i).Count - 1)
             End If
