@@ -62,7 +62,7 @@ Friend Class LuminanceXSection
                 ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel(yunit), data(i), locations(i), GetLineColor(Color.Green, i)))
             End If
 
-            If i = 0 Then
+            If i = 0 AndAlso locations(i) IsNot Nothing Then
                 If mShowCosineCurve Then
                     CreateCosineCurve(maxLoc, locations(i), data(i))
                 End If
