@@ -65,7 +65,7 @@ Friend Class PercentOfCenterLuminanceXSection
                 ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel(mMeasurement.PhotometricUnitName(False, False)), data(i), locations(i), GetLineColor(Color.Green, i)))
             End If
 
-            If i = 0 Then
+            If i = 0 AndAlso locations(i) IsNot Nothing Then
                 If mShowCosineCurve Then
                     CreateCosineCurve(maxLoc, locations(i), data(i))
                 End If
