@@ -67,7 +67,7 @@ Friend Class PercentOfMaxLuminanceXSection
             End If
 
 
-            If i = 0 Then
+            If i = 0 AndAlso locations(i) IsNot Nothing Then
                 If mShowCosineCurve Then
                     CreateCosineCurve(maxLoc, locations(i), data(i))
                 End If
