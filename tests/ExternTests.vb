@@ -150,6 +150,28 @@ Public Class ExternTests
         Assert.True(series.Values.Count >= 36)
     End Sub
 
+    ''' <summary>
+    ''' The first line hidden, the second shown: the tristimulus section still gives the X, Y and Z
+    ''' series of the shown line.
+    ''' </summary>
+    <Fact>
+    Public Sub TristimulusCrossSectionWithItsFirstLineHidden()
+        Dim y(40, 20) As Short
+        For c As Integer = 0 To 40
+            For r As Integer = 0 To 20
+                y(c, r) = 100
+            Next
+        Next
+        Dim line As New XSectionLine(DistanceScaleType.Pixels, New PointF(2, 10), New PointF(38, 10))
+        line.LineLength = 36
+        Dim analysis As New TristimulusXSection(New Measurement(y, y, y, 1), New XSectionLine() {Nothing, line, Nothing, Nothing})
+        analysis.VirtualDetector = New ROIRectangle(DistanceScaleType.Pixels, 3, 3)
+
+        analysis.Analyze()
+
+        Assert.Equal(3, analysis.ChartDataSeries.Count)
+    End Sub
+
 #End Region
 
 End Class
