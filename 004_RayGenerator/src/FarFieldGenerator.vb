@@ -211,12 +211,7 @@ Public Class FarFieldGenerator
         'Build the look up table and pass in the number of rays for illumination
         'If anything goes wrong building the lookup table, return the error.
         If Not buildOutgoingRayList(direction, sourceFlux, numberOfRays, numberOfSmooths, mFarFieldSettingsDialog.mSourceOffset, mFarFieldSettingsDialog.mNbrSmooths, mFarFieldSettingsDialog.mSourceFlux) Then
-            If showStatusForm Then
-                RemoveHandler Statusformobj.Cancelled, AddressOf Statusformobj_Cancelled
-                Statusformobj.Close()
-                Statusformobj.Dispose()
-            End If
-            RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
+            CloseStatusForm(showStatusForm)
             Return False
         End If
 
@@ -243,12 +238,7 @@ Public Class FarFieldGenerator
             '
             If Not GenerateImageArrays(direction, False, ForwardMeas.mRiImage, RearwardMeas.mRiImage, _
                                        maxInclinationDegree, numberOfSmooths, ForwardMeas.CIEColor, sourceFlux) Then
-                If showStatusForm Then
-                    RemoveHandler Statusformobj.Cancelled, AddressOf Statusformobj_Cancelled
-                    Statusformobj.Close()
-                    Statusformobj.Dispose()
-                End If
-                RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
+                CloseStatusForm(showStatusForm)
                 Return False
             End If
             If (maxInclinationDegree > 50 And RearwardMeas Is Nothing) Then
@@ -286,14 +276,8 @@ Public Class FarFieldGenerator
             FinalizeFarField()
         End If
 
-        'Close the status form here
-        If showStatusForm Then
-            Statusformobj.Close()
-            Statusformobj.Dispose()
-        End If
-
-        'Remove the handler from status update calls
-        RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
+        'Close the status form here and remove the handler from status update calls
+        CloseStatusForm(showStatusForm)
 
         ' Only the status form's Cancel button sets mCancelled. An Escape-key request sets
         ' mCancelRequested instead and does not by itself make this False.
@@ -302,6 +286,19 @@ Public Class FarFieldGenerator
         Return ReturnVal
 
     End Function
+
+    ''' <summary>
+    ''' Closes the status form, when one is shown, and removes the handlers of the run: at the end of
+    ''' generateFFMeasurements and where building the rays or the images fails.
+    ''' </summary>
+    Private Sub CloseStatusForm(ByVal showStatusForm As Boolean)
+        If showStatusForm Then
+            RemoveHandler Statusformobj.Cancelled, AddressOf Statusformobj_Cancelled
+            Statusformobj.Close()
+            Statusformobj.Dispose()
+        End If
+        RemoveHandler mRayEngine.UpdatingRayList, AddressOf mRayEngine_UpdatingRayList
+    End Sub
 
     ''' <summary>
     ''' Smooths m in place with the engine's smooth count. A success code is then replaced by a
