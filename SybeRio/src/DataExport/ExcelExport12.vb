@@ -155,9 +155,9 @@ Implements IDataExport
     ''' window can still show another sheet. On False the current sheet is unchanged.
     ''' </summary>
     Public Function SetWorkSheetByName(ByVal worksheetName As String) As Boolean
-        Dim index As Microsoft.Office.Interop.Excel._Worksheet = FindWorksheetByName(worksheetName)
-        If (index IsNot Nothing) Then
-            mExcelSheetObj = index
+        Dim worksheet As Microsoft.Office.Interop.Excel._Worksheet = FindWorksheetByName(worksheetName)
+        If (worksheet IsNot Nothing) Then
+            mExcelSheetObj = worksheet
             Return True
         End If
         Return False
@@ -189,7 +189,7 @@ Implements IDataExport
 
         Dim ok As Boolean = False
         Dim sourceWorkbook As Microsoft.Office.Interop.Excel._Workbook = Nothing
-        Dim destinationWorksheet As Microsoft.Office.Interop.Excel._Worksheet
+        Dim sourceWorksheet As Microsoft.Office.Interop.Excel._Worksheet
         Dim destinationWorksheetNew As Microsoft.Office.Interop.Excel._Worksheet
         Dim destinationWorksheetExisting As Microsoft.Office.Interop.Excel._Worksheet
         Dim modifiedDestinationWorksheetName As String
@@ -218,14 +218,14 @@ Implements IDataExport
             For index = 1 To sourceWorkbook.Worksheets.Count
                 ' mExcelAppObj.Sheets refers to the active workbook. Workbooks.Open activates the
                 ' workbook it opens, so this loop walks the source workbook's sheets.
-                destinationWorksheet = mExcelAppObj.Sheets(index)
+                sourceWorksheet = mExcelAppObj.Sheets(index)
 
-                If destinationWorksheet.Name = sourceWorksheetName Then
+                If sourceWorksheet.Name = sourceWorksheetName Then
                     destinationWorksheetExisting = mExcelBookObj.Sheets(destinationWorksheetIndex)
                     ' Copy inserts ahead of that sheet. The copy now sits at
                     ' destinationWorksheetIndex and the existing sheet moves up one, which the
                     ' next line relies on.
-                    destinationWorksheet.Copy(destinationWorksheetExisting)
+                    sourceWorksheet.Copy(destinationWorksheetExisting)
 
 
                     destinationWorksheetNew = mExcelBookObj.Sheets(destinationWorksheetIndex)
