@@ -95,19 +95,19 @@ Friend Class BadPixelRemoval
                         Next
                     Next
                     Dim BadPixelAverage As Single = rawBlockValue / ((pixelSizeX + 1) * (pixelSizeY + 1)) 'calculate the average
-                    'expand the search area by 1 to get the surrounding pixels median
+                    'expand the search area by 1 to get the surrounding pixels mean
                     Dim BadPixelRect As New Rectangle(StartX - 1, startY - 1, pixelSizeX + 2, pixelSizeY + 2)
-                    Dim Average As Integer
-                    Dim Median As Single
+                    Dim SurroundingCount As Integer
+                    Dim SurroundingAverage As Single
                     Dim limit As Int16 = 1
-                    Median = UnSafe.GetBlockAvg(imageArray, BadPixelRect, limit, Average)
+                    SurroundingAverage = UnSafe.GetBlockAvg(imageArray, BadPixelRect, limit, SurroundingCount)
 
                     For x As Integer = StartX To StartX + pixelSizeX
                         For y As Integer = startY To startY + pixelSizeY
                             ' If the sample around the block comes back as 0, the block's own mean
                             ' from before it was zeroed is used instead.
-                            If Median <> 0 Then
-                                imageArray(x, y) = CType(Median, Int16)
+                            If SurroundingAverage <> 0 Then
+                                imageArray(x, y) = CType(SurroundingAverage, Int16)
                             Else
                                 imageArray(x, y) = CType(BadPixelAverage, Int16)
                             End If
