@@ -275,19 +275,19 @@ Friend Class CommonInterpolationFunctions
         Bfixed = False
         Dim LeftOffset As Integer = 0
         Dim TopOffset As Integer = 0
-        Dim cnt As Integer = Grid.GetUpperBound(0) + 1
-        Dim cnt2 As Integer = Grid.GetUpperBound(1) + 1
+        Dim XCount As Integer = Grid.GetUpperBound(0) + 1
+        Dim YCount As Integer = Grid.GetUpperBound(1) + 1
 
         ''Determine if the Rect lies outside the current grid.
-        If rct.Left < Grid(0, 0).Location.X Then Lfixed = True : LeftOffset = 1 : cnt = cnt + 1
-        If rct.Right > Grid(Grid.GetUpperBound(0), 0).Location.X Then Rfixed = True : cnt = cnt + 1
-        If rct.Top < Grid(0, 0).Location.Y Then Tfixed = True : TopOffset = 1 : cnt2 = cnt2 + 1
-        If rct.Bottom > Grid(0, Grid.GetUpperBound(1)).Location.Y Then Bfixed = True : cnt2 = cnt2 + 1
+        If rct.Left < Grid(0, 0).Location.X Then Lfixed = True : LeftOffset = 1 : XCount = XCount + 1
+        If rct.Right > Grid(Grid.GetUpperBound(0), 0).Location.X Then Rfixed = True : XCount = XCount + 1
+        If rct.Top < Grid(0, 0).Location.Y Then Tfixed = True : TopOffset = 1 : YCount = YCount + 1
+        If rct.Bottom > Grid(0, Grid.GetUpperBound(1)).Location.Y Then Bfixed = True : YCount = YCount + 1
 
         If Not Lfixed And Not Rfixed And _
             Not Tfixed And Not Bfixed Then Return Grid
-        Dim XPts(cnt - 1) As Single
-        Dim YPts(cnt2 - 1) As Single
+        Dim XPts(XCount - 1) As Single
+        Dim YPts(YCount - 1) As Single
 
         ' Determine the x-axis row locations.
         If Lfixed Then XPts(0) = rct.Left
@@ -295,7 +295,7 @@ Friend Class CommonInterpolationFunctions
         For i As Integer = 0 To Grid.GetUpperBound(0)
             XPts(i + LeftOffset) = Grid(i, 0).Location.X
         Next
-        If Rfixed Then XPts(cnt - 1) = rct.Right
+        If Rfixed Then XPts(XCount - 1) = rct.Right
 
         'Determine the y-axis row locations.
         If Tfixed Then YPts(0) = rct.Top
@@ -303,16 +303,16 @@ Friend Class CommonInterpolationFunctions
         For i As Integer = 0 To Grid.GetUpperBound(1)
             YPts(i + TopOffset) = Grid(0, i).Location.Y
         Next
-        If Bfixed Then YPts(cnt2 - 1) = rct.Bottom
+        If Bfixed Then YPts(YCount - 1) = rct.Bottom
 
 
-        Dim RetGrd(cnt - 1, cnt2 - 1) As InterpolationPoint
+        Dim RetGrd(XCount - 1, YCount - 1) As InterpolationPoint
         Dim Interpolator As New Linear
         Interpolator.Extrapolate = True
 
         ' Now Iterate across the side to fill in the points that were not part of the original grid.
-        For j As Integer = 0 To cnt2 - 1
-            For i As Integer = 0 To cnt - 1
+        For j As Integer = 0 To YCount - 1
+            For i As Integer = 0 To XCount - 1
                 RetGrd(i, j) = New InterpolationPoint
                 Dim loc As New System.Drawing.PointF(XPts(i), YPts(j))
                 ' Because XPts and YPts hold the original node coordinates, a location inside the
@@ -339,7 +339,7 @@ Friend Class CommonInterpolationFunctions
 #End Region
 #End Region
 
-#Region " Contsructor"
+#Region " Constructor"
     ''' <summary>
     ''' All members are Shared, so instances are not allowed.
     ''' </summary>
