@@ -595,16 +595,16 @@ Public Class Bezier
         Dim u, uprev As Double
         Dim ulow As Double = 0
         Dim uhigh As Double = 1
-        Dim Bu, omu, omu1, omu2 As Double
+        Dim Bu, omu, u2, omu2 As Double
         Do
             uprev = u
             u = ulow + 0.5 * (uhigh - ulow)
 
             omu = 1 - u
-            omu1 = u * u
+            u2 = u * u
             omu2 = omu * omu
 
-            Bu = P1.C(0) * omu * omu2 + 3 * C1.C(0) * omu2 * u + 3 * C2.C(0) * omu * omu1 + P2.C(0) * u * omu1
+            Bu = P1.C(0) * omu * omu2 + 3 * C1.C(0) * omu2 * u + 3 * C2.C(0) * omu * u2 + P2.C(0) * u * u2
 
             If Bu > x Then
                 uhigh = u
@@ -615,10 +615,10 @@ Public Class Bezier
         Loop While System.Math.Abs(x - Bu) >= Accuracy AndAlso u <> uprev
 
         ' Get the bezier y value for the same u value
-        omu1 = u * u
+        u2 = u * u
         omu2 = omu * omu
 
-        Return P1.C(1) * omu * omu2 + 3 * C1.C(1) * omu2 * u + 3 * C2.C(1) * omu * omu1 + P2.C(1) * u * omu1
+        Return P1.C(1) * omu * omu2 + 3 * C1.C(1) * omu2 * u + 3 * C2.C(1) * omu * u2 + P2.C(1) * u * u2
 
     End Function
 
