@@ -138,8 +138,8 @@ Public Class CubicSpline
                 yval = Splint(mVertCrvs(x), mVertSplns(x), y, khi)
                 ' Cubic overshoot can leave the Short range, and CType would then throw
                 ' OverflowException.
-                yval = Math.Max(yval, -32768)
-                yval = Math.Min(yval, 32767)
+                yval = Math.Max(yval, Short.MinValue)
+                yval = Math.Min(yval, Short.MaxValue)
                 newimg(x, y) = CType(yval, Short)
             Next
         Next
