@@ -205,9 +205,7 @@ Public Class FlatFieldSurfaceSpline
     ''' fewer than two points along either axis. Points must form a rectangular grid whose X rises
     ''' with the first index and Y with the second, all within the output size.
     ''' </summary>
-    Public Function getSplineFit(ByVal o_points(,) As InterpolationPoint, ByVal newSize As Size) As Double(,)
-        Dim points(,) As InterpolationPoint
-        points = o_points
+    Public Function getSplineFit(ByVal points(,) As InterpolationPoint, ByVal newSize As Size) As Double(,)
         ControlPointsX = points.GetUpperBound(0) + 1 'can be accessed as data column numbers and row numbers here, readme "SPLINE_FITTING.txt"
         ControlPointsY = points.GetUpperBound(1) + 1
         ' + 1 because points array is zero based count
