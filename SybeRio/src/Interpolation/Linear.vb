@@ -438,37 +438,37 @@ Namespace Interpolation
         ''' </summary>
         Private Function LinearInt4NearestNeighbors(ByRef ImgArr(,) As Single, ByVal Col As Single, ByVal Row As Single) As Double
             Dim Coeffs As Vector
-            Dim UBCols As Integer
-            Dim UBRows As Integer
+            Dim NumCols As Integer
+            Dim NumRows As Integer
             Dim ColLoc As Integer
             Dim RowLoc As Integer
             Dim ConstMatrix As RiMatrix
             Dim YVector As Vector
             Dim i As Integer
 
-            UBCols = ImgArr.GetUpperBound(0) + 1
-            UBRows = ImgArr.GetUpperBound(1) + 1
+            NumCols = ImgArr.GetUpperBound(0) + 1
+            NumRows = ImgArr.GetUpperBound(1) + 1
 
             If Col < 0 Then
                 ColLoc = 0
-            ElseIf Col > (UBCols - 1) Then
-                ColLoc = UBCols - 2
+            ElseIf Col > (NumCols - 1) Then
+                ColLoc = NumCols - 2
             Else
                 ColLoc = CInt(Int(Col))
             End If
 
             ' Stepping back from the last index keeps ColLoc + 1 inside the array.
-            If ColLoc = (UBCols - 1) Then ColLoc -= 1
+            If ColLoc = (NumCols - 1) Then ColLoc -= 1
 
             If Row < 0 Then
                 RowLoc = 0
-            ElseIf Row > (UBRows - 1) Then
-                RowLoc = UBRows - 2
+            ElseIf Row > (NumRows - 1) Then
+                RowLoc = NumRows - 2
             Else
                 RowLoc = CInt(Int(Row))
             End If
 
-            If RowLoc = (UBRows - 1) Then RowLoc -= 1
+            If RowLoc = (NumRows - 1) Then RowLoc -= 1
 
             ConstMatrix = New RiMatrix(4, 4)
             YVector = New Vector(4)
@@ -508,36 +508,36 @@ Namespace Interpolation
         ''' </summary>
         Private Function LinearInt4NearestNeighbors(ByRef ImgArr(,) As Int16, ByVal Col As Single, ByVal Row As Single) As Double
             Dim Coeffs As Vector
-            Dim UBCols As Integer
-            Dim UBRows As Integer
+            Dim NumCols As Integer
+            Dim NumRows As Integer
             Dim ColLoc As Integer
             Dim RowLoc As Integer
             Dim ConstMatrix As RiMatrix
             Dim YVector As Vector
             Dim i As Integer
 
-            UBCols = ImgArr.GetUpperBound(0) + 1
-            UBRows = ImgArr.GetUpperBound(1) + 1
+            NumCols = ImgArr.GetUpperBound(0) + 1
+            NumRows = ImgArr.GetUpperBound(1) + 1
 
             If Col < 0 Then
                 ColLoc = 0
-            ElseIf Col > (UBCols - 1) Then
-                ColLoc = UBCols - 2
+            ElseIf Col > (NumCols - 1) Then
+                ColLoc = NumCols - 2
             Else
                 ColLoc = CInt(Int(Col))
             End If
 
-            If ColLoc = (UBCols - 1) Then ColLoc -= 1
+            If ColLoc = (NumCols - 1) Then ColLoc -= 1
 
             If Row < 0 Then
                 RowLoc = 0
-            ElseIf Row > (UBRows - 1) Then
-                RowLoc = UBRows - 2
+            ElseIf Row > (NumRows - 1) Then
+                RowLoc = NumRows - 2
             Else
                 RowLoc = CInt(Int(Row))
             End If
 
-            If RowLoc = (UBRows - 1) Then RowLoc -= 1
+            If RowLoc = (NumRows - 1) Then RowLoc -= 1
 
             ConstMatrix = New RiMatrix(4, 4)
             YVector = New Vector(4)
