@@ -247,8 +247,8 @@ Namespace Interpolation
             If (c1 = ImgArr.GetUpperBound(0)) Then c1 -= 1
             If (r1 = ImgArr.GetUpperBound(1)) Then r1 -= 1
 
-            sumColLeft = CDbl(Col - c1)
-            sumRowTop = CDbl(Row - r1)
+            sumColLeft = Col - c1
+            sumRowTop = Row - r1
 
             c2 = c1 + 1
             r2 = r1 + 1
@@ -295,8 +295,8 @@ Namespace Interpolation
             If (c1 = ImgArr.GetUpperBound(0)) Then c1 -= 1
             If (r1 = ImgArr.GetUpperBound(1)) Then r1 -= 1
 
-            sumColLeft = CDbl(Col - c1)
-            sumRowTop = CDbl(Row - r1)
+            sumColLeft = Col - c1
+            sumRowTop = Row - r1
 
             c2 = c1 + 1
             r2 = r1 + 1
