@@ -205,11 +205,11 @@ Public Class PolynomialLeastSquaresFit
         'Least Squares Best fit for Polynomial of degree N
         'uses RiMatrix type to solve the Least Squares Fit
         'ie C'C * X = C'Y
-        Dim Count As Integer = Crv.GetUpperBound(0)
+        Dim LastIndex As Integer = Crv.GetUpperBound(0)
         Dim C(,) As Double
         ReDim C(Degree, Degree)
         Dim Sum(2 * Degree) As Double
-        For i As Integer = 0 To Count
+        For i As Integer = 0 To LastIndex
             For j As Integer = 0 To 2 * Degree
                 Sum(j) = Sum(j) + Crv(i).X ^ j
             Next
@@ -225,7 +225,7 @@ Public Class PolynomialLeastSquaresFit
         ' refit on its next call.
         If Inverse Is Nothing Then Return New Double(Degree) {}
         Dim XTY As New Vector(Degree + 1)
-        For i As Integer = 0 To Count
+        For i As Integer = 0 To LastIndex
             For j As Integer = 0 To Degree
                 ' XTY(j) is the sum of x^j*y.
                 XTY.C(j) = XTY.C(j) + Crv(i).X ^ j * Crv(i).Y
