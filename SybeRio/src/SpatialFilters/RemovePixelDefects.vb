@@ -65,19 +65,19 @@ Public Class RemovePixelDefects
 
     ' The work happens on a clone, and the Measurement argument is only read.
     Dim ReturnMeasurement As MeasurementF = Measurement.Clone
-    Dim T1(,) As Single = ReturnMeasurement.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisX)
-    Dim T2(,) As Single = ReturnMeasurement.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)
-    Dim T3(,) As Single = ReturnMeasurement.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisZ)
+    Dim ArrX(,) As Single = ReturnMeasurement.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisX)
+    Dim ArrY(,) As Single = ReturnMeasurement.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)
+    Dim ArrZ(,) As Single = ReturnMeasurement.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisZ)
 
     ' The Y-first pass always runs with the configured AverageFilter. For tristimulus content, the
     ' X-first and Z-first passes follow and always use AverageFilter.Sum. AddRange does not remove
     ' duplicates, so a point flagged in more than one pass appears more than once.
-    Filter.mPixelList = ImageProcessUnSafe.RemovePixelDefects(T2, T1, T3, Filter.PixelMode, Filter.AverageFilter, Filter.Threshold, Filter.FilterSize)
+    Filter.mPixelList = ImageProcessUnSafe.RemovePixelDefects(ArrY, ArrX, ArrZ, Filter.PixelMode, Filter.AverageFilter, Filter.Threshold, Filter.FilterSize)
     If Measurement.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-      Filter.mPixelList.AddRange(ImageProcessUnSafe.RemovePixelDefects(T1, T2, T3, Filter.PixelMode, ImageProcessUnSafe.AverageFilter.Sum, Filter.Threshold, Filter.FilterSize))
-      Filter.mPixelList.AddRange(ImageProcessUnSafe.RemovePixelDefects(T3, T1, T2, Filter.PixelMode, ImageProcessUnSafe.AverageFilter.Sum, Filter.Threshold, Filter.FilterSize))
+      Filter.mPixelList.AddRange(ImageProcessUnSafe.RemovePixelDefects(ArrX, ArrY, ArrZ, Filter.PixelMode, ImageProcessUnSafe.AverageFilter.Sum, Filter.Threshold, Filter.FilterSize))
+      Filter.mPixelList.AddRange(ImageProcessUnSafe.RemovePixelDefects(ArrZ, ArrX, ArrY, Filter.PixelMode, ImageProcessUnSafe.AverageFilter.Sum, Filter.Threshold, Filter.FilterSize))
     End If
-    ReturnMeasurement.SetTristimulusArrays(T1, T2, T3)
+    ReturnMeasurement.SetTristimulusArrays(ArrX, ArrY, ArrZ)
 
     Return ReturnMeasurement
 
