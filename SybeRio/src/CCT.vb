@@ -160,14 +160,14 @@ Friend Class CCT
             ' + 321.603 = 0.001, which matches the middle distance as expected for symmetric
             ' inputs.
             Dim dv As Double = Sum * lastDist ^ 2 + WgtAvg * lastDist + a2
-            Dim tmp As Double
-            ' tmp is +1 when the point's v is above the nearest table point's v, and −1 otherwise;
+            Dim LocusSide As Double
+            ' LocusSide is +1 when the point's v is above the nearest table point's v, and −1 otherwise;
             ' equal counts as below. It gives the side of the locus for the signed results.
             If v > CCTArrayNew(Index).v Then
-                tmp = 1
-            Else : tmp = -1
+                LocusSide = 1
+            Else : LocusSide = -1
             End If
-            Dim dv2 As Double = dv * tmp
+            Dim dv2 As Double = dv * LocusSide
             Dim betaa As Double = T3 - T1
             Dim x1 As Double = CCTArrayNew(Index + 1).u
             Dim y1 As Double = CCTArrayNew(Index + 1).v
@@ -202,7 +202,7 @@ Friend Class CCT
                 CctValue = lastDist
             Else : CctValue = actual
             End If
-            Dim SignedDist As Double = v0 * tmp
+            Dim SignedDist As Double = v0 * LocusSide
         Catch Ex As Exception
             MessageBox.Show("ComputeCCTHighAccuracy" & vbCrLf & Ex.Message)
         End Try
