@@ -949,7 +949,7 @@ Imports System.ComponentModel
         bShowDeltaUV = CBool(mDBSettings.GetSetting("CIEColorChart", "ShowDeltaUV", "False"))
         bShowDominantWavelength = CBool(mDBSettings.GetSetting("CIEColorChart", "ShowDominantWavelength", "False"))
         bShowLAB = CBool(mDBSettings.GetSetting("CIEColorChart", "ShowLABValues", "False"))
-        bLABReferenceColor = New CIEColor(CSng(mDBSettings.GetSingleSetting("CIEColorChart", "LABLvRef", 100)), CSng(mDBSettings.GetSingleSetting("CIEColorChart", "LABCxRef", 0.3127)), CSng(mDBSettings.GetSingleSetting("CIEColorChart", "LABCyRef", 0.329)), ColorSpace.CIE1931xy)
+        bLABReferenceColor = New CIEColor(mDBSettings.GetSingleSetting("CIEColorChart", "LABLvRef", 100), mDBSettings.GetSingleSetting("CIEColorChart", "LABCxRef", 0.3127), mDBSettings.GetSingleSetting("CIEColorChart", "LABCyRef", 0.329), ColorSpace.CIE1931xy)
         gMaxPlotPoints = CInt(bPlotPoints)
         AnnotateChart()
     End Sub
