@@ -8,7 +8,7 @@ Public Class BlobContours
     ''' Defect n is looked up in the label image at level n+1, so GetObjectImage must mark it with
     ''' that value.
     ''' </summary>
-    Private mm As Measurement
+    Private mMeasurement As Measurement
     Private Marray(,) As Short
     Private mContourList As New List(Of ContourLineF)
     Public Sub New(ByVal ROIDefect As ROIDefect, ByVal m As Measurement)
@@ -29,7 +29,7 @@ Public Class BlobContours
             D.BoundingBox = .BoundingBoxPixels(m)
             D.PenColor = .PenColor
             mDefectList.Add(D)
-            mm = m
+            mMeasurement = m
             Marray = ImageProcessUnSafe.GetObjectImage(mDefectList, m.NbrCols, m.NbrRows)
         End With
     End Sub
@@ -51,7 +51,7 @@ Public Class BlobContours
                 mDefectList.Add(D)
             End With
         Next
-        mm = m
+        mMeasurement = m
         Marray = ImageProcessUnSafe.GetObjectImage(mDefectList, m.NbrCols, m.NbrRows)
         ' i counts only ROIDefect entries, which keeps it aligned with mDefectList, because only
         ' those entries were added.
@@ -87,7 +87,7 @@ Public Class BlobContours
                 End With
             End If
         Next
-        mm = m
+        mMeasurement = m
         Marray = ImageProcessUnSafe.GetObjectImage(mDefectList, m.NbrCols, m.NbrRows)
         If MakeContours Then
             Dim i As Integer = 0
@@ -106,7 +106,7 @@ Public Class BlobContours
         ' Keeps the caller's list rather than a copy. The label image reflects the list only as it
         ' was at construction.
         mDefectList = DefectList
-        mm = m
+        mMeasurement = m
         Marray = ImageProcessUnSafe.GetObjectImage(DefectList, m.NbrCols, m.NbrRows)
     End Sub
     Public ReadOnly Property ContourList() As List(Of ContourLineF)
@@ -144,7 +144,7 @@ Public Class BlobContours
                     Dim CLF As New ContourLineF
                     ' Edges lie on half-pixel coordinates and are converted back to physical units
                     ' here.
-                    CLF.Line = New LineF(mm.PixelFToPhysical(Line.BegPt), mm.PixelFToPhysical(Line.EndPt))
+                    CLF.Line = New LineF(mMeasurement.PixelFToPhysical(Line.BegPt), mMeasurement.PixelFToPhysical(Line.EndPt))
                     CLF.Pen = mDefectList(n).PenColor
                     mContourList.Add(CLF)
                 Next
@@ -180,7 +180,7 @@ Public Class BlobContours
             Dim Lines As List(Of LineF) = GetContourLines(Level, ROIBBox)
             For Each Line As LineF In Lines
                 Dim CLF As New ContourLineF
-                CLF.Line = New LineF(mm.PixelFToPhysical(Line.BegPt), mm.PixelFToPhysical(Line.EndPt))
+                CLF.Line = New LineF(mMeasurement.PixelFToPhysical(Line.BegPt), mMeasurement.PixelFToPhysical(Line.EndPt))
                 CLF.Pen = mDefectList(Index).PenColor
                 mContourList.Add(CLF)
             Next
