@@ -80,17 +80,17 @@ Friend Class CCTHistogram
         mMinValue = System.Single.MaxValue
 
         ReDim x(CInt(mRect.Width * mRect.Height - 1))
-        ' i..height0 are X columns and j..width0 are Y rows.
+        ' i..UpCol are X columns and j..UpRow are Y rows.
         i = CInt(mRectCenter.X - (mRect.Width / 2))
-        Dim height0 As Integer = i + CInt(mRect.Width) - 1
+        Dim UpCol As Integer = i + CInt(mRect.Width) - 1
         j = CInt(mRectCenter.Y - (mRect.Height / 2))
-        Dim width0 As Integer = j + CInt(mRect.Height) - 1
-        ChangeLocationsifOutsideofMeas(mMeasurement, i, height0, j, width0)
+        Dim UpRow As Integer = j + CInt(mRect.Height) - 1
+        ChangeLocationsifOutsideofMeas(mMeasurement, i, UpCol, j, UpRow)
 
         Dim iPt As Integer
-        For iPt = i To height0
+        For iPt = i To UpCol
             Dim jPt As Integer
-            For jPt = j To width0
+            For jPt = j To UpRow
                 col = mMeasurement.GetColor(iPt, jPt)
                 If mMeasurement.CoordinateSystem = MeasurementBase.CoordinateSystemType.Polar And col.Lv = 0 Then Continue For
 

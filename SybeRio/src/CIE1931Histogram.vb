@@ -86,19 +86,19 @@ Friend Class CIE1931Histogram
         ReDim u(CInt(mRect.Width * mRect.Height - 1))
         ReDim v(CInt(mRect.Width * mRect.Height - 1))
 
-        ' i..height0 runs over X and j..width0 over Y, whatever the names say. For example, centre
+        ' i..UpCol runs over X and j..UpRow over Y. For example, centre
         ' X 50 and width 10 give columns 45 to 54.
         i = CInt(Math.Floor(mRectCenter.X - (mRect.Width / 2) + 0.5))
-        Dim height0 As Integer = CInt(Math.Floor(mRectCenter.X + (mRect.Width / 2) + 0.5)) - 1
+        Dim UpCol As Integer = CInt(Math.Floor(mRectCenter.X + (mRect.Width / 2) + 0.5)) - 1
         j = CInt(Math.Floor(mRectCenter.Y - (mRect.Height / 2) + 0.5))
-        Dim width0 As Integer = CInt(Math.Floor(mRectCenter.Y + (mRect.Height / 2) + 0.5)) - 1
-        ChangeLocationsifOutsideofMeas(mMeasurement, i, height0, j, width0)
+        Dim UpRow As Integer = CInt(Math.Floor(mRectCenter.Y + (mRect.Height / 2) + 0.5)) - 1
+        ChangeLocationsifOutsideofMeas(mMeasurement, i, UpCol, j, UpRow)
         ReDim x(CInt(mRect.Width * mRect.Height - 1))
 
         Dim iPt As Integer
-        For iPt = i To height0
+        For iPt = i To UpCol
             Dim jPt As Integer
-            For jPt = j To width0
+            For jPt = j To UpRow
 
                 col = mMeasurement.GetColor(iPt, jPt)
                 If mMeasurement.CoordinateSystem = MeasurementBase.CoordinateSystemType.Polar And col.Lv = 0 Then Continue For

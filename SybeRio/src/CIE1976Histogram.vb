@@ -88,19 +88,19 @@ Friend Class CIE1976Histogram
         ReDim u(CInt(mRect.Width * mRect.Height - 1))
         ReDim v(CInt(mRect.Width * mRect.Height - 1))
 
-        ' i..height0 spans X columns and j..width0 spans Y rows. For example, centre Y 20 and
+        ' i..UpCol spans X columns and j..UpRow spans Y rows. For example, centre Y 20 and
         ' height 8 give rows 16 to 23.
         i = CInt(mRectCenter.X - (mRect.Width / 2))
-        Dim height0 As Integer = i + CInt(mRect.Width) - 1
+        Dim UpCol As Integer = i + CInt(mRect.Width) - 1
         j = CInt(mRectCenter.Y - (mRect.Height / 2))
-        Dim width0 As Integer = j + CInt(mRect.Height) - 1
-        ChangeLocationsifOutsideofMeas(mMeasurement, i, height0, j, width0)
+        Dim UpRow As Integer = j + CInt(mRect.Height) - 1
+        ChangeLocationsifOutsideofMeas(mMeasurement, i, UpCol, j, UpRow)
         ReDim x(CInt(mRect.Width * mRect.Height - 1))
 
         Dim iPt As Integer
-        For iPt = i To height0
+        For iPt = i To UpCol
             Dim jPt As Integer
-            For jPt = j To width0
+            For jPt = j To UpRow
                 col = mMeasurement.GetColor(iPt, jPt)
                 ' In polar measurements, zero-luminance pixels are left out of the counts.
                 If mMeasurement.CoordinateSystem = MeasurementBase.CoordinateSystemType.Polar And col.Lv = 0 Then Continue For
