@@ -49,8 +49,8 @@ Friend Class CIE1931Histogram
         Dim PixelArea As Double
 
 
-        Dim u As Single()
-        Dim v As Single()
+        Dim CxValues As Single()
+        Dim CyValues As Single()
         Dim x As Single()
 
 
@@ -83,8 +83,8 @@ Friend Class CIE1931Histogram
         mMaxValue = System.Single.MinValue
         mMinValue = System.Single.MaxValue
 
-        ReDim u(CInt(mRect.Width * mRect.Height - 1))
-        ReDim v(CInt(mRect.Width * mRect.Height - 1))
+        ReDim CxValues(CInt(mRect.Width * mRect.Height - 1))
+        ReDim CyValues(CInt(mRect.Width * mRect.Height - 1))
 
         ' i..UpCol runs over X and j..UpRow over Y. For example, centre
         ' X 50 and width 10 give columns 45 to 54.
@@ -106,8 +106,8 @@ Friend Class CIE1931Histogram
                 'Just copying the Chart Math
                 If (col.Cx > 0) And (col.Cx < 1) And (col.Cy > 0) And (col.Cy < 1) Then
                     ' Cx and Cy feed one common min/max, so both series share the same bin edges.
-                    u(columnNbr) = col.Cx
-                    v(columnNbr) = col.Cy
+                    CxValues(columnNbr) = col.Cx
+                    CyValues(columnNbr) = col.Cy
                     columnNbr += 1
 
                     If col.Cx < mMinValue Then mMinValue = col.Cx
@@ -138,9 +138,9 @@ Friend Class CIE1931Histogram
 
         For iPt = 0 To columnNbr - 1
             ' For example, floor((0.345 - 0.30) / 0.01) = 4.
-            j = CInt(Math.Floor((u(iPt) - mMinValue) / ColumnWidth))
+            j = CInt(Math.Floor((CxValues(iPt) - mMinValue) / ColumnWidth))
             CxBins(j) += 1
-            j = CInt(Math.Floor((v(iPt) - mMinValue) / ColumnWidth))
+            j = CInt(Math.Floor((CyValues(iPt) - mMinValue) / ColumnWidth))
             CyBins(j) += 1
         Next
         ' With -1, the Y maximum starts at Single.MinValue and grows to the tallest column. It is
