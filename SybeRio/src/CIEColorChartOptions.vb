@@ -16,10 +16,10 @@ Friend Class CIEColorChartOptions
         Next
 
         'Get the checked color gamuts and check them
-        For Each color_gamut As Object In ColorGamutCheckedListBox.CheckedIndices
+        For Each checkedIndex As Object In ColorGamutCheckedListBox.CheckedIndices
             ' Checked indices map straight into mColorGamutList, so list box items must stay in
             ' the same order as that list, as LoadColorGamutCheckedListBox builds them.
-            mColorGamutList(CInt(color_gamut)).Selected = True
+            mColorGamutList(CInt(checkedIndex)).Selected = True
         Next
         CIEChart.SetColorGamuts(mColorGamutList)
 
