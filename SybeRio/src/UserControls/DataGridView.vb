@@ -52,8 +52,8 @@ Public Class RiDataGridView
         Dim row_index As Integer
         ' Mins start at Integer.MaxValue and maxes at Integer.MinValue, so the first written cell
         ' sets all four.
-        Dim min_row As Integer = &H7FFFFFFFL, min_col As Integer = &H7FFFFFFFL
-        Dim max_row As Integer = &H80000000, max_col As Integer = &H80000000
+        Dim min_row As Integer = Integer.MaxValue, min_col As Integer = Integer.MaxValue
+        Dim max_row As Integer = Integer.MinValue, max_col As Integer = Integer.MinValue
 
         ' check if object is a stream
         If TypeOf clipboard_data Is System.IO.Stream Then
@@ -160,7 +160,7 @@ Public Class RiDataGridView
             End Try
         End If
         ' min_row still at its start value means no cell got a value, so no event is raised.
-        If min_row <> &H7FFFFFFFL Then
+        If min_row <> Integer.MaxValue Then
 
             ' Points hold (column, row); pasting 2 rows by 3 columns at row 4, column 1 gives
             ' (1,4) and (3,5).
