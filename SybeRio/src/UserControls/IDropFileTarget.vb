@@ -5,6 +5,6 @@ Public Interface IDropFileTarget
     ''' <summary>
     ''' The Array is untyped; implementers must check each element's type.
     ''' </summary>
-    Sub HandleFilesDropped(ByVal a As Array)
+    Sub HandleFilesDropped(ByVal files As Array)
 End Interface
 End Namespace
