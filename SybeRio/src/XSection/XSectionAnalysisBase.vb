@@ -367,7 +367,7 @@ Namespace XSection
         ''' </summary>
         Protected Sub CreateCosineCurve(ByVal MaxLocation As Integer, ByVal ValuesX As List(Of Single), ByVal lvValues As List(Of Single))
             Dim Start As Single
-            Dim Stop_Renamed As Single
+            Dim Finish As Single
             Dim Midpt As Single
             Dim Value As Single
             Dim Threshold As Double
@@ -406,30 +406,30 @@ Namespace XSection
 
                     For N As Integer = MaxLocation To (ValuesX.Count - 1)
                         If (lvValues(N) <= mMaxValueY * Threshold) Then
-                            Stop_Renamed = N - 0.5!
+                            Finish = N - 0.5!
                             Exit For
                         End If
                     Next
 
                     ' N ± 0.5 is never 0, so both at 0 means neither side was found.
-                    If (Start = 0 And Stop_Renamed = 0) Then
+                    If (Start = 0 And Finish = 0) Then
                         Threshold += 0.1
                     Else : Exit Do
                     End If
                 Loop
 
                 ' Draw cosine curve from start to stop, line values are set all to zero
-                If (((Stop_Renamed - Start > 2) And (Start > 1)) And (Stop_Renamed < (ValuesX.Count - 2))) Then
+                If (((Finish - Start > 2) And (Start > 1)) And (Finish < (ValuesX.Count - 2))) Then
                     ' Needs a span above 2 samples, clear of both ends. Radius makes the curve
                     ' equal Threshold × mMaxValueY at Start and Stop: 10.5 and 20.5 at 0.5 give
                     ' Midpt 15.5, Radius ≈ 4.77 and a widened range of 8 to 23.
-                    Midpt = CSng(Start + (Stop_Renamed - Start) / 2.0!)
+                    Midpt = CSng(Start + (Finish - Start) / 2.0!)
                     Radius = (Midpt - Start) / System.Math.Acos(Threshold)
                     Start = CSng(Midpt - (System.Math.PI / 2) * Radius)
-                    Stop_Renamed = CSng(Midpt + (System.Math.PI / 2) * Radius)
+                    Finish = CSng(Midpt + (System.Math.PI / 2) * Radius)
                     ValuesY = New List(Of Single)
                     For N As Integer = 0 To (ValuesX.Count - 1)
-                        If (N < Start) Or (N > Stop_Renamed) Then
+                        If (N < Start) Or (N > Finish) Then
                             ValuesY.Add(0)
                         Else
                             Value = CSng(System.Math.Max((System.Math.Cos((N - Midpt) / Radius) * mMaxValueY), 0))
