@@ -423,7 +423,7 @@ Namespace XSection
                     ' Needs a span above 2 samples, clear of both ends. Radius makes the curve
                     ' equal Threshold × mMaxValueY at Start and Stop: 10.5 and 20.5 at 0.5 give
                     ' Midpt 15.5, Radius ≈ 4.77 and a widened range of 8 to 23.
-                    Midpt = CSng(Start + (Finish - Start) / 2.0!)
+                    Midpt = Start + (Finish - Start) / 2.0!
                     Radius = (Midpt - Start) / System.Math.Acos(Threshold)
                     Start = CSng(Midpt - (System.Math.PI / 2) * Radius)
                     Finish = CSng(Midpt + (System.Math.PI / 2) * Radius)
