@@ -23,9 +23,9 @@ Namespace XSection
 
         Public Overrides Sub Analyze()
             ' An upper bound of 4 gives five slots; only indices 0 to 3 are filled.
-            Dim LVPointValues(4) As List(Of Single)
-            Dim TVPointValues(4) As List(Of Single)
-            Dim TristimulusValues(4) As List(Of Single)
+            Dim TrisXValues(4) As List(Of Single)
+            Dim TrisYValues(4) As List(Of Single)
+            Dim TrisZValues(4) As List(Of Single)
             Dim ValuesX(4) As List(Of Single)
             Dim Color As CIEColor = Nothing
             Dim AverageX As Single
@@ -37,16 +37,16 @@ Namespace XSection
 
             For L As Integer = 0 To 3
                 If Not (mLine(L) Is Nothing) Then
-                    LVPointValues(L) = New List(Of Single)
-                    TVPointValues(L) = New List(Of Single)
-                    TristimulusValues(L) = New List(Of Single)
+                    TrisXValues(L) = New List(Of Single)
+                    TrisYValues(L) = New List(Of Single)
+                    TrisZValues(L) = New List(Of Single)
                     ValuesX(L) = New List(Of Single)
 
                     InitLine(mLine(L))
                     Do While (NextLinePoint(mLine(L), Color))
-                        LVPointValues(L).Add(Color.X)
-                        TVPointValues(L).Add(Color.Y)
-                        TristimulusValues(L).Add(Color.Z)
+                        TrisXValues(L).Add(Color.X)
+                        TrisYValues(L).Add(Color.Y)
+                        TrisZValues(L).Add(Color.Z)
                         ValuesX(L).Add(CSng(mLinePositionX))
 
                         If (L = 0) Then
@@ -69,17 +69,17 @@ Namespace XSection
                     If (L = 0) Then
                         ' NextLinePoint always returns the point at iterator 0, so Count is at
                         ' least 1 here.
-                        AverageX = AverageX / LVPointValues(L).Count
-                        AverageY = AverageY / TVPointValues(L).Count
-                        AverageZ = AverageZ / TristimulusValues(L).Count
+                        AverageX = AverageX / TrisXValues(L).Count
+                        AverageY = AverageY / TrisYValues(L).Count
+                        AverageZ = AverageZ / TrisZValues(L).Count
                     End If
 
                     '---------------------------------------------------------------------
                     ' Create points for CIE X,Y,Z values
                     '---------------------------------------------------------------------
-                    ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("X"), LVPointValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.FromArgb(128, 0, 0), L)))
-                    ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Y"), TVPointValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.Green, L)))
-                    ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Z"), TristimulusValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.FromArgb(0, 0, 128), L)))
+                    ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("X"), TrisXValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.FromArgb(128, 0, 0), L)))
+                    ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Y"), TrisYValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.Green, L)))
+                    ChartDataSeries.Add(New XSectionDataSeries(New XSectionLabel("Z"), TrisZValues(L), ValuesX(L), GetLineColor(System.Drawing.Color.FromArgb(0, 0, 128), L)))
                 End If
                 If (L = 0) AndAlso Not (ValuesX(L) Is Nothing) Then
                     mMinValueX = ValuesX(L)(0)
