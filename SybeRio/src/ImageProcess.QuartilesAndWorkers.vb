@@ -501,12 +501,12 @@ Partial Public Class ImageProcess
     End Class
 
     Friend Class DistortionCorrector
-        Public RegionSize As Size
+        Public BinLevel As Size
         Public Coefficients() As Double
         Public Measurement As MeasurementF
-        Public ExtraArg1 As Integer
-        Public ExtraArg2 As Integer
-        Public RegionOrigin As Point
+        Public NbrColsNew As Integer
+        Public NbrRowsNew As Integer
+        Public Offset As Point
         Public XResult(,) As Single
         Public YResult(,) As Single
         Public ZResult(,) As Single
@@ -517,13 +517,13 @@ Partial Public Class ImageProcess
         Sub New(ByVal other As DistortionCorrector)
             If other IsNot Nothing Then
                 Measurement = other.Measurement
-                RegionOrigin = other.RegionOrigin
-                ExtraArg1 = other.ExtraArg1
+                Offset = other.Offset
+                NbrColsNew = other.NbrColsNew
                 XResult = other.XResult
                 ZResult = other.ZResult
                 Coefficients = other.Coefficients
-                RegionSize = other.RegionSize
-                ExtraArg2 = other.ExtraArg2
+                BinLevel = other.BinLevel
+                NbrRowsNew = other.NbrRowsNew
                 YResult = other.YResult
             End If
         End Sub
@@ -538,15 +538,15 @@ Partial Public Class ImageProcess
             If t Is Nothing Then Exit Sub
 
             t2 = Nothing
-            ' Comparing RegionOrigin with Nothing tests for the default Point (0, 0). Origin (0,
-            ' 0) with a size of at most 1x1 corrects the whole array, any other origin with that
-            ' size corrects from the origin, and a larger size corrects only that region.
-            If RegionOrigin = Nothing And RegionSize.Width <= 1 And RegionSize.Height <= 1 Then
-                t2 = ImageProcessUnSafe.CorrectDistortion(t, Coefficients, ExtraArg1, ExtraArg2)
-            ElseIf RegionSize.Width <= 1 And RegionSize.Height <= 1 Then
-                t2 = ImageProcessUnSafe.CorrectDistortion(t, Coefficients, RegionOrigin, ExtraArg1, ExtraArg2, 0)
+            ' Comparing Offset with Nothing tests for the default Point (0, 0). A zero Offset
+            ' without binning (BinLevel at most 1x1) corrects with neither, any other Offset
+            ' without binning corrects from that Offset, and a larger BinLevel uses both.
+            If Offset = Nothing And BinLevel.Width <= 1 And BinLevel.Height <= 1 Then
+                t2 = ImageProcessUnSafe.CorrectDistortion(t, Coefficients, NbrColsNew, NbrRowsNew)
+            ElseIf BinLevel.Width <= 1 And BinLevel.Height <= 1 Then
+                t2 = ImageProcessUnSafe.CorrectDistortion(t, Coefficients, Offset, NbrColsNew, NbrRowsNew, 0)
             Else
-                t2 = ImageProcessUnSafe.CorrectDistortion(t, Coefficients, RegionOrigin, RegionSize, ExtraArg1, ExtraArg2)
+                t2 = ImageProcessUnSafe.CorrectDistortion(t, Coefficients, Offset, BinLevel, NbrColsNew, NbrRowsNew)
             End If
 
             ' Channel values other than X, Y and Z compute a correction but store it nowhere.
