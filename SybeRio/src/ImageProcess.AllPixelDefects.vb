@@ -146,17 +146,17 @@ Partial Public Class ImageProcess
             Dim rectZ As Rectangle
             ' The union goes through Right and Bottom (Left + Width, Top + Height). A Y box (2, 3,
             ' 4, 5) and an X box (1, 4, 3, 3) give (1, 3, 5, 5).
-            x = CInt(Min(rectX.Left, retRect.Left))
-            w = CInt(Max(rectX.Right, retRect.Right))
-            y = CInt(Min(rectX.Top, retRect.Top))
-            h = CInt(Max(rectX.Bottom, retRect.Bottom))
+            x = Min(rectX.Left, retRect.Left)
+            w = Max(rectX.Right, retRect.Right)
+            y = Min(rectX.Top, retRect.Top)
+            h = Max(rectX.Bottom, retRect.Bottom)
             retRect = New Rectangle(x, y, w - x, h - y)
             ' Z is merged into the X and Y union the same way.
             rectZ = GetBoundingBox(m.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisZ))
-            x = CInt(Min(rectZ.Left, retRect.Left))
-            w = CInt(Max(rectZ.Right, retRect.Right))
-            y = CInt(Min(rectZ.Top, retRect.Top))
-            h = CInt(Max(rectZ.Bottom, retRect.Bottom))
+            x = Min(rectZ.Left, retRect.Left)
+            w = Max(rectZ.Right, retRect.Right)
+            y = Min(rectZ.Top, retRect.Top)
+            h = Max(rectZ.Bottom, retRect.Bottom)
             retRect = New Rectangle(x, y, w - x, h - y)
         End If
 
@@ -183,16 +183,16 @@ Partial Public Class ImageProcess
         If m.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
             Dim rectX As Rectangle = GetBoundingBox(m.GetTristimulusArray(MeasurementBase.TristimlusType.TrisX))
             Dim rectZ As Rectangle
-            x = CInt(Min(rectX.Left, retRect.Left))
-            w = CInt(Max(rectX.Right, retRect.Right))
-            y = CInt(Min(rectX.Top, retRect.Top))
-            h = CInt(Max(rectX.Bottom, retRect.Bottom))
+            x = Min(rectX.Left, retRect.Left)
+            w = Max(rectX.Right, retRect.Right)
+            y = Min(rectX.Top, retRect.Top)
+            h = Max(rectX.Bottom, retRect.Bottom)
             retRect = New Rectangle(x, y, w - x, h - y)
             rectZ = GetBoundingBox(m.GetTristimulusArray(MeasurementBase.TristimlusType.TrisZ))
-            x = CInt(Min(rectZ.Left, retRect.Left))
-            w = CInt(Max(rectZ.Right, retRect.Right))
-            y = CInt(Min(rectZ.Top, retRect.Top))
-            h = CInt(Max(rectZ.Bottom, retRect.Bottom))
+            x = Min(rectZ.Left, retRect.Left)
+            w = Max(rectZ.Right, retRect.Right)
+            y = Min(rectZ.Top, retRect.Top)
+            h = Max(rectZ.Bottom, retRect.Bottom)
             retRect = New Rectangle(x, y, w - x, h - y)
         End If
 
@@ -211,7 +211,6 @@ Partial Public Class ImageProcess
         ' Width and height are MaxCol - MinCol and MaxRow - MinRow, so Right and Bottom are the
         ' last non-zero column and row themselves, not one past them; a lone non-zero pixel gives
         ' a zero-size box.
-        Dim rpt2 As New Rectangle
         Dim NbrRows As Integer
         Dim NbrCols As Integer
         Dim MaxCol As Integer
@@ -221,8 +220,8 @@ Partial Public Class ImageProcess
         Dim row As Integer
         Dim col As Integer
 
-        NbrCols = CInt(ImgArr.GetUpperBound(0) + 1)
-        NbrRows = CInt(ImgArr.GetUpperBound(1) + 1)
+        NbrCols = ImgArr.GetUpperBound(0) + 1
+        NbrRows = ImgArr.GetUpperBound(1) + 1
         ' Starting each minimum at the far edge and each maximum at 0 leaves min > max when no
         ' non-zero pixel is found, which is the empty test below.
         MinCol = NbrCols - 1
@@ -253,10 +252,9 @@ Partial Public Class ImageProcess
         ' A lone non-zero pixel at (0, 0) gives Rectangle(0, 0, 0, 0), the same value returned for
         ' an all-zero array.
         If MinCol > MaxCol Or MinRow > MaxRow Then
-            Return rpt2
+            Return New Rectangle
         Else
-            rpt2 = New Rectangle(MinCol, MinRow, MaxCol - MinCol, MaxRow - MinRow)
-            Return rpt2
+            Return New Rectangle(MinCol, MinRow, MaxCol - MinCol, MaxRow - MinRow)
         End If
     End Function
 
@@ -271,7 +269,6 @@ Partial Public Class ImageProcess
     <CLSCompliant(False)> _
     Public Overloads Shared Function GetBoundingBox(ByVal ImgArr(,) As Int16) As Rectangle
         ' Same scan and empty rule as the Single overload, for Int16 data.
-        Dim rpt2 As New Rectangle
         Dim NbrRows As Integer
         Dim NbrCols As Integer
         Dim MaxCol As Integer
@@ -281,8 +278,8 @@ Partial Public Class ImageProcess
         Dim row As Integer
         Dim col As Integer
 
-        NbrCols = CInt(ImgArr.GetUpperBound(0) + 1)
-        NbrRows = CInt(ImgArr.GetUpperBound(1) + 1)
+        NbrCols = ImgArr.GetUpperBound(0) + 1
+        NbrRows = ImgArr.GetUpperBound(1) + 1
         MinCol = NbrCols - 1
         MaxCol = 0
         MinRow = NbrRows - 1
@@ -308,10 +305,9 @@ Partial Public Class ImageProcess
         Next
 
         If MinCol > MaxCol Or MinRow > MaxRow Then
-            Return rpt2
+            Return New Rectangle
         Else
-            rpt2 = New Rectangle(MinCol, MinRow, MaxCol - MinCol, MaxRow - MinRow)
-            Return rpt2
+            Return New Rectangle(MinCol, MinRow, MaxCol - MinCol, MaxRow - MinRow)
         End If
     End Function
 

@@ -218,7 +218,6 @@ Partial Public Class ImageProcess
     ''' fitting, and the result has ImgArr's full size.
     ''' </summary>
     Public Shared Function FitMeasurement(ByVal ImgArr As Single(,), ByVal Degree As Integer, Optional ByVal NumSamples As Integer = 200, Optional ByVal NonZeroOnly As Boolean = False) As Single(,)
-        Dim Result As Single(,)
         Dim Sampled As Single(,)
         Dim NewCols As Integer = ImgArr.GetUpperBound(0) + 1
         Dim NewRows As Integer = ImgArr.GetUpperBound(1) + 1
@@ -250,9 +249,7 @@ Partial Public Class ImageProcess
             Return Nothing
         Else
             Fit = New PolynomialSurfaceFit(Sampled, Degree, NonZeroOnly)
-            Result = Nothing
-            Result = Fit.FitImage(ImgArr.GetUpperBound(0) + 1, ImgArr.GetUpperBound(1) + 1, NonZeroOnly)
-            Return Result
+            Return Fit.FitImage(ImgArr.GetUpperBound(0) + 1, ImgArr.GetUpperBound(1) + 1, NonZeroOnly)
         End If
     End Function
 
