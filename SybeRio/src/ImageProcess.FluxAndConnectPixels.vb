@@ -316,9 +316,9 @@ Partial Public Class ImageProcess
             Case GoniometerType.TypeC
                 Dim w As Double
                 Dim delPhi As Single
-                ' 0.017453292 converts degrees to radians. With ScaleFactorCol at 1°, w ≈ 2 ×
+                ' DTOR converts degrees to radians. With ScaleFactorCol at 1°, w ≈ 2 ×
                 ' 0.017453 × sin(0.0087266) ≈ 0.000305.
-                delPhi = m.ScaleFactorCol * 0.017453292F
+                delPhi = m.ScaleFactorCol * DTOR
                 w = 2 * delPhi * Sin(delPhi * 0.5)
 
                 Dim PtCpos As PointF ' c Type (theta, phi)

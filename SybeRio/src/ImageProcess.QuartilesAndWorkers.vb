@@ -9,14 +9,14 @@ Partial Public Class ImageProcess
         Dim tmpXpos As Int32
         Dim tmpYpos As Int32
         ' There is one bin for every UInt16 value, so any pixel can index the histogram directly.
-        Dim intArr(CInt(65535)) As Int32
+        Dim intArr(UInt16.MaxValue) As Int32
         Dim MaskInt As Int32
         Dim countSum As Int32 = 0
         Dim totalCnt As Int32
         Dim currentCnt As Int32
         Dim tempCnt As Int32
         Dim currentMaximumValue As UInt16 = 0
-        Dim currentMinimumValue As UInt16 = 65535
+        Dim currentMinimumValue As UInt16 = UInt16.MaxValue
         Dim currentPixelValue As Int32
 
         ' Each tuple is (row offset, first column offset, last column offset) relative to p. Rows
@@ -94,7 +94,7 @@ Partial Public Class ImageProcess
 
     Public Shared Function GetFractionalMedian(ByVal shortArr(,) As Int16) As Double
         Dim sumCnt As Int32
-        Dim imgHistArr(CInt(32767)) As Int32
+        Dim imgHistArr(Int16.MaxValue) As Int32
         Dim cumulativeFrequency As Int32 = 0
         Dim PreviousRank As Int32 = 0
         Dim halfHistogramVal As Single

@@ -256,7 +256,7 @@ Partial Public Class ImageProcess
             AvgY = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), -1S, SigmaOut, AvgOut))
         ' CShort raises OverflowException above 32767, so the scaled average is capped first. For
         ' example, an average of 30000 with Threshold 1.5 gives 45000, which is cut to 32767.
-        AvgY = Min(AvgY, 32767)
+        AvgY = Min(AvgY, Int16.MaxValue)
             ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisY), CShort(AvgY), Smooth_Rect)
         If (Meas2.Content = MeasurementBase.MeasurementContentType.TriStimulus) Then
             
@@ -266,8 +266,8 @@ Partial Public Class ImageProcess
                 AvgZ = CSng(Threshold * UnSafe.GetAvgValue(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), -1S, SigmaOut, AvgOut))
             ' X and Z are capped only here because outside the TriStimulus branch they stay 0 and
             ' are never passed to Threshold.
-            AvgX = Min(AvgX, 32767)
-            AvgZ = Min(AvgZ, 32767)
+            AvgX = Min(AvgX, Int16.MaxValue)
+            AvgZ = Min(AvgZ, Int16.MaxValue)
             ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisX), CShort(AvgX), Smooth_Rect)
             ImageProcess.Threshold(Meas2.TristimulusArray(MeasurementBase.TristimlusType.TrisZ), CShort(AvgZ), Smooth_Rect)
         End If
