@@ -577,23 +577,23 @@ Partial Public Class ImageProcess
         ' conversion factor. Max is the distance from the device to the point at the Minor and
         ' Major extents.
         Dim newCenter As New PointF(0, CSng(m.CenterRow))
-        Dim Total_enough As PointF = m.PixelFToPhysical(newCenter)
-        Dim Minor As Double = Total_enough.X / UOM.GetDistanceConversionFactor(m.DistanceUnit)
+        Dim PhysPoint As PointF = m.PixelFToPhysical(newCenter)
+        Dim Minor As Double = PhysPoint.X / UOM.GetDistanceConversionFactor(m.DistanceUnit)
         newCenter.X = CSng(m.CenterCol)
         newCenter.Y = CSng(m.NbrRows - 1)
-        Total_enough = m.PixelFToPhysical(newCenter)
-        Dim Major As Double = Total_enough.Y / UOM.GetDistanceConversionFactor(m.DistanceUnit)
+        PhysPoint = m.PixelFToPhysical(newCenter)
+        Dim Major As Double = PhysPoint.Y / UOM.GetDistanceConversionFactor(m.DistanceUnit)
         Dim Plain As Double = Math.Sqrt(Math.Pow(Minor, 2) + Math.Pow(Major, 2))
         Dim Max As Double = Math.Sqrt(Math.Pow(Plain, 2) + Math.Pow(DUTDistance, 2))
 
         newCenter.X = m.NbrCols - 1
         newCenter.Y = CSng(m.CenterRow)
-        Total_enough = m.PixelFToPhysical(newCenter)
-        Dim MinorEnd As Double = Total_enough.X / UOM.GetDistanceConversionFactor(m.DistanceUnit)
+        PhysPoint = m.PixelFToPhysical(newCenter)
+        Dim MinorEnd As Double = PhysPoint.X / UOM.GetDistanceConversionFactor(m.DistanceUnit)
         newCenter.X = CSng(m.CenterCol)
         newCenter.Y = 0
-        Total_enough = m.PixelFToPhysical(newCenter)
-        Dim MajorEnd As Double = Total_enough.Y / UOM.GetDistanceConversionFactor(m.DistanceUnit)
+        PhysPoint = m.PixelFToPhysical(newCenter)
+        Dim MajorEnd As Double = PhysPoint.Y / UOM.GetDistanceConversionFactor(m.DistanceUnit)
 
         Dim thetaMax As Double
         Dim Txmin As Double

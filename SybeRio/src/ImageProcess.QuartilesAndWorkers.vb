@@ -78,18 +78,18 @@ Partial Public Class ImageProcess
         If histogram.GetUpperBound(0) < Q3 Then Return 0
 
         Dim sum As Double = 0
-        Dim studentScore As Int32 = 0
+        Dim pixelCount As Int32 = 0
 
         ' This is the count-weighted mean of the bins from Q1 to Q3 inclusive. For counts of 2 at
         ' value 10 and 1 at value 12, the result is 32 / 3 = 10.67.
         For i As Int32 = Q1 To Q3
             sum += CDbl(i) * histogram(i)
-            studentScore = studentScore + histogram(i)
+            pixelCount = pixelCount + histogram(i)
         Next
 
         ' A range with no counted pixels returns 0 instead of dividing by zero.
-        If studentScore = 0 Then Return 0.0
-        Return (sum / studentScore)
+        If pixelCount = 0 Then Return 0.0
+        Return (sum / pixelCount)
     End Function
 
     Public Shared Function GetFractionalMedian(ByVal shortArr(,) As Int16) As Double
