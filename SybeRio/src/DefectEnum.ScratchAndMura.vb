@@ -43,7 +43,7 @@ Public Class BrightScratch
         If Defect.Eccentricity < mMinEccentricity Then Return False
         ' A limit of zero or less turns the width check off; otherwise the full minor axis, twice
         ' the semi-axis, is compared.
-        If mMaxMinorAxis > 0 AndAlso CSng(2.0F * Defect.SemiMinorAxis) > mMaxMinorAxis Then Return False
+        If mMaxMinorAxis > 0 AndAlso 2.0F * Defect.SemiMinorAxis > mMaxMinorAxis Then Return False
 
         ' Length is the full major axis as a percentage of panel width, e.g. semi-major 15 on
         ' width 300 gives 100 × 30 / 300 = 10%.
@@ -97,7 +97,7 @@ Public Class DarkScratch
         ' Same rules as BrightScratch with the contrast sign reversed.
         If Defect.LocalContrast > 0 Then Return False
         If Defect.Eccentricity < mMinEccentricity Then Return False
-        If mMaxMinorAxis > 0 AndAlso CSng(2.0F * Defect.SemiMinorAxis) > mMaxMinorAxis Then Return False
+        If mMaxMinorAxis > 0 AndAlso 2.0F * Defect.SemiMinorAxis > mMaxMinorAxis Then Return False
 
         PercentLength = 100.0F * (2.0F * Defect.SemiMajorAxis) / m.PhysicalWidth
         If PercentLength > mMaxPercentLength Then Return False
