@@ -194,8 +194,8 @@ Partial Public Class Measurement
     '------------------------------------------------------------------------------
     Friend Overrides Function GetColorInRectangle(ByVal Region As Rectangle) As CIEColor
         ' The pixel count is discarded; only the average is wanted.
-        Dim WTHI As Integer
-        Return GetColorInRectangle1(Region, WTHI)
+        Dim PixelCount As Integer
+        Return GetColorInRectangle1(Region, PixelCount)
     End Function
 
     Private Function GetColorInRectangle1(ByVal Region As Rectangle, ByRef PixelCount As Integer) As CIEColor
