@@ -159,8 +159,8 @@ Partial Public Class Measurement
     Public Function GetColorArray(ByVal ValueUnits As Integer, ByVal ColorValueUnits As Integer,
                                   ByRef Y(,) As Single, ByRef cX(,) As Single, ByRef cY(,) As Single) As Integer
         Dim CoColor As CIEColor
-        Dim SRT As SpectralResponseType
-        SRT = SpectralResponse
+        Dim SavedSpectralResponse As SpectralResponseType
+        SavedSpectralResponse = SpectralResponse
         ' (2019-12-16) Quick hack to avoid generating ExceptionR9999 on Nothing.SpectralResponse in MeasurmentBase.Set SpectralResponse:
         SpectralResponse = ValueUnits
         ' Y, cX and cY must each hold at least NbrCols by NbrRows elements.
@@ -188,12 +188,12 @@ Partial Public Class Measurement
                         ' caller put in it.
                         cX(iX, iY) = CoColor.CCTemp
                     Case Else
-                        SpectralResponse = SRT
+                        SpectralResponse = SavedSpectralResponse
                         Return -1
                 End Select
             Next
         Next
-        SpectralResponse = SRT
+        SpectralResponse = SavedSpectralResponse
         Return 0
     End Function
 
