@@ -46,10 +46,9 @@ Partial Public Class Measurement
         Dim iSXCount As Integer
         Dim iSXRemaining As Integer
         Dim iLastVertex As Integer
-        ' Despite the names, these hold per-channel cutoff values, not pixel counts.
-        Dim NumPixelsAboveThresholdX As Short
-        Dim NumPixelsAboveThresholdY As Short
-        Dim NumPixelsAboveThresholdZ As Short
+        Dim ThresholdX As Short
+        Dim ThresholdY As Short
+        Dim ThresholdZ As Short
         'temporary variables
         Dim ICountCross As Integer
         Dim MinX As Integer
@@ -64,10 +63,10 @@ Partial Public Class Measurement
         Dim FromX As Integer
         Dim TempX As Integer
         Dim TempType As Integer
-        Dim RowsValue As Short
-        Dim ColsValueY As Short = 0
-        Dim ColsValueX As Short = 0
-        Dim ColsValueZ As Short = 0
+        Dim MinValue As Short
+        Dim MaxValueY As Short = 0
+        Dim MaxValueX As Short = 0
+        Dim MaxValueZ As Short = 0
         Dim iP As Integer
 
         ' Region must repeat its first vertex at the end. Edges are formed only between
@@ -77,25 +76,25 @@ Partial Public Class Measurement
         ReDim SXArray(iLastVertex + 1)
         ReDim SXType(iLastVertex + 1)
 
-        NumPixelsAboveThresholdX = 0
-        NumPixelsAboveThresholdY = 0
-        NumPixelsAboveThresholdZ = 0
+        ThresholdX = 0
+        ThresholdY = 0
+        ThresholdZ = 0
 
         'Find the maximum and minimum pixel value in the region
-        'Use the ColsValue to find a threshold for the image region caractheristic based on an image caracteristic region.
-        ColsValueY = FriendFunctions.GetMaxValueInPolygon(mTrisY, Region, RowsValue)
+        'Use the maximum to find a threshold for the image region caractheristic based on an image caracteristic region.
+        MaxValueY = FriendFunctions.GetMaxValueInPolygon(mTrisY, Region, MinValue)
         ' The cutoff is a fraction of the largest raw Y inside the region: with a maximum of 1000
         ' and Threshold 0.5, pixels of 500 and above are kept. CShort rounds to the nearest
         ' integer, and the product must stay within the Short range or CShort throws
         ' OverflowException.
-        NumPixelsAboveThresholdY = CShort(ColsValueY * Threshold)
+        ThresholdY = CShort(MaxValueY * Threshold)
         ' The X and Z arrays are read only for TriStimulus content. Otherwise their cutoffs and
         ' sums stay 0 and the returned X and Z are 0.
         If mContent = MeasurementContentType.TriStimulus Then
-            ColsValueX = FriendFunctions.GetMaxValueInPolygon(mTrisX, Region, RowsValue)
-            NumPixelsAboveThresholdX = CShort(ColsValueX * Threshold)
-            ColsValueZ = FriendFunctions.GetMaxValueInPolygon(mTrisZ, Region, RowsValue)
-            NumPixelsAboveThresholdZ = CShort(ColsValueZ * Threshold)
+            MaxValueX = FriendFunctions.GetMaxValueInPolygon(mTrisX, Region, MinValue)
+            ThresholdX = CShort(MaxValueX * Threshold)
+            MaxValueZ = FriendFunctions.GetMaxValueInPolygon(mTrisZ, Region, MinValue)
+            ThresholdZ = CShort(MaxValueZ * Threshold)
         End If
 
         'Find the bounding rectangle for the closed region
@@ -347,16 +346,16 @@ Partial Public Class Measurement
                     For iP = SXMin To SXMax
                         ' A pixel equal to the cutoff counts. Each channel is tested against its
                         ' own cutoff, so TotX, TotY and TotZ can differ.
-                        If mTrisY(iP, iScanCol) >= NumPixelsAboveThresholdY Then
+                        If mTrisY(iP, iScanCol) >= ThresholdY Then
                             TotYLum += mTrisY(iP, iScanCol)
                             TotY += 1
                         End If
                         If mContent = MeasurementContentType.TriStimulus Then
-                            If mTrisX(iP, iScanCol) >= NumPixelsAboveThresholdX Then
+                            If mTrisX(iP, iScanCol) >= ThresholdX Then
                                 TotXLum += mTrisX(iP, iScanCol)
                                 TotX += 1
                             End If
-                            If mTrisZ(iP, iScanCol) >= NumPixelsAboveThresholdZ Then
+                            If mTrisZ(iP, iScanCol) >= ThresholdZ Then
                                 TotZLum += mTrisZ(iP, iScanCol)
                                 TotZ += 1
                             End If
@@ -782,7 +781,7 @@ Partial Public Class Measurement
         Dim iP As Integer
         Dim VDSize1 As ROICircle
         Dim MaximumLv As Single
-        Dim RowsValue As Short
+        Dim MinValue As Short
         Dim IJV As CIEColor
 
         iLastVertex = Region.GetUpperBound(0)
@@ -796,7 +795,7 @@ Partial Public Class Measurement
         If ThresholdType = ROIThresholdTypeEnum.PercentOfMax Then
             ' For PercentOfMax the maximum comes from raw mTrisY values and is scaled by
             ' TrisScaleFactor where it is used. For other types MaximumLv stays 0.
-            MaximumLv = FriendFunctions.GetMaxValueInPolygon(mTrisY, Region, RowsValue)
+            MaximumLv = FriendFunctions.GetMaxValueInPolygon(mTrisY, Region, MinValue)
         End If
 
         VDSize1.LocationDistanceScale = DistanceScaleType.Pixels
