@@ -98,10 +98,10 @@ Partial Public Class Measurement
         End If
 
         'Find the bounding rectangle for the closed region
-        MinX = &H7FFFFFFF
-        MaxX = &H80000000
-        MinY = &H7FFFFFFF
-        MaxY = &H80000000
+        MinX = Integer.MaxValue
+        MaxX = Integer.MinValue
+        MinY = Integer.MaxValue
+        MaxY = Integer.MinValue
 
         Dim i As Integer
         For i = 0 To Region.GetUpperBound(0) - 1
@@ -474,10 +474,10 @@ Partial Public Class Measurement
         MinValue = Single.MaxValue
 
         'Find the bounding rectangle for the closed region
-        MinX = &H7FFFFFFF
-        MaxX = &H80000000
-        MinY = &H7FFFFFFF
-        MaxY = &H80000000
+        MinX = Integer.MaxValue
+        MaxX = Integer.MinValue
+        MinY = Integer.MaxValue
+        MaxY = Integer.MinValue
 
         For i = 0 To Region.GetUpperBound(0) - 1
             If Region(i).X > MaxX Then
@@ -807,10 +807,10 @@ Partial Public Class Measurement
         VDValuesList = New Generic.List(Of Single)
 
         'Find the bounding rectangle for the closed region
-        MinX = &H7FFFFFFF
-        MaxX = &H80000000
-        MinY = &H7FFFFFFF
-        MaxY = &H80000000
+        MinX = Integer.MaxValue
+        MaxX = Integer.MinValue
+        MinY = Integer.MaxValue
+        MaxY = Integer.MinValue
 
         For i = 0 To Region.GetUpperBound(0) - 1
             If Region(i).X > MaxX Then
