@@ -1163,7 +1163,7 @@ Partial Public Class Measurement
         ' Meas starts from the base members of Me; only its arrays and center are set here, and
         ' none of Me's fields are reassigned.
         Dim Meas As Measurement = CloneBase()
-        CloneBaseMembers(DirectCast(Meas, MeasurementBase), Me)
+        CloneBaseMembers(Meas, Me)
 
         'First make sure the global array exists
         If Not (mTrisY Is Nothing) Then
