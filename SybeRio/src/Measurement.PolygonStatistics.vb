@@ -441,7 +441,7 @@ Partial Public Class Measurement
         Dim MinimumLv As Single
         Dim MaximumLv As Single
         Dim MaxLvVal As Single
-        Dim IJV As CIEColor
+        Dim VDColor As CIEColor
         Dim MaxLv As Single
         Dim DummyMinLv As Single
         Dim flagSkipAddition As Boolean
@@ -682,17 +682,17 @@ Partial Public Class Measurement
                         'We are going to use a temporary ROIOverdrawScaleSize that does comprise only one pixel.
                         'assume VDScaleColumns and Rows are the same for all orientations and sides
                         VDSize1.Center(Me) = New PointF(CSng(iP), CSng(iScanCol))
-                        IJV = Nothing
+                        VDColor = Nothing
 
                         If ThresholdValue = 0 Then
-                            IJV = VDSize1.GetColor(Me)
+                            VDColor = VDSize1.GetColor(Me)
                         Else
                             Select Case ThresholdType
                                 Case ROIThresholdTypeEnum.None
-                                    IJV = VDSize1.GetColor(Me)
+                                    VDColor = VDSize1.GetColor(Me)
                                 Case ROIThresholdTypeEnum.Absolute
                                     If ThresholdValue = 0 Then
-                                        IJV = VDSize1.GetThresholdedColor(Me, 0, False)   'This is required if it is being thresholded to 0
+                                        VDColor = VDSize1.GetThresholdedColor(Me, 0, False)   'This is required if it is being thresholded to 0
                                     Else
                                         ' Absolute: a pixel whose maximum at this center is below
                                         ' ThresholdValue is left out. Otherwise the threshold goes
@@ -707,7 +707,7 @@ Partial Public Class Measurement
                                             Else
                                                 ThresholdValue1 = ThresholdValue / MaxLv
                                             End If
-                                            IJV = VDSize1.GetThresholdedColor(Me, ThresholdValue1, False)
+                                            VDColor = VDSize1.GetThresholdedColor(Me, ThresholdValue1, False)
                                         End If
                                     End If
                                 Case ROIThresholdTypeEnum.PercentOfMax
@@ -720,20 +720,20 @@ Partial Public Class Measurement
                                         flagSkipAddition = True
                                     Else
                                         ThresholdValue1 = MaxLvVal / MaxLv
-                                        IJV = VDSize1.GetThresholdedColor(Me, ThresholdValue1, False)
+                                        VDColor = VDSize1.GetThresholdedColor(Me, ThresholdValue1, False)
                                     End If
                                 Case Else
-                                    IJV = VDSize1.GetColor(Me)
+                                    VDColor = VDSize1.GetColor(Me)
                             End Select
                         End If
 
                         ' Skipped pixels change neither output.
                         If Not flagSkipAddition Then
-                            If IJV.Lv > MaxValue Then
-                                MaxValue = IJV.Lv
+                            If VDColor.Lv > MaxValue Then
+                                MaxValue = VDColor.Lv
                             End If
-                            If IJV.Lv < MinValue Then
-                                MinValue = IJV.Lv
+                            If VDColor.Lv < MinValue Then
+                                MinValue = VDColor.Lv
                             End If
                         End If
                     Next
@@ -782,7 +782,7 @@ Partial Public Class Measurement
         Dim VDSize1 As ROICircle
         Dim MaximumLv As Single
         Dim MinValue As Short
-        Dim IJV As CIEColor
+        Dim VDColor As CIEColor
 
         iLastVertex = Region.GetUpperBound(0)
         ReDim SXArray(iLastVertex + 1)
@@ -1016,25 +1016,25 @@ Partial Public Class Measurement
                         'Now get the color at this center
                         Select Case ThresholdType
                             Case ROIThresholdTypeEnum.None
-                                IJV = VDSize1.GetColor(Me)
+                                VDColor = VDSize1.GetColor(Me)
                             Case ROIThresholdTypeEnum.Absolute
                                 If ThresholdValue = 0 Then
-                                    IJV = VDSize1.GetThresholdedColor(Me, 0, False)  'This is required if it is being thresholded to 0
+                                    VDColor = VDSize1.GetThresholdedColor(Me, 0, False)  'This is required if it is being thresholded to 0
                                 Else
-                                    IJV = VDSize1.GetThresholdedColor(Me, ThresholdValue, True)
+                                    VDColor = VDSize1.GetThresholdedColor(Me, ThresholdValue, True)
                                 End If
                             Case ROIThresholdTypeEnum.PercentOfMax
                                 ' The cutoff is the raw mTrisY maximum times TrisScaleFactor times
                                 ' ThresholdValue. A raw maximum of 4000 with factor 0.01 and
                                 ' ThresholdValue 0.5 gives 20.
-                                IJV = VDSize1.GetThresholdedColor(Me, MaximumLv * TrisScaleFactor * ThresholdValue, True)
+                                VDColor = VDSize1.GetThresholdedColor(Me, MaximumLv * TrisScaleFactor * ThresholdValue, True)
                             Case Else
-                                IJV = VDSize1.GetColor(Me)
+                                VDColor = VDSize1.GetColor(Me)
                         End Select
 
                         'To perform stdDev on luminance values greater than 0 when 
                         'threadholding is enabled
-                        If IJV.Lv = 0 AndAlso ThresholdType <> ROIThresholdTypeEnum.None AndAlso ThresholdValue <> 0 Then
+                        If VDColor.Lv = 0 AndAlso ThresholdType <> ROIThresholdTypeEnum.None AndAlso ThresholdValue <> 0 Then
                             ' With thresholding active, a zero Lv is kept out of both the
                             ' statistic and the list, including pixels that are zero in the data
                             ' itself.
@@ -1045,10 +1045,10 @@ Partial Public Class Measurement
                         ' keeping a sum of squares. Values 2, 4 and 6 give Mean 4 and M2 8, so the
                         ' deviation is sqrt(8 / 2) = 2.
                         Count += 1
-                        Delta = IJV.Lv - Mean
+                        Delta = VDColor.Lv - Mean
                         Mean += Delta / Count
-                        M2 += Delta * (IJV.Lv - Mean)
-                        VDValuesList.Add(IJV.Lv)
+                        M2 += Delta * (VDColor.Lv - Mean)
+                        VDValuesList.Add(VDColor.Lv)
                     Next
                 End If
 
