@@ -39,8 +39,8 @@ Friend Class LuminanceHistogram : Inherits HistogramAnalysisBase
         Dim XPointArrayCount As Integer
         Dim color As CIEColor = Nothing
         Dim LeftX As Integer
-        Dim RightY As Integer
-        Dim TopX As Integer
+        Dim RightX As Integer
+        Dim TopY As Integer
         Dim BottomY As Integer
         Dim XCounter As Integer
         Dim YCounter As Integer
@@ -88,21 +88,21 @@ Friend Class LuminanceHistogram : Inherits HistogramAnalysisBase
 
         'Get the rectangle for the dot pitch not the pixel pitch
         LeftX = CInt(mRectCenter.X - mRect.Width / 2)
-        ' RightY and BottomY are inclusive, hence the -1: center 50 and width 10 give columns 45
+        ' RightX and BottomY are inclusive, hence the -1: center 50 and width 10 give columns 45
         ' to 54.
-        RightY = LeftX + CInt(mRect.Width) - 1
-        TopX = CInt(mRectCenter.Y - mRect.Height / 2)
-        BottomY = TopX + CInt(mRect.Height) - 1
+        RightX = LeftX + CInt(mRect.Width) - 1
+        TopY = CInt(mRectCenter.Y - mRect.Height / 2)
+        BottomY = TopY + CInt(mRect.Height) - 1
 
 
         'Check to see if the measurement rectangle is outside of the measurement range.
-        ChangeLocationsifOutsideofMeas(mMeasurement, LeftX, RightY, TopX, BottomY)
+        ChangeLocationsifOutsideofMeas(mMeasurement, LeftX, RightX, TopY, BottomY)
 
         ' One slot per rectangle pixel; only the first XPointArrayCount entries are filled.
         ReDim TmpArray(mRect.Width * mRect.Height - 1)
         'This will create a count of the total pixels that are at each luminance level level.
-        For XCounter = LeftX To RightY
-            For YCounter = TopX To BottomY
+        For XCounter = LeftX To RightX
+            For YCounter = TopY To BottomY
                 color = mMeasurement.GetColor(XCounter, YCounter)
                 If color.Lv <> 0 Then 'There are cases where some pixels are 0 (used for measureing color shift). We need to leave them out of the min and max calculations.
 
