@@ -171,7 +171,7 @@ Friend Class LuminanceHistogram : Inherits HistogramAnalysisBase
             If bolConstantMaxY Then
                 If PercentOfImage > mYMaxValue Then PercentOfImage = CSng(mYMaxValue)
             Else
-                If PercentOfImage > mYMaxValue Then mYMaxValue = CSng(PercentOfImage)
+                If PercentOfImage > mYMaxValue Then mYMaxValue = PercentOfImage
             End If
 
             'Add points to the list
