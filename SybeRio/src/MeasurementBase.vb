@@ -437,8 +437,7 @@ Public MustInherit Class MeasurementBase
 
     Public Property PhotometricTerm() As PhotometricTermType
         Get
-            ' The round trip through Integer returns the stored value unchanged.
-            Return CType(CInt(Me.mPhotometricTerm), PhotometricTermType)
+            Return Me.mPhotometricTerm
         End Get
         Set(ByVal Value As PhotometricTermType)
             Me.mPhotometricTerm = Value
