@@ -328,7 +328,7 @@ Public MustInherit Class MeasurementBase
             Return CInt(Me.mCenterRow)
         End Get
         Set(ByVal Value As Integer)
-            Me.mCenterRow = CType(Value, Single)
+            Me.mCenterRow = Value
         End Set
     End Property
 
@@ -341,7 +341,7 @@ Public MustInherit Class MeasurementBase
             Return CInt(Me.mCenterCol)
         End Get
         Set(ByVal Value As Integer)
-            Me.mCenterCol = CType(Value, Single)
+            Me.mCenterCol = Value
         End Set
     End Property
 
@@ -1704,7 +1704,7 @@ Public MustInherit Class MeasurementBase
 
         If Point.Y < cRowTop Or Point.Y > cRowBottom Then Return False
 
-        Dim yr2 As Double = CType((((Rect.Bottom - Rect.Top) / 2) ^ 2), Double)
+        Dim yr2 As Double = ((Rect.Bottom - Rect.Top) / 2) ^ 2
         Dim iRow As Integer = Point.Y
         Radius = CType(Math.Sqrt(yr2 - CSng((iRow - CenterPoint.Y) ^ 2)), Single)
         Dim CXLeft As Integer
