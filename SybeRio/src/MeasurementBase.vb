@@ -1814,9 +1814,9 @@ Public MustInherit Class MeasurementBase
         ' entry does not connect back to the first, so a closed outline must repeat its first
         ' point at the end. The bounding box also skips the last entry. The intercepts on the row
         ' are sorted by X and paired into inside spans.
-        Dim iLeftSide As Integer
-        Dim iLeftSlope() As Integer
-        Dim iRightSlope() As Integer
+        Dim InterceptCount As Integer
+        Dim InterceptX() As Integer
+        Dim InterceptCode() As Integer
         Dim nInter As Integer = 0
         Dim iY As Integer
         Dim iIntercept As Integer
@@ -1829,8 +1829,8 @@ Public MustInherit Class MeasurementBase
 
         nInter = 0
         ' Both lists are 1-based and slot 0 is never used.
-        iLeftSlope = New Integer(Region.GetUpperBound(0) + 1) {}
-        iRightSlope = New Integer(Region.GetUpperBound(0) + 1) {}
+        InterceptX = New Integer(Region.GetUpperBound(0) + 1) {}
+        InterceptCode = New Integer(Region.GetUpperBound(0) + 1) {}
 
         ' get the boundary rectangule from the Region
         Dim rbTop As Integer = Integer.MaxValue, rbLeft As Integer = Integer.MaxValue, rbRight As Integer = Integer.MinValue, rbBottom As Integer = Integer.MinValue
@@ -1854,43 +1854,43 @@ Public MustInherit Class MeasurementBase
         If Point.Y < rbTop Or Point.Y > rbBottom Or Point.X < rbLeft Or Point.X > rbRight Then Return False
 
         iY = Point.Y
-        iLeftSide = 0
+        InterceptCount = 0
         For i As Integer = 0 To Region.GetUpperBound(0) - 1
             pPoint1 = Region(i)
             pPoint2 = Region(i + 1)
-            ' iLeftSlope takes the X intercept and iRightSlope takes a code. The code is 0 when
+            ' InterceptX takes the X intercept and InterceptCode takes a code. The code is 0 when
             ' the row cuts the edge between its ends, 1 when the row passes through the edge's
             ' larger-Y end, 2 when it passes through the smaller-Y end, and -1 for both ends of a
             ' horizontal edge lying on the row.
             nInter = Me.IntersectScanLine(iY, pPoint1, pPoint2, iIntercept)
             If (nInter <> 0) Then
                 If ((nInter = -1)) Then
-                    iLeftSide = iLeftSide + 1
-                    iLeftSlope(iLeftSide) = pPoint1.X
-                    iRightSlope(iLeftSide) = -1
+                    InterceptCount = InterceptCount + 1
+                    InterceptX(InterceptCount) = pPoint1.X
+                    InterceptCode(InterceptCount) = -1
                     ' A horizontal edge adds two entries, so both lists grow by one slot here.
-                    ReDim Preserve iLeftSlope(iLeftSlope.GetUpperBound(0) + 1)
-                    ReDim Preserve iRightSlope(iRightSlope.GetUpperBound(0) + 1)
-                    iLeftSide = iLeftSide + 1
-                    iLeftSlope(iLeftSide) = pPoint2.X
-                    iRightSlope(iLeftSide) = -1
+                    ReDim Preserve InterceptX(InterceptX.GetUpperBound(0) + 1)
+                    ReDim Preserve InterceptCode(InterceptCode.GetUpperBound(0) + 1)
+                    InterceptCount = InterceptCount + 1
+                    InterceptX(InterceptCount) = pPoint2.X
+                    InterceptCode(InterceptCount) = -1
                 Else
-                    iLeftSide = iLeftSide + 1
-                    iLeftSlope(iLeftSide) = iIntercept
+                    InterceptCount = InterceptCount + 1
+                    InterceptX(InterceptCount) = iIntercept
                     If (iY = pPoint1.Y) Then
                         If (pPoint1.Y > pPoint2.Y) Then
-                            iRightSlope(iLeftSide) = 1
+                            InterceptCode(InterceptCount) = 1
                         Else
-                            iRightSlope(iLeftSide) = 2
+                            InterceptCode(InterceptCount) = 2
                         End If
                     ElseIf (iY = pPoint2.Y) Then
                         If (pPoint2.Y > pPoint1.Y) Then
-                            iRightSlope(iLeftSide) = 1
+                            InterceptCode(InterceptCount) = 1
                         Else
-                            iRightSlope(iLeftSide) = 2
+                            InterceptCode(InterceptCount) = 2
                         End If
                     Else
-                        iRightSlope(iLeftSide) = 0
+                        InterceptCode(InterceptCount) = 0
                     End If
                 End If
             End If
@@ -1901,17 +1901,17 @@ Public MustInherit Class MeasurementBase
         Dim TempB As Integer
         Dim j As Integer
         ' An insertion sort on X that moves each code together with its intercept.
-        For i As Integer = 2 To iLeftSide
-            TempA = iLeftSlope(i)
-            TempB = iRightSlope(i)
+        For i As Integer = 2 To InterceptCount
+            TempA = InterceptX(i)
+            TempB = InterceptCode(i)
             j = i - 1
-            While (j > 0 And iLeftSlope(j) > TempA)
-                iLeftSlope(j + 1) = iLeftSlope(j)
-                iRightSlope(j + 1) = iRightSlope(j)
+            While (j > 0 And InterceptX(j) > TempA)
+                InterceptX(j + 1) = InterceptX(j)
+                InterceptCode(j + 1) = InterceptCode(j)
                 j = j - 1
             End While
-            iLeftSlope(j + 1) = TempA
-            iRightSlope(j + 1) = TempB
+            InterceptX(j + 1) = TempA
+            InterceptCode(j + 1) = TempB
         Next
 
         ' Process the sorted intercept list.
@@ -1932,66 +1932,66 @@ Public MustInherit Class MeasurementBase
         ' Rule 3: A segment of X direction boundary should not generate any
         ' crossing by the scan line.  Erase both end-point intercepts.
 
-        Dim tmEL As Integer
+        Dim InterceptIndex As Integer
         Dim XLeft As Integer
         Dim XRight As Integer
-        Dim sTmpMode As Integer
+        Dim InterceptsLeft As Integer
 
-        tmEL = 1
+        InterceptIndex = 1
         XRight = -1
-        sTmpMode = iLeftSide
-        While (tmEL < iLeftSide)
+        InterceptsLeft = InterceptCount
+        While (InterceptIndex < InterceptCount)
 
-            ' sTmpMode is the count of intercepts not yet used. With two left there is one span.
+            ' InterceptsLeft is the count of intercepts not yet used. With two left there is one span.
             ' With three left the middle one is a duplicate vertex and is dropped. At the same X,
             ' codes that sum to 3 mark a vertex the outline passes through and count once, while
             ' 1+1 or 2+2 mark a local extreme and count twice. Entries of -1 from horizontal edges
             ' are walked past to the far end.
-            Select Case sTmpMode
+            Select Case InterceptsLeft
                 Case 2
-                    XLeft = iLeftSlope(tmEL)
-                    XRight = iLeftSlope(tmEL + 1)
+                    XLeft = InterceptX(InterceptIndex)
+                    XRight = InterceptX(InterceptIndex + 1)
                 Case 3
                     ' Rule 2
-                    XLeft = iLeftSlope(tmEL)
-                    XRight = iLeftSlope(tmEL + 2)
-                    tmEL = tmEL + 1
+                    XLeft = InterceptX(InterceptIndex)
+                    XRight = InterceptX(InterceptIndex + 2)
+                    InterceptIndex = InterceptIndex + 1
                 Case 4
                     ' Rule 1
-                    XLeft = iLeftSlope(tmEL)
-                    XRight = iLeftSlope(tmEL + 1)
-                    If ((XLeft = XRight) And ((iRightSlope(tmEL) + iRightSlope(tmEL + 1)) = 3 Or iRightSlope(tmEL) = -1 Or iRightSlope(tmEL + 1) = -1)) Xor (XRight = iLeftSlope(tmEL + 2)) Then
-                        tmEL = tmEL + 2
-                        XRight = iLeftSlope(tmEL + 1)
+                    XLeft = InterceptX(InterceptIndex)
+                    XRight = InterceptX(InterceptIndex + 1)
+                    If ((XLeft = XRight) And ((InterceptCode(InterceptIndex) + InterceptCode(InterceptIndex + 1)) = 3 Or InterceptCode(InterceptIndex) = -1 Or InterceptCode(InterceptIndex + 1) = -1)) Xor (XRight = InterceptX(InterceptIndex + 2)) Then
+                        InterceptIndex = InterceptIndex + 2
+                        XRight = InterceptX(InterceptIndex + 1)
                     End If
                 Case Else
-                    XLeft = iLeftSlope(tmEL)
-                    XRight = iLeftSlope(tmEL + 1)
-                    If (XLeft = XRight And iRightSlope(tmEL) + iRightSlope(tmEL + 1) = 3) Then
-                        tmEL = tmEL + 1
-                        XRight = iLeftSlope(tmEL + 1)
-                    ElseIf (XLeft = XRight And (iRightSlope(tmEL) = -1 Or iRightSlope(tmEL + 1) = -1)) Then
+                    XLeft = InterceptX(InterceptIndex)
+                    XRight = InterceptX(InterceptIndex + 1)
+                    If (XLeft = XRight And InterceptCode(InterceptIndex) + InterceptCode(InterceptIndex + 1) = 3) Then
+                        InterceptIndex = InterceptIndex + 1
+                        XRight = InterceptX(InterceptIndex + 1)
+                    ElseIf (XLeft = XRight And (InterceptCode(InterceptIndex) = -1 Or InterceptCode(InterceptIndex + 1) = -1)) Then
                         Dim bVal As Integer = 0
-                        If iRightSlope(tmEL) <> -1 Then bVal = iRightSlope(tmEL)
-                        If iRightSlope(tmEL + 1) <> -1 Then bVal = iRightSlope(tmEL + 1)
-                        tmEL = tmEL + 1
-                        While (iRightSlope(tmEL + 1) <> -1)
-                            tmEL = tmEL + 1
+                        If InterceptCode(InterceptIndex) <> -1 Then bVal = InterceptCode(InterceptIndex)
+                        If InterceptCode(InterceptIndex + 1) <> -1 Then bVal = InterceptCode(InterceptIndex + 1)
+                        InterceptIndex = InterceptIndex + 1
+                        While (InterceptCode(InterceptIndex + 1) <> -1)
+                            InterceptIndex = InterceptIndex + 1
                         End While
-                        XRight = iLeftSlope(tmEL + 1)
-                        If (XRight = iLeftSlope(tmEL + 2) And iRightSlope(tmEL + 2) = bVal) Then
-                            tmEL = tmEL + 1
-                            XRight = iLeftSlope(tmEL + 1)
+                        XRight = InterceptX(InterceptIndex + 1)
+                        If (XRight = InterceptX(InterceptIndex + 2) And InterceptCode(InterceptIndex + 2) = bVal) Then
+                            InterceptIndex = InterceptIndex + 1
+                            XRight = InterceptX(InterceptIndex + 1)
                         End If
                     End If
-                    If (XRight = iLeftSlope(tmEL + 2)) Then
-                        If ((iRightSlope(tmEL + 1) + iRightSlope(tmEL + 2)) = 3) Then
-                            tmEL = tmEL + 1
-                            XRight = iLeftSlope(tmEL + 1)
+                    If (XRight = InterceptX(InterceptIndex + 2)) Then
+                        If ((InterceptCode(InterceptIndex + 1) + InterceptCode(InterceptIndex + 2)) = 3) Then
+                            InterceptIndex = InterceptIndex + 1
+                            XRight = InterceptX(InterceptIndex + 1)
                         End If
                     End If
-                    If (XRight = iLeftSlope(tmEL + 2)) Then
-                        If ((iRightSlope(tmEL + 1) + iRightSlope(tmEL + 2)) <> 3) Then
+                    If (XRight = InterceptX(InterceptIndex + 2)) Then
+                        If ((InterceptCode(InterceptIndex + 1) + InterceptCode(InterceptIndex + 2)) <> 3) Then
                             ' When the span's end shares its X with the next intercept and is not
                             ' a pass-through vertex, the end moves in one column so that adjacent
                             ' spans do not share it.
@@ -2008,8 +2008,8 @@ Public MustInherit Class MeasurementBase
             End If
 
             ' Each pass uses up one pair, plus any entries skipped above.
-            tmEL = tmEL + 2
-            sTmpMode = iLeftSide - tmEL + 1
+            InterceptIndex = InterceptIndex + 2
+            InterceptsLeft = InterceptCount - InterceptIndex + 1
         End While
 
         Return False
