@@ -1823,10 +1823,6 @@ Public MustInherit Class MeasurementBase
         Dim pPoint1 As Point
         Dim pPoint2 As Point
 
-        Dim XIntercept As Long = 0
-        Dim d As Long = 0
-        Dim t As Long = 0
-
         nInter = 0
         ' Both lists are 1-based and slot 0 is never used.
         InterceptX = New Integer(Region.GetUpperBound(0) + 1) {}
