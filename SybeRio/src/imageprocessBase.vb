@@ -3,7 +3,7 @@ Imports System.Threading
 Public Class SSOVerboseEventArgs
     Inherits System.EventArgs
 
-    Private m As MeasurementF
+    Private mMeasurement As MeasurementF
     Private mDescription As String, mtext As String
     Private mSaveToDatabase As Boolean
     ''' <summary>
@@ -11,14 +11,14 @@ Public Class SSOVerboseEventArgs
     ''' kept. Description and Text default to empty strings.
     ''' </summary>
     Public Sub New(ByRef Measurement As MeasurementF, Optional ByVal Description As String = "", Optional ByVal Text As String = "", Optional ByVal SaveToDatabase As Boolean = False)
-        m = Measurement
+        mMeasurement = Measurement
         mDescription = Description
         mtext = Text
         mSaveToDatabase = SaveToDatabase
     End Sub
     Public ReadOnly Property Measurement() As MeasurementF
         Get
-            Return m
+            Return mMeasurement
         End Get
     End Property
     Public ReadOnly Property Description() As String
