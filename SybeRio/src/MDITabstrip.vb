@@ -189,7 +189,7 @@ Public Class MDITabstrip
         End Set
     End Property
     Private WithEvents mMDIForm As Form
-    Private Sub Form1_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles mMDIForm.MdiChildActivate
+    Private Sub mMDIForm_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles mMDIForm.MdiChildActivate
         ' Layout is suspended so tabs added for several children are laid out once at the end.
         SuspendLayout()
         For Each ChildFormObj As Form In mMDIForm.MdiChildren
