@@ -34,7 +34,7 @@ Public Class MDITabstrip
             Points(2) = New Point(mDropDownList.Bounds.Right, Height)
             Points(3) = New Point(nFirstTab, Height)
             Points(4) = New Point(nFirstTab, nChildTabBottom)
-            Bounds = New Rectangle(nFirstTab + CInt(1), nChildTabBottom + CInt(1), mDropDownList.Bounds().Right - nFirstTab, Height - nChildTabBottom)
+            Bounds = New Rectangle(nFirstTab + 1, nChildTabBottom + 1, mDropDownList.Bounds().Right - nFirstTab, Height - nChildTabBottom)
             Using cpath As New Drawing2D.GraphicsPath
                 cpath.AddLines(Points)
                 Dim myBlend As New Drawing2D.Blend
@@ -155,7 +155,7 @@ Public Class MDITabstrip
         If nTabCount > 0 Then
             ' Int floors the share, e.g. Width 602 less 40 of drop-down and separator leaves 560,
             ' and 3 tabs get 186 each; one tab would get 560, capped below at 250.
-            Dim nTabWidth As Integer = Int(nMaxBarWidth / CType(nTabCount, Double))
+            Dim nTabWidth As Integer = Int(nMaxBarWidth / nTabCount)
             If nTabWidth > mMaxTabWidth Then
                 nTabWidth = mMaxTabWidth
             End If
@@ -487,7 +487,7 @@ Public Class MDITabstrip
             i += 1
         Next
         For i = 0 To j - 1
-            Dim mTabButton As TabButton = CType(objectlist(i), TabButton)
+            Dim mTabButton As TabButton = objectlist(i)
             Dim formtoclose As Form = CType(mTabButton.Tag, Form)
             RemoveaTab(formtoclose)
             formtoclose.Close()
