@@ -79,7 +79,6 @@ Public Class MDITabstrip
         mSeparator.Alignment = ToolStripItemAlignment.Right
         Items.Add(mDropDownList)
         Items.Add(mSeparator)
-        Dim mnuItem As New ToolStripMenuItem
 
     End Sub
     Private mchildrenmaximized As Boolean = False
@@ -383,8 +382,7 @@ Public Class MDITabstrip
 
             ' The parent must be a Form; assigning it rebinds the MdiChildActivate handler to that
             ' form.
-            Dim mform As Form = CType(Parent, Form)
-            mMDIForm = mform
+            mMDIForm = CType(Parent, Form)
         End If
     End Sub
 
