@@ -1173,13 +1173,13 @@ Public Class MeasurementComplexF
             For Col = 0 To F.GetUpperBound(0)
                 Select Case Quantity
                     Case QuantityEnum.Y
-                        Value = CType(mTrisY(Col, Row), Single)
+                        Value = mTrisY(Col, Row)
                     Case QuantityEnum.X
-                        Value = CType(mTrisX(Col, Row), Single)
+                        Value = mTrisX(Col, Row)
                     Case QuantityEnum.Z
-                        Value = CType(mTrisZ(Col, Row), Single)
+                        Value = mTrisZ(Col, Row)
                     Case Else
-                        Value = CType(mTrisY(Col, Row), Single)
+                        Value = mTrisY(Col, Row)
                 End Select
 
                 F(Col, Row) = Value
