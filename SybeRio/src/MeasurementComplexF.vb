@@ -737,7 +737,6 @@ Public Class MeasurementComplexF
                 NewComplexArr = mDataY
         End Select
 
-        Dim rad As New Random()
         Dim RealVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (Math.Pow(Math.Tan(Phase), 2))))), Single)
         Dim ImagVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase), 2))))), Single)
         NewComplexArr(Index).Re = RealVal
