@@ -753,7 +753,7 @@ Public Class MeasurementComplexF
         Dim MaxCol As Integer, MaxRow As Integer, Col As Integer, Row As Integer
         Dim Index As Integer
         Dim RealVal As Single, ImagVal As Single, Phase As Single
-        Dim rad As Random
+        Dim RandomGenerator As Random
         If Magnitude Is Nothing Then Exit Sub
         MaxCol = Magnitude.GetUpperBound(0)
         MaxRow = Magnitude.GetUpperBound(1)
@@ -782,7 +782,7 @@ Public Class MeasurementComplexF
         ' Set random phase value
         Phase = 0.0
         ' One generator serves the whole loop, so each overwritten element gets its own phase.
-        rad = New Random()
+        RandomGenerator = New Random()
         For Row = 0 To NbrRows - 1
             For Col = 0 To NbrCols - 1
                 If Mask IsNot Nothing AndAlso Mask(Col, Row) Then
@@ -790,7 +790,7 @@ Public Class MeasurementComplexF
                 Else
                     ' With NextDouble in [0, 1), the phase lies in (-π, π]: 0 gives π and values
                     ' near 1 approach -π.
-                    Phase = CType((Math.PI - 2 * Math.PI * rad.NextDouble()), Single)
+                    Phase = CType((Math.PI - 2 * Math.PI * RandomGenerator.NextDouble()), Single)
                     RealVal = CType(Math.Sqrt((Math.Pow(Magnitude(Col, Row), 2)) / (1 + (Math.Pow(Math.Tan(Phase), 2)))), Single)
                     ImagVal = CType(Math.Sqrt((Math.Pow(Magnitude(Col, Row), 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase), 2)))), Single)
                     NewComplexArr(Index).Re = RealVal
@@ -820,8 +820,8 @@ Public Class MeasurementComplexF
         End Select
 
         Dim Phase As Single = 0.0
-        Dim rad As New Random()
-        Phase = CType((Math.PI - 2 * Math.PI * rad.NextDouble()), Single)
+        Dim RandomGenerator As New Random()
+        Phase = CType((Math.PI - 2 * Math.PI * RandomGenerator.NextDouble()), Single)
         Dim RealVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (Math.Pow(Math.Tan(Phase), 2))))), Single)
         Dim ImagVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase), 2))))), Single)
         NewComplexArr(Index).Re = RealVal
