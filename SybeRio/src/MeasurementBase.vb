@@ -122,11 +122,11 @@ Public MustInherit Class MeasurementBase
     ''' </summary>
     Public ReadOnly Property OverExposed As Boolean
         Get
-            Dim FLt As Short
+            Dim FilterPosition As Short
             Dim Overexposed1 As Boolean
-            For FLt = 0 To 6
-                If mImageStats(FLt) Is Nothing Then Continue For
-                If mImageStats(FLt).OverExposed Then
+            For FilterPosition = 0 To 6
+                If mImageStats(FilterPosition) Is Nothing Then Continue For
+                If mImageStats(FilterPosition).OverExposed Then
                     Overexposed1 = True
                     Exit For
                 End If
