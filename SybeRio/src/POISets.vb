@@ -943,8 +943,7 @@ Public Class POISets
     ' ************************************************************************************************************
     Private Function PointtoString(ByVal PointObj As Point) As String
 
-        Dim sout As String = CStr(PointObj.X) & ", " & CStr(PointObj.Y)
-        Return sout
+        Return CStr(PointObj.X) & ", " & CStr(PointObj.Y)
 
     End Function
     ' ************************************************************************************************************
@@ -960,8 +959,7 @@ Public Class POISets
     ' ************************************************************************************************************
     Private Function PointFtoString(ByVal PointObj As PointF) As String
 
-        Dim sout As String = CStr(PointObj.X) & ", " & CStr(PointObj.Y)
-        Return sout
+        Return CStr(PointObj.X) & ", " & CStr(PointObj.Y)
 
     End Function
     ' ************************************************************************************************************

@@ -593,8 +593,7 @@ Partial Public Class RIXSection
         EndDragTimer.Enabled = False
 
         If tsSizeToFit.Checked Then
-            Dim ChartSize As PointF = ComputeAxisSize()
-            mAxisSizeInChartCoordinates = ChartSize
+            mAxisSizeInChartCoordinates = ComputeAxisSize()
             mChart.Axis(StandardAxis.Bottom).NumericScale.MaxTickCount = 10
             mChart.Axis(StandardAxis.Left).NumericScale.MaxTickCount = 10
         Else

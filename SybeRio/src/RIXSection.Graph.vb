@@ -199,7 +199,6 @@ Partial Public Class RIXSection
     Private Function ComputeAxisSize() As System.Drawing.PointF
         Dim MinX As Single
         Dim MaxX As Single
-        Dim DimensionValue As System.Drawing.PointF
         Dim MinY As Single
         Dim MaxY As Single
 
@@ -207,8 +206,7 @@ Partial Public Class RIXSection
         MaxX = mChart.Axis(StandardAxis.PrimaryX).ConvertScaleToModelCoordinate(False, mAnalysisBase.MaxValueX)
         MinY = mChart.Axis(StandardAxis.PrimaryY).ConvertScaleToModelCoordinate(False, mAnalysisBase.MinValueY)
         MaxY = mChart.Axis(StandardAxis.PrimaryY).ConvertScaleToModelCoordinate(False, mAnalysisBase.MaxValueY)
-        DimensionValue = New System.Drawing.PointF(MaxX - MinX, MaxY - MinY)
-        Return DimensionValue
+        Return New System.Drawing.PointF(MaxX - MinX, MaxY - MinY)
     End Function
     ''' <summary>
     ''' Adds the crosshair const lines, then one shaded X stripe for each active width marker.

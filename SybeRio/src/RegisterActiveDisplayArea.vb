@@ -449,8 +449,7 @@ Partial Public Class RegisterActiveDisplayArea
                 mCornerPointList(i) = New PointF(P3.X, P3.Y)
             Next
         End If
-        Dim mRet As MeasurementLib.Measurement = PerformRegistration(Measurement, CornerPoints:=mCornerPointList)
-        Return mRet
+        Return PerformRegistration(Measurement, CornerPoints:=mCornerPointList)
 
     End Function
 
@@ -475,8 +474,7 @@ Partial Public Class RegisterActiveDisplayArea
         For i As Integer = 0 To 3
             mCornerPointList.Add(New PointF(CornerPointList(i).X, CornerPointList(i).Y))
         Next
-        Dim mRet As MeasurementLib.Measurement = PerformRegistration(Measurement, CornerPoints:=mCornerPointList)
-        Return mRet
+        Return PerformRegistration(Measurement, CornerPoints:=mCornerPointList)
     End Function
 
     Public Function Execute(ByVal Measurement As MeasurementLib.MeasurementF) As MeasurementLib.MeasurementF
@@ -496,8 +494,7 @@ Partial Public Class RegisterActiveDisplayArea
         Array.Copy(Measurement.GetTristimulusArray(MeasurementLib.MeasurementBase.TristimlusType.TrisY), TrisY, TrisY.Length)
         mWork.SetTristimulusArrays(Nothing, TrisY, Nothing)
         Dim CornerPoints As List(Of PointF) = FindCorners(mWork)
-        Dim mRet As MeasurementLib.MeasurementF = PerformRegistration(Measurement, CornerPoints)
-        Return mRet
+        Return PerformRegistration(Measurement, CornerPoints)
 
     End Function
 
@@ -539,8 +536,7 @@ Partial Public Class RegisterActiveDisplayArea
                 mCornerPointList(i) = New PointF(P3.X, P3.Y)
             Next
         End If
-        Dim mRet As MeasurementLib.Measurement = PerformRegistration(Measurement, CornerPoints:=mCornerPointList)
-        Return mRet
+        Return PerformRegistration(Measurement, CornerPoints:=mCornerPointList)
     End Function
 
     ''' <summary>
@@ -1146,8 +1142,7 @@ BreakOut:       ' This is the point to break out to when a non-zero value has be
         Dim Left As Double = Math.Atan2(P4.X - P1.X, P4.Y - P1.Y)
 
         ' Return the average angle
-        Dim Angle As Double = (Top + Right + Bottom + Left) / 4.0
-        Return Angle
+        Return (Top + Right + Bottom + Left) / 4.0
 
     End Function
 

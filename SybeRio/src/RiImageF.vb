@@ -147,9 +147,7 @@ Public Class RiImageF : Inherits RiImageBase
     End Property
     Public Overrides ReadOnly Property Resolution() As System.Drawing.Size
         Get
-            Dim MySize As System.Drawing.Size
-            MySize = New System.Drawing.Size(mImageArray.GetUpperBound(0) + 1, mImageArray.GetUpperBound(1) + 1)
-            Return MySize
+            Return New System.Drawing.Size(mImageArray.GetUpperBound(0) + 1, mImageArray.GetUpperBound(1) + 1)
         End Get
     End Property
     Public Overrides ReadOnly Property CenterValue() As Single
