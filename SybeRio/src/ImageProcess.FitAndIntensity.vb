@@ -524,7 +524,7 @@ Partial Public Class ImageProcess
         Parallel.For(0, Meas.NbrCols, Sub(ii)
                                           For k As Integer = 0 To Meas.NbrRows - 1
                                               Try
-                                                  Dim YY As Single = MeasurementImage.DeleteItGetIrradiance(m, ii * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, (Meas.NbrRows - 1 - k) * Meas.ScaleFactorRow - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDistance, False)
+                                                  Dim YY As Single = MeasurementImage.GetIrradiance(m, ii * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, (Meas.NbrRows - 1 - k) * Meas.ScaleFactorRow - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDistance, False)
                                                   Meas(MeasurementBase.TristimlusType.TrisY, ii, k) = YY
                                                   If Meas.SpectralResponse = SpectralResponseType.Photometric Then
                                                       Dim color As CIEColor = m.GetColor(YY)
@@ -798,7 +798,7 @@ Partial Public Class ImageProcess
             Parallel.For(0, Meas(MeasurementF.TristimlusType.TrisY).GetUpperBound(1) + 1,
                          Sub(ii)
                              For k As Integer = 0 To Meas.NbrCols - 1
-                                 Dim YY As Single = MeasurementImage.DeleteItGetIrradiance(m, k * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, ((Meas.NbrRows - 1 - ii) * Meas.ScaleFactorRow) - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDUTDistance, applyDUTOffset)
+                                 Dim YY As Single = MeasurementImage.GetIrradiance(m, k * Meas.ScaleFactorCol - (Meas.NbrCols / 2 * Meas.ScaleFactorCol - Meas.ScaleFactorCol / 2), (AreaSA / 2) * Meas.ScaleFactorCol, ((Meas.NbrRows - 1 - ii) * Meas.ScaleFactorRow) - (Meas.NbrRows / 2 * Meas.ScaleFactorRow - Meas.ScaleFactorRow / 2), (AreaSB / 2) * Meas.ScaleFactorRow, newDUTDistance, applyDUTOffset)
                                  Meas(MeasurementF.TristimlusType.TrisY, k, ii) = YY
                                  If Meas.SpectralResponse = SpectralResponseType.Photometric Then
                                      Dim color As CIEColor = m.GetColor(YY)

@@ -24,7 +24,7 @@ Friend NotInheritable Class MeasurementImage
     ''' crosses it, at (x, y) * DUTDistance / Distance from the source.
     ''' Values are in the base photometric unit (the displayed value over the conversion factor).
     ''' </summary>
-    Friend Shared Function DeleteItGetIrradiance(ByVal m As MeasurementBase, ByVal x As Single, ByVal HalfWidth As Single,
+    Friend Shared Function GetIrradiance(ByVal m As MeasurementBase, ByVal x As Single, ByVal HalfWidth As Single,
                                                  ByVal y As Single, ByVal HalfHeight As Single, ByVal Distance As Single,
                                                  ByVal ApplyDUTOffset As Boolean) As Single
         Dim OffsetX As Single = 0
@@ -46,7 +46,7 @@ Friend NotInheritable Class MeasurementImage
         Return CSng(Sum / 9)
     End Function
 
-    ''' <summary>One sample of DeleteItGetIrradiance, (x, y) relative to the source.</summary>
+    ''' <summary>One sample of GetIrradiance, (x, y) relative to the source.</summary>
     Private Shared Function ValueAt(ByVal m As MeasurementBase, ByVal x As Double, ByVal y As Double, ByVal Distance As Double, ByVal Factor As Single) As Double
         Dim Pixel As PointF
         Dim Angular As Boolean = (m.DistanceUnit = DistanceUnitType.Degrees)
