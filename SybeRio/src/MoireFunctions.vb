@@ -36,7 +36,7 @@ Public Module MoireFunctions
                                       ByVal MaxRadius As Integer)
 
         Dim i As Integer
-        Dim ItPass As Integer
+        Dim j As Integer
         Dim ItPassCount As Integer
         Dim core As Integer
         Dim Col As Integer
@@ -160,17 +160,17 @@ Public Module MoireFunctions
 
                     ' Load up the array to be smoothed
                     For i = TopRow To BottomRow
-                        For ItPass = LeftCol To RightCol
+                        For j = LeftCol To RightCol
 
                             ' Window cells off the image, or on column nCols\2 or row nRows\2,
                             ' stay 0 and count as missing, so the centre axes never feed the
                             ' average.
-                            If (ItPass >= 0 And ItPass < nCols) AndAlso (i >= 0 And i < nRows) Then
-                                If ItPass <> nCols \ 2 And i <> nRows \ 2 Then
-                                    FilterArr(ItPass - LeftCol, i - TopRow) = ImgArr(ItPass, i)
+                            If (j >= 0 And j < nCols) AndAlso (i >= 0 And i < nRows) Then
+                                If j <> nCols \ 2 And i <> nRows \ 2 Then
+                                    FilterArr(j - LeftCol, i - TopRow) = ImgArr(j, i)
                                     If m.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-                                        FilterArrR(ItPass - LeftCol, i - TopRow) = ImgArrR(ItPass, i)
-                                        FilterArrB(ItPass - LeftCol, i - TopRow) = ImgArrB(ItPass, i)
+                                        FilterArrR(j - LeftCol, i - TopRow) = ImgArrR(j, i)
+                                        FilterArrB(j - LeftCol, i - TopRow) = ImgArrB(j, i)
                                     End If
                                 End If
                             End If
@@ -182,11 +182,11 @@ Public Module MoireFunctions
                     CenterValue = 0.0
 
                     For i = 0 To FilterSize.Height - 1
-                        For ItPass = 0 To FilterSize.Width - 1
+                        For j = 0 To FilterSize.Width - 1
 
                             ' Expand kernel where-ever the filtered image signal is non-zero
-                            If FilterArr(ItPass, i) <> 0 Then
-                                CenterValue += GaussianArr(ItPass, i)
+                            If FilterArr(j, i) <> 0 Then
+                                CenterValue += GaussianArr(j, i)
                             End If
 
                         Next
@@ -202,16 +202,16 @@ Public Module MoireFunctions
                     If CenterValue > 0.0 Then
 
                         For i = 0 To FilterSize.Height - 1
-                            For ItPass = 0 To FilterSize.Width - 1
+                            For j = 0 To FilterSize.Width - 1
                                 ' Only non-zero window entries add to CenterValue, so each result
                                 ' is Σw·v / Σw taken over the non-zero neighbours. Weights of 0.2
                                 ' on three values 10, 20 and 30, with every other cell 0, give (2
                                 ' + 4 + 6) / 0.6 = 20. X and Z are divided by the weight sum of
                                 ' Y's non-zero set.
-                                value = (value + FilterArr(ItPass, i) * GaussianArr(ItPass, i) / CenterValue)
+                                value = (value + FilterArr(j, i) * GaussianArr(j, i) / CenterValue)
                                 If m.Content = MeasurementBase.MeasurementContentType.TriStimulus Then
-                                    PreGradient = (PreGradient + FilterArrR(ItPass, i) * GaussianArr(ItPass, i) / CenterValue)
-                                    PostGradient = (PostGradient + FilterArrB(ItPass, i) * GaussianArr(ItPass, i) / CenterValue)
+                                    PreGradient = (PreGradient + FilterArrR(j, i) * GaussianArr(j, i) / CenterValue)
+                                    PostGradient = (PostGradient + FilterArrB(j, i) * GaussianArr(j, i) / CenterValue)
                                 End If
                             Next
                         Next
@@ -1408,7 +1408,7 @@ Public Module MoireFunctions
         Dim value As Single
         Dim ImagValue As Single
         Dim FromPos As Integer
-        Dim SupposeMod As Single
+        Dim Modulus As Single
         Dim i As Integer
         Dim zeroPos As Integer
         Dim StartCount As Boolean
@@ -1448,10 +1448,10 @@ Public Module MoireFunctions
             ' trisType, so the repaired magnitude of every channel follows the Y spectrum. A point
             ' enters the regression only at i <= CoreOffset, and it is multiplied by the mask, so
             ' masked frequencies and the frequencies nearest the edge enter as Y = 0.
-            SupposeMod = mcf.GetModulus(j, yCenter, MeasurementBase.TristimlusType.TrisY)
+            Modulus = mcf.GetModulus(j, yCenter, MeasurementBase.TristimlusType.TrisY)
             ' beyond the coreoffset
             If i <= CoreOffset Then
-                interpolatePoints(i).Y = SupposeMod * FilterArray(j, yCenter)
+                interpolatePoints(i).Y = Modulus * FilterArray(j, yCenter)
             End If
             phase(j) = mcf.GetPhase(j, yCenter, trisType)
             If FilterArray(j, yCenter) = 0.0 Then
@@ -1539,10 +1539,10 @@ Public Module MoireFunctions
         For j As Integer = StartPos To FromPos Step -1
 
             interpolatePoints2(i).X = i + 1
-            SupposeMod = mcf.GetModulus(xCenter, j, MeasurementBase.TristimlusType.TrisY)
+            Modulus = mcf.GetModulus(xCenter, j, MeasurementBase.TristimlusType.TrisY)
             ' beyond the coreoffset
             If i <= CoreOffset Then
-                interpolatePoints2(i).Y = SupposeMod * FilterArray(xCenter, j)
+                interpolatePoints2(i).Y = Modulus * FilterArray(xCenter, j)
             End If
             phase2(j) = mcf.GetPhase(xCenter, j, trisType)
             If FilterArray(xCenter, j) = 0.0 Then

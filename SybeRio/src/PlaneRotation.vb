@@ -118,9 +118,9 @@ Public Class PlaneRotation
         ' wrong way - away from the camera -- and if it is, 
         ' re-orient the normal by reversing direction.  This is
         ' necessary because PointTypeB can lose the sign of the vector it represents
-        Dim dorp As Double = w * mNormalVector
+        Dim DotProduct As Double = w * mNormalVector
 
-        If (dorp < 0.0) Then
+        If (DotProduct < 0.0) Then
             mNormalVector.ReverseDirection()
         End If
 

@@ -753,10 +753,10 @@ Partial Public Class RIXSection
     ''' Rows 0 to 3 must exist in the grid. Each cell write raises CellValueChanged, which moves the
     ''' line and redraws. Values are stored as text.
     ''' </summary>
-    Public Sub SetLineInfo(ByVal Index As Integer, ByVal VertPosition As Single, ByVal HorzPoaition As Single, ByVal Rotation As Single)
+    Public Sub SetLineInfo(ByVal Index As Integer, ByVal VertPosition As Single, ByVal HorzPosition As Single, ByVal Rotation As Single)
         If Index >= 0 And Index < 4 Then
             LinesDataGridView.Rows(Index).Cells(PositionVertColumn.Index).Value = VertPosition.ToString
-            LinesDataGridView.Rows(Index).Cells(PositionHorzColumn.Index).Value = HorzPoaition.ToString
+            LinesDataGridView.Rows(Index).Cells(PositionHorzColumn.Index).Value = HorzPosition.ToString
             LinesDataGridView.Rows(Index).Cells(PositionRotColumn.Index).Value = Rotation.ToString
         End If
     End Sub
