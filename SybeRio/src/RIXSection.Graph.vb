@@ -532,7 +532,7 @@ Partial Public Class RIXSection
         Dim PointB As System.Drawing.PointF = New PointF
         Dim LineLength As Single
 
-        LineLength = CSng(mMeasurement.PhysicalWidth() / 2)
+        LineLength = mMeasurement.PhysicalWidth() / 2
         PointA.X = CSng(-LineLength * Math.Cos(SectionAngle * CSng(Math.PI / 180)))
         PointA.Y = CSng(-LineLength * Math.Sin(SectionAngle * CSng(Math.PI / 180)))
         PointB.X = CSng(LineLength * Math.Cos(SectionAngle * CSng(Math.PI / 180)))

@@ -577,7 +577,7 @@ Public MustInherit Class RegisterBase
             ' If the first pixel encountered is white, the column height
             ' must be 1. Assigned to 2 just for convenience.  
             If col = cropRect.Right AndAlso Height(cropRect.Right - cropRect.Left) = 1 Then Height(cropRect.Right - cropRect.Left) = 2
-            MaxHeight = CInt(Math.Max(CSng(MaxHeight), CSng(Height(col - cropRect.Left))))
+            MaxHeight = Math.Max(MaxHeight, Height(col - cropRect.Left))
           Else
             Height(col - cropRect.Left) = 0
           End If

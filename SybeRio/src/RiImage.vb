@@ -119,7 +119,7 @@ Public Class RiImage
 	''' Otherwise it is the inverse, e.g. 4 gives 0.25.
 	''' </summary>
 	Public Sub New(ByVal Image As RiImageF)
-		CloneBaseMembers(CType(Me, RiImageBase), Image)
+		CloneBaseMembers(Me, Image)
 		Dim LumScaleFactor As Single
 		mImageArray = UnSafe.SingleToShort(Image.GetImageArray(), LumScaleFactor)
 		If LumScaleFactor <> 0 Then
