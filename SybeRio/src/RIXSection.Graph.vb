@@ -214,7 +214,7 @@ Partial Public Class RIXSection
     Private Sub UpdateChartOptions(ByVal analysisBase As XSectionAnalysisBase)
         Dim MinValue As Single
         Dim MaxVal As Single
-        Dim colid As ConstLineStyle = ConstLineStyle.None
+        Dim CrosshairStyle As ConstLineStyle = ConstLineStyle.None
         If tsCrosshairs.Checked Then
             Dim ConstLine As AxisConstLine
             ConstLine = New AxisConstLine
@@ -226,8 +226,8 @@ Partial Public Class RIXSection
             ConstLine = New AxisConstLine
             ConstLine.FillEffect.SetSolidColor(System.Drawing.Color.FromArgb(0, 255, 0))
             mChart.Axis(StandardAxis.PrimaryY).ConstLines.Add(ConstLine)
-            mChart.Axis(StandardAxis.PrimaryX).ConstLines.Item(0).Style = colid
-            mChart.Axis(StandardAxis.PrimaryY).ConstLines.Item(0).Style = colid
+            mChart.Axis(StandardAxis.PrimaryX).ConstLines.Item(0).Style = CrosshairStyle
+            mChart.Axis(StandardAxis.PrimaryY).ConstLines.Item(0).Style = CrosshairStyle
         Else
             mChart.Axis(StandardAxis.PrimaryX).ConstLines.Clear()
             mChart.Axis(StandardAxis.PrimaryY).ConstLines.Clear()
@@ -241,16 +241,16 @@ Partial Public Class RIXSection
                 ' the width is right minus left. For example, crossings at 2.5 and 7.5 give a
                 ' width of 5.0.
                 FindMarkerPosition(MaxVal, MinValue, mMarker(X).Level, mMarker(X).TypeOption, analysisBase)
-                Dim value As AxisStripe = mChart.Axis(StandardAxis.PrimaryX).Stripes.Add(MaxVal, MinValue)
+                Dim Stripe As AxisStripe = mChart.Axis(StandardAxis.PrimaryX).Stripes.Add(MaxVal, MinValue)
                 Select Case X
                     Case 1
                         MarkerWidth1Label.Text = FriendFunctions.RiFormat(MinValue - MaxVal)
-                        value.FillEffect.SetSolidColor(System.Drawing.Color.Red)
+                        Stripe.FillEffect.SetSolidColor(System.Drawing.Color.Red)
                     Case 2
                         MarkerWidth2Label.Text = FriendFunctions.RiFormat(MinValue - MaxVal)
-                        value.FillEffect.SetSolidColor(System.Drawing.Color.Blue)
+                        Stripe.FillEffect.SetSolidColor(System.Drawing.Color.Blue)
                 End Select
-                value.FillEffect.SetTransparencyPercent(80)
+                Stripe.FillEffect.SetTransparencyPercent(80)
             End If
         Next
         XSectionChartControl.Refresh()
