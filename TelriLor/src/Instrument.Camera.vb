@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class Instrument
     Public Shared Property TrustInstrumentOnMoves As Boolean
 
     ''' <summary>
-    ''' The color filter and the one before it in the last MoveColorFilially.
+    ''' The color filter and the one before it in the last MoveColorFilters.
     ''' </summary>
     Public Shared ReadOnly Property CurrentColorFilter As Integer
     Public Shared ReadOnly Property PreviousColorFilter As Integer
@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class Instrument
     ''' <summary>
     ''' Moves the color filter wheel to the green filter and then on to the red one.
     ''' </summary>
-    Public Shared Sub MoveColorFilially(ByVal GreenFilter As Integer, ByVal RedFilter As Integer)
+    Public Shared Sub MoveColorFilters(ByVal GreenFilter As Integer, ByVal RedFilter As Integer)
         _PreviousColorFilter = GreenFilter
         _CurrentColorFilter = RedFilter
     End Sub

@@ -734,7 +734,7 @@ Class LuminanceScalingForm
         Cursor = Cursors.WaitCursor
         ' The filter positions come from the current setup, not from the newly selected
         ' calibration.
-        Instrument.MoveColorFilially(GreenFilter, RedFilter)
+        Instrument.MoveColorFilters(GreenFilter, RedFilter)
         Cursor = Cursors.Default
     End Sub
 
