@@ -389,13 +389,13 @@ Class LuminanceScalingForm
         ' Width=Height=30 that is rows 5..34 and columns 10..39, 900 pixels.
         For iy = CInt(YLocationRiDouble.Value) To CInt(YLocationRiDouble.Value + HeightRiDouble.Value) - 1
             For ix = CInt(XLocationRiDouble.Value) To CInt((XLocationRiDouble.Value + WidthRiDouble.Value)) - 1
-                NewIndex = ix + (CInt(GreenBitmap.Width) * iy)
+                NewIndex = ix + (GreenBitmap.Width * iy)
                 Sum(mMeasurementSetup.ColorChannel) += GreenArray(NewIndex)
                 ' Red and blue skip the last column of each row. That is why their divisor is
                 ' Divider minus Height: in the 30x30 example, 900-30 = 870.
                 If ix <> CInt(XLocationRiDouble.Value + WidthRiDouble.Value) - 1 Then
                     Sum(ColorSpace.R) += RedArray(NewIndex)
-                    Sum(ColorSpace.B) += CSng(BlueArray(NewIndex))
+                    Sum(ColorSpace.B) += BlueArray(NewIndex)
                 End If
                 Divider += 1
             Next
