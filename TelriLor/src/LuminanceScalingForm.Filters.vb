@@ -27,7 +27,7 @@ Partial Class LuminanceScalingForm
     ''' <summary>
     ''' Takes images through the setup's green (luminance) filter; True when it is taken.
     ''' </summary>
-    Private Function SEtColorNDFiltersPositions() As Boolean
+    Private Function SetColorNDFiltersPositions() As Boolean
         Dim green As Integer = mMeasurementSetup.ColorFilters(ColorSpace.CIE_Y)
         If green < 0 Then Return False
         mMeasurementSetup.FilterState(green) = EnumRiResourceState.rs_enabled

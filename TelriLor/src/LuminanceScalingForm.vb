@@ -274,7 +274,7 @@ Class LuminanceScalingForm
         'first make sure that Color ND filters are on
         Dim rcNDfilters As Boolean
         rcNDfilters = True
-        rcNDfilters = SEtColorNDFiltersPositions()
+        rcNDfilters = SetColorNDFiltersPositions()
 
         rc = CheckNDs(NDFilterArray, NDCount, NDFirst)
         If (rc = False) Then    'too many or too few NDs
