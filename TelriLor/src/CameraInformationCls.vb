@@ -574,7 +574,7 @@ Public Class CameraInformationCls
         For i = 0 To mColorFilterType.Length - 1 Step 1
             ComboBox.Items.Add(New ListItem(GetColorFilterLabel(mColorFilterType(i)), New Object() {}, New Object() {i}))
         Next
-        ComboBox.SelectedIndex = ComboBox.FindStringExact(GetColorFilterLabel(CType(SelectedItem, FilterType)).ToString)
+        ComboBox.SelectedIndex = ComboBox.FindStringExact(GetColorFilterLabel(CType(SelectedItem, FilterType)))
     End Sub
 
     Public Sub LoadColorFilterLabelsToolStripComboBox(ByRef ToolStripComboBox As ToolStripComboBox, ByVal SelectedItem As FilterType)
@@ -600,7 +600,7 @@ Public Class CameraInformationCls
         Dim i As Integer
         ComboBox.Items.Clear()
         For i = 0 To mNDFilterDescription.Length - 1 Step 1
-            ComboBox.Items.Add(New ListItem(CStr(mNDFilterDescription(i)), New Object() {}, New Object() {i}))
+            ComboBox.Items.Add(New ListItem(mNDFilterDescription(i), New Object() {}, New Object() {i}))
         Next
     End Sub
 
@@ -610,7 +610,7 @@ Public Class CameraInformationCls
         Dim i As Integer
         ComboBox.Items.Clear()
         For i = 0 To mNDFilterDescription.Length - 1 Step 1
-            ComboBox.Items.Add(New ListItem(CStr(mNDFilterDescription(i)), New Object() {}, New Object() {i}))
+            ComboBox.Items.Add(New ListItem(mNDFilterDescription(i), New Object() {}, New Object() {i}))
         Next
     End Sub
 
@@ -737,7 +737,7 @@ Public Class CameraInformationCls
         Dim retVal As Boolean = True
         Dim width As Integer = If(Transpose, SubFrameHeight, SubFrameWidth)
         If SubFrameX + width > subFrame.Width Then
-            SubFrameX = CInt(Math.Truncate(subFrame.Width - width))
+            SubFrameX = subFrame.Width - width
             retVal = False
         End If
 
@@ -755,7 +755,7 @@ Public Class CameraInformationCls
 
 
         If SubFrameY + height > subFrame.Height Then
-            SubFrameY = CInt(Math.Truncate(subFrame.Height - height))
+            SubFrameY = subFrame.Height - height
             retVal = False
         End If
         Return retVal
@@ -868,9 +868,9 @@ Public Class CameraInformationCls
     ''' Copies the positions found in SetupFilters; nothing is checked or changed.
     ''' </summary>
     Public Sub CheckCameraFiltersforColorPositions(ByRef GreenPosition As Integer, ByRef RedPosition As Integer, ByRef BluePosition As Integer)
-        GreenPosition = CInt(mGreenFilterPosition)
-        RedPosition = CInt(mRedFilterPosition)
-        BluePosition = CInt(mBlueFilterPosition)
+        GreenPosition = mGreenFilterPosition
+        RedPosition = mRedFilterPosition
+        BluePosition = mBlueFilterPosition
     End Sub
 
     Public ReadOnly Property XBFilterPosition As Integer
