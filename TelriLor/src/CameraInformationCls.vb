@@ -670,12 +670,12 @@ Public Class CameraInformationCls
         ComboBox.DisplayMember = LIST_LABEL_PROPERTY_NAME
         ComboBox.ValueMember = LIST_ITEM_PROPERTY_NAME
 
-        Dim digitizingSpeedList() As ListItem
-        GetExposureLimitTypeList(digitizingSpeedList)
+        Dim exposureLimitList() As ListItem
+        GetExposureLimitTypeList(exposureLimitList)
         ComboBox.Items.Clear()
         Dim i As Integer
-        For i = 0 To digitizingSpeedList.Length - 1 Step 1
-            ComboBox.Items.Add(digitizingSpeedList(i))
+        For i = 0 To exposureLimitList.Length - 1 Step 1
+            ComboBox.Items.Add(exposureLimitList(i))
         Next
         ComboBox.SelectedIndex = ComboBox.FindStringExact(GetExposureLimitLabel(True, ResourceString.PERCENT))
     End Sub
