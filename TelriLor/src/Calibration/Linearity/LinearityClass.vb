@@ -115,7 +115,7 @@ Namespace Calibration.Linearity
             Dim id As Integer
             ' Closed before the next SelectRead reuses the same variable for a new reader.
             Try
-                id = Convert.ToInt32(rdr.GetInt32(0))
+                id = rdr.GetInt32(0)
             Finally
                 rdr.Close()
             End Try
@@ -128,9 +128,7 @@ Namespace Calibration.Linearity
 
             rdr.Close()
 
-            Dim rawData(,) As Single = GAImageFileDBClass.LoadRawData(id)
-
-            Return rawData
+            Return GAImageFileDBClass.LoadRawData(id)
         End Function
         Private Shared Function IsIncreasing(ByVal data As Single(,)) As Boolean
             Return True
