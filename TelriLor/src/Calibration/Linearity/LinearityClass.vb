@@ -91,7 +91,7 @@ Namespace Calibration.Linearity
             '*Retrieve Scaled Linearity Matrix and populate variables
             '------------------------------------------------------------------------
 
-            Dim rnur As New Namevalues()
+            Dim record As New Namevalues()
 
             Dim pmarr() As String = {
                 "BinningX",
@@ -121,7 +121,7 @@ Namespace Calibration.Linearity
             End Try
 
             '* Select Base Calibration into reader
-            rdr = SQL_DBClass.SelectRead(SQL_DBClass.GenericTable.CalibrationBase.ToString, data, rnur.pmarr)
+            rdr = SQL_DBClass.SelectRead(SQL_DBClass.GenericTable.CalibrationBase.ToString, data, record.pmarr)
 
             success = rdr.Read()
             System.Diagnostics.Debug.Assert(success And Len(rdr.GetString(0)) > 0)
@@ -140,50 +140,50 @@ Namespace Calibration.Linearity
         ''' Associateid.
         ''' </summary>
         Public Shared Sub WriteLinearityLUT(ByVal binningX As Integer, ByVal binningY As Integer, ByVal digitizingSpeed As MelroLia.Camera.CameraEnumerators.DigitizingSpeed, ByVal data As Single(,))
-            Dim rnur As New Namevalues()
+            Dim record As New Namevalues()
 
             '------------------------------------------------------------------------
             '*Retrieve Scaled Linearity Matrix and populate variables
             '------------------------------------------------------------------------
             'This deletes the Linearity matrix from the GainCalibration Table
-            rnur.valueobj = 19
-            rnur.UpdateName = CStr(binningX) + "x" + CStr(binningY) + "[" + "]"          'This is the name to be stored in the name table
+            record.valueobj = 19
+            record.UpdateName = CStr(binningX) + "x" + CStr(binningY) + "[" + "]"          'This is the name to be stored in the name table
 
             '- table name
-            rnur.tableobj = 4          '-GainCalibration Table and association
-            rnur.UpdateName = digitizingSpeed.ToString
+            record.tableobj = 4          '-GainCalibration Table and association
+            record.UpdateName = digitizingSpeed.ToString
 
-            rnur.AssocTable = 3
-            rnur.Associd = 2
+            record.AssocTable = 3
+            record.Associd = 2
 
-            rnur.UpdateValue = binningX
+            record.UpdateValue = binningX
 
-            rnur.Value_Name = "BinningX"
-            rnur.UpdateChanged = True
-            rnur.valueobj = SQL_DBClass.GetTableInfo(rnur.tableobj, "ValuesTable")
-            rnur.DBOvalue = 8
-            rnur.Associateid()
+            record.Value_Name = "BinningX"
+            record.UpdateChanged = True
+            record.valueobj = SQL_DBClass.GetTableInfo(record.tableobj, "ValuesTable")
+            record.DBOvalue = 8
+            record.Associateid()
             '- table name
-            rnur.tableobj = 4          '-GainCalibration Table and association
+            record.tableobj = 4          '-GainCalibration Table and association
 
-            rnur.UpdateValue = binningY
+            record.UpdateValue = binningY
 
-            rnur.Value_Name = "BinningY"
-            rnur.UpdateChanged = True
-            rnur.valueobj = SQL_DBClass.GetTableInfo(rnur.tableobj, "ValuesTable")
-            rnur.Associateid()
+            record.Value_Name = "BinningY"
+            record.UpdateChanged = True
+            record.valueobj = SQL_DBClass.GetTableInfo(record.tableobj, "ValuesTable")
+            record.Associateid()
 
             '*Insert values into database GainCalibration Table
-            rnur.PMEngineupdate()
+            record.PMEngineupdate()
 
             '------------------------------------------------------------------------
             '*Base Calibration table and associations
             '------------------------------------------------------------------------
-            rnur.tableobj = 3
-            rnur.valueobj = 19
-            rnur.Associateid()
-            ' rnur.Id at this point is the one produced by the Associateid call just above.
-            GAImageFileDBClass.AddRawData2DSingle(data, rnur.Id)
+            record.tableobj = 3
+            record.valueobj = 19
+            record.Associateid()
+            ' record.Id at this point is the one produced by the Associateid call just above.
+            GAImageFileDBClass.AddRawData2DSingle(data, record.Id)
 
         End Sub
 
