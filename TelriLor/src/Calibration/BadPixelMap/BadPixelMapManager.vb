@@ -29,7 +29,7 @@ Namespace Calibration.BadPixelMap
             Dim PixelMode() As PixelMode
             ' A new array on each call keeps two controls from sharing one list and syncing their
             ' selections.
-            PixelMode = GetInteropMethodObj()
+            PixelMode = GetPixelModes()
             With dataGridViewComboBoxColumn
                 .DataSource = PixelMode
                 ' These strings must match the PixelMode property names exactly, since data
@@ -42,7 +42,7 @@ Namespace Calibration.BadPixelMap
         'This subroutine filled the combobox with the standar pixel modes
         Public Shared Sub LoadBadPixelMapComboBox(ByVal comboBox As ComboBox)
             Dim PixelMode() As PixelMode
-            PixelMode = GetInteropMethodObj()
+            PixelMode = GetPixelModes()
             With comboBox
                 .DataSource = PixelMode
                 .ValueMember = "Type"
@@ -54,7 +54,7 @@ Namespace Calibration.BadPixelMap
 
 #Region "Help Method"
         'This function gets the standar pixel mode
-        Private Shared Function GetInteropMethodObj() As PixelMode()
+        Private Shared Function GetPixelModes() As PixelMode()
             ' Display order here is Good, Sensitive, Noisy, Hidden, not type order. Each numeric
             ' Type becomes a string, such as "3".
             Return (New PixelMode() {
