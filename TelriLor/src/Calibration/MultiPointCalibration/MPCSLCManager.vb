@@ -360,7 +360,7 @@ Namespace Calibration.MultiPointCalibration
                 .ValueType = GetType(Integer)
                 .Sorted = True
                 .ValueType = GetType(Integer)
-                .DataSource = GetInteropMethodObj()
+                .DataSource = GetInterpolationMethods()
             End With
         End Sub
 
@@ -369,7 +369,7 @@ Namespace Calibration.MultiPointCalibration
                 .ValueMember = "Number"
                 .DisplayMember = "Method"
                 .Sorted = True
-                .DataSource = GetInteropMethodObj()
+                .DataSource = GetInterpolationMethods()
             End With
         End Sub
 
@@ -377,7 +377,7 @@ Namespace Calibration.MultiPointCalibration
         ''' Builds seven entries for enum values -1 to 5, with i + 1 moving -1 to index 0.
         ''' GetEnumName gives Nothing for a value with no member.
         ''' </summary>
-        Private Function GetInteropMethodObj() As InterpolationMethod()
+        Private Function GetInterpolationMethods() As InterpolationMethod()
             Dim toRet(6) As InterpolationMethod
             For i As Integer = -1 To 5
                 Dim method As New InterpolationMethod
