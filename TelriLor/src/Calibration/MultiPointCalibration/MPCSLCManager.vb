@@ -75,9 +75,7 @@ Namespace Calibration.MultiPointCalibration
 
                 Dim slc As Double = CDbl(cameraObj.SLCTemperature)
 
-                Dim slcImage As RiImageF = Interpolation.Interpolate(temps, slcs.ToArray, slc, method)
-
-                Return slcImage
+                Return Interpolation.Interpolate(temps, slcs.ToArray, slc, method)
             End If
         End Function
 
