@@ -27,11 +27,11 @@ Public Class HDRMessageForm
     End Sub
 
 
-    Private Sub DBMergeMessageForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub HDRMessageForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 
-    Private Sub DBMergeMessageForm_ProgressChanged(ByVal sender As Object, ByVal e As ProgressEventArgs)
+    Private Sub HDRMessageForm_ProgressChanged(ByVal sender As Object, ByVal e As ProgressEventArgs)
 
     End Sub
     ''' <summary>
