@@ -85,49 +85,49 @@ Friend Class ColorShiftCorrectionForm
 
         ' The upper bound is Count - 1, so a Count of 3 gives slots 0 to 2 and a Count of 0 gives
         ' an empty array.
-        Dim ImageArraySenv(mMeasurementSetup.ImageList.Count - 1) As RiImage
+        Dim DisplayImages(mMeasurementSetup.ImageList.Count - 1) As RiImage
 
         Dim Currimage As RiImageF
         Dim i As Integer
         For i = 0 To mMeasurementSetup.ImageList.Count - 1
 
             Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i))
-            ImageArraySenv(i) = RiImageFToVBRiImage(Currimage, False)
+            DisplayImages(i) = RiImageFToVBRiImage(Currimage, False)
 
-            ImageArraySenv(i).ColorImage = GrayScale
-            ImageArraySenv(i).Description = " "
+            DisplayImages(i).ColorImage = GrayScale
+            DisplayImages(i).Description = " "
 
             Select Case True
 
 
                 Case mMeasurementSetup.ImageList(i).ColorType = PMEngineDLL.eColorType.cmGRAY
-                    ImageArraySenv(i).DefaultColorOption = Radiant.eColorOption.Gray
+                    DisplayImages(i).DefaultColorOption = Radiant.eColorOption.Gray
                     ' Only the first image is labelled as the reference; every later one is
                     ' labelled as a measurement.
                     If i = 0 Then
-                        ImageArraySenv(i).Description = "Ref=" & mMeasurementSetup.ImageList(i).Name
+                        DisplayImages(i).Description = "Ref=" & mMeasurementSetup.ImageList(i).Name
                     Else
-                        ImageArraySenv(i).Description = "Meas=" & mMeasurementSetup.ImageList(i).Name
+                        DisplayImages(i).Description = "Meas=" & mMeasurementSetup.ImageList(i).Name
                     End If
 
                     Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i), 1)
 
                 Case mMeasurementSetup.ImageList(i).ColorType = PMEngineDLL.eColorType.cmRED
-                    ImageArraySenv(i).DefaultColorOption = Radiant.eColorOption.Red
+                    DisplayImages(i).DefaultColorOption = Radiant.eColorOption.Red
                     Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i), 2)
 
                 Case mMeasurementSetup.ImageList(i).ColorType = PMEngineDLL.eColorType.cmGREEN
-                    ImageArraySenv(i).DefaultColorOption = Radiant.eColorOption.Green
+                    DisplayImages(i).DefaultColorOption = Radiant.eColorOption.Green
                     Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i), 4)
 
                 Case mMeasurementSetup.ImageList(i).ColorType = PMEngineDLL.eColorType.cmBLUE
-                    ImageArraySenv(i).DefaultColorOption = Radiant.eColorOption.Blue
+                    DisplayImages(i).DefaultColorOption = Radiant.eColorOption.Blue
                     Currimage = CameraImageToRiImageF(mMeasurementSetup.ImageList(i), 4)
 
             End Select
         Next
 
-        Me.RiBitmapCtl1.DoImage(ImageArraySenv(mSelectedRefImage))
+        Me.RiBitmapCtl1.DoImage(DisplayImages(mSelectedRefImage))
 
     End Sub
 
@@ -137,12 +137,12 @@ Friend Class ColorShiftCorrectionForm
     ''' </summary>
     Private Sub DisplayMeasurement()
         Dim i As Integer = 0
-        Dim ImageArraySenv(mMeasurementSetup.ImageList.Count - 1) As RiImage
+        Dim DisplayImages(mMeasurementSetup.ImageList.Count - 1) As RiImage
 
-        ImageArraySenv(0) = RiImageFToVBRiImage(ColorShiftCorrectionObj.OriginalCapturedImagesF(0), 0)
-        ImageArraySenv(1) = RiImageFToVBRiImage(ColorShiftCorrectionObj.OriginalCapturedImagesF(1), 0)
+        DisplayImages(0) = RiImageFToVBRiImage(ColorShiftCorrectionObj.OriginalCapturedImagesF(0), 0)
+        DisplayImages(1) = RiImageFToVBRiImage(ColorShiftCorrectionObj.OriginalCapturedImagesF(1), 0)
 
-        RiBitmapCtl1.RiDisplay(ImageArraySenv)
+        RiBitmapCtl1.RiDisplay(DisplayImages)
 
     End Sub
 
@@ -240,19 +240,19 @@ Friend Class ColorShiftCorrectionForm
     Private Sub DisplayCorrectedMeasurement()
         Dim i As Integer = 0
 
-        Dim ImageArraySenv(mMeasurementSetup.CalImageList.Count - 1) As RiImage
+        Dim DisplayImages(mMeasurementSetup.CalImageList.Count - 1) As RiImage
 
         If ColorShiftCorrectionObj.CorrectedCapturedImagesF Is Nothing Then
             Exit Sub
         End If
 
-        ImageArraySenv(0) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(0).Clone, 0)
+        DisplayImages(0) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(0).Clone, 0)
 
-        ImageArraySenv(1) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(1).Clone, 0)
+        DisplayImages(1) = RiImageFToVBRiImage(ColorShiftCorrectionObj.CorrectedCapturedImagesF(1).Clone, 0)
 
         If RadioButton1.Checked = True Then
             RiBitmapCtl1.RiDisplay(ColorShiftCorrectionObj.DisplayedCorrectedImage)
-        Else : RiBitmapCtl1.RiDisplay(ImageArraySenv)
+        Else : RiBitmapCtl1.RiDisplay(DisplayImages)
         End If
         RiBitmapCtl1.UpdateBitmap()
 
@@ -291,13 +291,13 @@ Friend Class ColorShiftCorrectionForm
         End If
 
         ' Sized to ImageList; UpdateVideoDisplay fills it with the current correction applied.
-        Dim ImageArraySenv(0 To mMeasurementSetup.ImageList.Count - 1) As RiImage
+        Dim DisplayImages(0 To mMeasurementSetup.ImageList.Count - 1) As RiImage
 
         'applies current color correction
-        ColorShiftCorrectionObj.UpdateVideoDisplay(ImageArraySenv, mMeasurementSetup)
+        ColorShiftCorrectionObj.UpdateVideoDisplay(DisplayImages, mMeasurementSetup)
 
 
-        RiBitmapCtl1.RiDisplay(ImageArraySenv)
+        RiBitmapCtl1.RiDisplay(DisplayImages)
         RiBitmapCtl1.UpdateBitmap()
 
 
