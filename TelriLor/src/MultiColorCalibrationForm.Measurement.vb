@@ -62,7 +62,7 @@ Partial Friend Class MultiColorCalibrationForm
     ''' <summary>
     ''' Whether the last check measurement was taken, and its luminance image.
     ''' </summary>
-    Private mdsiCheckC As Boolean
+    Private mCheckTaken As Boolean
     Private mMeasuredColor As RiImageF
 
     ''' <summary>
@@ -196,8 +196,8 @@ Partial Friend Class MultiColorCalibrationForm
         Dim check As New PMMeasurement(Setup)
         check.DoMeasurement()
         mMeasuredColor = check.Image
-        mdsiCheckC = mMeasuredColor IsNot Nothing
-        Return mdsiCheckC
+        mCheckTaken = mMeasuredColor IsNot Nothing
+        Return mCheckTaken
     End Function
 
     Private Sub SwapNDFilter(ByVal Camera As SetupCamera, ByVal Position As Integer)

@@ -343,7 +343,7 @@ Friend Class MultiColorCalibrationForm
             RedImages = RefreshColorMeasurement(mMeasurementSetup, Filter.R)
             BlueImages = RefreshColorMeasurement(mMeasurementSetup, Filter.B)
             mRefreshedSinceSpectro = False
-            mdsiCheckC = MeasureCheck(mMeasurementSetup)
+            mCheckTaken = MeasureCheck(mMeasurementSetup)
         Else
             If Not mMeasuredColor Is Nothing Then
                 mRefreshedSinceSpectro = False
