@@ -750,7 +750,7 @@ Friend Class MultiColorCalibrationForm
 
             ' Any nonzero value, such as the 3 that CellContentClick stores, reads as measured. A
             ' Nothing cell reads as not measured.
-            If CBool(CType(Me.ColorDataGridView.Item(MeasCompleteColumn.Index, i), DataGridViewCell).Value) Then
+            If CBool(Me.ColorDataGridView.Item(MeasCompleteColumn.Index, i).Value) Then
                 ' If the color was already measured, update the reference matrix
                 ' element with the data in the table.
                 ColorData.XBar = CSng(Me.ColorDataGridView.Item(CxColumn.Index, i).Value)

@@ -47,7 +47,7 @@ Class RADAPropertiesManager
 				propInfo.SetValue(RADAParams, enumObj, Nothing)
 
 			ElseIf propInfo.PropertyType = GetType(String) Then
-				propInfo.SetValue(RADAParams, CType(ptyValue, String), Nothing)
+				propInfo.SetValue(RADAParams, ptyValue, Nothing)
 
 			ElseIf propInfo.PropertyType = GetType(Boolean) Then
 				propInfo.SetValue(RADAParams, CType(ptyValue, Boolean), Nothing)
