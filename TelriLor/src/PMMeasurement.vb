@@ -394,8 +394,7 @@ Partial Public Class PMMeasurement
 
         Dim form = New frmMeasurementInformation()
 
-        Dim results = form.ShowDialog()
-        Return results
+        Return form.ShowDialog()
 
     End Function
 
