@@ -160,7 +160,7 @@ Public Class PMEngineFunctions
 			iOut.Close()
 			All.RestoreFormattingErrorMode()
 
-		Catch OUTOFRANGEe As Exception
+		Catch ex As Exception
 
 			If iOut IsNot Nothing Then
 				iOut.Close()
@@ -169,7 +169,7 @@ Public Class PMEngineFunctions
 
 			' The error is shown to the user and not rethrown, so the caller cannot tell whether
 			' the file was written.
-			All.UserMsg("Error in saving IES file: " + OUTOFRANGEe.Message, MsgBoxStyle.Critical)
+			All.UserMsg("Error in saving IES file: " + ex.Message, MsgBoxStyle.Critical)
 
 		End Try
 
