@@ -657,11 +657,11 @@ Public Class CameraInformationCls
     Public Shared Sub GetExposureLimitTypeList(ByRef ExposureLimitTypes() As ListItem)
         ReDim ExposureLimitTypes(2)
 
-        ExposureLimitTypes(0).Label = GetExposureLimitLabel(True, ResourceString.PERCENT)
+        ExposureLimitTypes(0).Label = GetExposureLimitLabel(True, ExposureLimitUnit.PERCENT)
         ExposureLimitTypes(0).Item = True
-        ExposureLimitTypes(1).Label = GetExposureLimitLabel(False, ResourceString.PERCENT)
+        ExposureLimitTypes(1).Label = GetExposureLimitLabel(False, ExposureLimitUnit.PERCENT)
         ExposureLimitTypes(1).Item = True
-        ExposureLimitTypes(2).Label = GetExposureLimitLabel(False, ResourceString.DN)
+        ExposureLimitTypes(2).Label = GetExposureLimitLabel(False, ExposureLimitUnit.DN)
         ExposureLimitTypes(2).Item = False
 
     End Sub
@@ -677,7 +677,7 @@ Public Class CameraInformationCls
         For i = 0 To exposureLimitList.Length - 1 Step 1
             ComboBox.Items.Add(exposureLimitList(i))
         Next
-        ComboBox.SelectedIndex = ComboBox.FindStringExact(GetExposureLimitLabel(True, ResourceString.PERCENT))
+        ComboBox.SelectedIndex = ComboBox.FindStringExact(GetExposureLimitLabel(True, ExposureLimitUnit.PERCENT))
     End Sub
 
     Public Shared Sub LoadDigitizingSpeedsToolStripComboBox(ByRef ComboBox As ToolStripComboBox)

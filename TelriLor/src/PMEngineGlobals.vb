@@ -18,7 +18,7 @@ Module PMEngineGlobals
     ''' <summary>
     ''' The units an exposure limit can be given in.
     ''' </summary>
-    Friend Enum ResourceString
+    Friend Enum ExposureLimitUnit
         PERCENT
         DN
     End Enum
@@ -26,9 +26,9 @@ Module PMEngineGlobals
     ''' <summary>
     ''' The text of an exposure limit unit; the default one is marked as such.
     ''' </summary>
-    Friend Function GetExposureLimitLabel(ByVal IsDefault As Boolean, ByVal Unit As ResourceString) As String
+    Friend Function GetExposureLimitLabel(ByVal IsDefault As Boolean, ByVal Unit As ExposureLimitUnit) As String
         Dim label As String
-        If Unit = ResourceString.PERCENT Then
+        If Unit = ExposureLimitUnit.PERCENT Then
             label = "Percent of saturation (%)"
         Else
             label = "Digital numbers (DN)"
