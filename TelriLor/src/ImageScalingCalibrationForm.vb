@@ -48,7 +48,7 @@ Public Class ImageScalingCalibrationForm
         Using adapter As New PMSystem_MasterDataSetTableAdapters.ImageScalingCalibrationTableAdapter
             adapter.Update(table)
         End Using
-        SaveMasterDatabase()
+        ReloadImageScalingCalibrations()
         Close()
     End Sub
 

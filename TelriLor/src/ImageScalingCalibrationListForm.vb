@@ -14,7 +14,7 @@ Friend Class ImageScalingCalibrationListForm
         ' Commits any pending grid edit to the table; otherwise Update would not include it.
         ImageScalingCalibrationBindingSource.EndEdit()
         ImageScalingCalibrationTableAdapter.Update(Me.PMSystem_MasterDataSet.ImageScalingCalibration)
-        SaveMasterDatabase()
+        ReloadImageScalingCalibrations()
         RefreshGrid()
     End Sub
     Private Sub CheckNumberofCalibrations()

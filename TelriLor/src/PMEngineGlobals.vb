@@ -114,7 +114,7 @@ Module PMEngineGlobals
     ''' Reloads the engine's copy of the image scaling calibrations from the database, so it holds
     ''' what a list form has just saved.
     ''' </summary>
-    Friend Sub SaveMasterDatabase()
+    Friend Sub ReloadImageScalingCalibrations()
         Using adapter As New PMSystem_MasterDataSetTableAdapters.ImageScalingCalibrationTableAdapter
             adapter.Fill(gPMSystem_MasterDataSet.ImageScalingCalibration)
         End Using
