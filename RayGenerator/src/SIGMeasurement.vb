@@ -451,13 +451,10 @@ Public Class SIGMeasurement
   End Sub
 
   Private Sub ReadRS8Meas(ByVal MeasurementID As Integer, ByVal TristimulusValue As MeasurementBase.TristimlusType)
-    Dim MeasImageTable As Object
-
     Me.ReadRS8Meas(MeasurementID)
 
     'Read Image Data from the Database
-    MeasImageTable = Me.GetImage(MeasurementID, TristimulusValue)
-    Dim row As DataRow = CType(MeasImageTable, DataTable).Rows(0)
+    Dim row As DataRow = Me.GetImage(MeasurementID, TristimulusValue).Rows(0)
     If Not Convert.IsDBNull(row("Image")) Then
       Me.SetTristimulusArray(TristimulusValue, CType(CInt(row("CompressionFormat")), CompressedFormat), CType(row("Image"), Byte()), CInt(row("NbrCols")), CInt(row("NbrRows")))
       Me.TrisScaleFactor = CSng(row("TrisScaleFactor"))
