@@ -1461,10 +1461,10 @@ Public Class RayEngine
     End Function 'GetInterpolatedIntensity(ByVal Inclination As Single, ByVal AzimuthX As Single, ByVal TrisType As TristimlusType) As Single
 
     ''' <summary>
-    ''' Returns one index and passes a second back through ClosetIndex, which is ByRef.
+    ''' Returns one index and passes a second back through ClosestIndex, which is ByRef.
     ''' </summary>
-    Private Function GetRandomView(ByVal ClosestIndexArray() As UShort, ByVal RayDirection As Vector, ByRef ClosetIndex As Integer) As Integer
-        ' One of the given views at random, the closer to RayDirection the likelier; ClosetIndex gets the closest.
+    Private Function GetRandomView(ByVal ClosestIndexArray() As UShort, ByVal RayDirection As Vector, ByRef ClosestIndex As Integer) As Integer
+        ' One of the given views at random, the closer to RayDirection the likelier; ClosestIndex gets the closest.
         Dim weights(ClosestIndexArray.Length - 1) As Double
         Dim total As Double = 0
         Dim best As Double = -2
@@ -1472,7 +1472,7 @@ Public Class RayEngine
         For i As Integer = 0 To ClosestIndexArray.Length - 1
             Dim direction As MeasurementDirection = mMeasurementList(ClosestIndexArray(i))
             Dim cosine As Double = Dot(target, UnitDirection(direction.InclinationAngleDeg, direction.AzimuthXAngleDeg)) / Math.Sqrt(Dot(target, target))
-            If cosine > best Then best = cosine : ClosetIndex = i
+            If cosine > best Then best = cosine : ClosestIndex = i
             weights(i) = 1 / (Math.Acos(Math.Max(-1, Math.Min(1, cosine))) + 0.001)
             total += weights(i)
         Next
@@ -1482,7 +1482,7 @@ Public Class RayEngine
             If r <= 0 Then Return i
         Next
         Return weights.Length - 1
-    End Function 'GetRandomView(ByVal ClosestIndexArray() As UShort, ByVal RayDirection As Vector, ByRef ClosetIndex As Integer)
+    End Function 'GetRandomView(ByVal ClosestIndexArray() As UShort, ByVal RayDirection As Vector, ByRef ClosestIndex As Integer)
 
     Private Sub CreateImportanceWeghtedArray(ByVal m As SIGMeasurement)
         ' The running sum of the view's image over its pixels (in memory order, column by column): a pixel is
