@@ -384,7 +384,7 @@ Public Class ROIEllipse
         If (mT Is Nothing) Then
 
             If mRegionDistanceScale = DistanceScaleType.Pixels Then
-                '#3661 - Correctly center elliptical ROIs with an Even size
+                ' Correctly center elliptical ROIs with an Even size
                 CCDLoc.X = CCDLoc.X - 0.5F
                 ' Together with the +1 in the size, the drawn box runs from half a pixel before
                 ' the first pixel to half a pixel past the last. Example: location 10 and width 4
