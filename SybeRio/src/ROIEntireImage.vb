@@ -52,9 +52,7 @@ Public Class ROIEntireImage
     ''' </summary>
     Public Overrides Property Center(ByVal m As MeasurementBase) As System.Drawing.PointF
         Get
-            Dim ptCenter As PointF
-            ptCenter = New PointF(CSng(m.NbrCols / 2), CSng(m.NbrRows / 2))
-            Return ptCenter
+            Return New PointF(CSng(m.NbrCols / 2), CSng(m.NbrRows / 2))
         End Get
         Set(ByVal value As System.Drawing.PointF)
             'Do nothing.
@@ -65,8 +63,7 @@ Public Class ROIEntireImage
         Get
             ' Width and height are NbrCols and NbrRows, as in GetMaxMinInRegion and
             ' GetStdDevInRegion.
-            Dim ret As System.Drawing.Rectangle = New System.Drawing.Rectangle(0, 0, m.NbrCols, m.NbrRows)
-            Return ret
+            Return New System.Drawing.Rectangle(0, 0, m.NbrCols, m.NbrRows)
         End Get
     End Property
 

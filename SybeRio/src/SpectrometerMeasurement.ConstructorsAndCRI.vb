@@ -455,8 +455,7 @@ Partial Public Class SpectrometerMeasurement
         ' Only the test-lit sample is chromatically adapted. The reference-lit sample is compared
         ' as computed, with RefSource as the white for DeltaE.
         Dim newCT As CIEColor = CTTest.ChromaticallyAdapt(RefSource, TestSource)
-		Dim delta As Single = newCT.DeltaE(CTRef, RefSource)
-		Return delta
+		Return newCT.DeltaE(CTRef, RefSource)
 	End Function
 
 	''' <summary>
