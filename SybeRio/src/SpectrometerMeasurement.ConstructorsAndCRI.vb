@@ -59,7 +59,7 @@ Partial Public Class SpectrometerMeasurement
 	''' </summary>
 	Public Function WavelengthStep() As Single
         If Me.NbrWavelengths <= 1 Then Return 0
-		Return CType((Me.mIrradiance(Me.mIrradiance.GetUpperBound(0)).X - Me.mIrradiance(0).X) / (Me.mIrradiance.GetUpperBound(0)), Single)
+		Return (Me.mIrradiance(Me.mIrradiance.GetUpperBound(0)).X - Me.mIrradiance(0).X) / (Me.mIrradiance.GetUpperBound(0))
 	End Function
 
 	''' <summary>
