@@ -481,6 +481,32 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' A filter's correction array holds, at each dot of the 16 by 20 grid, the reference dot's X
+    ''' and how far the filter's dot lies below it; a filter without dots has none.
+    ''' </summary>
+    <Fact>
+    Public Sub ColorShiftCorrectionArrayHoldsTheFiltersShift()
+        Dim green(15, 19) As PointF
+        Dim red(15, 19) As PointF
+        For column As Integer = 0 To 15
+            For row As Integer = 0 To 19
+                green(column, row) = New PointF(10 + 40 * column, 10 + 24 * row)
+                red(column, row) = New PointF(green(column, row).X + 3, green(column, row).Y + 1)
+            Next
+        Next
+        Dim correction As New ColorShiftCorrection
+        correction.DotPositions(0) = green
+        correction.DotPositions(1) = red
+
+        Dim shift(,) As PointF = correction(1)
+
+        Assert.Equal({15, 19}, {shift.GetUpperBound(0), shift.GetUpperBound(1)})
+        Assert.Equal(New PointF(10, 1), shift(0, 0))
+        Assert.Equal(New PointF(610, 1), shift(15, 19))
+        Assert.Null(correction(2))
+    End Sub
+
+    ''' <summary>
     ''' The color shift correction measures the frames through the green, red and blue filters
     ''' when it is left and saves the correction, with its 16 by 20 dots.
     ''' </summary>

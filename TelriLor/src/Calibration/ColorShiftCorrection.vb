@@ -259,17 +259,22 @@ Namespace Calibration
 
         Private Function GenerateDistortionArray(ByVal FilterNbr As Integer) As PointF(,)
 
-            If Not CheckDots(mDotPositions(mReferenceFilter), mDotPositions(0)) Then Return mCorrectionArray(FilterNbr)
+            If Not CheckDots(mDotPositions(mReferenceFilter), mDotPositions(FilterNbr)) Then Return mCorrectionArray(FilterNbr)
 
             Dim i As Integer
             Dim Yarray As PointF()()
             Dim ref_index As Integer
 
-            ReDim Yarray(0 To 15)
+            ReDim Yarray(0 To mDotPositions(mReferenceFilter).GetUpperBound(1))
             ref_index = mReferenceFilter
+            ' Indexed (column, row) as the dots: the dot's X and the filter's shift along Y there.
+            ReDim mCorrectionArray(FilterNbr)(mDotPositions(ref_index).GetUpperBound(0), Yarray.Length - 1)
 
-            For i = 0 To 15
-                Yarray(0) = GetYCrvMeas(DotPositions(ref_index), DotPositions(ref_index), i)
+            For i = 0 To Yarray.Length - 1
+                Yarray(i) = GetYCrvMeas(DotPositions(ref_index), DotPositions(FilterNbr), i)
+                For j As Integer = 0 To Yarray(i).Length - 1
+                    mCorrectionArray(FilterNbr)(j, i) = Yarray(i)(j)
+                Next
             Next
             Return mCorrectionArray(FilterNbr)
 
@@ -277,7 +282,7 @@ Namespace Calibration
 
         Private Function CheckDots(ByVal Dots1 As PointF(,), ByVal Dots2 As PointF(,)) As Boolean
 
-            Return True
+            Return Dots1 IsNot Nothing AndAlso Dots2 IsNot Nothing
 
         End Function
 
