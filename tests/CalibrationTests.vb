@@ -450,6 +450,26 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' Dots found and not extrapolated, at a short exposure, keep their own positions as the
+    ''' undistorted ones (only the dot itself lies within its circle): no dot shows a shift.
+    ''' </summary>
+    <Fact>
+    Public Sub LensDistortionDotsNotExtrapolatedKeepTheirPositions()
+        Dim coefficients(,) As LensDistortion.LensDistortionManager.DistortionCoefficients = Nothing
+        WhenShown(Of LensDistortion.LensDistortionCalibrationForm)(Sub(form)
+                                                                      form.GetType.GetField("riImagesF", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, New SybeRio.RiImageF() {DotGrid(4, 3)})
+                                                                      form.GetType.GetField("FirstFilter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, 0)
+                                                                      Click(form, "DotsAnalyzeButton")
+                                                                      coefficients = CType(form.GetType.GetField("mDistCoefs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), LensDistortion.LensDistortionManager.DistortionCoefficients(,))
+                                                                  End Sub)
+        Calibrations.ShowLensDistortionCalibrationForm(New MeasurementSetup)
+
+        Assert.True(coefficients IsNot Nothing, String.Join(" | ", mMessages))
+        Assert.Equal({3, 2}, {coefficients.GetUpperBound(0), coefficients.GetUpperBound(1)})
+        Assert.All(coefficients.Cast(Of LensDistortion.LensDistortionManager.DistortionCoefficients)(), Sub(dot) Assert.Equal({0.0, 0.0}, {dot.x09, dot.y09}))
+    End Sub
+
+    ''' <summary>
     ''' A measurement of a setup naming a color shift correction has it applied: where the red
     ''' filter's dots lie 3 pixels right of and 1 below the green (reference) filter's, each pixel
     ''' of the red image is the one 3 right and 1 below it in the image taken without the

@@ -286,8 +286,8 @@ Partial Class LensDistortionCalibrationForm
                             For m As Integer = 0 To mNumberDots.X - 1
                                 For n As Integer = 0 To mNumberDots.Y - 1
 
-                                    Dim Xprime As Single = kDelta * (0.5 * ((riImageFObj.NbrCols + 1) - (mNumberDots.X * 2))) / 2 + l * 2 'creates the ellipse to add up
-                                    Dim Yprime As Single = kDelta * (0.5 * ((riImageFObj.NbrRows + 1) - (mNumberDots.Y * 2))) / 2 + k * 2
+                                    Dim Xprime As Single = kDelta * ((0.5 * ((riImageFObj.NbrCols + 1) - (mNumberDots.X * 2))) / 2 + l * 2) 'creates the ellipse to add up
+                                    Dim Yprime As Single = kDelta * ((0.5 * ((riImageFObj.NbrRows + 1) - (mNumberDots.Y * 2))) / 2 + k * 2)
 
                                     ' Both axes divide by the same radiiSquared, so this is a
                                     ' circle test. A grid point counts when its squared distance
@@ -300,12 +300,14 @@ Partial Class LensDistortionCalibrationForm
 
                                     End If
 
-                                    ' l advances once per (m, n) pair and is reset only at the
-                                    ' start of each dot. For a 10 by 8 grid it runs from 0 to 79
-                                    ' within one dot.
-                                    l = l + 1
+                                    ' k follows n and l follows m, so (l, k) is the grid point
+                                    ' (m, n); both are back at 0 for the next dot.
+                                    k = k + 1
 
                                 Next
+
+                                k = 0
+                                l = l + 1
 
                             Next
 
