@@ -3,8 +3,8 @@ Imports System.IO
 Imports SybeRio
 
 ''' <summary>
-''' SybeRio's data layer on databases made from the shipped schemas (Databases/*.sql beside SybeRio.dll), through
-''' SQL Server Compact's replacement over SQLite.
+''' SybeRio's data layer on databases made from the shipped schemas (Databases/*.sql beside SybeRio.dll), and a
+''' TelriLor table adapter on the shipped calibration database, through SQL Server Compact's replacement over SQLite.
 ''' </summary>
 Public Class DataTests
 
@@ -106,6 +106,24 @@ Public Class DataTests
         Assert.Equal(0.3F, readCriteria.Minimum)
         Assert.Equal(0.32F, readCriteria.Maximum)
         Assert.Empty(read.POIs(1).EvaluationTypes)
+    End Sub
+
+    ''' <summary>
+    ''' TelriLor's multi-area colour calibration points, inserted into the shipped calibration database: point 3 of
+    ''' calibration 7 at (1.5, 2.25), calibrated by calibration 12, serial number 4, reads back in its columns.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaColorCalPointIsInsertedInItsColumns()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Dim inserted As New Date(2024, 5, 6, 7, 8, 9)
+        Using points As New TelriLor.PMSystem_MasterDataSetTableAdapters.MultiAreaColorCalPointsTableAdapter
+            points.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            Assert.Equal(1, points.Insert(3, 7, 1.5, 2.25, 12, inserted, 4))
+            Dim row As Data.DataRow = points.GetDataByColorCalID(7).Rows.Cast(Of Data.DataRow).Single
+            Assert.Equal({3.0, 7.0, 1.5, 2.25, 12.0, 4.0}, {"MultiAreaPointID", "ColorCalibrationID", "X", "Y", "Value", "SerNo"}.Select(Function(column) Convert.ToDouble(row(column))))
+            Assert.Equal(inserted, CDate(row("InsertDate")))
+        End Using
     End Sub
 
     <Fact>
