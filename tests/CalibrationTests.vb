@@ -428,6 +428,23 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' ND filters changed while the luminance scaling dialog is open are set back to the ones the
+    ''' setup had when it opened, once it closes.
+    ''' </summary>
+    <Fact>
+    Public Sub LuminanceScalingPutsBackTheNDFiltersItOpenedWith()
+        Dim setup As New MeasurementSetup
+        setup.NDPosition(1) = True
+        WhenShown(Of LuminanceScalingForm)(Sub(form)
+                                                setup.NDPosition(1) = False
+                                                setup.NDPosition(3) = True
+                                            End Sub, DialogResult.OK)
+
+        Calibrations.ShowLuminanceScalingDialog(setup)
+        Assert.Equal({False, True, False, False}, Enumerable.Range(0, 4).Select(Function(i) setup.NDPosition(i)).ToArray)
+    End Sub
+
+    ''' <summary>
     ''' The lens distortion form finds the dots of a dot grid image, and saves their distortion
     ''' coefficients as a listed calibration.
     ''' </summary>

@@ -51,7 +51,9 @@ Class LuminanceScalingForm
         Dim ColorCalibration As ColorCalibration = Nothing
 
         'Set the filter positions back to when we first started. 
-        SetPreviousNDFilters()
+        For i = 0 To Configuration.MAXNDFILTERS - 1
+            mMeasurementSetup.NDPosition(i) = OriginalNDFilterList(i)
+        Next
 
         ' If nothing is selected, SelectedItem is Nothing and the setup ends up with no color
         ' calibration.
