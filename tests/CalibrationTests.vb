@@ -412,6 +412,20 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' A point counts as inside a rectangular point of interest of the multi-area calibration's
+    ''' measurement only within its bounds: from 10 to 30 across and down.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaCalibrationFindsAPointOnlyInsideItsRectangle()
+        Dim m As New SybeRio.Measurement(Nothing, New Short(49, 49) {}, Nothing, 1)
+        m.POIs.Add(New SybeRio.PointOfInterest With {.GeometryType = SybeRio.GeometryTypeConstants.RectGeometry, .GeometryArgument1 = 10, .GeometryArgument2 = 20})
+        Using form As New MultiAreaColorCalibrationForm(m)
+            Dim inside As Reflection.MethodInfo = GetType(MultiAreaColorCalibrationForm).GetMethod("IsPointInsideofPOI", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Equal({0, -1, -1}, {New Point(20, 20), New Point(5, 5), New Point(40, 20)}.Select(Function(p) CInt(inside.Invoke(form, {p, m}))).ToArray)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The luminance scaling offers the database's color calibrations; the one chosen is the
     ''' setup's color calibration once the dialog closes.
     ''' </summary>

@@ -129,8 +129,8 @@ Class MultiAreaColorCalibrationForm
 
         If POI.GeometryType = SybeRio.GeometryTypeConstants.RectGeometry Then
 
-            If CCDLocation.X >= POI.GeometryArgument1 Or CCDLocation.X <= POI.GeometryArgument1 + POI.GeometryArgument2 Then
-                If CCDLocation.Y <= POI.GeometryArgument1 Or CCDLocation.Y <= POI.GeometryArgument1 + POI.GeometryArgument2 Then
+            If CCDLocation.X >= POI.GeometryArgument1 And CCDLocation.X <= POI.GeometryArgument1 + POI.GeometryArgument2 Then
+                If CCDLocation.Y >= POI.GeometryArgument1 And CCDLocation.Y <= POI.GeometryArgument1 + POI.GeometryArgument2 Then
                     'We Found it Return the Index i
                     Return I
                 End If
@@ -141,8 +141,8 @@ Class MultiAreaColorCalibrationForm
             Dim LPTemp As New Point
             LPTemp = RC.LocationPointType(POI.LocationType, m1, Instruments.MoveAxisHorizontal, Instruments.MoveAxisVertical, Instruments.CurrentCameraAxisAtOrigin, Instruments.Calibrations)
 
-            If CCDLocation.X >= LPTemp.X Or CCDLocation.X <= LPTemp.X + POI.GeometryArgument2 Then
-                If CCDLocation.Y <= LPTemp.Y Or CCDLocation.Y <= LPTemp.Y + POI.GeometryArgument1 Then
+            If CCDLocation.X >= LPTemp.X And CCDLocation.X <= LPTemp.X + POI.GeometryArgument2 Then
+                If CCDLocation.Y >= LPTemp.Y And CCDLocation.Y <= LPTemp.Y + POI.GeometryArgument1 Then
                     'We Found it Return the Index i
                     Return I
                 End If
