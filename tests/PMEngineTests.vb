@@ -423,6 +423,24 @@ Public Class PMEngineTests
         Assert.Throws(Of InvalidOperationException)(Function() mEngine.ReadMeasurementfromDatabase(1))
     End Sub
 
+    ''' <summary>
+    ''' While an old database is converted, its conversion form's bar shows the share of the file
+    ''' written since the conversion started: grown from 100 to 400 bytes, 75 percent.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseConversionBarFollowsTheDatabasesGrowth()
+        Dim database As String = Path.Combine(mFolder, "Old.mdb")
+        File.WriteAllBytes(database, New Byte(99) {})
+        Using form As New MeasurementDBConversionForm With {.Database = database}
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(MeasurementDBConversionForm).GetMethod("SetupFileSystemWatcher", flags).Invoke(form, Nothing)
+            form.DatabaseSizeWatcher.EnableRaisingEvents = False
+            File.WriteAllBytes(database, New Byte(399) {})
+            GetType(MeasurementDBConversionForm).GetMethod("FileSizeChangedHandler", flags).Invoke(form, {form.DatabaseSizeWatcher, New FileSystemEventArgs(WatcherChangeTypes.Changed, mFolder, "Old.mdb")})
+            Assert.Equal(75, form.ProgressBar1.Value)
+        End Using
+    End Sub
+
 #End Region
 
 #Region "Spectrometer"

@@ -78,6 +78,8 @@ Friend Class MeasurementDBConversionForm
         DatabaseSizeWatcher.Path = databaseDir
         ' Filter is the bare file name, so only this one file raises events.
         DatabaseSizeWatcher.Filter = databaseFileName
+        ' The size when the conversion starts is the baseline the growth is measured from.
+        If File.Exists(Database) Then mFileSize = New FileInfo(Database).Length
 
         'Watch for changes in LastWrite times, and 
         ' renaming of files or folders. 
@@ -114,8 +116,9 @@ Friend Class MeasurementDBConversionForm
                 fileSize = New FileInfo(e.FullPath).Length
                 ' Only growth moves the bar; an unchanged or shrinking file leaves it as it is.
                 If (mFileSize < fileSize) Then
-                    ' Double result rounded to Integer, banker's style: 250 / 100 = 2.5 gives 2.
-                    percentage = fileSize / mFileSize
+                    ' The share of the file written since the start, in percent: a file grown from
+                    ' 100 to 400 bytes gives 75.
+                    percentage = 100 * (fileSize - mFileSize) / fileSize
                     UpdateProgressBar(percentage)
                 End If
             End If
