@@ -129,6 +129,23 @@ Public Class SybeRio002Tests
         Options.Close()
     End Sub
 
+    ' A 35 mm socket at (-10 mm, 5 mm), shown in millimetres and edited to 40 mm at (-12 mm, 5 mm),
+    ' comes back in metres.
+    <Fact>
+    Public Sub EditZhagaDialogReturnsTheEditedDiameterAndLocation()
+        Dim Dialog As New EditZhagaDialog(0.035F, New PointF(-0.01F, 0.005F), Nothing, DistanceUnitType.Millimeters)
+        Dialog.Show()
+        Assert.Equal(35.0, Dialog.ZhagaDiameterRiDouble.Value, 2)
+        Assert.Equal(-10.0, Dialog.ZhagaXLocationRiDouble.Value, 2)
+        Dialog.ZhagaDiameterRiDouble.Value = 40
+        Dialog.ZhagaXLocationRiDouble.Value = -12
+        Dialog.OK_Button.PerformClick()
+        Assert.Equal(DialogResult.OK, Dialog.DialogResult)
+        Assert.Equal(0.04, CDbl(Dialog.ZhagaDiameter), 5)
+        Assert.Equal(-0.012, CDbl(Dialog.ZhagaLocation.X), 5)
+        Assert.Equal(0.005, CDbl(Dialog.ZhagaLocation.Y), 5)
+    End Sub
+
     ' A lit rectangle over columns 50 to 149 and rows 40 to 109 of a dark 200 x 150 image has
     ' its corners at (50, 40), (149, 40), (149, 109) and (50, 109); clipped outside, the
     ' registered measurement is cut to that box.

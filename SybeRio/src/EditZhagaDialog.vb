@@ -33,10 +33,19 @@ Public Class EditZhagaDialog
         mLocation = Loc
         mMeas = meas
         mPOIDistUnit = POIDistUnit
+        ' The boxes show the values in the POI's distance unit; locations may lie on either side.
+        ZhagaXLocationRiDouble.Minimum = Double.MinValue
+        ZhagaYLocationRiDouble.Minimum = Double.MinValue
+        ZhagaDiameterRiDouble.Value = Diam * UOM.GetDistanceConversionFactor(POIDistUnit)
+        ZhagaXLocationRiDouble.Value = Loc.X * UOM.GetDistanceConversionFactor(POIDistUnit)
+        ZhagaYLocationRiDouble.Value = Loc.Y * UOM.GetDistanceConversionFactor(POIDistUnit)
     End Sub
 
-    'Handles OK-Button clicking by closing the form and returning TRUE
+    'Handles OK-Button clicking by reading back the edited values, closing the form and returning TRUE
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Dim Factor As Single = UOM.GetDistanceConversionFactor(mPOIDistUnit)
+        mDiameter = CSng(ZhagaDiameterRiDouble.Value / Factor)
+        mLocation = New PointF(CSng(ZhagaXLocationRiDouble.Value / Factor), CSng(ZhagaYLocationRiDouble.Value / Factor))
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
