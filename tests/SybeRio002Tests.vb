@@ -63,6 +63,19 @@ Public Class SybeRio002Tests
         f.Close()
     End Sub
 
+    ' Negative values switched off read back as off, as the box shows them; checked in the box,
+    ' they read back as on.
+    <Fact>
+    Public Sub SpectrometerGraphKeepsNegativeValuesOff()
+        Using g As New SpectrometerGraph
+            g.DisplayNegative = False
+            Assert.False(g.DisplayNegative)
+            Assert.False(g.DisplayNegativeCheckBox.Checked)
+            g.DisplayNegativeCheckBox.Checked = True
+            Assert.True(g.DisplayNegative)
+        End Using
+    End Sub
+
     ' Five levels generated over a luminance range of 200 to 1000 are 200, 400, 600, 800, 1000;
     ' saved under a name, they are read back from the user definitions in ascending order.
     <Fact>

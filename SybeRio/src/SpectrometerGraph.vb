@@ -310,18 +310,8 @@ Public Class SpectrometerGraph
 
     Public Property DisplayNegative() As Boolean
         Get
-            ' Comparing a Boolean with Nothing tests for False. Whenever the field is False it is
-            ' set to True here, so this getter only returns True.
-            If mDisplayNegative = Nothing Then
-                mDisplayNegative = True
-                Return True
-
-
-            Else
-                Return mDisplayNegative
-
-            End If
-
+            ' The box, which the user may also check, holds what the graph shows.
+            Return DisplayNegativeCheckBox.Checked
         End Get
 
         Set(ByVal Value As Boolean)
