@@ -335,6 +335,33 @@ Public Class SybeRioViewsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The histogram of the filter images offers a box for each image of the measurement it shows:
+    ''' after one with only the Y filter image (position 2), one with the X filter image too
+    ''' (position 1) offers the X filter.
+    ''' </summary>
+    <Fact>
+    Public Sub ImageHistogramOffersTheImagesOfEachMeasurementItShows()
+        Dim v(3, 3) As Short
+        For i As Integer = 0 To 15
+            v(i Mod 4, i \ 4) = CShort(10 * i)
+        Next
+        Using form As New Form With {.Size = New Size(900, 600)}
+            Dim histogram As New ImageHistogramCtl With {.Dock = DockStyle.Fill}
+            form.Controls.Add(histogram)
+            form.Show()
+            Dim first As New Measurement(v, v, v, 1)
+            first.ImageStats(2) = New RiImageStats(v)
+            histogram.Measurement = first
+            Assert.False(histogram.image1RiCheckBox.Visible)
+            Dim second As New Measurement(v, v, v, 1)
+            second.ImageStats(1) = New RiImageStats(v)
+            second.ImageStats(2) = New RiImageStats(v)
+            histogram.Measurement = second
+            Assert.True(histogram.image1RiCheckBox.Visible)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub IsoPlotKeepsItsCrosshairsAndGridSettings()
         Dim settings As DBSettings = SettingsCopy()

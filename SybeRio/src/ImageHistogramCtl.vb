@@ -97,6 +97,8 @@ Public Class ImageHistogramCtl
                 Else
                     CheckBox.Text = FilterPosition(i)
                 End If
+                CheckBox.Visible = True
+                Item.Visible = True
             Else
                 CheckBox.Visible = False
                 Item.Visible = False
