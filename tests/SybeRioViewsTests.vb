@@ -362,6 +362,32 @@ Public Class SybeRioViewsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A measurement with only the Y filter image (position 2) after one with the X and Y filter
+    ''' images is drawn from its Y filter image alone: the X filter is no longer chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub ImageHistogramDropsTheImagesANewMeasurementLacks()
+        Dim v(3, 3) As Short
+        For i As Integer = 0 To 15
+            v(i Mod 4, i \ 4) = CShort(10 * i)
+        Next
+        Using form As New Form With {.Size = New Size(900, 600)}
+            Dim histogram As New ImageHistogramCtl With {.Dock = DockStyle.Fill}
+            form.Controls.Add(histogram)
+            form.Show()
+            Dim first As New Measurement(v, v, v, 1)
+            first.ImageStats(1) = New RiImageStats(v)
+            first.ImageStats(2) = New RiImageStats(v)
+            histogram.Measurement = first
+            Dim second As New Measurement(v, v, v, 1)
+            second.ImageStats(2) = New RiImageStats(v)
+            histogram.Measurement = second
+            Assert.False(histogram.image1RiCheckBox.Checked)
+            Assert.True(histogram.image2RiCheckBox.Checked)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub IsoPlotKeepsItsCrosshairsAndGridSettings()
         Dim settings As DBSettings = SettingsCopy()

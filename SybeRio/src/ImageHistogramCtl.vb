@@ -47,10 +47,11 @@ Public Class ImageHistogramCtl
         Set(value As MeasurementBase)
             If (Not value Is Nothing) Then
                 mMeasurement = value
+                ' While mInitialized is False the image boxes' CheckChanged and the bin count's
+                ' ValueChanged do not redraw; the single GenerateGraph call below then builds the
+                ' chart once.
+                mInitialized = False
                 Me.SetupFilterRiCheckBox()
-                ' On the first assignment this runs while mInitialized is still False, so its
-                ' ValueChanged does not redraw; the single GenerateGraph call below then builds
-                ' the chart once.
                 NbrBinsNumericUpDown.Value = 100
                 mInitialized = True
                 GenerateGraph()
@@ -100,6 +101,7 @@ Public Class ImageHistogramCtl
                 CheckBox.Visible = True
                 Item.Visible = True
             Else
+                CheckBox.Checked = False
                 CheckBox.Visible = False
                 Item.Visible = False
             End If
