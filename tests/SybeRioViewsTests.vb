@@ -293,6 +293,26 @@ Public Class SybeRioViewsTests
     End Sub
 
     ''' <summary>
+    ''' The spectral graph's export as tab delimited text (the third type offered) writes a title
+    ''' line, then the wavelength and value of each point, a tab between them.
+    ''' </summary>
+    <Fact>
+    Public Sub SpectralGraphExportsItsSpectrumAsTabDelimitedText()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "Spectrum_" & Guid.NewGuid().ToString("N") & ".txt")
+        Using form As New Form, graph As New SpectrometerGraph With {.Dock = DockStyle.Fill}
+            form.Controls.Add(graph)
+            form.Show()
+            graph.Measurement = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.WhiteLED)
+            DirectCast(graph.GetType().GetProperty("SaveFileDialog1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(graph), SaveFileDialog).FilterIndex = 3
+            AnswerFileDialog(file)
+            Item(graph, "ToolStripMenuItem1").PerformClick()
+        End Using
+        Dim lines() As String = IO.File.ReadAllLines(file)
+        Assert.Equal("Wavelength (nm)" & ControlChars.Tab & "Intensity", lines(0))
+        Assert.Equal(2, lines(1).Split(ControlChars.Tab).Length)
+    End Sub
+
+    ''' <summary>
     ''' Export > Text File writes the bins of the histogram: the titles, the series' label, then a
     ''' bin start and its percent a line, the percents adding up to 100.
     ''' </summary>

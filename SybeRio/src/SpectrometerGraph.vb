@@ -489,11 +489,11 @@ Public Class SpectrometerGraph
 
 #Region " Spectra Export Methods "
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
-        ' FilterIndex is 1-based and is passed straight as ExportType. The filter order (csv, xml,
-        ' txt, xls = 1 to 4) must match that enum's numbering.
+        ' FilterIndex is 1-based and picks the ExportType of its filter (csv, xml, txt, xls = 1 to
+        ' 4): Excel, Text, Text, Excel.
         SaveFileDialog1.Filter = "Comma Separated Format (*.csv)|*.csv|Extensible Markup Language (*.xml)|*.xml|Tab Delimited Format (*.txt)|*.txt|Microsoft Excel Format (*.xls)|*.xls"
         SaveFileDialog1.ShowDialog(Me)
-        ExportData(SaveFileDialog1.FilterIndex, SaveFileDialog1.FileName)
+        ExportData({ExportType.Excel, ExportType.Text, ExportType.Text, ExportType.Excel}(SaveFileDialog1.FilterIndex - 1), SaveFileDialog1.FileName)
     End Sub
 
     ''' <summary>
