@@ -294,7 +294,8 @@ Public Class SybeRioViewsTests
 
     ''' <summary>
     ''' The spectral graph's export as tab delimited text (the third type offered) writes a title
-    ''' line, then the wavelength and value of each point, a tab between them.
+    ''' line, then the wavelength and value of each point, a tab between them; cancelled, it writes
+    ''' nothing.
     ''' </summary>
     <Fact>
     Public Sub SpectralGraphExportsItsSpectrumAsTabDelimitedText()
@@ -306,10 +307,21 @@ Public Class SybeRioViewsTests
             DirectCast(graph.GetType().GetProperty("SaveFileDialog1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(graph), SaveFileDialog).FilterIndex = 3
             AnswerFileDialog(file)
             Item(graph, "ToolStripMenuItem1").PerformClick()
+            Dim lines() As String = IO.File.ReadAllLines(file)
+            Assert.Equal("Wavelength (nm)" & ControlChars.Tab & "Intensity", lines(0))
+            Assert.Equal(2, lines(1).Split(ControlChars.Tab).Length)
+            ' Exporting again and cancelling the dialog leaves the file alone.
+            IO.File.WriteAllText(file, "kept")
+            Dim timer As New Timer With {.Interval = 200, .Enabled = True}
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.GetType().FullName.Contains("CommonDialog"))
+                                       If dialog Is Nothing Then Return
+                                       timer.Stop()
+                                       AllControls(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Cancel").PerformClick()
+                                   End Sub
+            Item(graph, "ToolStripMenuItem1").PerformClick()
+            Assert.Equal("kept", IO.File.ReadAllText(file))
         End Using
-        Dim lines() As String = IO.File.ReadAllLines(file)
-        Assert.Equal("Wavelength (nm)" & ControlChars.Tab & "Intensity", lines(0))
-        Assert.Equal(2, lines(1).Split(ControlChars.Tab).Length)
     End Sub
 
     ''' <summary>

@@ -492,7 +492,7 @@ Public Class SpectrometerGraph
         ' FilterIndex is 1-based and picks the ExportType of its filter (csv, xml, txt, xls = 1 to
         ' 4): Excel, Text, Text, Excel.
         SaveFileDialog1.Filter = "Comma Separated Format (*.csv)|*.csv|Extensible Markup Language (*.xml)|*.xml|Tab Delimited Format (*.txt)|*.txt|Microsoft Excel Format (*.xls)|*.xls"
-        SaveFileDialog1.ShowDialog(Me)
+        If SaveFileDialog1.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         ExportData({ExportType.Excel, ExportType.Text, ExportType.Text, ExportType.Excel}(SaveFileDialog1.FilterIndex - 1), SaveFileDialog1.FileName)
     End Sub
 
