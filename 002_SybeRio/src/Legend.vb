@@ -99,6 +99,7 @@ Friend Class Legend
     Private Sub PerformIsoIlluminanceAnalysis(ByVal m As SybeRio.MeasurementF, ByVal LegendItem As LegendItem)
         ' Averages are assigned, so each call replaces them. Flux and area below are summed across
         ' calls and across every piece of a split measurement.
+        If m.PhotometricTerm = PhotometricTermType.Intensity Then Exit Sub
         LegendItem.AvgValueBetween = m.AverageValueWithin(LegendItem.LowerValue, LegendItem.UpperValue)
         LegendItem.AvgValueAboveLowerValue = m.AverageValueWithin(LegendItem.LowerValue)
 
@@ -109,8 +110,9 @@ Friend Class Legend
         LegendItem.AreaAboveLowerValue += m.PixelsWithin(LegendItem.LowerValue, Nothing)
     End Sub
     Private Sub PerformIsoIntensityAnalysis(ByVal m As SybeRio.MeasurementF, ByVal LegendItem As SybeRio.LegendItem)
-        ' In every branch the intensity pass is called after the illuminance pass, so the
-        ' illuminance figures are taken before DerivePixelIntensities runs on m.
+        ' Only an intensity measurement takes this pass and the illuminance pass skips it, so an
+        ' item's figures are never overwritten or summed with those of the other kind.
+        If m.PhotometricTerm <> PhotometricTermType.Intensity Then Exit Sub
         m.DerivePixelIntensities()
         LegendItem.AvgValueBetween = m.AverageValueWithin(LegendItem.LowerValue, LegendItem.UpperValue)
         LegendItem.AvgValueAboveLowerValue = m.AverageValueWithin(LegendItem.LowerValue, Nothing)
