@@ -441,11 +441,12 @@ Public Class RiImage
         'Because compression factors can vary surprisingly, the image array must be sized exactly
         ReDim ImageArray(NbrCols - 1, NbrRows - 1)
         CompressedSize = CompressedBytes.Length
+        ExpectedSize = NbrCols * NbrRows * 2
 
         'If the RiR or RiD files were saved with the exact lossless format, then it was in error.
         'This is done because the old exact lossless format couldn't store negative values.
         If Format = CompressedFormat.ExactLossless Then
-            If CompressedSize <> CompressedBytes.Length * 2 Then
+            If CompressedSize <> ExpectedSize Then
                 Format = CompressedFormat.LosslessIndexed
             End If
         End If
