@@ -68,6 +68,18 @@ Public Class SybeRioCSTests
         Assert.Equal(55.0F, Image.GetBlockSum(11, 1, 5, 1), 4)
     End Sub
 
+    <Fact>
+    Public Sub SumOfTwoImagesAddsThePixelsAtTheSamePlace()
+        ' b loses its first column to a crop, so its column 0 lies where a has 1: the sum there is
+        ' 1 + 20, and at a's column 0, which b no longer covers, a's 0 alone.
+        Dim a As New RiImage(New Short(,) {{0}, {1}, {2}, {3}})
+        Dim b As New RiImage(New Short(,) {{10}, {20}, {30}, {40}})
+        b.Crop(New Rectangle(1, 0, 3, 1))
+        Dim sum As RiImage = a + b
+        Assert.Equal(21.0F, sum.GetPixel(1, 0) * sum.LuminanceScaleFactor, 2)
+        Assert.Equal(0.0F, sum.GetPixel(0, 0) * sum.LuminanceScaleFactor, 2)
+    End Sub
+
 #End Region
 
 #Region " Median "

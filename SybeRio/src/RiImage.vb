@@ -713,13 +713,12 @@ Public Class RiImage
 #Region "Overloaded Operators"
 
 	''' <summary>
-	''' The result keeps Image1's metadata and scale source; neither operand is changed. The
-	''' offset here is Image2 minus Image1, the reverse of the other operators.
+	''' The result keeps Image1's metadata and scale source; neither operand is changed.
 	''' </summary>
 	Public Shared Operator +(ByVal Image1 As RiImage, ByVal Image2 As RiImage) As RiImage
 		Dim resultImage As RiImage = Image1.Clone()
-		Dim offsetX As Integer = Image2.Offset.X - Image1.Offset.X
-		Dim offsetY As Integer = Image2.Offset.Y - Image1.Offset.Y
+		Dim offsetX As Integer = Image1.Offset.X - Image2.Offset.X
+		Dim offsetY As Integer = Image1.Offset.Y - Image2.Offset.Y
 		Dim resultArray(,) As Single = ArrayAddShort(Image1.mImageArray, Image1.mLuminanceScaleFactor, Image2.mImageArray, Image2.mLuminanceScaleFactor, offsetX, offsetY)
 		resultImage.mImageArray = NormalizeArray(resultArray, resultImage.mLuminanceScaleFactor)
 		Return resultImage
