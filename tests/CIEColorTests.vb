@@ -61,6 +61,16 @@ Public Class CIEColorTests
     End Sub
 
     <Fact>
+    Public Sub TransformingASpectrumLeavesTheTargetColourAsGiven()
+        Dim Lamp As New SpectrometerMeasurement(PlanckSpectrum(2856), 380, 780)
+        Dim Target As CIEColor = D65()
+        Lamp.TransformSPD(Target, SpectrometerMeasurement.SourceTypeEnum.Unknown, 0.001F, 3)
+        Assert.Equal(95.047F, Target.X)
+        Assert.Equal(100.0F, Target.Y)
+        Assert.Equal(108.883F, Target.Z)
+    End Sub
+
+    <Fact>
     Public Sub D65HasItsPublishedChromaticities()
         Dim White As CIEColor = D65()
         Assert.Equal(0.3127, White.Cx, 0.0001)

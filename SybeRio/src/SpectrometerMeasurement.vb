@@ -142,8 +142,8 @@ Partial Public Class SpectrometerMeasurement
 
 	''' <summary>
 	''' Reshapes a copy of this spectrum until its colour point lies within MaxDUV of TargetColor,
-	''' or MaxIterations is reached. The target keeps only its chromaticity; its luminance is
-	''' replaced by this measurement's Lv.
+	''' or MaxIterations is reached. Only the target's chromaticity counts: a copy of it takes this
+	''' measurement's Lv, and TargetColor itself is left as it was.
 	''' </summary>
 	Public Function TransformSPD(ByVal TargetColor As CIEColor, ByVal SourceType As SourceTypeEnum, _
 																		ByVal MaxDUV As Single, ByVal MaxIterations As Integer) As SpectrometerMeasurement
@@ -158,10 +158,9 @@ Partial Public Class SpectrometerMeasurement
 		'Normalize cutoff
 		'#################################################################################
 		Dim NormalizedTarget As CIEColor
-		NormalizedTarget = TargetColor
-		' CIEColor is a reference type (the CIEColor property tests it with Is Nothing), so
-		' NormalizedTarget is the caller's object, and SetLxy also changes the TargetColor that
-		' was passed in.
+		' CIEColor is a reference type, so the target is worked on as a copy: SetLxy here and the
+		' scaling in each pass leave the TargetColor that was passed in as it was.
+		NormalizedTarget = TargetColor.Clone
 		NormalizedTarget.SetLxy(Me.CIEColor.Lv, TargetColor.Cx, TargetColor.Cy)
 
 		' Takes the last point at or below 700 nm with positive irradiance as the upper cutoff. If
