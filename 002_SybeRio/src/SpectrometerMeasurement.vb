@@ -1301,7 +1301,8 @@ Public Class SpectrometerMeasurement
     End Sub
 
     ''' <summary>
-    ''' Below 1997 K the source is built from PlanckVariableT, and otherwise from CIEF6.
+    ''' Below 1997 K the source is a plain measurement, as the PlanckVariableT generator itself asks
+    ''' for a reference spectrum (at its blank colour's 0 K), and otherwise CIEF6.
     ''' InterpolateSPD receives NbrWavelengths as its step size.
     ''' </summary>
     Private Function GenerateReferenceSPD(ByVal BlackBodyTemp As Single, ByVal WaveLengthBeg As Single, ByVal WaveLengthEnd As Single, ByVal NbrWavelengths As Integer, ByRef SPDColor As CIEColor) As PointF()
@@ -1313,7 +1314,7 @@ Public Class SpectrometerMeasurement
 
         If BlackBodyTemp < 1997 Then
 
-            SPD = New SpectrometerMeasurement(SpectrometerMeasurement.LightSourceEnum.PlanckVariableT)
+            SPD = New SpectrometerMeasurement
 
 
         Else
