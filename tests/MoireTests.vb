@@ -95,6 +95,33 @@ Public Class MoireTests
     End Sub
 
     ''' <summary>
+    ''' A magnitude of 2 at the phases 0.3, 2.5, -2.5 and -0.3 gives 2·cos and 2·sin of each, in
+    ''' all four quadrants; the random phases that fill masked frequencies take negative real and
+    ''' imaginary parts too.
+    ''' </summary>
+    <Fact>
+    Public Sub ComplexValuesFromMagnitudeAndPhaseKeepTheQuadrantOfThePhase()
+        Dim mcf As New MeasurementComplexF(Nothing, New Fourier.ComplexF(3) {}, Nothing, 2, 2)
+        Dim Magnitude(,) As Single = {{2, 2}, {2, 2}}, Phase(,) As Single = {{0.3F, -2.5F}, {2.5F, -0.3F}}
+        mcf.SetMagnitudeAndPhase(Magnitude, Phase, MeasurementBase.TristimlusType.TrisY)
+        Dim Data() As Fourier.ComplexF = mcf.GetData(MeasurementBase.TristimlusType.TrisY)
+        Dim Phases() As Single = {0.3F, 2.5F, -2.5F, -0.3F}
+        For i As Integer = 0 To 3
+            Assert.Equal(2 * Math.Cos(Phases(i)), Data(i).Re, 4)
+            Assert.Equal(2 * Math.Sin(Phases(i)), Data(i).Im, 4)
+        Next
+        Dim Filled As New MeasurementComplexF(Nothing, New Fourier.ComplexF(255) {}, Nothing, 16, 16)
+        Dim Ones(15, 15) As Single
+        For c As Integer = 0 To 15
+            For r As Integer = 0 To 15
+                Ones(c, r) = 1
+            Next
+        Next
+        Filled.SetMagnitudeRandomPhase(Ones, MeasurementBase.TristimlusType.TrisY)
+        Assert.Contains(Filled.GetData(MeasurementBase.TristimlusType.TrisY), Function(v) v.Re < 0 AndAlso v.Im < 0)
+    End Sub
+
+    ''' <summary>
     ''' A flat 200 x 150 image of 100 with a diagonal ripple of amplitude 5 and period 8 pixels,
     ''' whose size is not a power of two, through Measurement.RemoveMoire (end-and-mirror padding to
     ''' 256 x 256). The ripple's RMS is 5 / √2 ≈ 3.54; taking the ripple out must leave the image

@@ -708,8 +708,8 @@ Public Class MeasurementComplexF
                 If Mask IsNot Nothing AndAlso Mask(Col, Row) Then
                     Index += 1
                 Else
-                    RealVal = CType(Math.Sqrt((Math.Pow(Magnitude(Col, Row), 2)) / (1 + (Math.Pow(Math.Tan(Phase(Col, Row)), 2)))), Single)
-                    ImagVal = CType(Math.Sqrt((Math.Pow(Magnitude(Col, Row), 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase(Col, Row)), 2)))), Single)
+                    RealVal = CType(Magnitude(Col, Row) * Math.Cos(Phase(Col, Row)), Single)
+                    ImagVal = CType(Magnitude(Col, Row) * Math.Sin(Phase(Col, Row)), Single)
                     NewComplexArr(Index).Re = RealVal
                     NewComplexArr(Index).Im = ImagVal
                     Index += 1
@@ -737,8 +737,8 @@ Public Class MeasurementComplexF
                 NewComplexArr = mDataY
         End Select
 
-        Dim RealVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (Math.Pow(Math.Tan(Phase), 2))))), Single)
-        Dim ImagVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase), 2))))), Single)
+        Dim RealVal As Single = CType(Mag * Math.Cos(Phase), Single)
+        Dim ImagVal As Single = CType(Mag * Math.Sin(Phase), Single)
         NewComplexArr(Index).Re = RealVal
         NewComplexArr(Index).Im = ImagVal
     End Sub
@@ -791,8 +791,8 @@ Public Class MeasurementComplexF
                     ' With NextDouble in [0, 1), the phase lies in (-π, π]: 0 gives π and values
                     ' near 1 approach -π.
                     Phase = CType((Math.PI - 2 * Math.PI * RandomGenerator.NextDouble()), Single)
-                    RealVal = CType(Math.Sqrt((Math.Pow(Magnitude(Col, Row), 2)) / (1 + (Math.Pow(Math.Tan(Phase), 2)))), Single)
-                    ImagVal = CType(Math.Sqrt((Math.Pow(Magnitude(Col, Row), 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase), 2)))), Single)
+                    RealVal = CType(Magnitude(Col, Row) * Math.Cos(Phase), Single)
+                    ImagVal = CType(Magnitude(Col, Row) * Math.Sin(Phase), Single)
                     NewComplexArr(Index).Re = RealVal
                     NewComplexArr(Index).Im = ImagVal
                     Index += 1
@@ -822,8 +822,8 @@ Public Class MeasurementComplexF
         Dim Phase As Single = 0.0
         Dim RandomGenerator As New Random()
         Phase = CType((Math.PI - 2 * Math.PI * RandomGenerator.NextDouble()), Single)
-        Dim RealVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (Math.Pow(Math.Tan(Phase), 2))))), Single)
-        Dim ImagVal As Single = CType((Math.Sqrt((Math.Pow(Mag, 2)) / (1 + (1 / Math.Pow(Math.Tan(Phase), 2))))), Single)
+        Dim RealVal As Single = CType(Mag * Math.Cos(Phase), Single)
+        Dim ImagVal As Single = CType(Mag * Math.Sin(Phase), Single)
         NewComplexArr(Index).Re = RealVal
         NewComplexArr(Index).Im = ImagVal
     End Sub
