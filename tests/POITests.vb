@@ -192,6 +192,17 @@ Public Class POITests
         Assert.Equal(158.0, group.GetEvaluations(m, True)(0).Value, 1)
     End Sub
 
+    ''' <summary>A point not yet in a set evaluates its x colour coordinate on the plain image.</summary>
+    <Fact>
+    Public Sub APointWithoutASetIsEvaluated()
+        Dim m As Measurement = TwoLevelMeasurement()
+        Dim point As New POI() With {.POIGeometry = New POIGeomC(10) With {.GeometryDistanceScale = DistanceScaleType.Pixels, .LocationDistanceScale = DistanceScaleType.Pixels,
+                                                                            .CenterLocationX = 30, .CenterLocationY = 40, .Xcorr = 1, .Ycorr = 1, .Zcorr = 1}}
+        point.EvaluationTypes.Add(New EvaluationCriteria With {.EvaluationType = POISets.EvaluationType.x})
+
+        Assert.Equal(0.3333, point.GetEvaluations(m)(0).Value, 3)
+    End Sub
+
     ''' <summary>A region made of circles at Lv 100 and 216 has its minimum at 100 and its maximum at 216.</summary>
     <Fact>
     Public Sub ARegionOfRegionsGivesTheSmallestMinimum()

@@ -987,8 +987,10 @@ Imports SybeRioCS
             aTVRed = Measurement
         End If
 
-        photoConvFactor = UOM.GetPhotometricConversionFactor(mPoiSetObj.SpectralResponseType, mPoiSetObj.PhotometricTermType, mPoiSetObj.PhotometricUnitType) / _
-               UOM.GetPhotometricConversionFactor(aTVRed.SpectralResponse, aTVRed.PhotometricTerm, aTVRed.PhotometricUnit)
+        If mPoiSetObj IsNot Nothing Then
+            photoConvFactor = UOM.GetPhotometricConversionFactor(mPoiSetObj.SpectralResponseType, mPoiSetObj.PhotometricTermType, mPoiSetObj.PhotometricUnitType) / _
+                   UOM.GetPhotometricConversionFactor(aTVRed.SpectralResponse, aTVRed.PhotometricTerm, aTVRed.PhotometricUnit)
+        End If
 
         ' now find all the other evaluations
         For Each EvalCriteria In EvaluationTypes
