@@ -390,6 +390,19 @@ Public Class POITests
         Assert.Equal(40.0F, marker.CenterLocationX)
     End Sub
 
+    ''' <summary>A shifted marker keeps its centre when its size is put into another scale.</summary>
+    <Fact>
+    Public Sub AShiftedMarkerKeepsItsCentreOnAScaleChange()
+        Dim m As Measurement = TwoLevelMeasurement()
+        Dim marker As New POIGeomM(4) With {.GeometryDistanceScale = DistanceScaleType.Pixels, .LocationDistanceScale = DistanceScaleType.Pixels,
+                                            .CenterLocationX = 40, .CenterLocationY = 30, .Shift = New Size(3, 2)}
+
+        marker.ChangeGeometryDistanceScaleType(DistanceScaleType.Physical, m)
+
+        Assert.Equal(40.0F, marker.CenterLocationX, 3)
+        Assert.Equal(30.0F, marker.CenterLocationY, 3)
+    End Sub
+
     ''' <summary>Merging a POI database appends its sets, with their points, to the current one.</summary>
     <Fact>
     Public Sub MergingADatabaseAddsItsSets()

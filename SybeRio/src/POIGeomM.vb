@@ -43,12 +43,15 @@ Public Class POIGeomM
 
     ''' <summary>
     ''' The marker does the unit conversion. Its converted sizes, units and location are then copied
-    ''' back, so this object ends up holding values in the new scale.
+    ''' back, so this object ends up holding values in the new scale. The shift that ROI adds to
+    ''' the location is taken off again, so the stored centre stays unshifted.
     ''' </summary>
     Public Overrides Sub ChangeGeometryDistanceScaleType(ByVal DistanceScale As DistanceScaleType, ByVal m As MeasurementBase)
         Dim myMarker As ROIMarker = ROI(m)
         myMarker.ChangeRegionDistanceScaleType(DistanceScale, m)
         SetPropsfromRoiMarker(myMarker, m)
+        CenterLocationX -= ShiftinUnits(m).Width
+        CenterLocationY -= ShiftinUnits(m).Height
     End Sub
 
 
