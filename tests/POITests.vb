@@ -390,17 +390,22 @@ Public Class POITests
         Assert.Equal(40.0F, marker.CenterLocationX)
     End Sub
 
-    ''' <summary>A shifted marker keeps its centre when its size is put into another scale.</summary>
+    ''' <summary>A shifted marker or rectangle keeps its centre when its size is put into another scale.</summary>
     <Fact>
-    Public Sub AShiftedMarkerKeepsItsCentreOnAScaleChange()
+    Public Sub AShiftedShapeKeepsItsCentreOnAScaleChange()
         Dim m As Measurement = TwoLevelMeasurement()
-        Dim marker As New POIGeomM(4) With {.GeometryDistanceScale = DistanceScaleType.Pixels, .LocationDistanceScale = DistanceScaleType.Pixels,
-                                            .CenterLocationX = 40, .CenterLocationY = 30, .Shift = New Size(3, 2)}
+        For Each shape As POIGeom In {New POIGeomM(4), New POIGeomR(6, 4)}
+            shape.GeometryDistanceScale = DistanceScaleType.Pixels
+            shape.LocationDistanceScale = DistanceScaleType.Pixels
+            shape.CenterLocationX = 40
+            shape.CenterLocationY = 30
+            shape.Shift = New Size(3, 2)
 
-        marker.ChangeGeometryDistanceScaleType(DistanceScaleType.Physical, m)
+            shape.ChangeGeometryDistanceScaleType(DistanceScaleType.Physical, m)
 
-        Assert.Equal(40.0F, marker.CenterLocationX, 3)
-        Assert.Equal(30.0F, marker.CenterLocationY, 3)
+            Assert.Equal(40.0F, shape.CenterLocationX, 3)
+            Assert.Equal(30.0F, shape.CenterLocationY, 3)
+        Next
     End Sub
 
     ''' <summary>Merging a POI database appends its sets, with their points, to the current one.</summary>

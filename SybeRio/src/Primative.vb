@@ -490,12 +490,14 @@ Public Class POIGeomR
 
     ''' <summary>
     ''' This is a round trip: it builds the region, converts it, then reads the size, scales and
-    ''' center back from the converted region.
+    ''' center back from the converted region, less the shift that ROI adds to the center.
     ''' </summary>
     Public Overrides Sub ChangeGeometryDistanceScaleType(ByVal DistanceScale As DistanceScaleType, ByVal m As MeasurementBase)
         Dim mRect As ROIRectangle = CType(ROI(m), ROIRectangle)
         mRect.ChangeRegionDistanceScaleType(DistanceScale, m)
         SetPropsfromRoiRect(mRect, m)
+        CenterLocationX -= ShiftinUnits(m).Width
+        CenterLocationY -= ShiftinUnits(m).Height
     End Sub
 #Region "Clone"
     Public Overrides Function Clone() As POIGeom
@@ -595,6 +597,8 @@ Public Class POIGeomC
         Dim mCircle As ROICircle = CType(ROI(m), ROICircle)
         mCircle.ChangeRegionDistanceScaleType(DistanceScale, m)
         SetPropsfromRoiCircle(mCircle, m)
+        CenterLocationX -= ShiftinUnits(m).Width
+        CenterLocationY -= ShiftinUnits(m).Height
     End Sub
 #Region "Clone"
     Public Overrides Function Clone() As POIGeom
@@ -699,6 +703,8 @@ Public Class POIGeomE
         Dim mEllipse As ROIEllipse = CType(ROI(m), ROIEllipse)
         mEllipse.ChangeRegionDistanceScaleType(DistanceScale, m)
         SetPropsfromRoiEllipse(mEllipse, m)
+        CenterLocationX -= ShiftinUnits(m).Width
+        CenterLocationY -= ShiftinUnits(m).Height
     End Sub
 #Region "Clone"
     Public Overrides Function Clone() As POIGeom
@@ -821,6 +827,8 @@ Public Class POIGeomP
         Dim mPoly As ROIPolygon = CType(ROI(m), ROIPolygon)
         'youcan not change a polys scale type if it contains the same number of points.
         SetPropsfromRoiPoly(mPoly, m)
+        CenterLocationX -= ShiftinUnits(m).Width
+        CenterLocationY -= ShiftinUnits(m).Height
     End Sub
 #Region "Clone"
     Public Overrides Function Clone() As POIGeom
