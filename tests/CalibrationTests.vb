@@ -501,13 +501,10 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
-    ''' A measurement of a setup naming a color shift correction has it applied: where the red
-    ''' filter's dots lie 3 pixels right of and 1 below the green (reference) filter's, each pixel
-    ''' of the red image is the one 3 right and 1 below it in the image taken without the
-    ''' correction; the blue image, not shifted, stays as it is.
+    ''' A color shift correction of 16 by 20 dots whose red filter's dots (1) lie 3 pixels right of
+    ''' and 1 below the green (reference) filter's (0).
     ''' </summary>
-    <Fact>
-    Public Sub AMeasurementTakesItsColorShiftCorrection()
+    Private Shared Function RedShiftedCorrection() As ColorShiftCorrection
         Dim green(15, 19) As PointF
         Dim red(15, 19) As PointF
         For column As Integer = 0 To 15
@@ -516,10 +513,23 @@ Public Class CalibrationTests
                 red(column, row) = New PointF(green(column, row).X + 3, green(column, row).Y + 1)
             Next
         Next
-        Dim correction As New ColorShiftCorrection With {.Description = "Red 3 right, 1 down"}
+        Dim correction As New ColorShiftCorrection
         correction.DotPositions(0) = green
         correction.DotPositions(1) = red
-        correction.DotPositions(2) = green
+        Return correction
+    End Function
+
+    ''' <summary>
+    ''' A measurement of a setup naming a color shift correction has it applied: where the red
+    ''' filter's dots lie 3 pixels right of and 1 below the green (reference) filter's, each pixel
+    ''' of the red image is the one 3 right and 1 below it in the image taken without the
+    ''' correction; the blue image, not shifted, stays as it is.
+    ''' </summary>
+    <Fact>
+    Public Sub AMeasurementTakesItsColorShiftCorrection()
+        Dim correction As ColorShiftCorrection = RedShiftedCorrection()
+        correction.Description = "Red 3 right, 1 down"
+        correction.DotPositions(2) = correction.DotPositions(0)
         correction.WritetoDatabase()
         Dim setup As MeasurementSetup = mEngine.MeasurementSetup
         Dim plain As PMMeasurement = mEngine.TakeMeasurement(setup, "Plain", 0, 0, "", "")
@@ -537,17 +547,7 @@ Public Class CalibrationTests
     ''' </summary>
     <Fact>
     Public Sub ColorShiftCorrectionArrayHoldsTheFiltersShift()
-        Dim green(15, 19) As PointF
-        Dim red(15, 19) As PointF
-        For column As Integer = 0 To 15
-            For row As Integer = 0 To 19
-                green(column, row) = New PointF(10 + 40 * column, 10 + 24 * row)
-                red(column, row) = New PointF(green(column, row).X + 3, green(column, row).Y + 1)
-            Next
-        Next
-        Dim correction As New ColorShiftCorrection
-        correction.DotPositions(0) = green
-        correction.DotPositions(1) = red
+        Dim correction As ColorShiftCorrection = RedShiftedCorrection()
 
         Dim shift(,) As PointF = correction(1)
 

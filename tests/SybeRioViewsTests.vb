@@ -56,7 +56,7 @@ Public Class SybeRioViewsTests
         Return list.Cast(Of ToolStripItem)().SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, Items(DirectCast(i, ToolStripDropDownItem).DropDownItems), {})))
     End Function
 
-    ''' <summary>Answers the next file dialog with FileName, as a user typing it and pressing Save.</summary>
+    ''' <summary>Answers the next file dialog with FileName, as a user typing it and pressing Save; with Nothing, presses Cancel.</summary>
     Private Shared Sub AnswerFileDialog(ByVal FileName As String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
@@ -64,8 +64,8 @@ Public Class SybeRioViewsTests
                                    If dialog Is Nothing Then Return
                                    timer.Stop()
                                    Dim all As IEnumerable(Of Control) = AllControls(dialog)
-                                   all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
-                                   all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                                   If FileName IsNot Nothing Then all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                                   all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = If(FileName Is Nothing, "Cancel", "Save")).PerformClick()
                                End Sub
         timer.Start()
     End Sub
@@ -312,13 +312,7 @@ Public Class SybeRioViewsTests
             Assert.Equal(2, lines(1).Split(ControlChars.Tab).Length)
             ' Exporting again and cancelling the dialog leaves the file alone.
             IO.File.WriteAllText(file, "kept")
-            Dim timer As New Timer With {.Interval = 200, .Enabled = True}
-            AddHandler timer.Tick, Sub()
-                                       Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.GetType().FullName.Contains("CommonDialog"))
-                                       If dialog Is Nothing Then Return
-                                       timer.Stop()
-                                       AllControls(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Cancel").PerformClick()
-                                   End Sub
+            AnswerFileDialog(Nothing)
             Item(graph, "ToolStripMenuItem1").PerformClick()
             Assert.Equal("kept", IO.File.ReadAllText(file))
         End Using
@@ -370,7 +364,8 @@ Public Class SybeRioViewsTests
     ''' <summary>
     ''' The histogram of the filter images offers a box for each image of the measurement it shows:
     ''' after one with only the Y filter image (position 2), one with the X filter image too
-    ''' (position 1) offers the X filter.
+    ''' (position 1) offers the X filter; a third with the Y filter image alone is drawn from it
+    ''' alone, the X filter no longer chosen.
     ''' </summary>
     <Fact>
     Public Sub ImageHistogramOffersTheImagesOfEachMeasurementItShows()
@@ -391,30 +386,8 @@ Public Class SybeRioViewsTests
             second.ImageStats(2) = New RiImageStats(v)
             histogram.Measurement = second
             Assert.True(histogram.image1RiCheckBox.Visible)
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' A measurement with only the Y filter image (position 2) after one with the X and Y filter
-    ''' images is drawn from its Y filter image alone: the X filter is no longer chosen.
-    ''' </summary>
-    <Fact>
-    Public Sub ImageHistogramDropsTheImagesANewMeasurementLacks()
-        Dim v(3, 3) As Short
-        For i As Integer = 0 To 15
-            v(i Mod 4, i \ 4) = CShort(10 * i)
-        Next
-        Using form As New Form With {.Size = New Size(900, 600)}
-            Dim histogram As New ImageHistogramCtl With {.Dock = DockStyle.Fill}
-            form.Controls.Add(histogram)
-            form.Show()
-            Dim first As New Measurement(v, v, v, 1)
-            first.ImageStats(1) = New RiImageStats(v)
-            first.ImageStats(2) = New RiImageStats(v)
+            Assert.True(histogram.image1RiCheckBox.Checked)
             histogram.Measurement = first
-            Dim second As New Measurement(v, v, v, 1)
-            second.ImageStats(2) = New RiImageStats(v)
-            histogram.Measurement = second
             Assert.False(histogram.image1RiCheckBox.Checked)
             Assert.True(histogram.image2RiCheckBox.Checked)
         End Using
