@@ -34,11 +34,12 @@ Public Class EditZhagaDialog
         mMeas = meas
         mPOIDistUnit = POIDistUnit
         ' The boxes show the values in the POI's distance unit; locations may lie on either side.
+        Dim Factor As Single = UOM.GetDistanceConversionFactor(POIDistUnit)
         ZhagaXLocationRiDouble.Minimum = Double.MinValue
         ZhagaYLocationRiDouble.Minimum = Double.MinValue
-        ZhagaDiameterRiDouble.Value = Diam * UOM.GetDistanceConversionFactor(POIDistUnit)
-        ZhagaXLocationRiDouble.Value = Loc.X * UOM.GetDistanceConversionFactor(POIDistUnit)
-        ZhagaYLocationRiDouble.Value = Loc.Y * UOM.GetDistanceConversionFactor(POIDistUnit)
+        ZhagaDiameterRiDouble.Value = Diam * Factor
+        ZhagaXLocationRiDouble.Value = Loc.X * Factor
+        ZhagaYLocationRiDouble.Value = Loc.Y * Factor
     End Sub
 
     'Handles OK-Button clicking by reading back the edited values, closing the form and returning TRUE
