@@ -507,7 +507,7 @@ Public Class FarFieldGenerator
         'Need to call this so that the mouse and other events can happen
         Application.DoEvents()
 
-        e = New RayStatusEventArg(mCancelRequested)
+        If Not IsNothing(StatusObj) Then StatusObj.mCancelRequested = mCancelRequested
 
     End Sub
 #End Region

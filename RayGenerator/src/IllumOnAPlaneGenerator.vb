@@ -450,7 +450,7 @@ Public Class IllumOnAPlaneGenerator
 
         'Need to call this so that the mouse and other events can happen
         Application.DoEvents()
-        e = New RayStatusEventArg(mCancelRequested)
+        If Not IsNothing(StatusObj) Then StatusObj.mCancelRequested = mCancelRequested
 
     End Sub
 
