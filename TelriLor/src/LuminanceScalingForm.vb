@@ -268,6 +268,10 @@ Class LuminanceScalingForm
         Dim NewImage As Boolean
         Dim i As Integer
 
+        If (Instrument.Camera Is Nothing) Then
+            Return True
+        End If
+
         Cursor = Cursors.WaitCursor
 
         'Added to really force camera to grab image when scaling range is changed
