@@ -459,6 +459,27 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' The calibration photometer picked in the configuration dialog shows on the luminance
+    ''' scaling's photometer button as assigned.
+    ''' </summary>
+    <Fact>
+    Public Sub LuminanceScalingShowsThePhotometerPicked()
+        Dim shown As Color
+        WhenShown(Of LuminanceScalingForm)(Sub(form)
+                                                WhenShown(Of SystemConfigurationForm)(Sub(dialog)
+                                                                                          dialog.Devices = {New TelriLor.ListItem With {.Label = "Photometer", .Item = 3}}
+                                                                                          dialog.Controls.OfType(Of ListBox).Single.SelectedIndex = 0
+                                                                                          CType(dialog.AcceptButton, Button).PerformClick()
+                                                                                      End Sub)
+                                                Click(form, "PhotometerButton")
+                                                shown = form.Controls.Find("PhotometerButton", True).Single.BackColor
+                                            End Sub, DialogResult.OK)
+
+        Calibrations.ShowLuminanceScalingDialog(New MeasurementSetup)
+        Assert.Equal(Color.Lime, shown)
+    End Sub
+
+    ''' <summary>
     ''' The lens distortion form finds the dots of a dot grid image, and saves their distortion
     ''' coefficients as a listed calibration.
     ''' </summary>

@@ -872,7 +872,7 @@ Class LuminanceScalingForm
         ST.ObjectPropertyType = ObjectPropertyTypes.CalibrationPhotometer
         DoDefault = ST.ShowDialog
         ObjProperties = SysCfg.GetPhotometers
-        If Not ObjPropertyID = 0 Then
+        If DoDefault = DialogResult.OK Then
             ObjPropertyID = ST.SelectedID
         Else
             ObjPropertyID = 0
