@@ -1015,7 +1015,7 @@ Public Class MainForm
                                                                                            .LuminaireDescript = Title(), .LampCatNbr = "B1", .LampDescript = "Lamp"}
                                                Dim m As TelriLor.PMMeasurement = IntensityMeasurement()
                                                TelriLor.PMEngineFunctions.WriteLuminousIntensityDataToIESFile(m, parameters)
-                                               Report("IES file", "Written: " & Path.GetFullPath("RI-L1_B1.ies") & " (" & m.NumberOfVerticalAngles & " intensities of the plane at azimuth 0, " & m.IZ(0, 0).ToString("G5") & " cd on the axis).")
+                                               Report("IES file", "Written: " & Path.GetFullPath("RI-L1_B1.ies") & " (" & m.NumberOfVerticalAngles & " intensities at each of " & m.NumberOfHorizontalAngles & " azimuths, " & m.IZ(0, 0).ToString("G5") & " cd on the axis).")
                                            End Sub),
                 Entry("Crop to the middle half", Sub()
                                                      Dim m As TelriLor.PMMeasurement = IntensityMeasurement()

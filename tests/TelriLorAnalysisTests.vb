@@ -154,8 +154,8 @@ Public Class TelriLorAnalysisTests
     End Sub
 
     ''' <summary>
-    ''' The IES file of a 2 cd source seen on the plane holds the intensities of the plane at azimuth 0 from the axis
-    ''' outwards in half degrees: 2 cd out to the square's edge at 45°, 0 beyond it.
+    ''' The IES file of a 2 cd source seen on the plane holds the intensities of its 720 azimuths in turn, first that of
+    ''' azimuth 0 from the axis outwards in half degrees: 2 cd out to the square's edge at 45°, 0 beyond it.
     ''' </summary>
     <Fact>
     Public Sub IESFileHoldsTheMeasurementsIntensities()
@@ -171,11 +171,11 @@ Public Class TelriLorAnalysisTests
 
             Dim lines() As String = File.ReadAllLines(Path.Combine(folder, "RI-L_B.ies"))
             Dim values() As Double = lines.Skip(Array.IndexOf(lines, "1.0 1.0 0.0") + 1).SelectMany(Function(line) line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).Select(Function(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)).ToArray()
-            Assert.Equal(361, values.Length)
+            Assert.Equal(720 * 361, values.Length)
             For i As Integer = 0 To 85
                 Assert.Equal(2.0, values(i), 2)
             Next
-            Assert.All(values.Skip(92), Sub(v) Assert.Equal(0.0, v))
+            Assert.All(values.Take(361).Skip(92), Sub(v) Assert.Equal(0.0, v))
         Finally
             Environment.CurrentDirectory = previousFolder
             DBSettings.SharedSettings = previousSettings

@@ -141,17 +141,19 @@ Public Class PMEngineFunctions
             'i - are the vertical angles
 
             sline = ""
-			' Only column 0 of IZ is written, one value per vertical angle step.
-			For i = mMeasurement.YMin To mMeasurement.YMax Step mMeasurement.DyAngleIncrement
-				sline = sline + All.IESFormat(mMeasurement.IZ(0, i), " 0.000") 'This is formatted to show 3 zeros after the decimal to match IES reports
-				' Lines break when i is a multiple of 10, not after every 10 values. From YMin 0
-				' in steps of 1, the first line holds one value and later lines hold ten. Steps
-				' that never land on a multiple of 10 leave every value for the final write below.
-				If i Mod 10 = 0 Then
-					sline = sline + ""
-					iOut.WriteLine(sline)
-					sline = ""
-				End If
+			' Each column of IZ (one horizontal angle) is written in turn, one value per vertical angle step.
+			For j = mMeasurement.XMin To mMeasurement.XMax
+				For i = mMeasurement.YMin To mMeasurement.YMax Step mMeasurement.DyAngleIncrement
+					sline = sline + All.IESFormat(mMeasurement.IZ(j, i), " 0.000") 'This is formatted to show 3 zeros after the decimal to match IES reports
+					' Lines break when i is a multiple of 10, not after every 10 values. From YMin 0
+					' in steps of 1, the first line holds one value and later lines hold ten. Steps
+					' that never land on a multiple of 10 leave every value for the final write below.
+					If i Mod 10 = 0 Then
+						sline = sline + ""
+						iOut.WriteLine(sline)
+						sline = ""
+					End If
+				Next
 			Next
 			If sline <> "" Then
 				iOut.WriteLine(sline)
