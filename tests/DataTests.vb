@@ -126,6 +126,24 @@ Public Class DataTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' TelriLor's linearity rows, filled by binning, digitizing speed and number of steps: of the rows for binning 1
+    ''' and 2, both at speed 0 and 5 steps, only binning 2's comes back.
+    ''' </summary>
+    <Fact>
+    Public Sub LinearityIsFilledByBinningAndDigitizing()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
+            linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
+            linearity.Insert(2, 0, 5, {2}, 1, Date.Today)
+            Dim table As New TelriLor.PMSystem_MasterDataSet.LinearityDataTable
+            Assert.Equal(1, linearity.FillByBinningandDigitizing(table, 2, 0, 5))
+            Assert.Equal(New Byte() {2}, CType(table.Rows(0)("Data"), Byte()))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UpdaterBringsA2010RiPointsDatabaseUpToDate()
         ' The 2010 layout: no UsePixelSum on the sets, no GUID on the points, version 20100101.
