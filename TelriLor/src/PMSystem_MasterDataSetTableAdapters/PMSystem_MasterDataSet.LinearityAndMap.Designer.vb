@@ -222,7 +222,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.TableAdapter"),  _
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.[Select], false)>  _
         Public Overloads Overridable Function GetDataByBinningandDigitizing(ByVal Param1 As Global.System.Nullable(Of Integer), ByVal Param2 As Global.System.Nullable(Of Integer), ByVal Param3 As Global.System.Nullable(Of Integer)) As PMSystem_MasterDataSet.LinearityDataTable
-            Me.Adapter.SelectCommand = Me.CommandCollection(0)
+            Me.Adapter.SelectCommand = Me.CommandCollection(1)
             If (Param1.HasValue = true) Then
                 Me.Adapter.SelectCommand.Parameters(0).Value = CType(Param1.Value,Integer)
             Else
