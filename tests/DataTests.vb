@@ -160,6 +160,23 @@ Public Class DataTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' GetDataByID gives the row of that ID: the one before the latest row is the first row inserted.
+    ''' </summary>
+    <Fact>
+    Public Sub LinearityIsReadByID()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
+            linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
+            linearity.Insert(2, 0, 5, {2}, 1, Date.Today)
+            Dim latest As Integer = CInt(linearity.GetData().Rows(0)("ID"))
+            Dim table As TelriLor.PMSystem_MasterDataSet.LinearityDataTable = linearity.GetDataByID(latest - 1)
+            Assert.Equal(New Byte() {1}, CType(Assert.Single(table.Rows.Cast(Of Data.DataRow))("Data"), Byte()))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UpdaterBringsA2010RiPointsDatabaseUpToDate()
         ' The 2010 layout: no UsePixelSum on the sets, no GUID on the points, version 20100101.
