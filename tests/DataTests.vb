@@ -177,6 +177,23 @@ Public Class DataTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Deleting the linearity rows of binning 1, speed 0 and 5 steps leaves the row of binning 2.
+    ''' </summary>
+    <Fact>
+    Public Sub LinearityIsDeletedByBinningAndDigitizing()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
+            linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
+            linearity.Insert(2, 0, 5, {2}, 1, Date.Today)
+            Assert.Equal(1, linearity.DeleteQueryWithBinningandDigSpeed(1, 0, 5))
+            Assert.Empty(linearity.GetDataByBinningandDigitizing(1, 0, 5).Rows)
+            Assert.Single(linearity.GetDataByBinningandDigitizing(2, 0, 5).Rows)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UpdaterBringsA2010RiPointsDatabaseUpToDate()
         ' The 2010 layout: no UsePixelSum on the sets, no GUID on the points, version 20100101.

@@ -150,7 +150,7 @@ Namespace PMSystem_MasterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitCommandCollection()
-            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(2) {}
+            Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(3) {}
             Me._commandCollection(0) = New Global.System.Data.SqlServerCe.SqlCeCommand()
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(0).CommandText = "SELECT TOP (1) ID, Binning, DigitizingSpeed, NumberOfSteps, Data, Revision, [Date "& _ 
@@ -168,6 +168,13 @@ Namespace PMSystem_MasterDataSetTableAdapters
             Me._commandCollection(2).CommandText = "SELECT ID, Binning, DigitizingSpeed, NumberOfSteps, Data, Revision, [Date Modified"& _ 
                 "] FROM Linearity WHERE (ID = @Param1)"
             Me._commandCollection(2).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 11, 0, "ID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._commandCollection(3) = New Global.System.Data.SqlServerCe.SqlCeCommand()
+            Me._commandCollection(3).CommandType = Global.System.Data.CommandType.Text
+            Me._commandCollection(3).CommandText = "DELETE FROM Linearity WHERE (Binning = @Param1) AND (DigitizingSpeed = @Param2) AN"& _ 
+                "D (NumberOfSteps = @Param3)"
+            Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param1", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 11, 0, "Binning", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param2", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 11, 0, "DigitizingSpeed", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@Param3", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 11, 0, "NumberOfSteps", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -430,31 +437,31 @@ Namespace PMSystem_MasterDataSetTableAdapters
          Global.System.ComponentModel.DataObjectMethodAttribute(Global.System.ComponentModel.DataObjectMethodType.Delete, false)>  _
         Public Overloads Overridable Function DeleteQueryWithBinningandDigSpeed(ByVal Param1 As Global.System.Nullable(Of Integer), ByVal Param2 As Global.System.Nullable(Of Integer), ByVal Param3 As Global.System.Nullable(Of Integer)) As Integer
             If (Param1.HasValue = true) Then
-                Me.Adapter.DeleteCommand.Parameters(0).Value = CType(Param1.Value,Integer)
+                Me.CommandCollection(3).Parameters(0).Value = CType(Param1.Value,Integer)
             Else
-                Me.Adapter.DeleteCommand.Parameters(0).Value = Global.System.DBNull.Value
+                Me.CommandCollection(3).Parameters(0).Value = Global.System.DBNull.Value
             End If
             If (Param2.HasValue = true) Then
-                Me.Adapter.DeleteCommand.Parameters(1).Value = CType(Param2.Value,Integer)
+                Me.CommandCollection(3).Parameters(1).Value = CType(Param2.Value,Integer)
             Else
-                Me.Adapter.DeleteCommand.Parameters(1).Value = Global.System.DBNull.Value
+                Me.CommandCollection(3).Parameters(1).Value = Global.System.DBNull.Value
             End If
             If (Param3.HasValue = true) Then
-                Me.Adapter.DeleteCommand.Parameters(2).Value = CType(Param3.Value,Integer)
+                Me.CommandCollection(3).Parameters(2).Value = CType(Param3.Value,Integer)
             Else
-                Me.Adapter.DeleteCommand.Parameters(2).Value = Global.System.DBNull.Value
+                Me.CommandCollection(3).Parameters(2).Value = Global.System.DBNull.Value
             End If
-            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.Adapter.DeleteCommand.Connection.State
-            If ((Me.Adapter.DeleteCommand.Connection.State And Global.System.Data.ConnectionState.Open)  _
+            Dim previousConnectionState As Global.System.Data.ConnectionState = Me.CommandCollection(3).Connection.State
+            If ((Me.CommandCollection(3).Connection.State And Global.System.Data.ConnectionState.Open)  _
                         <> Global.System.Data.ConnectionState.Open) Then
-                Me.Adapter.DeleteCommand.Connection.Open
+                Me.CommandCollection(3).Connection.Open
             End If
             Try 
-                Dim returnValue As Integer = Me.Adapter.DeleteCommand.ExecuteNonQuery
+                Dim returnValue As Integer = Me.CommandCollection(3).ExecuteNonQuery
                 Return returnValue
             Finally
                 If (previousConnectionState = Global.System.Data.ConnectionState.Closed) Then
-                    Me.Adapter.DeleteCommand.Connection.Close
+                    Me.CommandCollection(3).Connection.Close
                 End If
             End Try
         End Function
