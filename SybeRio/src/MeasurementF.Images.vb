@@ -47,12 +47,15 @@ Partial Public Class MeasurementF
     End Property
 
     ''' <summary>
-    ''' The image at Index of the stack.
+    ''' The image at Index of the stack; setting it replaces that image.
     ''' </summary>
-    Public ReadOnly Property ItemF(ByVal Index As Integer) As RiImageF
+    Public Property ItemF(ByVal Index As Integer) As RiImageF
         Get
             Return mImageStack(Index)
         End Get
+        Set(ByVal value As RiImageF)
+            mImageStack(Index) = value
+        End Set
     End Property
 
 End Class

@@ -251,6 +251,7 @@ Namespace Calibration.MultiPointCalibration
                                                slcIntegrationTime,
                                                default_digit_offset,
                                                binning)
+                masterSlc.ItemF(lFilterPosition) = target_image
             Next
             ' Dictionary.Add throws on an existing key; the HasItem check at the top is what keeps
             ' this key new.
