@@ -159,6 +159,15 @@ Public Class SybeRio002Tests
         Assert.Equal(0.005, CDbl(Dialog.ZhagaLocation.Y), 5)
     End Sub
 
+    ' Shown in millimetres, the dialog names millimetres as its unit.
+    <Fact>
+    Public Sub EditZhagaDialogNamesTheUnitItShows()
+        Using Dialog As New EditZhagaDialog(0.035F, PointF.Empty, Nothing, DistanceUnitType.Millimeters)
+            Dialog.Show()
+            Assert.Equal("Units: mm", Dialog.RegionUnitLabel.Text)
+        End Using
+    End Sub
+
     ' A lit rectangle over columns 50 to 149 and rows 40 to 109 of a dark 200 x 150 image has
     ' its corners at (50, 40), (149, 40), (149, 109) and (50, 109); clipped outside, the
     ' registered measurement is cut to that box.

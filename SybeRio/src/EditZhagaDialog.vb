@@ -40,6 +40,7 @@ Public Class EditZhagaDialog
         ZhagaDiameterRiDouble.Value = Diam * Factor
         ZhagaXLocationRiDouble.Value = Loc.X * Factor
         ZhagaYLocationRiDouble.Value = Loc.Y * Factor
+        RegionUnitLabel.Text = "Units: " & UOM.GetDistanceUOMLabel(POIDistUnit, Nothing, True, False)
     End Sub
 
     'Handles OK-Button clicking by reading back the edited values, closing the form and returning TRUE
