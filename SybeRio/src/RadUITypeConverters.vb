@@ -59,7 +59,7 @@ Public Class DirectoryBrowserUITypeEditor
         If (dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
             SelectedPath = dialog.SelectedPath
         Else
-            SelectedPath = _SelectedPath
+            SelectedPath = value
         End If
         Return SelectedPath
     End Function
