@@ -425,6 +425,29 @@ Public Class POITests
         Assert.Equal(2, sets.GetPOISet(list(1).ID).POIs.Count)
     End Sub
 
+    ''' <summary>Opened without a database name, the import and export form copies a set of an opened database into the current list.</summary>
+    <Fact>
+    Public Sub ImportFormOpenedAloneCopiesASetIntoTheCurrentList()
+        Dim file As String = NewPOIDatabaseFile()
+        OpenPOIDatabase(file).WritePOISet(NewSet(TwoLevelMeasurement(), "Copied", New Point(20, 20)))
+        OpenPOIDatabase(NewPOIDatabaseFile())
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
+        all = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(child) {child}.Concat(all(child)))
+        Using form As New POIImportExportForm()
+            form.Show()
+            Using WhenShown(Of Form)(Sub(dialog)
+                                         all(dialog).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                         all(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                     End Sub)
+                form.OpenImportPOIDBButton.PerformClick()
+            End Using
+            Using WhenShown(Of Form)(Sub(box) box.Hide())
+                form.ImportPOISetButton.PerformClick()
+            End Using
+            Assert.Contains("Copied", form.CurrentPOISetDataGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' With modules offered, a point's evaluation can define a module, and another evaluation then
     ''' goes to every point of the module it lies in.

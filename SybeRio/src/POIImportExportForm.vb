@@ -10,13 +10,17 @@ Public Class POIImportExportForm
     Dim mIEPOISets As POISets
 
     ''' <summary>
-    ''' With no database name, the form opens in standalone mode and no current sets are loaded.
+    ''' With no database name, the form opens in standalone mode on the POI database that POISets
+    ''' opens by default.
     ''' </summary>
     Public Sub New()
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         '
         SetupStandalone()
+        mCurrentPOISets = New POISets
+        CurrentPOIDBTextBox.Text = mCurrentPOISets.POIDBName
+        LoadPOISets(mCurrentPOISets, CurrentPOISetDataGrid)
     End Sub
 
     ''' <summary>
