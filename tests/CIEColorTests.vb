@@ -99,6 +99,16 @@ Public Class CIEColorTests
         Assert.InRange(IlluminantA().CCTempHighAccuracy, 2851.0F, 2861.0F)
     End Sub
 
+    ''' <summary>
+    ''' Points 0.02 off the locus on either side of it, on Robertson's 5000 K isotemperature line
+    ''' (u, v = 0.2114, 0.32309, slope -1.017), keep the temperature of that line.
+    ''' </summary>
+    <Fact>
+    Public Sub OffLocusPointsKeepTheColourTemperatureOfTheirIsotemperatureLine()
+        Assert.InRange(New CIEColor(100, 0.22542F, 0.30883F, ColorSpace.CIE1960uv).CCTempHighAccuracy, 4995.0F, 5005.0F)
+        Assert.InRange(New CIEColor(100, 0.19738F, 0.33735F, ColorSpace.CIE1960uv).CCTempHighAccuracy, 4995.0F, 5005.0F)
+    End Sub
+
     <Fact>
     Public Sub LabOfSRGBRedAgainstTheD65ReferenceOfAPOI()
         Dim Point As New POI()

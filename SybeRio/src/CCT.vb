@@ -92,8 +92,8 @@ Friend Class CCT
     End Function
     ''' <summary>
     ''' Finds the nearest entry of the fine table and fits a parabola through the distances from
-    ''' that entry and its two neighbours. Returns the temperature at the parabola's minimum, or a
-    ''' chord-based blend when the point lies 0.001 or more from the chord between the neighbours.
+    ''' that entry and its two neighbours. Returns a chord-based blend when the point lies within
+    ''' 0.001 of the chord between the neighbours, or the temperature at the parabola's minimum.
     ''' Returns 0 for a zero coordinate, and the table's end temperatures when the nearest entry is
     ''' first or last.
     ''' </summary>
@@ -190,17 +190,17 @@ Friend Class CCT
             ' v0 is the perpendicular distance from the point to the chord, found by Pythagoras
             ' with Dist1 as the squared hypotenuse. If rounding makes Dist1 − dx² slightly
             ' negative, Math.Sqrt returns NaN rather than throwing. NaN < 0.001 is false, so the
-            ' NaN then reaches actual.
+            ' parabola vertex is returned.
             Dim v0 As Double = Math.Sqrt(Dist1 - dx ^ 2)
             ' actual starts from the chord estimate u0 and moves toward the parabola vertex by v0
             ' × 1000 of the gap between them. At v0 = 0.001 the factor is exactly 1 and actual
             ' equals lastDist, so the threshold on the next line switches branches without a jump
             ' in the result.
             Dim actual As Double = u0 + (lastDist - u0) * v0 * 1000
-            ' Within 0.001 of the chord, the parabola vertex is returned directly.
+            ' Within 0.001 of the chord the blend is returned; farther out, the parabola vertex.
             If v0 < 0.001 Then
-                CctValue = lastDist
-            Else : CctValue = actual
+                CctValue = actual
+            Else : CctValue = lastDist
             End If
             Dim SignedDist As Double = v0 * LocusSide
         Catch Ex As Exception
