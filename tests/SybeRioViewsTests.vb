@@ -215,6 +215,21 @@ Public Class SybeRioViewsTests
     End Sub
 
     ''' <summary>
+    ''' The furthest-point corner search, with no detector given, takes the upper left corner of
+    ''' the lit display at pixel (40, 30) and, 24 and 21 pixels inward, finds the first dot there.
+    ''' </summary>
+    <Fact>
+    Public Sub FurthestPointCornerSearchFindsTheFirstDot()
+        Dim m As Measurement = TestDisplay()
+        Dim registration As New DotRegistration With {.FindCornerMethod = DotRegistration.FindCornerMethodEnum.FurthestPoint, .GridSize = New Size(5, 4),
+            .Pitch = New SizeF(48 * m.ScaleFactorCol, 46 * m.ScaleFactorRow), .DotSize = New SizeF(7 * m.ScaleFactorCol, 7 * m.ScaleFactorRow),
+            .FirstDotOffset = New PointF(20.5F * m.ScaleFactorCol, -17.5F * m.ScaleFactorRow), .CropThreshold = 20, .CentroidThreshold = 250}
+        Dim p As PointF = m.PhysicalToPixelF(registration.FindFirstDotLocation(m))
+        Assert.InRange(p.X, 63.7, 64.3)
+        Assert.InRange(p.Y, 50.7, 51.3)
+    End Sub
+
+    ''' <summary>
     ''' X is twice and Z three times Y everywhere, so after moiré removal every frequency of X has
     ''' twice the magnitude of Y's and Z three times, the filled-in ones too. The frequency axes,
     ''' which the axis repair rebuilds, are left out.

@@ -498,6 +498,12 @@ Partial Public Class DotRegistration
                         FirstDotLocation = FirstDotPos
                     End If
                 Case FindCornerMethodEnum.FurthestPoint
+                    If mDetector Is Nothing Then
+                        mDetector = New ROIRectangle(DistanceScaleType.Physical, mPitch.Width, mPitch.Height)
+                        mDetector.LocationDistanceScale = DistanceScaleType.Physical
+                        mDetector.LocationDistanceUnit = Measurement.DistanceUnit
+                        mDetector.DistanceUnit = Measurement.DistanceUnit
+                    End If
                     Dim BinaryThreshold As New Threshold(CSng(mCropThreshold), ImageProcess.ThresholdMethod.PercentOfMax, ImageProcess.ThresholdType.Floor, 0, False)
                     Dim NewclipRange As Rectangle
                     M = BinaryThreshold.Threshold(M, TristimType.Y, NewclipRange, ImageProcess.ThresholdRegion.Inside_Rect)
