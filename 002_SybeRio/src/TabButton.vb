@@ -198,8 +198,8 @@ Public Class TabButton
             Return mActiveTab
         End Get
         Set(ByVal value As Boolean)
-            TabColor = Color.FromKnownColor(KnownColor.Transparent)
             mActiveTab = value
+            Invalidate()
         End Set
     End Property
 
