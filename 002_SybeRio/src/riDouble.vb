@@ -243,9 +243,11 @@ Public Class RiDouble
             d = Validate(Me.Text)
             'd should allways return the same value as Value (exc. rounding)
 
-            MyBase.Text = CStr(d)
-            ' Example: "007" with the caret at 3 becomes "7", and the caret moves to 3 + (1 - 3) =
-            ' 1.
+            ' Text that is no number even with a digit added becomes d, and a number is written back
+            ' only when rounding or clamping changes it, so partial entries such as "-", "1." or
+            ' "1.0" stay as typed. Example: "1.257" with 2 places and the caret at 5 becomes "1.26",
+            ' and the caret moves to 5 + (4 - 5) = 4.
+            If Not IsNumeric(Me.Text & "0") OrElse (IsNumeric(Me.Text) AndAlso d <> CDbl(Me.Text)) Then MyBase.Text = CStr(d)
             RestoreTextInfo()
         End If
         updating = False
