@@ -364,7 +364,7 @@ Public Class Geodesic(Of T)
             Dim e2 As Edge(Of T) = Nothing
             Dim e3 As Edge(Of T) = Nothing
 
-            ' The base triangle's sub-edges come back through the ByRef arguments, and its
+            ' The base triangle's new inner edges come back through the ByRef arguments, and its
             ' subTriangles are replaced with the new children.
             ico.split(a, b, c, d, e1, e2, e3)
 

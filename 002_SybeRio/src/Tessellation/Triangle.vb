@@ -203,9 +203,9 @@ Public Class Triangle(Of T)
     ''' <param name="triangle_b">Triangle B</param>
     ''' <param name="triangle_c">Triangle C</param>
     ''' <param name="triangle_d">Triangle D</param>
-    ''' <param name="edge_a">Parent edge subdivison A.</param>
-    ''' <param name="edge_b">Parent edge subdivison B.</param>
-    ''' <param name="edge_c">Parent edge subdivison C.</param>
+    ''' <param name="edge_a">New inner edge A, between two midpoints.</param>
+    ''' <param name="edge_b">New inner edge B, between two midpoints.</param>
+    ''' <param name="edge_c">New inner edge C, between two midpoints.</param>
     Public Sub split( _
     ByRef triangle_a As Triangle(Of T), ByRef triangle_b As Triangle(Of T), _
     ByRef triangle_c As Triangle(Of T), ByRef triangle_d As Triangle(Of T), _
@@ -235,19 +235,19 @@ Public Class Triangle(Of T)
         midB = EdgeCA.MidPoint
         midC = EdgeAB.MidPoint
 
-        ' gets triangles subedges (clock wise)
-        edge_a = EdgeAB.subEdgeA  'AC
-        edge_b = EdgeBC.subEdgeA  'AB
-        edge_c = EdgeCA.subEdgeA  'BC
+        ' gets triangles inner edges between the midpoints (clock wise)
+        edge_a = New Edge(Of T)(midC, midA)  'AC
+        edge_b = New Edge(Of T)(midA, midB)  'AB
+        edge_c = New Edge(Of T)(midB, midC)  'BC
         abE = EdgeAB.subEdgeB
         ac = EdgeCA.subEdgeB
         cbE = EdgeBC.subEdgeB
 
         ' new triangles are splited in clock-wise mode.
-        triangle_a = New Triangle(Of T)(abE, EdgeBC.subEdgeB, EdgeBC.subEdgeA, B, midA, midC)
-        triangle_b = New Triangle(Of T)(cbE, EdgeCA.subEdgeB, EdgeCA.subEdgeA, C, midB, midA)
-        triangle_c = New Triangle(Of T)(ac, EdgeAB.subEdgeA, EdgeAB.subEdgeB, A, midC, midB)
-        triangle_d = New Triangle(Of T)(EdgeBC.subEdgeB, EdgeCA.subEdgeB, EdgeAB.subEdgeA, midC, midA, midB)
+        triangle_a = New Triangle(Of T)(EdgeBC.subEdgeA, edge_a, abE, B, midA, midC)
+        triangle_b = New Triangle(Of T)(EdgeCA.subEdgeA, edge_b, cbE, C, midB, midA)
+        triangle_c = New Triangle(Of T)(EdgeAB.subEdgeA, edge_c, ac, A, midC, midB)
+        triangle_d = New Triangle(Of T)(edge_a, edge_b, edge_c, midC, midA, midB)
 
         ' Each call builds new children, replacing any earlier subTriangles.
         subTriangles = New Triangle(Of T)() {triangle_a, triangle_b, triangle_c, triangle_d}
