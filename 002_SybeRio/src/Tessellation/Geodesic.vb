@@ -2,7 +2,7 @@ Imports SybeRio.Math
 Namespace Tessellation
 ''' <summary>
 ''' Sphere mesh built from 20 base triangles. A split replaces the triangle list with four children
-''' of each base triangle. Vertices carry a value of type T for lookup by direction.
+''' of each current triangle. Vertices carry a value of type T for lookup by direction.
 ''' </summary>
 Public Class Geodesic(Of T)
 
@@ -212,8 +212,7 @@ Public Class Geodesic(Of T)
         vertices = New List(Of Vertice(Of T))(vertices0)
         edges = New List(Of Edge(Of T))(edges0)
         triangles = New List(Of Triangle(Of T))(tri0)
-        ' Snapshot of the base triangles, taken before any split. Every later split starts again
-        ' from these.
+        ' Snapshot of the base triangles, taken before any split.
         icoTriangles = triangles.ToArray
         split(level)
 
@@ -349,11 +348,12 @@ Public Class Geodesic(Of T)
             e.split()
         Next
 
-        ' clear triangle list
+        ' clear triangle list, keeping the current level's triangles to split.
+        Dim parents As Triangle(Of T)() = triangles.ToArray
         triangles.Clear()
 
         ' recompute the triangle list.
-        For Each ico As Triangle(Of T) In icoTriangles
+        For Each ico As Triangle(Of T) In parents
 
             ' split triangles
             Dim a As Triangle(Of T) = Nothing
@@ -364,7 +364,7 @@ Public Class Geodesic(Of T)
             Dim e2 As Edge(Of T) = Nothing
             Dim e3 As Edge(Of T) = Nothing
 
-            ' The base triangle's new inner edges come back through the ByRef arguments, and its
+            ' The parent triangle's new inner edges come back through the ByRef arguments, and its
             ' subTriangles are replaced with the new children.
             ico.split(a, b, c, d, e1, e2, e3)
 
