@@ -36,11 +36,11 @@ Partial Public Class PointTypeB
             Dim X As Double = Cos(HorizDegrees * RadiansPerDegree)
             Vector = New Vector(X * XY, y * XY, Z)
         Else
-            ' At ±90 the start vector is (cos v, 0, sin v), about (0, 0, ±1), which is then turned
-            ' about Z by -h.
-            Dim Vertical As Vector = New Vector(Cos(VertAngleDegrees * RadiansPerDegree), 0, Sin(VertAngleDegrees * RadiansPerDegree))
+            ' At ±90 the start vector is (sin v, 0, cos v), about (±1, 0, 0), which is then turned
+            ' about Z by h, the same point as the formula above.
+            Dim Vertical As Vector = New Vector(Sin(VertAngleDegrees * RadiansPerDegree), 0, Cos(VertAngleDegrees * RadiansPerDegree))
             'and here the rotation matrix would come in handy
-            Vector = New RotationMatrix(-HorizDegrees * RadiansPerDegree, Axes.Z).Transform(Vertical)
+            Vector = New RotationMatrix(HorizDegrees * RadiansPerDegree, Axes.Z).Transform(Vertical)
         End If
 
         Return Vector
