@@ -127,67 +127,25 @@ Public Class DataTests
     End Sub
 
     ''' <summary>
-    ''' TelriLor's linearity rows, filled by binning, digitizing speed and number of steps: of the rows for binning 1
-    ''' and 2, both at speed 0 and 5 steps, only binning 2's comes back.
+    ''' TelriLor's linearity rows by binning, digitizing speed and number of steps, and by ID: of the rows for binning
+    ''' 1 and 2 (speed 0, 5 steps) and binning 1 at speed 1, each query finds its own row, and the delete removes only
+    ''' binning 1's row at speed 0.
     ''' </summary>
     <Fact>
-    Public Sub LinearityIsFilledByBinningAndDigitizing()
+    Public Sub LinearityRowsAreFoundAndDeletedByBinningAndDigitizing()
         Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
         IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
         Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
             linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
             linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
             linearity.Insert(2, 0, 5, {2}, 1, Date.Today)
+            linearity.Insert(1, 1, 5, {3}, 1, Date.Today)
             Dim table As New TelriLor.PMSystem_MasterDataSet.LinearityDataTable
             Assert.Equal(1, linearity.FillByBinningandDigitizing(table, 2, 0, 5))
             Assert.Equal(New Byte() {2}, CType(table.Rows(0)("Data"), Byte()))
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' GetDataByBinningandDigitizing gives the same rows as a new table: the row for speed 1, not the one for speed 0.
-    ''' </summary>
-    <Fact>
-    Public Sub LinearityIsReadByBinningAndDigitizing()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
-        Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
-            linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
-            linearity.Insert(1, 1, 5, {1}, 1, Date.Today)
-            linearity.Insert(1, 0, 5, {2}, 1, Date.Today)
-            Dim table As TelriLor.PMSystem_MasterDataSet.LinearityDataTable = linearity.GetDataByBinningandDigitizing(1, 1, 5)
-            Assert.Equal(New Byte() {1}, CType(Assert.Single(table.Rows.Cast(Of Data.DataRow))("Data"), Byte()))
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' GetDataByID gives the row of that ID: the one before the latest row is the first row inserted.
-    ''' </summary>
-    <Fact>
-    Public Sub LinearityIsReadByID()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
-        Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
-            linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
-            linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
-            linearity.Insert(2, 0, 5, {2}, 1, Date.Today)
+            Assert.Equal(New Byte() {3}, CType(Assert.Single(linearity.GetDataByBinningandDigitizing(1, 1, 5).Rows.Cast(Of Data.DataRow))("Data"), Byte()))
             Dim latest As Integer = CInt(linearity.GetData().Rows(0)("ID"))
-            Dim table As TelriLor.PMSystem_MasterDataSet.LinearityDataTable = linearity.GetDataByID(latest - 1)
-            Assert.Equal(New Byte() {1}, CType(Assert.Single(table.Rows.Cast(Of Data.DataRow))("Data"), Byte()))
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' Deleting the linearity rows of binning 1, speed 0 and 5 steps leaves the row of binning 2.
-    ''' </summary>
-    <Fact>
-    Public Sub LinearityIsDeletedByBinningAndDigitizing()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
-        Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
-            linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
-            linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
-            linearity.Insert(2, 0, 5, {2}, 1, Date.Today)
+            Assert.Equal(New Byte() {2}, CType(Assert.Single(linearity.GetDataByID(latest - 1).Rows.Cast(Of Data.DataRow))("Data"), Byte()))
             Assert.Equal(1, linearity.DeleteQueryWithBinningandDigSpeed(1, 0, 5))
             Assert.Empty(linearity.GetDataByBinningandDigitizing(1, 0, 5).Rows)
             Assert.Single(linearity.GetDataByBinningandDigitizing(2, 0, 5).Rows)
