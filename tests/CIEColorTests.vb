@@ -101,12 +101,15 @@ Public Class CIEColorTests
 
     ''' <summary>
     ''' Points 0.02 off the locus on either side of it, on Robertson's 5000 K isotemperature line
-    ''' (u, v = 0.2114, 0.32309, slope -1.017), keep the temperature of that line.
+    ''' (u, v = 0.2114, 0.32309, slope -1.017), keep the temperature of that line; points of the fine
+    ''' table's locus far from 5000 K keep theirs.
     ''' </summary>
     <Fact>
     Public Sub OffLocusPointsKeepTheColourTemperatureOfTheirIsotemperatureLine()
         Assert.InRange(New CIEColor(100, 0.22542F, 0.30883F, ColorSpace.CIE1960uv).CCTempHighAccuracy, 4995.0F, 5005.0F)
         Assert.InRange(New CIEColor(100, 0.19738F, 0.33735F, ColorSpace.CIE1960uv).CCTempHighAccuracy, 4995.0F, 5005.0F)
+        Assert.InRange(New CIEColor(100, 0.19032574F, 0.29327923F, ColorSpace.CIE1960uv).CCTempHighAccuracy, 9985.0F, 10005.0F)
+        Assert.InRange(New CIEColor(100, 0.3581037F, 0.36032528F, ColorSpace.CIE1960uv).CCTempHighAccuracy, 1490.0F, 1510.0F)
     End Sub
 
     <Fact>

@@ -270,9 +270,6 @@ Friend Class CCT
     Private Shared Function findNearestIndex(ByVal u As Single, ByVal v As Single) As Integer
         Dim j As Integer
         Dim dd, c As Double
-        ' 38 × 32 = 1216, so coarse index 0 maps to fine index 1216 and coarse index 32 would map
-        ' to 0. The same 38 sets the window half-width in findNearestTemp.
-        Dim tStep As Double = 38
         If u = 0 Or v = 0 Then
             j = 0
         Else
@@ -286,11 +283,17 @@ Friend Class CCT
                 End If
             Next j
         End If
-        ' The coarse line index maps onto the fine table as 1216 − 38j. The coarse index rises as
-        ' temperature falls, while the fine table runs from its lowest temperature at entry 0 to
-        ' its highest at 1216, hence the subtraction. Examples: j = 1 gives 1178, j = 31 (no sign
-        ' change) gives 38, and a zero coordinate (j = 0) gives 1216.
-        j = 1216 - j * tStep
+        ' The point lies between coarse lines j − 1 and j (past line 30 when no sign changed, j = 31).
+        ' Interpolating in mireds by its distances to the two lines, as ComputeCCT does, gives its
+        ' temperature, and the fine table rises from entry 0 by a factor of 1.0025 an entry. Above
+        ' the table's top temperature, and for a zero coordinate (j = 0), the index is 1216.
+        If j > 0 Then
+            Dim Mired As Double = CCTArray(Math.Min(j, 30)).Urd
+            If j <= 30 Then Mired = CCTArray(j - 1).Urd + dd / (dd - c) * (Mired - CCTArray(j - 1).Urd)
+            j = CInt(Math.Min(CCTArrayNew.GetUpperBound(0), Math.Log(1000000.0 / Mired / CCTArrayNew(0).TempK) / Math.Log(1.0025)))
+        Else
+            j = CCTArrayNew.GetUpperBound(0)
+        End If
         Return j
     End Function
     ' No matter what, I would recommend doing these in CIE 1960 UCS. You will then have the value of U,V in the appropriate space for your reading equal to (U1-U,V1-V)=(DU,DV) which of course is the difference between your measured U,V and the point on the Plank loci(U1,V1). The signed distance can than be calculated from sign(DV)sqrt(dU^2+dV^2)
