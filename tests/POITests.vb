@@ -431,16 +431,10 @@ Public Class POITests
         Dim file As String = NewPOIDatabaseFile()
         OpenPOIDatabase(file).WritePOISet(NewSet(TwoLevelMeasurement(), "Copied", New Point(20, 20)))
         OpenPOIDatabase(NewPOIDatabaseFile())
-        Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
-        all = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(child) {child}.Concat(all(child)))
         Using form As New POIImportExportForm()
             form.Show()
-            Using WhenShown(Of Form)(Sub(dialog)
-                                         all(dialog).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                         all(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-                                     End Sub)
-                form.OpenImportPOIDBButton.PerformClick()
-            End Using
+            SybeRioViewsTests.AnswerFileDialog(file)
+            form.OpenImportPOIDBButton.PerformClick()
             Using WhenShown(Of Form)(Sub(box) box.Hide())
                 form.ImportPOISetButton.PerformClick()
             End Using

@@ -56,8 +56,8 @@ Public Class SybeRioViewsTests
         Return list.Cast(Of ToolStripItem)().SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, Items(DirectCast(i, ToolStripDropDownItem).DropDownItems), {})))
     End Function
 
-    ''' <summary>Answers the next file dialog with FileName, as a user typing it and pressing Save; with Nothing, presses Cancel.</summary>
-    Private Shared Sub AnswerFileDialog(ByVal FileName As String)
+    ''' <summary>Answers the next file dialog with FileName, as a user typing it and pressing Save or Open; with Nothing, presses Cancel.</summary>
+    Friend Shared Sub AnswerFileDialog(ByVal FileName As String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.GetType().FullName.Contains("CommonDialog"))
@@ -65,7 +65,7 @@ Public Class SybeRioViewsTests
                                    timer.Stop()
                                    Dim all As IEnumerable(Of Control) = AllControls(dialog)
                                    If FileName IsNot Nothing Then all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
-                                   all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = If(FileName Is Nothing, "Cancel", "Save")).PerformClick()
+                                   all.OfType(Of Button)().First(Function(b) If(FileName Is Nothing, {"Cancel"}, {"Save", "Open"}).Contains(b.Text.Replace("&", ""))).PerformClick()
                                End Sub
         timer.Start()
     End Sub
