@@ -74,8 +74,8 @@ Friend Class RayWriterBinaryIntegerUnix
         Dim MaxXPos As Double = Decimal.MinValue, MaxYPos As Double = Decimal.MinValue, MaxZPos As Double = Decimal.MinValue
         Dim MaxFlux As Double = 0
 
-        ' Taken from the file size before conversion, so rays later skipped for a zero
-        ' direction are still counted. Each record is 120 bytes; the integer division drops the
+        ' Taken from the file size before conversion; the first pass takes off the rays later
+        ' skipped for a zero direction. Each record is 120 bytes; the integer division drops the
         ' 8-byte end marker.
         Dim RayCount As Integer = Convert.ToInt32((New FileInfo(TempFileName).Length) \ 120)
 
@@ -96,6 +96,7 @@ Friend Class RayWriterBinaryIntegerUnix
                         MaxYPos = Math.Max(MaxYPos, .mYPosition)
                         MaxZPos = Math.Max(MaxZPos, .mZPosition)
                         MaxFlux = Math.Max(MaxFlux, Math.Abs(.mFlux))
+                        If Math.Sqrt(.mCosX * .mCosX + .mCosY * .mCosY + .mCosZ * .mCosZ) = 0 Then RayCount -= 1
 
                     End With
 

@@ -82,6 +82,7 @@ Public Class RayWriterBinaryIntegerWindows
                         MaxYPos = Math.Max(MaxYPos, .mYPosition)
                         MaxZPos = Math.Max(MaxZPos, .mZPosition)
                         MaxFlux = Math.Max(MaxFlux, Math.Abs(.mFlux))
+                        If Math.Sqrt(.mCosX * .mCosX + .mCosY * .mCosY + .mCosZ * .mCosZ) = 0 Then RayCount -= 1
 
                     End With
 
