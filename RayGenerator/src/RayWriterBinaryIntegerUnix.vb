@@ -129,14 +129,14 @@ Friend Class RayWriterBinaryIntegerUnix
             bw.Write(FlipShortBytes(My.Resources.ResourceManager.GetObject("NPInstr")))
 
             Dim tMinXPos As Single = CSng(MinXPos)
-            bw.Write(tMinXPos)
+            bw.Write(FlipIntBytes(BitConverter.ToInt32(BitConverter.GetBytes(tMinXPos), 0)))
             Dim tMaxXPos As Single = CSng(MaxXPos)
-            bw.Write(tMaxXPos)
+            bw.Write(FlipIntBytes(BitConverter.ToInt32(BitConverter.GetBytes(tMaxXPos), 0)))
             bw.Write(FlipIntBytes(0)) 'FuncValid = 0
             Dim tMinYPos As Single = CSng(MinYPos)
-            bw.Write(tMinYPos)
+            bw.Write(FlipIntBytes(BitConverter.ToInt32(BitConverter.GetBytes(tMinYPos), 0)))
             Dim tMaxYPos As Single = CSng(MaxYPos)
-            bw.Write(tMaxYPos)
+            bw.Write(FlipIntBytes(BitConverter.ToInt32(BitConverter.GetBytes(tMaxYPos), 0)))
             ' Writes the name plus a NUL. The name must not be Nothing, since its Length is
             ' read.
             Me.WriteCString(bw, sourceRSMFileName)
