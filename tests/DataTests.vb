@@ -152,6 +152,34 @@ Public Class DataTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' RayGenerator's source alignment images saved by the table adapter's Update on a database made from
+    ''' Data/PS6DataSet.sql: image 5 added with X offset 1.5, its X offset changed to 2.5, then the image deleted;
+    ''' each save changes one row, and the database reads 2.5, then no rows.
+    ''' </summary>
+    <Fact>
+    Public Sub SourceAlignmentImagesAreAddedChangedAndDeletedByUpdate()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PS6_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.WriteAllBytes(file, New Byte() {})
+        Using images As New RayGenerator.PS6DataSetTableAdapters.SourceAlignmentImageTableAdapter
+            images.Connection = New SqlCeConnection("Data Source=" & file)
+            Dim schema As SqlCeCommand = images.Connection.CreateCommand()
+            schema.Connection.Open()
+            schema.CommandText = IO.File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PS6DataSet.sql"))
+            schema.ExecuteNonQuery()
+            schema.Connection.Close()
+            Dim table As New RayGenerator.PS6DataSet.SourceAlignmentImageDataTable
+            table.Rows.Add(5, 1.5F, 0.0F, 1, 2, 7)
+            Assert.Equal(1, images.Update(table))
+            table.Rows(0)("Xoffset") = 2.5F
+            Assert.Equal(1, images.Update(table))
+            Assert.Equal(2.5F, CSng(images.GetDataByImageID(5).Rows(0)("Xoffset")))
+            table.Rows(0).Delete()
+            Assert.Equal(1, images.Update(table))
+            Assert.Empty(images.GetData().Rows)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UpdaterBringsA2010RiPointsDatabaseUpToDate()
         ' The 2010 layout: no UsePixelSum on the sets, no GUID on the points, version 20100101.
