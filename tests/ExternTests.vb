@@ -72,6 +72,19 @@ Public Class ExternTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opened without a file name, the Excel 2007 export has nowhere to save: Save fails and says
+    ''' so, as the older Excel export does, instead of leaving the caller thinking it saved.
+    ''' </summary>
+    <Fact>
+    Public Sub Excel12SaveWithoutAFileNameFails()
+        Dim export As IDataExport = DataExportManager.CreateExportObj(ExportType.Excel12)
+        export.Open()
+        export.AddLine("Position")
+        Assert.Throws(Of ArgumentException)(Sub() export.Save())
+        export.Close()
+    End Sub
+
     <Fact>
     Public Sub UnknownExportTypeFallsBackToNullExport()
         Assert.IsType(Of NullExport)(DataExportManager.CreateExportObj(CType(99, ExportType)))

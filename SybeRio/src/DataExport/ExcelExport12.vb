@@ -307,12 +307,13 @@ Implements IDataExport
         'might be more difficult in future version of excel but lets try it
         mExcelAppObj.DisplayAlerts = False
 
-        ' With alerts off, SaveAs overwrites mFilename without asking. Failures are swallowed, and
-        ' alerts are restored afterwards.
+        ' With alerts off, SaveAs overwrites mFilename without asking. On a save failure, alerts
+        ' are switched back on and the error is passed to the caller.
         Try
             mExcelBookObj.SaveAs(mFilename, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, XlSaveAsAccessMode.xlNoChange, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value, Reflection.Missing.Value)
         Catch ex As Exception
-
+            mExcelAppObj.DisplayAlerts = True
+            Throw
         End Try
 
         mExcelAppObj.DisplayAlerts = True
