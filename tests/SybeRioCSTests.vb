@@ -270,6 +270,14 @@ Public Class SybeRioCSTests
     End Sub
 
     <Fact>
+    Public Sub RemoveNegativesOfCountsKeepsTheScaleFactor()
+        ' Counts -5 and 40 at 0.5 per count become 0 and 40 counts, that is 0 and 20.
+        Dim counts As Short(,) = {{-5S}, {40S}}
+        Dim result As Measurement = ImageProcess.RemoveNegatives(New Measurement(counts, counts, counts, 0.5F))
+        AssertImage(New Single(,) {{0}, {20}}, result.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY))
+    End Sub
+
+    <Fact>
     Public Sub ConvolutionWithTristimTypeThreeFiltersAllChannels()
         ' SpatialFilter passes CType(3, TristimType) for a plain convolution. With a 3 x 3 mean
         ' kernel and the edge pixel repeated: centre of 1..9 is 5; corner (0, 0) is

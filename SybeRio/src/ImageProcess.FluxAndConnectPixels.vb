@@ -520,8 +520,7 @@ Partial Public Class ImageProcess
         If Not (TrisZ Is Nothing) Then TrisZ2 = SybeRioCS.ImageProcessUnSafe.RemoveNegatives(TrisZ)
 
         Dim m2 As Measurement = m.CloneBase()
-        ' The scale factor is set to 1 here as well, rather than m's.
-        m2.SetTristimulusArrays(TrisX2, TrisY2, TrisZ2, 1)
+        m2.SetTristimulusArrays(TrisX2, TrisY2, TrisZ2, m.TrisScaleFactor)
 
         Return m2
 
