@@ -230,6 +230,25 @@ Public Class SybeRioViewsTests
     End Sub
 
     ''' <summary>
+    ''' A dot whose light bleeds along its row: in search area (10, 10, 10, 10) the brightest pixel
+    ''' is (20, 15) and the row stays at half of it as far as the search reaches, columns 10 to 30.
+    ''' That is 20 wide, more than 10 + 5, so the box is cut to the search width from column
+    ''' 20 - 20 \ 2 = 10; rows 14 to 16 are lit, so it spans rows 13 to 17.
+    ''' </summary>
+    <Fact>
+    Public Sub BoundingBoxOfADotBleedingSidewaysKeepsTheSearchWidth()
+        Dim image(39, 39) As Single
+        For c As Integer = 1 To 38
+            For r As Integer = 14 To 16
+                image(c, r) = 100
+            Next
+        Next
+        image(20, 15) = 200
+        Dim search As MethodInfo = GetType(DotRegistration).GetMethod("SearchForBoundingBox", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Assert.Equal(New Rectangle(10, 13, 10, 4), search.Invoke(New DotRegistration With {.GridSize = New Size(1, 1)}, New Object() {image, 0, 0, New Rectangle(10, 10, 10, 10), New PointF(50, 50), 0.0F, Size.Empty}))
+    End Sub
+
+    ''' <summary>
     ''' X is twice and Z three times Y everywhere, so after moiré removal every frequency of X has
     ''' twice the magnitude of Y's and Z three times, the filled-in ones too. The frequency axes,
     ''' which the axis repair rebuilds, are left out.

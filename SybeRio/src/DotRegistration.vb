@@ -840,7 +840,7 @@ Partial Public Class DotRegistration
             LowerEdge = UpperEdge + SearchArea.Height
         End If
 
-        NewBB = New Rectangle(LeftEdge, UpperEdge, NewSearchBoxWidth, NewSearchBoxHeight)
+        NewBB = New Rectangle(LeftEdge, UpperEdge, RightEdge - LeftEdge, LowerEdge - UpperEdge)
 
         ' If the user provides a box size, the calculated bounding box must be forced to that size.
         If Not (Size = Nothing) Then NewBB = FixBoundingBoxSize(NewBB, Size)
