@@ -426,6 +426,63 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' Unsaved edits of the multi-area calibration stay unsaved when a switch to another
+    ''' description is cancelled: its prompt answered Cancel, they still count as changes, so closing asks to save them.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaCalibrationKeepsItsEditsUnsavedWhenASwitchIsCancelled()
+        Using form As New MultiAreaColorCalibrationForm(New SybeRio.Measurement(Nothing, New Short(49, 49) {}, Nothing, 1))
+            Dim changesMade As Reflection.FieldInfo = GetType(MultiAreaColorCalibrationForm).GetField("ChangesMade", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            changesMade.SetValue(form, True)
+            WhenShown(Of MultiAreaColorCalibrationForm)(Nothing, DialogResult.Cancel)
+            GetType(MultiAreaColorCalibrationForm).GetMethod("DescriptionToolStripComboBox_SelectedIndexChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
+            Assert.Equal({"Save the changes to this Calibration?"}, mMessages)
+            Assert.True(CBool(changesMade.GetValue(form)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' First and Second saved and the form reopened on First, an area is drawn and Second chosen,
+    ''' the prompt to save the area answered with Answer, and then Work runs on the form. Returns
+    ''' each multi-area calibration's description and number of areas ("First 1"), sorted.
+    ''' </summary>
+    Private Function SwitchedAfterDrawing(ByVal Answer As DialogResult, ByVal Work As Action(Of MultiAreaColorCalibrationForm)) As String()
+        Dim measurement As New SybeRio.Measurement(Nothing, New Short(49, 49) {}, Nothing, 1)
+        WhenShown(Of MultiAreaColorCalibrationForm)(Sub(form)
+                                                        For Each description As String In {"First", "Second"}
+                                                            form.NewToolStripButton.PerformClick()
+                                                            form.DescriptionToolStripComboBox.Text = description
+                                                            form.SaveToolStripButton.PerformClick()
+                                                        Next
+                                                    End Sub, Answer)
+        Calibrations.ShowMultiAreaColorCalibration(measurement)
+        WhenShown(Of MultiAreaColorCalibrationForm)(Sub(form)
+                                                        form.RectangleToolStripButton.PerformClick()
+                                                        Dim image As Control = form.RiBitmapCtl1.Controls.Find("ImageCtl", True).Single
+                                                        For Each mouse As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+                                                            Dim at As Integer = If(mouse = "OnMouseDown", 10, 40)
+                                                            GetType(Control).GetMethod(mouse, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(image, {New MouseEventArgs(MouseButtons.Left, 1, at, at, 0)})
+                                                        Next
+                                                        form.DescriptionToolStripComboBox.ComboBox.SelectedIndex = 1
+                                                        Work(form)
+                                                    End Sub, Answer)
+        Calibrations.ShowMultiAreaColorCalibration(measurement)
+        Assert.Equal({"Save the changes to this Calibration?"}, mMessages)
+        Return TelriLor.Calibrations.FillDescriptionComboBox(0).Select(Function(entry) DirectCast(Calibrations.ReadColorCalibrationFromDatabase(entry.Value), SybeRio.MultiAreaColorCalibration)) _
+                                                                .Select(Function(calibration) calibration.Description & " " & calibration.NbrAreas).OrderBy(Function(text) text).ToArray
+    End Function
+
+    ''' <summary>
+    ''' A switch cancelled leaves the description of the edits shown: the area drawn on First, the
+    ''' switch to Second cancelled and Save pressed, the area is saved to First under its own
+    ''' description, so First has one area and Second none.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaCalibrationShowsTheEditedDescriptionWhenASwitchIsCancelled()
+        Assert.Equal({"First 1", "Second 0"}, SwitchedAfterDrawing(DialogResult.Cancel, Sub(form) form.SaveToolStripButton.PerformClick()))
+    End Sub
+
+    ''' <summary>
     ''' The luminance scaling offers the database's color calibrations; the one chosen is the
     ''' setup's color calibration once the dialog closes.
     ''' </summary>

@@ -180,6 +180,7 @@ Class MultiAreaColorCalibrationForm
     Dim mStartPoint As Point
     Dim mMeasurement As SybeRio.Measurement
     Dim ChangesMade As Boolean
+    'The description of the calibration loaded or last saved, the one the edits belong to
     Dim savedText As String
     Dim Maximum, Minimum As Single
     'For MoveAround Checking
@@ -231,6 +232,7 @@ Class MultiAreaColorCalibrationForm
         Dim Description As String = DescriptionToolStripComboBox.Text
         ' The returned ID replaces the current one, so later saves pass this ID back.
         ColorCalID = Calibrations.SaveIntensityCalibrations(ColorCalID, Description, POIDataGridView, CInt(Val(BaseToolStripComboBox.Text)))
+        savedText = Description
         ChangesMade = False
         Return True
     End Function
@@ -372,15 +374,19 @@ Class MultiAreaColorCalibrationForm
     End Sub
 
     ''' <summary>
-    ''' Switching descriptions with unsaved edits asks first. Cancel loads nothing, No discards and
-    ''' loads, Yes saves and then loads, so the save always runs before the grid is overwritten.
+    ''' Switching descriptions with unsaved edits asks first. Cancel loads nothing and shows the
+    ''' description of the edits again, No discards and loads, Yes saves and then loads, so the
+    ''' save always runs before the grid is overwritten.
     ''' </summary>
     Private Sub DescriptionToolStripComboBox_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles DescriptionToolStripComboBox.SelectedIndexChanged
         If Not mLoadingDescriptComboBox Then
             If ChangesMade = True Then
                 Dim Result As MsgBoxResult = MsgBox("Save the changes to this Calibration?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.DefaultButton1 Or MsgBoxStyle.SystemModal)
                 If Result = MsgBoxResult.Cancel Then
-
+                    mLoadingDescriptComboBox = True
+                    DescriptionToolStripComboBox.Text = savedText
+                    mLoadingDescriptComboBox = False
+                    Exit Sub
                 ElseIf Result = MsgBoxResult.No Then
                     LoadColorCal()
                 Else
@@ -415,6 +421,7 @@ Class MultiAreaColorCalibrationForm
         Dim loaded As SybeRio.MultiAreaColorCalibration = Calibrations.LoadColorCal(DescriptionToolStripComboBox.Text, POIDataGridView, GeometryColumn)
         If loaded IsNot Nothing Then
             ColorCalID = loaded.ID
+            savedText = DescriptionToolStripComboBox.Text
             BaseToolStripComboBox.Text = CStr(loaded.BaseColorCalID)
         End If
         SetROIArray()
@@ -424,6 +431,7 @@ Class MultiAreaColorCalibrationForm
 
     Private Sub MakeNewColorCal()
         Calibrations.MakeNewColorCal(DescriptionToolStripComboBox)
+        savedText = DescriptionToolStripComboBox.Text
         ' An ID of zero is passed to the next save in place of an existing calibration ID (set after
         ' the list is emptied, which may load the calibration last shown).
         ColorCalID = 0
