@@ -426,6 +426,21 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' A point of interest of another shape (geometry 1) lies at the measurement's location: on a
+    ''' measurement centred at 25, 25, a width of 20 (argument 2) and a height of 10 (argument 1)
+    ''' span 25 to 45 across and 25 to 35 down, so 30, 30 is inside and 5, 5 outside.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaCalibrationFindsAPointInsideAnAreaOfAnotherShape()
+        Dim m As New SybeRio.Measurement(Nothing, New Short(49, 49) {}, Nothing, 1) With {.CenterCol = 25, .CenterRow = 25}
+        m.POIs.Add(New SybeRio.PointOfInterest With {.GeometryType = CType(1, SybeRio.GeometryTypeConstants), .GeometryArgument1 = 10, .GeometryArgument2 = 20})
+        Using form As New MultiAreaColorCalibrationForm(m)
+            Dim inside As Reflection.MethodInfo = GetType(MultiAreaColorCalibrationForm).GetMethod("IsPointInsideofPOI", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Equal({0, -1}, {New Point(30, 30), New Point(5, 5)}.Select(Function(p) CInt(inside.Invoke(form, {p, m}))).ToArray)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Unsaved edits of the multi-area calibration stay unsaved when a switch to another
     ''' description is cancelled: its prompt answered Cancel, they still count as changes, so closing asks to save them.
     ''' </summary>

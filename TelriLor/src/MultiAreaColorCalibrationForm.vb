@@ -120,7 +120,6 @@ Class MultiAreaColorCalibrationForm
     'We now need to know which point of interest this represents
     Private Function IsPointInsideofPOI(ByVal CCDLocation As Point, ByVal m As SybeRio.Measurement) As Integer
         Dim I As Integer
-        Dim m1 As SybeRio.Measurement
         Dim RC As New InstrumentCoordinates
 
         Dim POIs As List(Of SybeRio.PointOfInterest) = m.POIs
@@ -139,7 +138,7 @@ Class MultiAreaColorCalibrationForm
         Else
 
             Dim LPTemp As New Point
-            LPTemp = RC.LocationPointType(POI.LocationType, m1, Instruments.MoveAxisHorizontal, Instruments.MoveAxisVertical, Instruments.CurrentCameraAxisAtOrigin, Instruments.Calibrations)
+            LPTemp = RC.LocationPointType(POI.LocationType, m, Instruments.MoveAxisHorizontal, Instruments.MoveAxisVertical, Instruments.CurrentCameraAxisAtOrigin, Instruments.Calibrations)
 
             If CCDLocation.X >= LPTemp.X And CCDLocation.X <= LPTemp.X + POI.GeometryArgument2 Then
                 If CCDLocation.Y >= LPTemp.Y And CCDLocation.Y <= LPTemp.Y + POI.GeometryArgument1 Then
