@@ -202,6 +202,27 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' The one-color form releases each reference measurement it takes: the image refresh and two
+    ''' color refreshes take three, each replacing the one before, and all three have let go of
+    ''' their setups once the form is closed.
+    ''' </summary>
+    <Fact>
+    Public Sub OneColorCalibrationReleasesEachReferenceMeasurement()
+        Dim reference As Reflection.FieldInfo = GetType(OneColorCalibrationForm).GetField("RefMeasurement", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim taken As New List(Of PMMeasurement)
+        WhenShown(Of OneColorCalibrationForm)(Sub(form)
+                                                  For Each button As String In {"RefreshImageButton", "RefreshColorButton", "RefreshColorButton"}
+                                                      Click(form, button)
+                                                      taken.Add(DirectCast(reference.GetValue(form), PMMeasurement))
+                                                  Next
+                                              End Sub)
+        Calibrations.ShowOneColorCalibration(CentreSetup())
+
+        Assert.Equal(3, taken.Distinct.Count)
+        Assert.All(taken, Sub(measurement) Assert.Null(measurement.ApplyMeasurementSetup))
+    End Sub
+
+    ''' <summary>
     ''' The four-color calibration keeps a matrix for each of the green, red, blue and XB filters
     ''' alone (Y from green, X from red, Z from blue, X from XB), each mapping its reading onto the
     ''' reference; a measurement through any one of the filters alone reads the reference's

@@ -246,6 +246,7 @@ Partial Class OneColorCalibrationForm
         TempMeasurementSetup.PhotometerDistance = PhotometerDistanceRiDouble.Value
 
         'lets create a refmeasurement
+        If RefMeasurement IsNot Nothing Then RefMeasurement.ReleaseMeasurement()
         RefMeasurement = New PMMeasurement(TempMeasurementSetup)
         RefMeasurement.DoMeasurement()
 
