@@ -203,8 +203,8 @@ Public Class CalibrationTests
 
     ''' <summary>
     ''' The one-color form releases each reference measurement it takes: the image refresh and two
-    ''' color refreshes take three, each replacing the one before, and all three have let go of
-    ''' their setups once the form is closed.
+    ''' color refreshes take three, each replacing the one before, the calibration created on the
+    ''' last drops it, and all three have let go of their setups once the form is closed.
     ''' </summary>
     <Fact>
     Public Sub OneColorCalibrationReleasesEachReferenceMeasurement()
@@ -215,8 +215,12 @@ Public Class CalibrationTests
                                                       Click(form, button)
                                                       taken.Add(DirectCast(reference.GetValue(form), PMMeasurement))
                                                   Next
+                                                  form.CxRiDouble.Text = "0.3127"
+                                                  form.CyRiDouble.Text = "0.329"
+                                                  form.BrightnessRiDouble.Text = "100"
+                                                  Click(form, "CreateCalibrationButton")
                                               End Sub)
-        Calibrations.ShowOneColorCalibration(CentreSetup())
+        Assert.NotEqual(0, Calibrations.ShowOneColorCalibration(CentreSetup()))
 
         Assert.Equal(3, taken.Distinct.Count)
         Assert.All(taken, Sub(measurement) Assert.Null(measurement.ApplyMeasurementSetup))

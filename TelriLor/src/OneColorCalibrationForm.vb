@@ -626,6 +626,7 @@ Partial Class OneColorCalibrationForm
             DescriptionTextBox.Text = ""
 
             ' Set the Reference Measurement reference to nothing to not bother with it again.
+            RefMeasurement.ReleaseMeasurement()
             RefMeasurement = Nothing
 
         End If
