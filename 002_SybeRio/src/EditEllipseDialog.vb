@@ -281,9 +281,10 @@ Public Class EditEllipseDialog
 
         For Each Item As ROIBase In CurrentPOI.mUserDefinedProperties
 
-            ' Only the dependency type is written; the reference is left as it was.
+            ' Only the dependency type is written; the reference is left as it was. An unchecked
+            ' box saves no dependency, whatever type is selected.
             If CStr(Item.DerivedPropertyName) = CStr(Me.EllipseRegion.DerivedPropertyName) Then
-                Select Case Me.cmbDependencyType.SelectedIndex
+                Select Case If(Me.chkUseDependency.Checked, Me.cmbDependencyType.SelectedIndex, 0)
                     Case 0
                         Item.DerivedDependencyType = Nothing
                         ' Setting Checked raises CheckedChanged, which enables or disables the
