@@ -401,10 +401,10 @@ Public Class MoireTestCtl
     Private Sub UpdateFreqBitmap()
         If mOriginalFreqImage Is Nothing Then
             ApplyRADA(mMoireTestCtlParams.WaitTime)
-            ApplyLPF(mMoireTestCtlParams.LowpassFilterSize)
 
             mOriginalFreqImage = MeasurementComplexF.FFTMeas(mMeasurement)
             mBitmapFreqImage = mOriginalFreqImage.Clone
+            ApplyLPF(mMoireTestCtlParams.LowpassFilterSize)
         Else 'freq should already have LPF and moire params applied
             If mBitmapFreqImage IsNot Nothing Then
                 mBitmapFreqImage.AddFrequencies(mOriginalFreqImage)
