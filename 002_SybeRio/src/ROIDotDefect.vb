@@ -327,8 +327,9 @@ Public Class ROIDotDefect
                                      PositionMM.Y / m.PixelsPerMMh)
                 Dim p2 As New PointF(p1.X + cf.lp1.X / m.PixelsPerMMw, _
                                      p1.Y + cf.lp1.Y / m.PixelsPerMMh)
-                cl.lp1 = New PointF(p2.X - cf.lp2.X / m.PixelsPerMMw, _
-                                    p2.Y - cf.lp2.Y / m.PixelsPerMMh)
+                cl.lp1 = p2
+                cl.lp2 = New PointF(p1.X + cf.lp2.X / m.PixelsPerMMw, _
+                                    p1.Y + cf.lp2.Y / m.PixelsPerMMh)
                 contourList.Add(cl)
             Next
             Return CreateContourLineList(contourList)
