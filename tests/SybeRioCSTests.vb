@@ -278,6 +278,15 @@ Public Class SybeRioCSTests
     End Sub
 
     <Fact>
+    Public Sub ConvolutionOfCountsKeepsTheScaleFactor()
+        ' A uniform 40 counts at 0.5 per count stays 40 counts under the Gaussian mask (sum 1),
+        ' that is 20 everywhere.
+        Dim counts As Short(,) = {{40S, 40S}, {40S, 40S}}
+        Dim result As Measurement = ImageProcess.Convolution(New Measurement(counts, counts, counts, 0.5F), TristimType.Y, ImageProcessUnSafe.FilterMask.Gaussian)
+        AssertImage(New Single(,) {{20, 20}, {20, 20}}, result.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY))
+    End Sub
+
+    <Fact>
     Public Sub ConvolutionWithTristimTypeThreeFiltersAllChannels()
         ' SpatialFilter passes CType(3, TristimType) for a plain convolution. With a 3 x 3 mean
         ' kernel and the edge pixel repeated: centre of 1..9 is 5; corner (0, 0) is

@@ -495,9 +495,9 @@ Partial Public Class ImageProcess
         End If
 
         Dim FilteredMeasurement As Measurement = Measurement.CloneBase
-        ' Unlike the MeasurementF overloads, SetTristimulusArrays here takes a fourth argument,
-        ' passed as 1 in every Short overload.
-        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, 1)
+        ' Unlike the MeasurementF overloads, SetTristimulusArrays here takes a fourth argument, the
+        ' scale factor; the filtered counts keep Measurement's scale, so every Short overload keeps it.
+        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, Measurement.TrisScaleFactor)
         Return FilteredMeasurement
 
     End Function
@@ -528,7 +528,7 @@ Partial Public Class ImageProcess
         End If
 
         Dim FilteredMeasurement As Measurement = Measurement.CloneBase
-        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, 1)
+        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, Measurement.TrisScaleFactor)
         Return FilteredMeasurement
 
     End Function
@@ -559,7 +559,7 @@ Partial Public Class ImageProcess
         End If
 
         Dim FilteredMeasurement As Measurement = Measurement.CloneBase
-        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, 1)
+        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, Measurement.TrisScaleFactor)
         Return FilteredMeasurement
 
     End Function
@@ -590,7 +590,7 @@ Partial Public Class ImageProcess
         End If
 
         Dim FilteredMeasurement As Measurement = Measurement.CloneBase
-        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, 1)
+        FilteredMeasurement.SetTristimulusArrays(FilteredXArr, FilteredYArr, FilteredZArr, Measurement.TrisScaleFactor)
         Return FilteredMeasurement
 
     End Function
