@@ -523,6 +523,16 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
+    ''' Edits saved on a switch stay with the calibration they were made on: the area drawn on
+    ''' First and the switch to Second answered Yes, the area is saved to First under its own
+    ''' description and Second (no area) is shown, so First has one area and Second none.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiAreaCalibrationSavesEditsUnderTheirDescriptionWhenSwitching()
+        Assert.Equal({"First 1", "Second 0"}, SwitchedAfterDrawing(DialogResult.Yes, Sub(form) Assert.Equal(0, form.POIDataGridView.Rows.Count)))
+    End Sub
+
+    ''' <summary>
     ''' The luminance scaling offers the database's color calibrations; the one chosen is the
     ''' setup's color calibration once the dialog closes.
     ''' </summary>

@@ -389,7 +389,7 @@ Class MultiAreaColorCalibrationForm
                 ElseIf Result = MsgBoxResult.No Then
                     LoadColorCal()
                 Else
-                    SaveTheCalibration()
+                    ColorCalID = Calibrations.SaveIntensityCalibrations(ColorCalID, savedText, POIDataGridView, CInt(Val(BaseToolStripComboBox.Text)))
                     LoadColorCal()
                 End If
                 ChangesMade = False
