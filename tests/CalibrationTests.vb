@@ -466,22 +466,6 @@ Public Class CalibrationTests
     End Sub
 
     ''' <summary>
-    ''' Unsaved edits of the multi-area calibration stay unsaved when a switch to another
-    ''' description is cancelled: its prompt answered Cancel, they still count as changes, so closing asks to save them.
-    ''' </summary>
-    <Fact>
-    Public Sub MultiAreaCalibrationKeepsItsEditsUnsavedWhenASwitchIsCancelled()
-        Using form As New MultiAreaColorCalibrationForm(New SybeRio.Measurement(Nothing, New Short(49, 49) {}, Nothing, 1))
-            Dim changesMade As Reflection.FieldInfo = GetType(MultiAreaColorCalibrationForm).GetField("ChangesMade", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            changesMade.SetValue(form, True)
-            WhenShown(Of MultiAreaColorCalibrationForm)(Nothing, DialogResult.Cancel)
-            GetType(MultiAreaColorCalibrationForm).GetMethod("DescriptionToolStripComboBox_SelectedIndexChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
-            Assert.Equal({"Save the changes to this Calibration?"}, mMessages)
-            Assert.True(CBool(changesMade.GetValue(form)))
-        End Using
-    End Sub
-
-    ''' <summary>
     ''' First and Second saved and the form reopened on First, an area is drawn and Second chosen,
     ''' the prompt to save the area answered with Answer, and then Work runs on the form. Returns
     ''' each multi-area calibration's description and number of areas ("First 1"), sorted.
@@ -513,13 +497,18 @@ Public Class CalibrationTests
     End Function
 
     ''' <summary>
-    ''' A switch cancelled leaves the description of the edits shown: the area drawn on First, the
-    ''' switch to Second cancelled and Save pressed, the area is saved to First under its own
-    ''' description, so First has one area and Second none.
+    ''' A switch cancelled leaves the edits unsaved and their description shown: the area drawn on
+    ''' First and the switch to Second cancelled, the edits still count as changes, so closing asks
+    ''' to save them; Save then saves the area to First under its own description, so First has one
+    ''' area and Second none.
     ''' </summary>
     <Fact>
     Public Sub MultiAreaCalibrationShowsTheEditedDescriptionWhenASwitchIsCancelled()
-        Assert.Equal({"First 1", "Second 0"}, SwitchedAfterDrawing(DialogResult.Cancel, Sub(form) form.SaveToolStripButton.PerformClick()))
+        Dim changesMade As Reflection.FieldInfo = GetType(MultiAreaColorCalibrationForm).GetField("ChangesMade", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.Equal({"First 1", "Second 0"}, SwitchedAfterDrawing(DialogResult.Cancel, Sub(form)
+                                                                                            Assert.True(CBool(changesMade.GetValue(form)))
+                                                                                            form.SaveToolStripButton.PerformClick()
+                                                                                        End Sub))
     End Sub
 
     ''' <summary>
