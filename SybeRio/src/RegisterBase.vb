@@ -504,7 +504,7 @@ Public MustInherit Class RegisterBase
                         ' Setting both loop variables to their end values makes Next leave both
                         ' loops.
                         searchRow = cropRect.Bottom
-                        searchCol = cropRect.Bottom
+                        searchCol = cropRect.Right
                       End If
                     Next
                   End If
@@ -518,7 +518,7 @@ Public MustInherit Class RegisterBase
                       If ImgArr(searchCol, searchRow) = 0 Then
                         UL = New Drawing.Point(searchCol - 1, searchRow)
                         searchRow = cropRect.Top
-                        searchCol = cropRect.Bottom
+                        searchCol = cropRect.Right
                       End If
                     Next
                   End If
