@@ -122,6 +122,16 @@ Public Class MoireTests
     End Sub
 
     ''' <summary>
+    ''' Built with ComplexPart.Re, the value -3 + 4i shows its real part -3, not its modulus 5.
+    ''' </summary>
+    <Fact>
+    Public Sub ComplexMeasurementShowsThePartItIsBuiltWith()
+        Dim mcf As New MeasurementComplexF(Nothing, {New Fourier.ComplexF(-3, 4)}, Nothing, 1, 1, Fourier.ComplexPart.Re)
+        Assert.Equal(Fourier.ComplexPart.Re, mcf.ComplexPart)
+        Assert.Equal(-3.0F, mcf.GetTristimulusArrayF(MeasurementBase.TristimlusType.TrisY)(0, 0))
+    End Sub
+
+    ''' <summary>
     ''' A flat 200 x 150 image of 100 with a diagonal ripple of amplitude 5 and period 8 pixels,
     ''' whose size is not a power of two, through Measurement.RemoveMoire (end-and-mirror padding to
     ''' 256 x 256). The ripple's RMS is 5 / √2 ≈ 3.54; taking the ripple out must leave the image

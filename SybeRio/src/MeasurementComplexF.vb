@@ -47,6 +47,8 @@ Public Class MeasurementComplexF
     Sub New(ByVal DataX() As ComplexF, ByVal DataY() As ComplexF, ByVal DataZ() As ComplexF, ByVal NbrCols As Integer, ByVal NbrRows As Integer, Optional ByVal ComplexPart As ComplexPart = Fourier.ComplexPart.Modulus)
         MyBase.New()
         Initialize()
+        ' RealandImaginary names no single real view, so the modulus view stays for it.
+        If ComplexPart <> Fourier.ComplexPart.RealandImaginary Then mComplexPart = ComplexPart
         SetDataArrays(DataX, DataY, DataZ, NbrCols, NbrRows)
     End Sub
 
