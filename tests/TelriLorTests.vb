@@ -137,10 +137,11 @@ Public Class TelriLorTests
 #Region "Lens distortion"
 
     ''' <summary>
-    ''' On a 4 by 4 grid over 0..3: the horizontal curve of grid row r is the sum of c1 over the
-    ''' eight coefficients of row r (rows past the table reuse its last row), here 8 for row 0 and
-    ''' 16 after; the vertical curve of each column is a y² + b y with a from curve 0 and b from
-    ''' curve 3, 8 y² + 16 y at grid row y.
+    ''' On a 4 by 4 grid over 0..3: the horizontal curve of grid row r at x is the sum over the
+    ''' eight coefficients of row r (rows past the table reuse its last row) of its curve
+    ''' c1 x² (3x - 2), first derivative 6 c3 x (x - 1) and grid point c1, here c1 1 for row 0 and 2
+    ''' after, c3 1; the vertical curve of each column is a y² + b y with a from curve 0 and b from
+    ''' curve 3. The extrapolating form gives the same grid.
     ''' </summary>
     <Fact>
     Public Sub LensDistortionArrayFollowsTheCoefficients()
@@ -148,7 +149,10 @@ Public Class TelriLorTests
         For n As Integer = 0 To 7
             coefficients(0, n).c1 = 1
             coefficients(1, n).c1 = 2
+            coefficients(0, n).c3 = 1
+            coefficients(1, n).c3 = 1
         Next
+        Dim curve As Func(Of Integer, Integer, Integer) = Function(x, c1) 8 * (c1 * (x * x * (3 * x - 2) + 1) + 6 * x * (x - 1))
 
         Dim grid As PointF(,) = LensDistortionManager.CreateDistortionArrayfromCoefs(coefficients, New Point(4, 4), 0, 3, 0, 3)
 
@@ -156,10 +160,11 @@ Public Class TelriLorTests
         Assert.Equal(3, grid.GetUpperBound(1))
         For c As Integer = 0 To 3
             For r As Integer = 0 To 3
-                Assert.Equal(If(r = 0, 8.0F, 16.0F), grid(c, r).X)
-                Assert.Equal(CSng(8 * r * r + 16 * r), grid(c, r).Y)
+                Assert.Equal(CSng(curve(c, If(r = 0, 1, 2))), grid(c, r).X)
+                Assert.Equal(CSng(curve(c, 1) * r * r + curve(c, 2) * r), grid(c, r).Y)
             Next
         Next
+        Assert.Equal(grid, LensDistortionManager.CreateDistortionArrayfromCoefsExtrapolate(coefficients, New Point(4, 4), 0, 3, 0, 3))
     End Sub
 
 #End Region

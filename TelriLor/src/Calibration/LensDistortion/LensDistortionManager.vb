@@ -44,6 +44,7 @@ Namespace Calibration.LensDistortion
             Dim c As Integer
             Dim Ynumber As Integer
             Dim HorizCrv()() As PointF 'create the horizontal curve array
+            Dim CommonArray As PointF()
 
             ' Rows run to NumYdiv - 1; HorizVertexPoints reuses the last coefficient row past the
             ' end of the table, so neither array is indexed past its end.
@@ -52,16 +53,21 @@ Namespace Calibration.LensDistortion
             For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 3, NumXdiv, Xstart, dx, Ynumber)
             Next
-            'first derivatives
+            'first derivatives, added to the curve
             For Ynumber = 0 To NumYdiv - 1
-                HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 5, NumXdiv, Xstart, dx, Ynumber)
+                CommonArray = HorizVertexPoints(distCoef, 5, NumXdiv, Xstart, dx, Ynumber)
+                For c = 0 To NumXdiv - 1
+                    HorizCrv(Ynumber)(c).X += CommonArray(c).X
+                Next c
             Next
-            'Grid points
+            'Grid points, added to the curve
             For Ynumber = 0 To NumYdiv - 1
-                HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 8, NumXdiv, Xstart, dx, Ynumber)
+                CommonArray = HorizVertexPoints(distCoef, 8, NumXdiv, Xstart, dx, Ynumber)
+                For c = 0 To NumXdiv - 1
+                    HorizCrv(Ynumber)(c).X += CommonArray(c).X
+                Next c
             Next
 
-            Dim CommonArray As PointF()
             For r = 3 To 8
                 'Horizontal Interpolation
                 ReDim colRowDistortionArray(NumXdiv - 1, NumYdiv - 1)
@@ -205,13 +211,19 @@ Namespace Calibration.LensDistortion
             For Ynumber = 0 To NumYdiv - 1
                 HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 3, NumXdiv, Xstart, dx, Ynumber)
             Next
-            'first derivatives
+            'first derivatives, added to the curve
             For Ynumber = 0 To NumYdiv - 1
-                HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 5, NumXdiv, Xstart, dx, Ynumber)
+                CommonArray = HorizVertexPoints(distCoef, 5, NumXdiv, Xstart, dx, Ynumber)
+                For c = 0 To NumXdiv - 1
+                    HorizCrv(Ynumber)(c).X += CommonArray(c).X
+                Next c
             Next
-            'Grid points
+            'Grid points, added to the curve
             For Ynumber = 0 To NumYdiv - 1
-                HorizCrv(Ynumber) = HorizVertexPoints(distCoef, 8, NumXdiv, Xstart, dx, Ynumber)
+                CommonArray = HorizVertexPoints(distCoef, 8, NumXdiv, Xstart, dx, Ynumber)
+                For c = 0 To NumXdiv - 1
+                    HorizCrv(Ynumber)(c).X += CommonArray(c).X
+                Next c
             Next
 
             For r = 3 To 8
