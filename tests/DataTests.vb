@@ -153,6 +153,22 @@ Public Class DataTests
     End Sub
 
     ''' <summary>
+    ''' TelriLor's maps: a map named Grid starting at 1 with steps 10 and 20, inserted into the shipped calibration
+    ''' database, reads back in its columns.
+    ''' </summary>
+    <Fact>
+    Public Sub MapIsInsertedInItsColumns()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Using map As New TelriLor.PMSystem_MasterDataSetTableAdapters.MapTableAdapter
+            map.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
+            Assert.Equal(1, map.Insert("Grid", 1, 10, 20))
+            Dim row As Data.DataRow = Assert.Single(map.GetData().Rows.Cast(Of Data.DataRow))
+            Assert.Equal({"Grid", "1", "10", "20"}, {"Name", "Start", "HStep", "VStep"}.Select(Function(column) CStr(row(column))))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' RayGenerator's source alignment images saved by the table adapter's Update on a database made from
     ''' Data/PS6DataSet.sql: image 5 added with X offset 1.5, its X offset changed to 2.5, then the image deleted;
     ''' each save changes one row, and the database reads 2.5, then no rows.
