@@ -154,10 +154,10 @@ Public Class DataTests
 
     ''' <summary>
     ''' TelriLor's maps: a map named Grid starting at 1 with steps 10 and 20, inserted into the shipped calibration
-    ''' database, reads back in its columns.
+    ''' database, reads back in its columns; updated by its ID to start 2 with steps 30 and 40, it reads those.
     ''' </summary>
     <Fact>
-    Public Sub MapIsInsertedInItsColumns()
+    Public Sub MapIsInsertedAndUpdatedInItsColumns()
         Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
         IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
         Using map As New TelriLor.PMSystem_MasterDataSetTableAdapters.MapTableAdapter
@@ -165,6 +165,9 @@ Public Class DataTests
             Assert.Equal(1, map.Insert("Grid", 1, 10, 20))
             Dim row As Data.DataRow = Assert.Single(map.GetData().Rows.Cast(Of Data.DataRow))
             Assert.Equal({"Grid", "1", "10", "20"}, {"Name", "Start", "HStep", "VStep"}.Select(Function(column) CStr(row(column))))
+            Assert.Equal(1, map.Update("Grid", 2, 30, 40, CInt(row("ID"))))
+            row = Assert.Single(map.GetData().Rows.Cast(Of Data.DataRow))
+            Assert.Equal({"Grid", "2", "30", "40"}, {"Name", "Start", "HStep", "VStep"}.Select(Function(column) CStr(row(column))))
         End Using
     End Sub
 
