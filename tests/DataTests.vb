@@ -172,6 +172,24 @@ Public Class DataTests
     End Sub
 
     ''' <summary>
+    ''' TelriLor's linearity and map adapters made without a connection, as the engine makes them, read the
+    ''' calibration database its connection string names: a shipped database, with no rows yet.
+    ''' </summary>
+    <Fact>
+    Public Sub LinearityAndMapAdaptersReadTheEnginesCalibrationDatabase()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Dim previous As Object = TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString")
+        TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString") = "Max Database Size=4090;Data Source=" & file
+        Try
+            Assert.Empty(New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter().GetData().Rows)
+            Assert.Empty(New TelriLor.PMSystem_MasterDataSetTableAdapters.MapTableAdapter().GetData().Rows)
+        Finally
+            TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString") = previous
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' RayGenerator's source alignment images saved by the table adapter's Update on a database made from
     ''' Data/PS6DataSet.sql: image 5 added with X offset 1.5, its X offset changed to 2.5, then the image deleted;
     ''' each save changes one row, and the database reads 2.5, then no rows.
