@@ -190,12 +190,12 @@ Public Class DataTests
     End Sub
 
     ''' <summary>
-    ''' RayGenerator's source alignment images saved by the table adapter's Update on a database made from
-    ''' Data/PS6DataSet.sql: image 5 added with X offset 1.5, its X offset changed to 2.5, then the image deleted;
+    ''' RayGenerator's source alignment images and source filters saved by their table adapters' Update on a database
+    ''' made from Data/PS6DataSet.sql: image 5 (filter 3) added with X offset (X) 1.5, changed to 2.5, then deleted;
     ''' each save changes one row, and the database reads 2.5, then no rows.
     ''' </summary>
     <Fact>
-    Public Sub SourceAlignmentImagesAreAddedChangedAndDeletedByUpdate()
+    Public Sub SourceAlignmentImagesAndFiltersAreAddedChangedAndDeletedByUpdate()
         Dim file As String = Path.Combine(Path.GetTempPath(), "PS6_" & Guid.NewGuid().ToString("N") & ".sdf")
         IO.File.WriteAllBytes(file, New Byte() {})
         Using images As New RayGenerator.PS6DataSetTableAdapters.SourceAlignmentImageTableAdapter
@@ -214,6 +214,17 @@ Public Class DataTests
             table.Rows(0).Delete()
             Assert.Equal(1, images.Update(table))
             Assert.Empty(images.GetData().Rows)
+            Using filters As New RayGenerator.PS6DataSetTableAdapters.SourceFilterTableAdapter With {.Connection = images.Connection}
+                Dim filterTable As New RayGenerator.PS6DataSet.SourceFilterDataTable
+                filterTable.Rows.Add(3, 1S, 1, 7, "Red", 1.5F)
+                Assert.Equal(1, filters.Update(filterTable))
+                filterTable.Rows(0)("X") = 2.5F
+                Assert.Equal(1, filters.Update(filterTable))
+                Assert.Equal(2.5F, CSng(filters.GetData().Rows(0)("X")))
+                filterTable.Rows(0).Delete()
+                Assert.Equal(1, filters.Update(filterTable))
+                Assert.Empty(filters.GetData().Rows)
+            End Using
         End Using
     End Sub
 
