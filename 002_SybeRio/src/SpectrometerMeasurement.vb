@@ -1391,19 +1391,16 @@ Public Class SpectrometerMeasurement
         Next
     End Sub
     ''' <summary>
-    ''' Uses a fixed 0.2 nm grid. Each X is rounded to a whole nanometre, and SPD is indexed by that
-    ''' rounded wavelength, not by position, so SPD must reach at least index round(WavelengthEnd).
-    ''' For 400 to 401, X runs 400, 400, 400, 401, 401, 401.
+    ''' Spreads the values evenly from WaveLengthBeg to WavelengthEnd, as ConvertSingleSPDtoPointF
+    ''' does. 401 values from 380 to 780 land on 380, 381, ..., 780.
     ''' </summary>
     Private Sub ConvertDoubleSPDtoPointF(ByVal SPD() As Double, ByVal WaveLengthBeg As Single, ByVal WavelengthEnd As Single)
         Dim arg As Integer
 
-        ' The array is sized by Ceiling, but the loop below stops at CInt. For a range of 1.05 nm
-        ' that means 7 slots but 6 written, so the last slot stays (0, 0).
-        ReDim Me.mIrradiance(CInt(Math.Ceiling((WavelengthEnd - WaveLengthBeg) / 0.2)))
+        ReDim Me.mIrradiance(SPD.Length - 1)
 
-        For arg = 0 To CInt((WavelengthEnd - WaveLengthBeg) / 0.2)
-            Me.mIrradiance(arg) = New PointF(CInt(WaveLengthBeg + arg * 0.2), CSng(SPD(CInt(WaveLengthBeg + arg * 0.2D))))
+        For arg = 0 To SPD.Length - 1
+            Me.mIrradiance(arg) = New PointF((WavelengthEnd - WaveLengthBeg) / (SPD.Length - 1) * arg + WaveLengthBeg, CSng(SPD(arg)))
         Next arg
 
     End Sub
