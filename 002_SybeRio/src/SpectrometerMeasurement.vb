@@ -566,9 +566,10 @@ Public Class SpectrometerMeasurement
                         End If
                     End If
 
-                    ' While the bracket is still empty (both ends 1), the divisor is zero. Single
-                    ' division then gives an infinite or NaN step rather than an exception.
-                    q = (TargetColor.y - MaskedCalculateColor.y) / (SFErrorMax - SFErrorMin)
+                    ' While the bracket is still empty (both ends 1), no step is taken: q is zero and
+                    ' the search ends with p unchanged. Dividing the whole slice by p cannot change
+                    ' its chromaticity y, so a step from there could never reach the target.
+                    q = If(SFErrorMax = SFErrorMin, 0, (TargetColor.y - MaskedCalculateColor.y) / (SFErrorMax - SFErrorMin))
                     r = p
                     p = p + q
                 Loop While q <> 0 AndAlso TargetColor.y <> MaskedCalculateColor.y
