@@ -1304,7 +1304,9 @@ Public Class SpectrometerMeasurement
     ''' <summary>
     ''' Below 1997 K the source is a plain measurement, as the PlanckVariableT generator itself asks
     ''' for a reference spectrum (at its blank colour's 0 K), and otherwise CIEF6.
-    ''' InterpolateSPD receives NbrWavelengths as its step size.
+    ''' The source is interpolated to the step that spreads NbrWavelengths points from WaveLengthBeg
+    ''' to WaveLengthEnd (1 nm for 401 points from 380 to 780), and its values are taken from its own
+    ''' first wavelength on; points past the source's last one stay zero.
     ''' </summary>
     Private Function GenerateReferenceSPD(ByVal BlackBodyTemp As Single, ByVal WaveLengthBeg As Single, ByVal WaveLengthEnd As Single, ByVal NbrWavelengths As Integer, ByRef SPDColor As CIEColor) As PointF()
         Dim ir As PointF()
@@ -1325,10 +1327,10 @@ Public Class SpectrometerMeasurement
 
         End If
 
-        SPD.InterpolateSPD(NbrWavelengths)
+        SPD.InterpolateSPD((WaveLengthEnd - WaveLengthBeg) / (NbrWavelengths - 1))
 
         For i = 0 To NbrWavelengths - 1
-            ir(i) = New PointF(SPD.WavelengthBeg + i * WaveLengthEnd, 0)
+            ir(i) = New PointF(SPD.WavelengthBeg + i * (WaveLengthEnd - WaveLengthBeg) / (NbrWavelengths - 1), If(i < SPD.NbrWavelengths, SPD.Irradiance(i).Y, 0))
         Next
 
         Return ir
@@ -1755,7 +1757,7 @@ Public Class SpectrometerMeasurement
         For i = 0 To Me.mIrradiance.Length - 1
             IrradianceArray(i) = Me.mIrradiance(i).Y
         Next
-        ir = Me.GenerateReferenceSPD(Me.mCIEColor.colorTemperature, 380, 0.5, (Me.mIrradiance.Length - 1) * 0.5 + 380, Nothing)
+        ir = Me.GenerateReferenceSPD(Me.mCIEColor.colorTemperature, 380, (Me.mIrradiance.Length - 1) * 0.5 + 380, Me.mIrradiance.Length, Nothing)
         Call ConvertPointFtoSingleSPD(ir)
     End Sub
 
