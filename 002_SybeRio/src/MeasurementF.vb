@@ -746,18 +746,18 @@ Public Class MeasurementF
                 XThreshold = ThresholdValue
                 ZThreshold = ThresholdValue
             Case ROIThresholdTypeEnum.PercentMax
-                MaxMinY = SearchAndStatistics.GetMaxMinInCircle(mTrisY, Region, DistanceMethod.Pixel, 1.0)
-                MaxMinX = SearchAndStatistics.GetMaxMinInCircle(mTrisX, Region, DistanceMethod.Pixel, 1.0)
-                MaxMinZ = SearchAndStatistics.GetMaxMinInCircle(mTrisZ, Region, DistanceMethod.Pixel, 1.0)
+                MaxMinY = SearchAndStatistics.GetMaxMinInRectangle(mTrisY, Region, DistanceMethod.Pixel, 1.0)
+                MaxMinX = SearchAndStatistics.GetMaxMinInRectangle(mTrisX, Region, DistanceMethod.Pixel, 1.0)
+                MaxMinZ = SearchAndStatistics.GetMaxMinInRectangle(mTrisZ, Region, DistanceMethod.Pixel, 1.0)
 
                 YThreshold = MaxMinY.Maximum * ThresholdValue
                 XThreshold = MaxMinX.Maximum * ThresholdValue
                 ZThreshold = MaxMinZ.Maximum * ThresholdValue
 
             Case ROIThresholdTypeEnum.PercentPeakToPeak
-                MaxMinY = SearchAndStatistics.GetMaxMinInCircle(mTrisY, Region, DistanceMethod.Pixel, 1.0)
-                MaxMinX = SearchAndStatistics.GetMaxMinInCircle(mTrisX, Region, DistanceMethod.Pixel, 1.0)
-                MaxMinZ = SearchAndStatistics.GetMaxMinInCircle(mTrisZ, Region, DistanceMethod.Pixel, 1.0)
+                MaxMinY = SearchAndStatistics.GetMaxMinInRectangle(mTrisY, Region, DistanceMethod.Pixel, 1.0)
+                MaxMinX = SearchAndStatistics.GetMaxMinInRectangle(mTrisX, Region, DistanceMethod.Pixel, 1.0)
+                MaxMinZ = SearchAndStatistics.GetMaxMinInRectangle(mTrisZ, Region, DistanceMethod.Pixel, 1.0)
 
                 YThreshold = (MaxMinY.Maximum - MaxMinY.Minimum) * ThresholdValue
                 XThreshold = (MaxMinX.Maximum - MaxMinX.Minimum) * ThresholdValue
@@ -765,11 +765,11 @@ Public Class MeasurementF
 
         End Select
 
-        MaxMinY = SearchAndStatistics.GetMaxMinInCircle(mTrisY, Region, DistanceMethod.Pixel, YThreshold)
+        MaxMinY = SearchAndStatistics.GetMaxMinInRectangle(mTrisY, Region, DistanceMethod.Pixel, YThreshold)
 
-        MaxMinX = SearchAndStatistics.GetMaxMinInCircle(mTrisX, Region, DistanceMethod.Pixel, XThreshold)
+        MaxMinX = SearchAndStatistics.GetMaxMinInRectangle(mTrisX, Region, DistanceMethod.Pixel, XThreshold)
 
-        MaxMinZ = SearchAndStatistics.GetMaxMinInCircle(mTrisZ, Region, DistanceMethod.Pixel, ZThreshold)
+        MaxMinZ = SearchAndStatistics.GetMaxMinInRectangle(mTrisZ, Region, DistanceMethod.Pixel, ZThreshold)
 
         MaxValue = MaxMinY.Maximum
         MinValue = MaxMinY.Minimum
