@@ -212,4 +212,13 @@ Public Class CIEColorTests
         Assert.True(FromXml.ValidColor)
     End Sub
 
+    <Fact>
+    Public Sub PatternColorXmlKeepsAlpha()
+        Dim Bytes As Byte() = Nothing
+        Assert.True(SerializeHelper.SerializeXml(New PatternColor(System.Drawing.Color.FromArgb(128, 10, 20, 30)), Bytes))
+        Dim FromXml As PatternColor = Nothing
+        Assert.True(SerializeHelper.DeSerializeXml(Of PatternColor)(FromXml, Bytes))
+        Assert.Equal(System.Drawing.Color.FromArgb(128, 10, 20, 30), FromXml.Color)
+    End Sub
+
 End Class

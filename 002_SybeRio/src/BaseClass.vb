@@ -650,10 +650,10 @@ End Module
 <Serializable()>
 Public Class PatternColor
     ''' <summary>
-    ''' A is private, so XmlSerializer does not write it, and objects read back from XML keep
-    ''' the 255 set by New(). Binary serialization, enabled by Serializable, does include it.
+    ''' A is public, so XmlSerializer writes and reads it with R, G and B; XML without it keeps
+    ''' the 255 set by New(). Binary serialization, enabled by Serializable, includes it too.
     ''' </summary>
-    Private Property A As Integer
+    Public Property A As Integer
     Enum PatternColorTypeEnum
         White
         Black

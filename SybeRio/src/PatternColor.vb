@@ -16,10 +16,10 @@ Public Class PatternColor
     End Enum
 
     ''' <summary>
-    ''' This property is private, so XmlSerializer skips it and a deserialized instance keeps alpha
-    ''' 255.
+    ''' Public, so XmlSerializer writes and reads alpha with the other channels; XML without it
+    ''' keeps alpha 255.
     ''' </summary>
-    Private Property A As Integer = 255
+    Public Property A As Integer = 255
     Public Property R As Integer = 255
     Public Property G As Integer = 255
     Public Property B As Integer = 255
