@@ -1273,7 +1273,7 @@ Public Class MeasurementF
                 Else
                     Thresh = ThresholdValue / Factor
                 End If
-                StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, ThresholdValue)
+                StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
 
         End Select
 
@@ -1372,7 +1372,7 @@ Public Class MeasurementF
                 Else
                     Thresh = ThresholdValue / Factor
                 End If
-                StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, ThresholdValue)
+                StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
 
         End Select
 
@@ -1470,7 +1470,7 @@ Public Class MeasurementF
                 Else
                     Thresh = ThresholdValue / Factor
                 End If
-                StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, ThresholdValue)
+                StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
 
         End Select
 
