@@ -509,7 +509,7 @@ Public Class ROIDefect : Inherits DefectBase
         Dim PixelArray(,) As Byte, Pixels As Image, Count As Integer
         ' Don't change the boundingbox pixel location, add the add the pixel list to it
         BB = Me.BoundingBoxPixels(m)
-        Count = CInt(Math.Abs(BB.Width / 2.0F * (m.XResolutionMM / 1000)))
+        Count = CInt(Math.Abs(BB.Width / 2.0F))
         If Count > MaxDistance Then
             Dim Defect As SybeRio.Defect = New SybeRio.Defect(mPixelList, BB)
             BB = GetBoundingBox(BB, m.Resolution)
@@ -517,6 +517,7 @@ Public Class ROIDefect : Inherits DefectBase
             PixelArray = GetImageData(Pixels, Color.White, Color.White)
             FillInteriorPixels(PixelArray)
             ImageProcess.Erode(PixelArray)
+            MergePixelLists(GetPixelListInMeters(OffsetPixels(GetPixels(PixelArray, 255), BB.Location), m), mPixelList, m)
         End If
         Return Count
     End Function
