@@ -220,13 +220,16 @@ Public Class POITests
         Assert.Equal({216.0F, 100.0F}, {max, min})
     End Sub
 
-    ''' <summary>Above half the peak of a float image at Lv 100 and 216 only the 216 pixels count, so they deviate by 0.</summary>
+    ''' <summary>Above half the peak of a float image at Lv 100 and 216 only the 216 pixels count, so they deviate by 0, in mnit too.</summary>
     <Fact>
     Public Sub TheDeviationAboveHalfThePeakLeavesOutTheLowPixels()
         Dim m As New MeasurementF(TwoLevelMeasurement()), deviation As Single, values As List(Of Single) = Nothing
 
         m.GetStdDevInRectangle(New Rectangle(0, 0, 120, 80), New ROICircle(DistanceScaleType.Pixels, 0), deviation, values, ROIThresholdTypeEnum.MaxPercent, 0.5)
+        Assert.Equal(0.0F, deviation)
 
+        m.PhotometricUnit = PhotometricUnitType.Luminance_MilliNit
+        m.GetStdDevInRectangle(New Rectangle(0, 0, 120, 80), New ROICircle(DistanceScaleType.Pixels, 0), deviation, values, ROIThresholdTypeEnum.MaxPercent, 0.5)
         Assert.Equal(0.0F, deviation)
     End Sub
 

@@ -1226,7 +1226,7 @@ Public Class MeasurementF
                 If Factor = 0 Then
                     Thresh = 0
                 Else
-                    Thresh = ThresholdValue / Factor
+                    Thresh = ThresholdValue
                 End If
                 MaxLv = UnSafe.GetMaxMinInCircle(mTrisY, Region, VDSize(Me), MinLv, True, tMax * Thresh)
 
@@ -1271,7 +1271,7 @@ Public Class MeasurementF
                 If Factor = 0 Then
                     Thresh = 0
                 Else
-                    Thresh = ThresholdValue / Factor
+                    Thresh = ThresholdValue
                 End If
                 StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
 
@@ -1325,7 +1325,7 @@ Public Class MeasurementF
                 If Factor = 0 Then
                     Thresh = 0
                 Else
-                    Thresh = ThresholdValue / Factor
+                    Thresh = ThresholdValue
                 End If
                 MaxLv = UnSafe.GetMaxMinInRectangle(mTrisY, Region, VDSize(Me), MinLv, True, tMax * Thresh)
 
@@ -1370,7 +1370,7 @@ Public Class MeasurementF
                 If Factor = 0 Then
                     Thresh = 0
                 Else
-                    Thresh = ThresholdValue / Factor
+                    Thresh = ThresholdValue
                 End If
                 StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
 
@@ -1423,7 +1423,7 @@ Public Class MeasurementF
                 If Factor = 0 Then
                     Thresh = 0
                 Else
-                    Thresh = ThresholdValue / Factor
+                    Thresh = ThresholdValue
                 End If
                 MaxLv = UnSafe.GetMaxMinInEllipse(mTrisY, Region, VDSize(Me), MinLv, True, tMax * Thresh)
 
@@ -1468,7 +1468,7 @@ Public Class MeasurementF
                 If Factor = 0 Then
                     Thresh = 0
                 Else
-                    Thresh = ThresholdValue / Factor
+                    Thresh = ThresholdValue
                 End If
                 StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
 
