@@ -1219,16 +1219,10 @@ Public Class MeasurementF
                 Dim tMax As Single
                 Dim tIdx As Single
 
-                'Peak value is in Primaries. Convert it to the desired unit
+                'Peak value is in Primaries; the percent applies to it in any unit
                 tMax = UnSafe.GetMaxValueInCircle(mTrisY, Region, tIdx)
 
-                'If the conversion factor is 0 then Return the threshold as 0
-                If Factor = 0 Then
-                    Thresh = 0
-                Else
-                    Thresh = ThresholdValue
-                End If
-                MaxLv = UnSafe.GetMaxMinInCircle(mTrisY, Region, VDSize(Me), MinLv, True, tMax * Thresh)
+                MaxLv = UnSafe.GetMaxMinInCircle(mTrisY, Region, VDSize(Me), MinLv, True, tMax * ThresholdValue)
 
         End Select
 
@@ -1264,16 +1258,10 @@ Public Class MeasurementF
                 Dim tMax As Single
                 Dim tIdx As Single
 
-                'Peak value is in Primaries. Convert it to the desired unit
+                'Peak value is in Primaries; the percent applies to it in any unit
                 tMax = UnSafe.GetMaxValueInCircle(mTrisY, Region, tIdx)
 
-                'If the conversion factor is 0 then Return the threshold as 0
-                If Factor = 0 Then
-                    Thresh = 0
-                Else
-                    Thresh = ThresholdValue
-                End If
-                StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
+                StdDev = UnSafe.GetStdDevInCircle(mTrisY, Region, VDSize(Me), TempList, tMax * ThresholdValue)
 
         End Select
 
@@ -1318,16 +1306,10 @@ Public Class MeasurementF
                 Dim tMax As Single
                 Dim tIdx As Single
 
-                'Peak value is in Primaries. Convert it to the desired unit
+                'Peak value is in Primaries; the percent applies to it in any unit
                 tMax = UnSafe.GetMaxValue(mTrisY, Region, tIdx)
 
-                'If the conversion factor is 0 then Return the threshold as 0
-                If Factor = 0 Then
-                    Thresh = 0
-                Else
-                    Thresh = ThresholdValue
-                End If
-                MaxLv = UnSafe.GetMaxMinInRectangle(mTrisY, Region, VDSize(Me), MinLv, True, tMax * Thresh)
+                MaxLv = UnSafe.GetMaxMinInRectangle(mTrisY, Region, VDSize(Me), MinLv, True, tMax * ThresholdValue)
 
         End Select
 
@@ -1363,16 +1345,10 @@ Public Class MeasurementF
                 Dim tMax As Single
                 Dim tIdx As Single
 
-                'Peak value is in Primaries. Convert it to the desired unit
+                'Peak value is in Primaries; the percent applies to it in any unit
                 tMax = UnSafe.GetMaxValue(mTrisY, Region, tIdx)
 
-                'If the conversion factor is 0 then Return the threshold as 0
-                If Factor = 0 Then
-                    Thresh = 0
-                Else
-                    Thresh = ThresholdValue
-                End If
-                StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
+                StdDev = UnSafe.GetStdDevInRectangle(mTrisY, Region, VDSize(Me), TempList, tMax * ThresholdValue)
 
         End Select
 
@@ -1416,16 +1392,10 @@ Public Class MeasurementF
                 Dim tMax As Single
                 Dim tIdx As Single
 
-                'Peak value is in Primaries. Convert it to the desired unit
+                'Peak value is in Primaries; the percent applies to it in any unit
                 tMax = UnSafe.GetMaxValueEllipse(mTrisY, Region, tIdx)
 
-                'If the conversion factor is 0 then Return the threshold as 0
-                If Factor = 0 Then
-                    Thresh = 0
-                Else
-                    Thresh = ThresholdValue
-                End If
-                MaxLv = UnSafe.GetMaxMinInEllipse(mTrisY, Region, VDSize(Me), MinLv, True, tMax * Thresh)
+                MaxLv = UnSafe.GetMaxMinInEllipse(mTrisY, Region, VDSize(Me), MinLv, True, tMax * ThresholdValue)
 
         End Select
 
@@ -1461,16 +1431,10 @@ Public Class MeasurementF
                 Dim tMax As Single
                 Dim tIdx As Single
 
-                'Peak value is in Primaries. Convert it to the desired unit
+                'Peak value is in Primaries; the percent applies to it in any unit
                 tMax = UnSafe.GetMaxValueEllipse(mTrisY, Region, tIdx)
 
-                'If the conversion factor is 0 then Return the threshold as 0
-                If Factor = 0 Then
-                    Thresh = 0
-                Else
-                    Thresh = ThresholdValue
-                End If
-                StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, tMax * Thresh)
+                StdDev = UnSafe.GetStdDevInEllipse(mTrisY, Region, VDSize(Me), TempList, tMax * ThresholdValue)
 
         End Select
 
