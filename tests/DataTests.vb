@@ -21,6 +21,13 @@ Public Class DataTests
         Return file
     End Function
 
+    ''' <summary>A fresh copy of TelriLor's shipped calibration database in the temp folder.</summary>
+    Private Shared Function CalibrationDatabaseCopy() As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Return file
+    End Function
+
     Private Shared Function Scalar(ByVal file As String, ByVal sql As String) As Object
         Using connection As New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
             connection.Open()
@@ -114,8 +121,7 @@ Public Class DataTests
     ''' </summary>
     <Fact>
     Public Sub MultiAreaColorCalPointIsInsertedInItsColumns()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Dim file As String = CalibrationDatabaseCopy()
         Dim inserted As New Date(2024, 5, 6, 7, 8, 9)
         Using points As New TelriLor.PMSystem_MasterDataSetTableAdapters.MultiAreaColorCalPointsTableAdapter
             points.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
@@ -133,8 +139,7 @@ Public Class DataTests
     ''' </summary>
     <Fact>
     Public Sub LinearityRowsAreFoundAndDeletedByBinningAndDigitizing()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Dim file As String = CalibrationDatabaseCopy()
         Using linearity As New TelriLor.PMSystem_MasterDataSetTableAdapters.LinearityTableAdapter
             linearity.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
             linearity.Insert(1, 0, 5, {1}, 1, Date.Today)
@@ -158,8 +163,7 @@ Public Class DataTests
     ''' </summary>
     <Fact>
     Public Sub MapIsInsertedAndUpdatedInItsColumns()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Dim file As String = CalibrationDatabaseCopy()
         Using map As New TelriLor.PMSystem_MasterDataSetTableAdapters.MapTableAdapter
             map.Connection = New SqlCeConnection("Max Database Size=4090;Data Source=" & file)
             Assert.Equal(1, map.Insert("Grid", 1, 10, 20))
@@ -177,8 +181,7 @@ Public Class DataTests
     ''' </summary>
     <Fact>
     Public Sub LinearityAndMapAdaptersReadTheEnginesCalibrationDatabase()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "PMCalibration_Master_" & Guid.NewGuid().ToString("N") & ".sdf")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "PMCalibration_Master.sdf"), file)
+        Dim file As String = CalibrationDatabaseCopy()
         Dim previous As Object = TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString")
         TelriLor.My.MySettings.Default("PMSystem_MasterConnectionString") = "Max Database Size=4090;Data Source=" & file
         Try
